@@ -1,0 +1,9 @@
+namespace BELDETOR.Dto
+{
+    /// <summary>
+    /// Empty class with no members and no base type.
+    /// </summary>
+    public class Class1
+    {
+    }
+}

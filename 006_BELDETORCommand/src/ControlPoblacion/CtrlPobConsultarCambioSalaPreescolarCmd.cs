@@ -1,0 +1,154 @@
+using Microsoft.VisualBasic;
+using BELDETOR.Command;
+using BELDETOR.Dao;
+using BELDETOR.Dto;
+using BELDETOR.Dto.Inscripcion;
+using BELDETOR.Framework.Command;
+using BELDETOR.Framework.Util;
+using System;
+using System.Collections.Generic;
+
+namespace BELDETOR.Command.ControlPoblacion
+{
+	public class CtrlPobConsultarCambioSalaPreescolarCmd : AbstractCmd
+	{
+		public CtrlPobConsultarCambioSalaPreescolarCmd(SalaNinoDto dtoSalaNinoDto)
+		{
+			this.dtoSalasNino = dtoSalaNinoDto;
+			this.bIsEncrypted = true;
+		}
+
+		protected override string GetName()
+		{
+			return "CtrlPobConsultarCambioSalaPreescolarCmd";
+		}
+
+		protected override string GetArgumentString()
+		{
+			return this.dtoSalasNino.ToString();
+		}
+
+		protected override bool IsTransactional()
+		{
+			return false;
+		}
+
+		protected override bool IsValidInput()
+		{
+			return true;
+		}
+
+		protected override bool PerformOperation()
+		{
+			bool result = true;
+			SalaDao salaDao = new SalaDao(this.sqlConnection, this.sqlTransaction);
+			UnidadDao unidadDao = new UnidadDao(this.sqlConnection, this.sqlTransaction);
+			this.dtoSalasNinoConstant.sCveNumeroSala = "111";
+			this.dtoSalasNinoConstant.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
+			this.dtoSalasNinoConstant.sCveDelegacion = Constants.gsCveDelegacion;
+			this.dtoSala.sCveNumeroSala = "111";
+			this.dtoSala.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
+			this.dtoSala.sCveDelegacion = Constants.gsCveDelegacion;
+			long num = salaDao.GET_EXISTE_SALA_EN_UNIDAD(this.dtoSalasNinoConstant);
+			this.returnDtoSala = salaDao.GET_CAPACIDAD_POR_SALA(this.dtoSala);
+			// Passes a new dto and replaces it with the returned object, so dFechaFinCiclo is
+			// whatever the DAO loads.
+			this.dtoUnidad = unidadDao.GET_VARIABLES_INFO(this.dtoUnidad);
+			// Adds a validation error only when all four conditions hold: group "111" exists in
+			// this unit, it has capacity, the child is in group "111", and the registration date
+			// is after the cycle end. Processing goes on to the proposal either way.
+			if (num == 1L && this.dtoSalasNino.sCveNumeroSala == "111" && this.returnDtoSala.iCapacidad > 0 && this.dtoSalasNino.dFechaRegistro > this.dtoUnidad.dFechaFinCiclo)
+			{
+				base.AddValidationError("Su fecha de terminación de curso no es válida. Verifique la fecha para poder hacer los cambios de sala.");
+			}
+			// PerformOperation returns true whether or not any proposals are found.
+			if (this.GetSalasPropuestas())
+			{
+				result = true;
+			}
+			return result;
+		}
+
+		private bool GetSalasPropuestas()
+		{
+			bool result = false;
+			SalaDao salaDao = new SalaDao(this.sqlConnection, this.sqlTransaction);
+			SalaNinoDao salaNinoDao = new SalaNinoDao(this.sqlConnection, this.sqlTransaction);
+			// Holds the last day of the registration month.
+			DateTime dateTime = this.dtoSalasNino.dFechaRegistro;
+			int day = DateTime.DaysInMonth(dateTime.Year, dateTime.Month);
+			dateTime = Convert.ToDateTime(string.Concat(new object[]
+			{
+				day,
+				"/",
+				dateTime.Month,
+				"/",
+				dateTime.Year
+			}));
+			// The following month as yyyyMM. Only the year and month are used, so any day
+			// adjustment by DateAdd has no effect. A December registration gives the next year
+			// with "01".
+			DateTime dateTime2 = DateAndTime.DateAdd(DateInterval.Month, 1.0, this.dtoSalasNino.dFechaRegistro);
+			string text = "";
+			string text2 = dateTime2.Year.ToString();
+			string text3 = dateTime2.Month.ToString();
+			if (text3.Length == 1)
+			{
+				text3 = "0" + text3;
+			}
+			text = text2 + text3;
+			string text4 = "";
+			string text5 = "";
+			string text6 = "";
+			text4 = Convert.ToString(salaDao.COUNT_MAX_SALA());
+			text5 = Convert.ToString(salaDao.COUNT_MAX_SALA_CAP());
+			// Proposes the next group number, capped at the highest group. If it still exceeds the
+			// highest group with capacity, a validation error is added but the search still runs.
+			// For example, with current 3, highest 5 and highest-with-capacity 3, it proposes 4
+			// and reports the capacity error. Convert.ToInt32 throws if sCveNumeroSala is not
+			// numeric.
+			text6 = Convert.ToString(Convert.ToInt32(this.dtoSalasNino.sCveNumeroSala) + 1);
+			if (Convert.ToInt32(text6) > Convert.ToInt32(text4))
+			{
+				text6 = text4;
+			}
+			if (Convert.ToInt32(text6) > Convert.ToInt32(text5))
+			{
+				base.AddValidationError("No se puede realizar el proceso de cambio de salas. \n \rVerifique la capacidad de sus salas, ya que tiene capacidad instalada insuficiente.");
+			}
+			this.dtoSalasNinoExtended.dUltimodDiaMes = dateTime;
+			this.dtoSalasNinoExtended.sCveNumeroSala = this.dtoSalasNino.sCveNumeroSala;
+			this.dtoSalasNinoExtended.sCveTurno = this.dtoSalasNino.sCveTurno;
+			this.dtoSalasNinoExtended.sMesIngreso = this.dtoSalasNino.sMesIngreso;
+			this.dtoSalasNinoExtended.sCveSalaPorAsignar = text6;
+			this.dtoSalasNinoExtended.sCveUltimaSalaConcapacidad = text5;
+			this.dtoSalasNinoExtended.sSalaPC = "111";
+			this.dtoSalasNinoExtended.sMesSiguiente = text;
+			this.listSalasNinoExtended = salaNinoDao.SEARCH_MENORES_CAMBIO_SALA_PREESCOLAR(this.dtoSalasNinoExtended);
+			if (this.listSalasNinoExtended.Count > 0)
+			{
+				result = true;
+			}
+			return result;
+		}
+
+		public List<SalaNinoExtendedDto> GetSalasPropuestasPreescolar()
+		{
+			return this.listSalasNinoExtended;
+		}
+
+		private SalaNinoDto dtoSalasNino;
+
+		private SalaNinoDto dtoSalasNinoConstant = new SalaNinoDto();
+
+		private SalaDto dtoSala = new SalaDto();
+
+		private SalaDto returnDtoSala = new SalaDto();
+
+		private UnidadDto dtoUnidad = new UnidadDto();
+
+		private SalaNinoExtendedDto dtoSalasNinoExtended = new SalaNinoExtendedDto();
+
+		private List<SalaNinoExtendedDto> listSalasNinoExtended = new List<SalaNinoExtendedDto>();
+	}
+}

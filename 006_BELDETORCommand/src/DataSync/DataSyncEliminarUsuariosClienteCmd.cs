@@ -1,0 +1,14 @@
+using BELDETOR.Dao;
+using BELDETOR.Dto;
+using BELDETOR.Dao.Expediente;
+using BELDETOR.Dto.Expediente;
+
+namespace BELDETOR.Command.DataSync
+{
+    /// <summary>
+    /// An empty class.
+    /// </summary>
+    class DataSyncEliminarUsuariosClienteCmd
+    {
+    }
+}

@@ -1,0 +1,35 @@
+using System;
+using System.Data;
+using System.Data.SqlClient;
+using BELDETOR.Dto;
+using BELDETOR.Dto.DataSync;
+using BELDETOR.Dto.BDConfig;
+
+namespace BELDETOR.Dao.BDConfig
+{
+    public  class BDConfigDao : AbstractDao
+    {
+        private string SP_CREATE_GENERA_BD = "RESTORE DATABASE BDSIAG FROM DISK = 'ArchivoBackUpNew' With Move 'BDSIAG_Data' TO 'ArchivoData', Move 'BDSIAG_Log' TO 'ArchivoLog'";
+
+        public BDConfigDao(SqlConnection sqlConnection, SqlTransaction sqlTransaction) : base(sqlConnection, sqlTransaction) { }
+        public bool CREATE_GENERA_BD(BDConfigDto dto)
+        {
+            SP_CREATE_GENERA_BD = SP_CREATE_GENERA_BD.Replace("ArchivoBackUpNew", EscapeLiteral(dto.sArchivoBackUpNew));
+            SP_CREATE_GENERA_BD = SP_CREATE_GENERA_BD.Replace("ArchivoData", EscapeLiteral(dto.sArchivoData));
+            SP_CREATE_GENERA_BD = SP_CREATE_GENERA_BD.Replace("ArchivoLog", EscapeLiteral(dto.sArchivoLog));
+
+            SqlCommand newCommand = base.GetNewCommand(SP_CREATE_GENERA_BD);
+            newCommand.CommandType = CommandType.Text;
+            bool flag = false;
+            int num = newCommand.ExecuteNonQuery();
+
+            flag = true;
+            return flag;
+        }
+
+        private static string EscapeLiteral(string value)
+        {
+            return value == null ? null : value.Replace("'", "''");
+        }
+    }
+}

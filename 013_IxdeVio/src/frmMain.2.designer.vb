@@ -1,0 +1,52 @@
+Partial Class frmMain
+    Inherits IxdeVio.AbstractForm
+
+    Friend WithEvents picAlarmaPesoTalla As System.Windows.Forms.PictureBox
+    Friend WithEvents picAlarmaSinSalidas As System.Windows.Forms.PictureBox
+    Friend WithEvents picAlarmaVacunas As System.Windows.Forms.PictureBox
+    Friend WithEvents picAlarmaNinosConFaltas As System.Windows.Forms.PictureBox
+    Friend WithEvents picAlarmaVigencias As System.Windows.Forms.PictureBox
+    Friend WithEvents picAlarmasSync As System.Windows.Forms.PictureBox
+    Friend WithEvents picAlarmaEvDNoAplicada As System.Windows.Forms.PictureBox
+    Friend WithEvents picAlarmaBajaSINDO As System.Windows.Forms.PictureBox
+    Friend WithEvents lblUltimaSync As System.Windows.Forms.Label
+    Friend WithEvents lblFechaActual As System.Windows.Forms.Label
+    Friend WithEvents mnuAlarmas As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents MainTimer As System.Windows.Forms.Timer
+    Friend WithEvents MenuMain1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents MnuSolPendientes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcSolPenRegistro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcSolPenDepurarSolicitudes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcSolPenListadoSolPendientes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuSolTramite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcSolTramRegistro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcSolTramListadoSolTramite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuExpediente As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpRegistro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpPersonasAutorizadas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpCredenciales As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpModificarCURP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpModificarNSS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpCtrlInmunizaciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpCtrlPesoYTalla As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpConsultaControles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpConsultaPesoYTalla As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpConsultaVacunas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents opcExpListaAsegurados As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpReportes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcExpDirectorio As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuControlPoblacion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobRegistroAsistencias As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobAsistenciaManual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobAsistenciaBloque As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobAsistenciaEmergencia As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobProyeccionSalas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobProyeccionUnaSala As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobProyeccionTresSalas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobRegistroJustificaciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobConsultaEntradasSalidas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents opcCtrlPobReportes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuBajas As System.Windows.Forms.ToolStripMenuItem
+End Class

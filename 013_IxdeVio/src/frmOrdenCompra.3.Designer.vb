@@ -1,0 +1,4 @@
+Partial Class frmOrdenCompra
+    Inherits AbstractForm
+
+End Class
