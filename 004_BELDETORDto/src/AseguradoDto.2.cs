@@ -63,6 +63,7 @@ namespace BELDETOR.Dto
         /// touches it.
         /// </summary>
         private short? iidCatTipoTutor;
+        private Boolean? bbecario = false;
         #endregion
 
         #region Constructores
@@ -467,6 +468,11 @@ namespace BELDETOR.Dto
         {
             get { return iidCatTipoTutor; }
             set { iidCatTipoTutor = value; }
+        }
+
+        public Boolean? bBecario {
+            get { return this.bbecario; }
+            set { this.bbecario = value; }
         }
         #endregion
         #endregion

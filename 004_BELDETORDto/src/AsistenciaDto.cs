@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Dto.Acceso;
 
 namespace BELDETOR.Dto
 {

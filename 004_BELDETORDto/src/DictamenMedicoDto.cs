@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Infrastructure.AccesoDatos;
 using BELDETOR.Dto;
 
 namespace BELDETOR.Dto

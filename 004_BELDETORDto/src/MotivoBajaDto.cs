@@ -1,5 +1,3 @@
-using BELDETOR.Infrastructure.AccesoDatos;
-using BELDETOR.Infrastructure.AccesoDatos.PCA;
 using BELDETOR.Dto;
 
 namespace BELDETOR.Dto

@@ -1,4 +1,3 @@
-using BELDETOR.Infrastructure.AccesoDatos;
 using BELDETOR.Dto;
 
 namespace BELDETOR.Dto

@@ -1,4 +1,3 @@
-using BELDETOR.Infrastructure.AccesoDatos;
 
 namespace BELDETOR.Dto
 {

@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Infrastructure.AccesoDatos;
 
 namespace BELDETOR.Dto
 {

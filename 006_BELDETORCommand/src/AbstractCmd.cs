@@ -289,7 +289,7 @@ namespace BELDETOR.Command
             
             rutaXML = directorioEjecucion + "conn.xml";            
             xmlDocument.Load(rutaXML);
-            Cryptography crypto = new Cryptography("CRYPTO_KEY_PLACEHOLDER", "CRYPTO_IV_PLACEHOLDER");
+            Cryptography crypto = new Cryptography("<ENCRYPTION_KEY>", "<ENCRYPTION_IV>");
             XmlNode xmlNode;
 
             xmlNode = xmlDocument.DocumentElement;

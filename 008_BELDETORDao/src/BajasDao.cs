@@ -38,6 +38,8 @@ namespace BELDETOR.Dao
         private const String SP_SEARCH_BAJAS_BY_MES_ESTATUS = "usp_ReadBajaMesEst";
         private const String SP_SEARCH_BAJAS_X_LIMITE_EDAD = "usp_ReadBajasXLimiteEdad";
         private const String SP_SEARCH_BAJAS_X_LIMITE_EDAD_MES_CIERRE = "usp_ReadBajasXLimiteEdadMesCierre";
+        private const string SP_SEARCH_BAJAS_X_LIMITE_EDAD_CIERRE = "usp_ReadBajasXLimiteEdadCierre";
+        private const string SP_SEARCH_BAJAS_X_FALTAS_CIERRE = "usp_ReadprocBajasPorFaltasMesCierre";
         private const String SP_APLICA_BAJAS_TEMPORALES = "usp_UpdateAplicaBajaTemporal";
         private const String SP_VERIFICA_BAJAS_TEMPORALES = "usp_ReadBajaCount";
         private const String SP_SEARCH_BAJAS_X_FALTAS_CONSECUTIVAS = "usp_ReadprocGeneraBajasPorFaltas";
@@ -729,6 +731,108 @@ namespace BELDETOR.Dao
             {
                 CommonLogger.EscribeLog("BajasDao - SEARCH_BAJAS_X_LIMITE_EDAD_MES_CIERRE : " + m_sSentencia + " | Error: " + e.Message);
                 throw e;
+            }
+        }
+
+        // CU 2.2.14.2.18
+        public List<BajaExtendedDto> SEARCH_BAJAS_X_LIMITE_EDAD_CIERRE(BajaExtendedDto dto)
+        {
+            string psQuery = "";
+            try
+            {
+                SqlCommand cmd = GetNewCommand(SP_SEARCH_BAJAS_X_LIMITE_EDAD_CIERRE);
+                cmd.CommandType = CommandType.StoredProcedure;
+
+                cmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cCveDelegacion", SqlDbType.VarChar, dto.sCveDelegacion));
+                cmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cCveNumeroUnidad", SqlDbType.VarChar, dto.sCveNumeroUnidad));
+                // Month and year go as VarChar here and in SEARCH_MOVIMIENTO_DIAS_NO_LABORABLES,
+                // so the nullable ints reach the procedure as text. SEARCH_BAJAS_X_FALTAS_CIERRE
+                // sends them as Int.
+                cmd.Parameters.Add(AbstractDao.NewInputParameter("@p_iMesCierre", SqlDbType.VarChar, dto.iMes));
+                cmd.Parameters.Add(AbstractDao.NewInputParameter("@p_iAnioCierre", SqlDbType.VarChar, dto.iAnio));
+
+                // Para la bitácora
+                psQuery = $"{SP_SEARCH_BAJAS_X_LIMITE_EDAD_CIERRE} " +
+                            "@p_cCveDelegacion = " + (dto.sCveDelegacion == null ? "null" : dto.sCveDelegacion) + ", " +
+                            "@p_cCveNumeroUnidad = " + (dto.sCveNumeroUnidad == null ? "null" : dto.sCveNumeroUnidad) + ", " +
+                            "@p_iMesCierre = " + (!dto.iMes.HasValue ? "null" : dto.iMes.ToString()) + ", " +
+                            "@p_iAnioCierre = " + (!dto.iAnio.HasValue ? "null" : dto.iAnio.ToString());
+
+                var lector = cmd.ExecuteReader();
+                List<BajaExtendedDto> loBajas = new List<BajaExtendedDto>();
+
+                while (lector.Read())
+                {
+                    BajaExtendedDto baja;
+                    int i = 0;
+                    baja = new BajaExtendedDto();
+
+                    baja.sCURPNino = DBNullToNotNull.GetString(lector, i++);
+                    baja.sFechaNacimiento = DBNullToNotNull.GetString(lector, i++);     // Aqui me llega el string directo de la base, por eso no convierto a fecha
+                    baja.sNSS = DBNullToNotNull.GetString(lector, i++);
+                    // This column is read through GetSmallInt rather than GetInt, so a type change
+                    // in this result column has to be matched here.
+                    baja.iEsAseguradoDRARONO = DBNullToNotNull.GetSmallInt(lector, i++);
+                    baja.dFechaBaja = DBNullToNotNull.GetDateTime(lector, i++);
+                    baja.dFechaInscripcion = DBNullToNotNull.GetDateTime(lector, i++);
+                    baja.sDescripcionMotivo = DBNullToNotNull.GetString(lector, i++);
+
+                    loBajas.Add(baja);
+                }
+                lector.Close();
+
+                return loBajas;
+            }
+            catch (SqlException ex)
+            {
+                CommonLogger.EscribeLog($"BajasDao - SEARCH_BAJAS_X_LIMITE_EDAD_CIERRE : {psQuery} | Error: {ex.Message}");
+                throw ex;
+            }
+        }
+
+
+        // CU 2.2.14.2.17
+        public List<BajaExtendedDto> SEARCH_BAJAS_X_FALTAS_CIERRE(BajaExtendedDto dto)
+        {
+            string psQuery = "";
+            try
+            {
+                SqlCommand cmd = GetNewCommand(SP_SEARCH_BAJAS_X_FALTAS_CIERRE);
+                cmd.CommandType = CommandType.StoredProcedure;
+
+                // These two are typed Int, unlike the month and year in the age-limit and
+                // non-working-day queries.
+                cmd.Parameters.Add(AbstractDao.NewInputParameter("@p_iMes", SqlDbType.Int, dto.iMes));
+                cmd.Parameters.Add(AbstractDao.NewInputParameter("@p_iAnio", SqlDbType.Int, dto.iAnio));
+
+                // Para la bitácora
+                psQuery = $"{SP_SEARCH_BAJAS_X_FALTAS_CIERRE} " +
+                            "@p_iMes = " + (!dto.iMes.HasValue ? "null" : dto.iMes.ToString()) + ", " +
+                            "@p_iAnio = " + (!dto.iAnio.HasValue ? "null" : dto.iAnio.ToString());
+
+                var lector = cmd.ExecuteReader();
+                List<BajaExtendedDto> loBajas = new List<BajaExtendedDto>();
+
+                while (lector.Read())
+                {
+                    BajaExtendedDto baja;
+                    int i = 0;
+                    baja = new BajaExtendedDto();
+
+                    baja.sCURPNino = DBNullToNotNull.GetString(lector, i++);
+                    baja.dFechaBaja = DBNullToNotNull.GetDateTime(lector, i++);
+                    baja.dFechaInscripcion = DBNullToNotNull.GetDateTime(lector, i++);
+
+                    loBajas.Add(baja);
+                }
+                lector.Close();
+
+                return loBajas;
+            }
+            catch (SqlException ex)
+            {
+                CommonLogger.EscribeLog($"BajasDao - SEARCH_BAJAS_X_FALTAS_CIERRE : {psQuery} | Error: {ex.Message}");
+                throw ex;
             }
         }
 

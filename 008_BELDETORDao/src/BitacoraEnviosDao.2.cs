@@ -79,7 +79,7 @@ namespace BELDETOR.Dao
         /// </summary>
         /// <param name="dto"></param>
         /// <returns></returns>
-        public bool UPDATE_DOCUMENTO_ENVIADO(WebServices.BitacoraEnvioExtendedDto dto)
+        public bool UPDATE_DOCUMENTO_ENVIADO(Dto.WebServices.BitacoraEnvioExtendedDto dto)
         {
             
             SqlCommand cmd = this.GetNewCommand(SP_UPDATE_DOCUMENTO_ENVIADO);
@@ -149,7 +149,7 @@ namespace BELDETOR.Dao
         /// </summary>
         /// <param name="dto"></param>
         /// <returns></returns>
-        public long COUNT_ENVIO_DOC_POR_MES_ESTATUS(WebServices.BitacoraEnvioExtendedDto dto)
+        public long COUNT_ENVIO_DOC_POR_MES_ESTATUS(Dto.WebServices.BitacoraEnvioExtendedDto dto)
         {
             SqlCommand cmd = this.GetNewCommand(SP_COUNT_ENVIO_DOC_POR_MES_ESTATUS);
             cmd.CommandType = CommandType.StoredProcedure;
@@ -172,7 +172,7 @@ namespace BELDETOR.Dao
         /// </summary>
         /// <param name="dto"></param>
         /// <returns></returns>
-        public bool UPDATE_FECHA_ENVIO(WebServices.BitacoraEnvioExtendedDto dto)
+        public bool UPDATE_FECHA_ENVIO(Dto.WebServices.BitacoraEnvioExtendedDto dto)
         {
 
             SqlCommand cmd = this.GetNewCommand(SP_UPDATE_FECHA_ENVIO);
@@ -239,7 +239,7 @@ namespace BELDETOR.Dao
         /// </summary>
         /// <param name="dto"></param>
         /// <returns></returns>
-        public bool UPDATE_ESTATUS_ENVIO(WebServices.BitacoraEnvioExtendedDto dto)
+        public bool UPDATE_ESTATUS_ENVIO(Dto.WebServices.BitacoraEnvioExtendedDto dto)
         {
             
             SqlCommand cmd = this.GetNewCommand(SP_UPDATE_ESTATUS_ENVIO);
@@ -352,9 +352,9 @@ namespace BELDETOR.Dao
         /// </summary>
         /// <param name="dto"></param>
         /// <returns></returns>
-        public WebServices.BitacoraEnvioExtendedDto GET_FOLIO_ENVIO(BitacoraEnviosDto dto)
+        public Dto.WebServices.BitacoraEnvioExtendedDto GET_FOLIO_ENVIO(BitacoraEnviosDto dto)
         {
-            WebServices.BitacoraEnvioExtendedDto bitacora = null;
+            Dto.WebServices.BitacoraEnvioExtendedDto bitacora = null;
             SqlCommand cmd = this.GetNewCommand(SP_GET_FOLIO_ENVIO);
             cmd.CommandType = CommandType.StoredProcedure;
 
@@ -367,7 +367,7 @@ namespace BELDETOR.Dao
 
             // A single instance is reused for every row, so after several rows it holds only the
             // last row's values.
-            WebServices.BitacoraEnvioExtendedDto Folios = new WebServices.BitacoraEnvioExtendedDto();
+            Dto.WebServices.BitacoraEnvioExtendedDto Folios = new Dto.WebServices.BitacoraEnvioExtendedDto();
 
             while (rd.Read())
             {

@@ -1,5 +1,4 @@
 using BELDETOR.Dto;
-using BELDETOR.Framework.Dao;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;
 using System;

@@ -7,7 +7,6 @@ using System.Text;
 
 using BELDETOR.Framework.Logger;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Implements;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;
 

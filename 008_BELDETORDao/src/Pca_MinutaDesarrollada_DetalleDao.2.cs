@@ -4,7 +4,6 @@ using System.Text;
 using BELDETOR.Dto;
 using System.Data.SqlClient;
 using System.Data;
-using BELDETOR.Framework.Paging;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dto.Placa;

@@ -5,13 +5,8 @@ using System.Data;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;
-using BELDETOR.Dto.Variable;
-using BELDETOR.Dao.Model;
 using BELDETOR.Framework.Logger;
-using BELDETOR.Dao.Util;
 using BELDETOR.Dto.Expediente;
-using BELDETOR.Dto.Generacion;
-using BELDETOR.Dto.Historia;
 
 
 namespace BELDETOR.Dao

@@ -6,7 +6,6 @@ using System.Data;
 using System.Data.SqlClient;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
-using static BELDETOR.Framework.Util.Conversion;
 #endregion
 
 namespace BELDETOR.Dao

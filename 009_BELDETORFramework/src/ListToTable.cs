@@ -3,6 +3,8 @@ using System.Data;
 using System.Collections.Generic;
 using System.Reflection;
 
+namespace BELDETOR.Framework.Util
+{
 /// <summary>
 /// Convert a List{T} to a DataTable.
 /// </summary>
@@ -44,4 +46,5 @@ public class ListToTable<T>
         }
         return tb;
     }
+}
 }

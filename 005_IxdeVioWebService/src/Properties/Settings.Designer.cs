@@ -16,7 +16,7 @@ namespace IxdeVio.Web.Service.Properties {
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
         [global::System.Configuration.SpecialSettingAttribute(global::System.Configuration.SpecialSetting.WebServiceUrl)]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://localhost/SIAGC_WS/RecepcionEstadistico.asmx")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8090/SIAGC_WS/RecepcionEstadistico.asmx")]
         public string IxdeVio_Web_Service_wsRecepcionEstadistico_RecepcionEstadistico {
             get {
                 return ((string)(this["IxdeVio_Web_Service_wsRecepcionEstadistico_RecepcionEstadistico"]));
@@ -26,7 +26,7 @@ namespace IxdeVio.Web.Service.Properties {
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
         [global::System.Configuration.SpecialSettingAttribute(global::System.Configuration.SpecialSetting.WebServiceUrl)]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://localhost/SIAGC_WS/BeldetorSyncSmartClient.ASMX")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8090/SIAGC_WS/BeldetorSyncSmartClient.ASMX")]
         public string IxdeVio_Web_Service_wsBeldetorSyncSmartClient_BeldetorSyncSmartClient {
             get {
                 return ((string)(this["IxdeVio_Web_Service_wsBeldetorSyncSmartClient_BeldetorSyncSmartClient"]));
@@ -36,7 +36,7 @@ namespace IxdeVio.Web.Service.Properties {
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
         [global::System.Configuration.SpecialSettingAttribute(global::System.Configuration.SpecialSetting.WebServiceUrl)]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://localhost/SIAGC_WS/Vigencia.asmx")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8090/SIAGC_WS/Vigencia.asmx")]
         public string IxdeVio_Web_Service_wsVigencia_Vigencia {
             get {
                 return ((string)(this["IxdeVio_Web_Service_wsVigencia_Vigencia"]));
@@ -46,7 +46,7 @@ namespace IxdeVio.Web.Service.Properties {
         [global::System.Configuration.ApplicationScopedSettingAttribute()]
         [global::System.Diagnostics.DebuggerNonUserCodeAttribute()]
         [global::System.Configuration.SpecialSettingAttribute(global::System.Configuration.SpecialSetting.WebServiceUrl)]
-        [global::System.Configuration.DefaultSettingValueAttribute("http://localhost/SIAGC_WS/Inscripcion.asmx")]
+        [global::System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8090/SIAGC_WS/Inscripcion.asmx")]
         public string IxdeVio_Web_Service_wsInscripcion_Inscripcion {
             get {
                 return ((string)(this["IxdeVio_Web_Service_wsInscripcion_Inscripcion"]));

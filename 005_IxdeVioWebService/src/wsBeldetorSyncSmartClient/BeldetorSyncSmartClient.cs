@@ -141,7 +141,7 @@ namespace IxdeVio.Web.Service.wsBeldetorSyncSmartClient {
         private bool useDefaultCredentialsSetExplicitly;
         
         public BeldetorSyncSmartClient() {
-            this.Url = "http://localhost/SIAGC_WS/BeldetorSyncSmartClient.ASMX";
+            this.Url = global::IxdeVio.Web.Service.Properties.Settings.Default.IxdeVio_Web_Service_wsBeldetorSyncSmartClient_BeldetorSyncSmartClient;
             if ((this.IsLocalFileSystemWebService(this.Url) == true)) {
                 this.UseDefaultCredentials = true;
                 this.useDefaultCredentialsSetExplicitly = false;

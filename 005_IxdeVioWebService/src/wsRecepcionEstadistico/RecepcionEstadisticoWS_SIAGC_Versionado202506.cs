@@ -34,7 +34,7 @@ namespace IxdeVio.Web.Service.wsRecepcionEstadistico {
         private bool useDefaultCredentialsSetExplicitly;
         
         public RecepcionEstadistico() {
-            this.Url = "http://localhost/SIAGC_WS/RecepcionEstadistico.asmx";
+            this.Url = global::IxdeVio.Web.Service.Properties.Settings.Default.IxdeVio_Web_Service_wsRecepcionEstadistico_RecepcionEstadistico;
             if ((this.IsLocalFileSystemWebService(this.Url) == true)) {
                 this.UseDefaultCredentials = true;
                 this.useDefaultCredentialsSetExplicitly = false;

@@ -27,7 +27,7 @@ namespace IxdeVio.Web.Service.wsVigencia {
         private bool useDefaultCredentialsSetExplicitly;
         
         public Vigencia() {
-            this.Url = "http://localhost/SIAGC_WS/Vigencia.asmx";
+            this.Url = global::IxdeVio.Web.Service.Properties.Settings.Default.IxdeVio_Web_Service_wsVigencia_Vigencia;
             if ((this.IsLocalFileSystemWebService(this.Url) == true)) {
                 this.UseDefaultCredentials = true;
                 this.useDefaultCredentialsSetExplicitly = false;

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
-using BELDETOR.Common.Resources;
 using BELDETOR.Dto.Alarmas;
 
 namespace BELDETOR.Command.Alarmas

@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
-using BELDETOR.Common.Resources;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Dto.Alarmas;
 

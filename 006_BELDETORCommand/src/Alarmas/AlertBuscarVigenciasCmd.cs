@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using BELDETOR.Dto;
 using BELDETOR.Dto.ControlPoblacion;
 using BELDETOR.Dao;
-using BELDETOR.Common.Resources;
 using BELDETOR.Dto.Alarmas;
 
 namespace BELDETOR.Command.Alarmas

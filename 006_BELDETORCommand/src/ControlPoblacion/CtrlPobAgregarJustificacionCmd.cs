@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Framework.Util.Messages;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
 using BELDETOR.Dto.ControlPoblacion;

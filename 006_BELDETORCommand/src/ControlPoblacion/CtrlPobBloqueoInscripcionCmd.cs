@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Framework.Common.Cmd;
 using BELDETOR.Dto.ControlPoblacion;
 using BELDETOR.Dao;
 using BELDETOR.Dto;

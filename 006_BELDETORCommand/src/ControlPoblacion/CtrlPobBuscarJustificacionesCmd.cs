@@ -2,7 +2,6 @@ using BELDETOR.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.ControlPoblacion;
-using BELDETOR.Framework.Command;
 using BELDETOR.Framework.Util;
 using System;
 using System.Collections.Generic;

@@ -1,7 +1,6 @@
 using BELDETOR.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Framework.Util;
 using System.Collections.Generic;
 

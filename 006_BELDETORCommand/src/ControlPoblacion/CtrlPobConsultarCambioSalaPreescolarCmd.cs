@@ -3,7 +3,6 @@ using BELDETOR.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Inscripcion;
-using BELDETOR.Framework.Command;
 using BELDETOR.Framework.Util;
 using System;
 using System.Collections.Generic;

@@ -2,7 +2,6 @@ using BELDETOR.Command;
 using BELDETOR.Dao.WebServices;
 using BELDETOR.Dto;
 using BELDETOR.Dto.ControlPoblacion;
-using BELDETOR.Framework.Command;
 using BELDETOR.Framework.Util;
 using System.Collections.Generic;
 

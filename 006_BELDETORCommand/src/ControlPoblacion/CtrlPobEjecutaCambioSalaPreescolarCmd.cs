@@ -2,9 +2,6 @@ using System;
 using System.Collections.Generic;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
-using BELDETOR.Dao.Exceptions;
-using BELDETOR.Dto.Transfer;
-using BELDETOR.Dao.Filters;
 using BELDETOR.Framework.Util;
 using Microsoft.VisualBasic;
 

@@ -1,9 +1,6 @@
 using System;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
-using BELDETOR.Dao.Exceptions;
-using BELDETOR.Dto.Transfer;
-using BELDETOR.Dao.Filters;
 using BELDETOR.Framework.Util;
 
 namespace BELDETOR.Command.ControlPoblacion

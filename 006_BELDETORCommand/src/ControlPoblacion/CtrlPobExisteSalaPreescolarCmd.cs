@@ -1,8 +1,5 @@
 using BELDETOR.Dto;
 using BELDETOR.Dao;
-using BELDETOR.Dao.Exceptions;
-using BELDETOR.Dto.Transfer;
-using BELDETOR.Dao.Filters;
 using BELDETOR.Framework.Util;
 
 namespace BELDETOR.Command.ControlPoblacion

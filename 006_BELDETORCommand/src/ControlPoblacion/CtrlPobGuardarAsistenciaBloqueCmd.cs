@@ -1,8 +1,6 @@
 using System.Collections.Generic;
 using System;
 using System.Data.SqlClient;
-using BELDETOR.Framework.Base;
-using BELDETOR.Framework.Common;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.ControlPoblacion;

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Common.Cmd;
 using BELDETOR.Dao;
 using BELDETOR.Dto.ControlPoblacion;
 using BELDETOR.Dto.Expediente;

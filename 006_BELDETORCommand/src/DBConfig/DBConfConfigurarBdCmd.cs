@@ -1,6 +1,5 @@
 using System;
 using System.Data;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dao.BDConfig;
 using BELDETOR.Dto;

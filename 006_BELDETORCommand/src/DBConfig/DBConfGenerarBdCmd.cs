@@ -1,5 +1,4 @@
 using System.Data.SqlClient;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dao.BDConfig;
 using BELDETOR.Dto.BDConfig;

@@ -1,7 +1,6 @@
 using System;
 using BELDETOR.Dao.DataSync;
 using BELDETOR.Dto.DataSync;
-using BELDETOR.Framework.Dao;
 using BELDETOR.Framework.Util;
 using BELDETOR.Command;
 

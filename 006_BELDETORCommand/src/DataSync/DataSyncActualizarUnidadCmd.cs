@@ -1,7 +1,6 @@
 using BELDETOR.Dao;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
-using BELDETOR.Preferences;
 using BELDETOR.Framework;
 
 namespace BELDETOR.Command.DataSync

@@ -2,7 +2,6 @@ using System;
 using System.Collections;
 using BELDETOR.Dao.DataSync;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Dao;
 using BELDETOR.Framework.Util;
 using BELDETOR.Command;
 

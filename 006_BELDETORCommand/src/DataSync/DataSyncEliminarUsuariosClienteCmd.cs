@@ -1,6 +1,5 @@
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Dao.Expediente;
 using BELDETOR.Dto.Expediente;
 
 namespace BELDETOR.Command.DataSync

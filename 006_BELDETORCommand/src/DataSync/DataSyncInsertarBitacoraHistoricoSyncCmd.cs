@@ -1,7 +1,6 @@
 using System;
 using BELDETOR.Dao.DataSync;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Dao;
 using BELDETOR.Framework.Util;
 using BELDETOR.Command;
 

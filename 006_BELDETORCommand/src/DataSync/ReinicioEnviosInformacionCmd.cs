@@ -1,5 +1,4 @@
 using BELDETOR.Dao.DataSync;
-using BELDETOR.Dao.Exceptions;
 using BELDETOR.Dao.WebServices;
 using BELDETOR.Dto.WebServices;
 

@@ -1,6 +1,4 @@
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.BaseDatos;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
 

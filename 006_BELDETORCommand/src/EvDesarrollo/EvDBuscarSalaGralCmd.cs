@@ -1,7 +1,5 @@
 using System.Collections.Generic;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.BaseDatos;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dao;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto;

@@ -1,7 +1,5 @@
 using System.Collections.Generic;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.BaseDatos;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto;
 using BELDETOR.Dto.EvDesarrollo;
 using BELDETOR.Dao;

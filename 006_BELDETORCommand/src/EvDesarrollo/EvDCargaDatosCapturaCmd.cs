@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.BaseDatos;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto;
 using BELDETOR.Dto.EvDesarrollo;
 using BELDETOR.Dao;

@@ -1,10 +1,7 @@
 using System.Collections.Generic;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.BaseDatos;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Sistema;
-using BELDETOR.Dao.Sistema;
 using BELDETOR.Dao;
 
 namespace BELDETOR.Command.EvDesarrollo

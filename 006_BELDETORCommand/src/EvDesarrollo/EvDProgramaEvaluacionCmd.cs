@@ -2,7 +2,6 @@ using System;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Alarmas;
-using BELDETOR.Framework.Enumeration;
 
 namespace BELDETOR.Command.EvDesarrollo
 {

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Expediente;

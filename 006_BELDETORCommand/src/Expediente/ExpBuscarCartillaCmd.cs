@@ -1,9 +1,7 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Response;
 using BELDETOR.Dto.Expediente;
 using System.Data.SqlClient;
 

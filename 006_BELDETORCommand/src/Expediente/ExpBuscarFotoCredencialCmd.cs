@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Expediente;

@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using System.Data.SqlClient;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
-using BELDETOR.Dto.Catalogo;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto.WebServices;

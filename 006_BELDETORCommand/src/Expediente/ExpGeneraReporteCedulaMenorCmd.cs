@@ -1,9 +1,7 @@
 using System.Collections.Generic;
-using BELDETOR.Framework.Common;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using System.Data.Common;
-using BELDETOR.Dto.Seguridad;
 using BELDETOR.Dto.Expediente;
 
 namespace BELDETOR.Command.Expediente

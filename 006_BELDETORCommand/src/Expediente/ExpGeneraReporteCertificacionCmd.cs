@@ -1,9 +1,7 @@
-using BELDETOR.Framework.Common;
 using BELDETOR.Dao;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
 using System.Data.Common;
-using BELDETOR.Dto.Seguridad;
 using BELDETOR.Dto.Inscripcion;
 
 namespace BELDETOR.Command.Expediente

@@ -1,8 +1,6 @@
-using BELDETOR.Framework.Common;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using System.Data.Common;
-using BELDETOR.Dto.Seguridad;
 
 
 namespace BELDETOR.Command.Expediente

@@ -1,10 +1,8 @@
 using System.Collections.Generic;
-using BELDETOR.Framework.Common;
 using BELDETOR.Dao;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
 using System.Data.Common;
-using BELDETOR.Dto.Seguridad;
 using BELDETOR.Dto.Expediente;
 
 namespace BELDETOR.Command.Expediente

@@ -1,7 +1,6 @@
 using System;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao.Huella_Digital;
 using BELDETOR.Dto.HuellaDigital;
 

@@ -1,7 +1,5 @@
 using BELDETOR.Dao.Huella_Digital;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.BaseDatos;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Dao;

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Messaging;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Dao;
 using BELDETOR.Dto;

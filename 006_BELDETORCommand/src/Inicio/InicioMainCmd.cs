@@ -1,7 +1,5 @@
 using System.Collections.Generic;
-using BELDETOR.Framework.Messaging;
 using BELDETOR.Dto;
-using BELDETOR.Dto.Catalogo;
 using BELDETOR.Dao;
 using BELDETOR.Framework.Util;
 using System.Net.NetworkInformation;

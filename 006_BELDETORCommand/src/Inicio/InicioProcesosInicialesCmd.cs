@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using BELDETOR.Framework.Messaging;
 using BELDETOR.Dto.WebServices;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Framework.Util;
@@ -10,7 +9,6 @@ using System.Data.SqlClient;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Bajas;
 using BELDETOR.Dto.Inscripcion;
-using BELDETOR.Dto.Huella_Digital;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dao.Huella_Digital;
 using System.Security.Cryptography;

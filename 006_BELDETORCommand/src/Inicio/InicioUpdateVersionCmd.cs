@@ -1,4 +1,3 @@
-using BELDETOR.Framework.Messaging;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
 

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dao;

@@ -1,17 +1,12 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Common;
 using BELDETOR.Framework.Exceptions;
-using BELDETOR.Framework.Extensions;
-using BELDETOR.Framework.Web;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;
-using BELDETOR.Framework.Serializer;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto.HuellaDigital;
 using BELDETOR.Dao.Huella_Digital;
-using BELDETOR.Dto.Seguridad;
 using BELDETOR.Dao.Inscripcion;
 
 namespace BELDETOR.Command.Inscripcion

@@ -7,7 +7,6 @@ using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dao.Inscripcion;
-using BELDETOR.Dto.Consulta;
 using BELDETOR.Framework;
 using BELDETOR.Framework.Util;
 

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 
 namespace BELDETOR.Command.Inscripcion
 {

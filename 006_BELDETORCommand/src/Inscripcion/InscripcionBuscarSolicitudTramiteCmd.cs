@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dao;
 using BELDETOR.Dto.Expediente;

@@ -1,8 +1,5 @@
 using System;
-using BELDETOR.Framework.Common;
 using BELDETOR.Framework.Exceptions;
-using BELDETOR.Framework.Extensions;
-using BELDETOR.Framework.Web;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;

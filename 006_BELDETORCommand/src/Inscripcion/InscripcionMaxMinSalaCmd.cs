@@ -1,14 +1,8 @@
 using System;
-using BELDETOR.Framework.Common;
 using BELDETOR.Framework.Exceptions;
-using BELDETOR.Framework.Extensions;
-using BELDETOR.Framework.Web;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;
-using BELDETOR.Framework.Seguridad.Autentificacion;
-using BELDETOR.Framework.Seguridad.Manager;
-using BELDETOR.Dto.Seguridad;
 using System.Data.SqlClient;
 
 namespace BELDETOR.Command.Inscripcion

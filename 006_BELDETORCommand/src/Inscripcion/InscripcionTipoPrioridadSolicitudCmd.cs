@@ -1,15 +1,9 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Common;
 using BELDETOR.Framework.Exceptions;
-using BELDETOR.Framework.Extensions;
-using BELDETOR.Framework.Web;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;
-using BELDETOR.Framework.Seguridad.Autentificacion;
-using BELDETOR.Framework.Seguridad.Manager;
-using BELDETOR.Dto.Seguridad;
 
 namespace BELDETOR.Command.Inscripcion
 {

@@ -4,8 +4,6 @@ using System.Linq;
 using BELDETOR.Framework.Util;
 using BELDETOR.Command;
 using BELDETOR.Dao;
-using BELDETOR.Dto.Configuracion;
-using BELDETOR.Framework.Base;
 using BELDETOR.Dto.Inscripcion;
 
 namespace BELDETOR.Command.Inscripcion

@@ -4,7 +4,6 @@ namespace BELDETOR.Command.Inscripcion
     using BELDETOR.Dao.Personal;
     using BELDETOR.Dto;
     using BELDETOR.Dto.Personal;
-    using BELDETOR.Framework.Command;
     using System;
     using System.Collections.Generic;
     using System.Data.SqlClient;

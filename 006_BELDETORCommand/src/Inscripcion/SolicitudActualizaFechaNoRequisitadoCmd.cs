@@ -1,6 +1,5 @@
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using System;
 
 namespace BELDETOR.Command.Inscripcion

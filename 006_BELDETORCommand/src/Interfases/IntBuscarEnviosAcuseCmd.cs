@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 
 
 namespace BELDETOR.Command.Interfases

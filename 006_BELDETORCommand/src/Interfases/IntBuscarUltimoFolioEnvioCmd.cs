@@ -1,6 +1,5 @@
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dto.WebServices;
 
 namespace BELDETOR.Command.Interfases

@@ -6,8 +6,6 @@ using BELDETOR.Dao.Personal;
 using BELDETOR.Dao;
 
 using BELDETOR.Dto.Inscripcion;
-using BELDETOR.Dto.Administracion;
-using BELDETOR.Dto.Administracion.Consultas;
 using BELDETOR.Dto;
 
 using BELDETOR.Framework.Exceptions;

@@ -1,7 +1,5 @@
 using System;
 using System.Data.SqlClient;
-using BELDETOR.Framework.Command;
-using BELDETOR.Framework.Exceptional;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao.WebServices;
 using BELDETOR.Dto.WebServices;
 using BELDETOR.Framework.Util;

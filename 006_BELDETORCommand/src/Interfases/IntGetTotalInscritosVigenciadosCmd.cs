@@ -1,6 +1,4 @@
 using System.Data.SqlClient;
-using BELDETOR.Framework.Command;
-using BELDETOR.Framework.Exceptional;
 using BELDETOR.Dao;
 using BELDETOR.Dao.Interfases;
 using BELDETOR.Dto;

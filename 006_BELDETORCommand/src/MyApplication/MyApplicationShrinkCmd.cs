@@ -1,6 +1,5 @@
 using System;
 using BELDETOR.Dao;
-using BELDETOR.Framework.Command;
 using System.Data.SqlClient;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;

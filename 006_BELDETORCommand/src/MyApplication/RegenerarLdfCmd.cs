@@ -1,5 +1,4 @@
 using System.Data.SqlClient;
-using BELDETOR.Dao.Administracion;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;
 

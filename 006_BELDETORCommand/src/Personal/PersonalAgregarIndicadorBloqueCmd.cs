@@ -1,13 +1,10 @@
 using System;
 using System.Data.SqlClient;
 using System.Collections.Generic;
-using BELDETOR.Framework.Command;
-using BELDETOR.Framework.Error;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Personal;
 using BELDETOR.Dao;
 using BELDETOR.Dao.Personal;
-using BELDETOR.Framework.Utility;
 
 namespace BELDETOR.Command.Personal
 {    

@@ -1,10 +1,8 @@
 using System.Collections.Generic;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dto.Personal;
 using BELDETOR.Dao.Personal;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Utility;
 
 namespace BELDETOR.Command.Personal
 {

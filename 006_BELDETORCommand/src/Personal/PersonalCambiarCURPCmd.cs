@@ -1,9 +1,7 @@
-using BELDETOR.Framework.Command;
 using BELDETOR.Dto.Personal;
 using BELDETOR.Dao.Personal;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Utility;
 
 namespace BELDETOR.Command.Personal
 {

@@ -1,5 +1,4 @@
 using BELDETOR.Dto.RecuperacionGuarderia;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dao.RecuperacionGuarderia;
 
 namespace BELDETOR.Command.RecuperaGuarderia

@@ -1,4 +1,3 @@
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto;
 using BELDETOR.Dao.RecuperacionGuarderia;
 

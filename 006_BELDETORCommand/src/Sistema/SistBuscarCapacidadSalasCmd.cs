@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
 using BELDETOR.Framework.Util;

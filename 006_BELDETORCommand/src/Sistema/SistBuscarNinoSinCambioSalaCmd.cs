@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto;
 using BELDETOR.Dao;

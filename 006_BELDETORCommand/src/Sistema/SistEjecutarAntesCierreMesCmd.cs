@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto.Bajas;
 using BELDETOR.Dao;
 

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto.Bajas;
 using BELDETOR.Dao;
 using BELDETOR.Dto.Sistema;

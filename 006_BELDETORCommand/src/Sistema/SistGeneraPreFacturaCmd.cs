@@ -1,4 +1,3 @@
-using BELDETOR.Framework.Cmd;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Dao;
 using BELDETOR.Dto;

@@ -2,7 +2,6 @@ using BELDETOR.Dto;
 using System.Data;
 using System.Data.SqlClient;
 using Microsoft.VisualBasic;
-using BELDETOR.Dto.Catalogo;
 using BELDETOR.Dto.DataSync;
 using Microsoft.VisualBasic.ApplicationServices;
 using BELDETOR.Framework.Logger;

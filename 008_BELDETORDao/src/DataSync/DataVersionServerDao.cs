@@ -5,7 +5,6 @@ using System.Collections;
 using System.Data;
 using System.Data.SqlClient;
 using System;
-using BELDETOR.Framework.Common;
 using BELDETOR.Framework.Util;
 
 namespace BELDETOR.Dao.DataSync

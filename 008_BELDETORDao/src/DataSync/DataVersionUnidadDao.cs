@@ -5,7 +5,6 @@ using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.DataSync;
 using BELDETOR.Framework.Logger;
-using BELDETOR.Framework.Common;
 
 namespace BELDETOR.Dao.DataSync
 {

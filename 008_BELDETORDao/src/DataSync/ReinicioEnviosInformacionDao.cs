@@ -1,9 +1,7 @@
 using BELDETOR.Dto;
 using BELDETOR.Dto.Bajas;
-using BELDETOR.Dto.CapturaGastoOperativo;
 using BELDETOR.Dto.DataSync;
 using BELDETOR.Dto.Inscripcion;
-using BELDETOR.Dto.Verificacion;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;
 using System;

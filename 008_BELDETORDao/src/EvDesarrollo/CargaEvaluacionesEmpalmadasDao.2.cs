@@ -1,4 +1,3 @@
-using BELDETOR.Dto.Alimentacion;
 using BELDETOR.Dto.EvDesarrollo;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;

@@ -1,8 +1,5 @@
 using BELDETOR.Dto.HuellaDigital;
-using BELDETOR.Framework.Constant;
-using BELDETOR.Framework.ExceptionManager;
 using BELDETOR.Framework.Logger;
-using BELDETOR.Framework.Parameters;
 using BELDETOR.Framework.Util;
 using System;
 using System.Collections.Generic;

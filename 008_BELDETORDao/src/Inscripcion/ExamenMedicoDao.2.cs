@@ -7,6 +7,7 @@ using BELDETOR.Framework.Logger;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dto.Expediente;
+using NinoExtendedDto = BELDETOR.Dto.Inscripcion.NinoExtendedDto;
 namespace BELDETOR.Dao.Inscripcion
 {
     public class ExamenMedicoDao: AbstractDao

@@ -6,7 +6,6 @@ using System.Data.SqlClient;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
-using BELDETOR.Dto.Consult;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto.WebServices;
 

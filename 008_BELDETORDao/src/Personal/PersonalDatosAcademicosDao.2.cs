@@ -111,7 +111,7 @@ namespace BELDETOR.Dao.Personal {
                     // stay after they are assigned; for example 01/02/2010 and 30/06/2014 give
                     // "01/02/2010 - 30/06/2014". A missing date shows as whatever
                     // DBNullToNotNull.GetDateTime substitutes.
-                    record.sPeriodo = record.dPeriodoDesde.ToString("dd/MM/yyyy") + " - " + record.dPeriodoHasta.ToString("dd/MM/yyyy");
+                    record.sPeriodo = record.dPeriodoDesde?.ToString("dd/MM/yyyy") + " - " + record.dPeriodoHasta?.ToString("dd/MM/yyyy");
                     record.sCarrera = DBNullToNotNull.GetString(reader, i++);
                     record.sInstitucion = DBNullToNotNull.GetString(reader, i++);
                     record.siCveTipoDocumento = DBNullToNotNull.GetInt16(reader, i++);

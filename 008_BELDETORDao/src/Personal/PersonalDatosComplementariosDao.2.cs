@@ -6,7 +6,6 @@ using System.Collections.Generic;
 using System.Text;
 using System.Data;
 using System.Data.SqlClient;
-using BELDETOR.Framework.Dao;
 using BELDETOR.Framework.Logger;
 
 namespace BELDETOR.Dao.Personal

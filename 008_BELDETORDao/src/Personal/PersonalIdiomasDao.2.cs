@@ -4,7 +4,6 @@ using System.Data;
 using System.Data.SqlClient;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Personal;
-using BELDETOR.Framework.Clases;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;
 

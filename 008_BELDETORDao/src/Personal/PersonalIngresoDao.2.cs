@@ -3,10 +3,8 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Clases;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.Images;
 
 namespace BELDETOR.Dao.Personal
 {

@@ -196,7 +196,7 @@ namespace BELDETOR.Dao.Placa
                 cmdConteoPlaca.Parameters.Add(NewInputParameter("@p_dFechFin", SqlDbType.DateTime, dto.dFechaFin));
                 // Log text only. The date is written without its time part, although the parameter
                 // carries the full value.
-                sQuery = SP_VELIDA_EJECUCION + " @p_dFechFin=" + dto.dFechaFin.ToShortDateString();
+                sQuery = SP_VELIDA_EJECUCION + " @p_dFechFin=" + dto.dFechaFin?.ToShortDateString();
                 // ExecuteScalar returns null when there are no rows, which converts to false. A
                 // database NULL in the first column throws InvalidCastException instead; that is
                 // not a SqlException, so it is neither caught nor logged here.

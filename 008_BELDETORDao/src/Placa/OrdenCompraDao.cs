@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
 using BELDETOR.Dao;
-using BELDETOR.Dao.Seguridad;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Placa;
 using BELDETOR.Framework.Logger;

@@ -2,8 +2,6 @@ using System;
 using System.Data.SqlClient;
 using System.Data;
 using BELDETOR.Dto;
-using BELDETOR.Dto.PagoDispersion;
-using BELDETOR.Dto.CatalogoMaestro;
 using BELDETOR.Framework.Util;
 using BELDETOR.Framework.Exceptions;
 using BELDETOR.Dto.WebServices;

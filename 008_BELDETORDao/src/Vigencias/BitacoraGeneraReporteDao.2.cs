@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Framework.Enum;
 using BELDETOR.Framework.Util;
 using System.Data.SqlClient;
 using System.Data;

@@ -4,7 +4,6 @@ using System.Data;
 using System.Data.SqlClient;
 using BELDETOR.Dto;
 using BELDETOR.Dto.WebServices;
-using BELDETOR.Dto.CatalogoMaestro;
 using BELDETOR.Framework.Util;
 using BELDETOR.Framework.Logger;
 using System.Globalization;

@@ -1,4 +1,3 @@
-using BELDETOR.Framework.Enum;
 using System.Data.SqlClient;
 using BELDETOR.Dto.WebServices;
 using BELDETOR.Framework.Util;

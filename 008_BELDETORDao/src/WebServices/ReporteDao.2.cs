@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Text;
-using BELDETOR.Framework.Dao;
 using BELDETOR.Dto.ControlPoblacion;
 using System.Data.SqlClient;
 using System.Data.SqlTypes;

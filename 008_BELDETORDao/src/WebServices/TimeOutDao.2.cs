@@ -1,5 +1,4 @@
 using System.Text;
-using BELDETOR.Framework.Enum;
 using System.Data.SqlClient;
 using System.Data;
 using BELDETOR.Dto.WebServices;

@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Runtime.Serialization;
 using System.Collections;
 
-using BELDETOR.Dto.Common;
-using BELDETOR.Dto.Development;
 
 
 namespace BELDETOR.Framework.Exceptions
@@ -14,6 +12,15 @@ namespace BELDETOR.Framework.Exceptions
 	/// </summary>
 	public class AbstractException : Exception
 	{
+		/// <summary>
+		/// Kinds a caller may give as the code of a FatalException (frmBuscaFolioPendiente); the
+		/// value 0 matches the "0" the other callers pass.
+		/// </summary>
+		public enum AbstractExceptionSeverityType
+		{
+			BusinessLogicException = 0
+		}
+
 		#region Private Fields
 
 		protected ExceptionSeverity severity;

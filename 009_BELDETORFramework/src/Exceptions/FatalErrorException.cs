@@ -1,7 +1,5 @@
 using System;
 using System.Runtime.Serialization;
-using BELDETOR.Dto.Common;
-using BELDETOR.Dto.Development;
 
 
 namespace BELDETOR.Framework.Exceptions

@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Reflection;
 using System.Xml.Serialization;
 
-using BELDETOR.Dto.Common;
-using BELDETOR.Dto.Development;
 
 namespace BELDETOR.Framework.Exceptions
 {

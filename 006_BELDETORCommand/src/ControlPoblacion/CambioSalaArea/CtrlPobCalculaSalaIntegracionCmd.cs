@@ -2,8 +2,6 @@ using System;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Expediente;
-using BELDETOR.Common.Validation;
-using BELDETOR.Dao.ControlPoblacion;
 
 namespace BELDETOR.Command.ControlPoblacion.CambioSalaArea
 {

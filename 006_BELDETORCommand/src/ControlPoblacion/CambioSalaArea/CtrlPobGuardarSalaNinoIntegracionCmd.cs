@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Expediente;
-using BELDETOR.Common.Validation;
-using BELDETOR.Dao.ControlPoblacion;
 
 namespace BELDETOR.Command.ControlPoblacion.CambioSalaArea
 {

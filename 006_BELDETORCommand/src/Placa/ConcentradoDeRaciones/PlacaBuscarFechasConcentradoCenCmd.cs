@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using BELDETOR.Framework.Command;
 using System.Data.SqlClient;
 using BELDETOR.Dto.Placa;
 using BELDETOR.Dao.Placa;

@@ -1,6 +1,5 @@
 using System.Collections.Generic;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao.Placa;
 using BELDETOR.Dao;
 using BELDETOR.Dao.Personal;

@@ -1,4 +1,3 @@
-using log4net;
 using BELDETOR.Dao.Placa;
 
 namespace BELDETOR.Command.Placa.MinutaDesarrollada

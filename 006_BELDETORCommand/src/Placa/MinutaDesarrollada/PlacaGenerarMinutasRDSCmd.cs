@@ -1,6 +1,5 @@
 using System;
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao.Placa;
 using BELDETOR.Dto.Placa;
 

@@ -1,6 +1,5 @@
 using System.Collections.Generic;
 using BELDETOR.Dao.Placa;
-using log4net;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Placa;
 

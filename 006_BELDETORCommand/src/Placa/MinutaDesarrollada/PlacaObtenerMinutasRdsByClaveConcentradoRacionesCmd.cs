@@ -1,5 +1,4 @@
 using BELDETOR.Dto.Placa;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao.Placa;
 using System.Collections.Generic;
 

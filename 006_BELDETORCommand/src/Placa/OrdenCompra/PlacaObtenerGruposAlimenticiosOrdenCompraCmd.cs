@@ -1,6 +1,5 @@
 using BELDETOR.Dto;
 using BELDETOR.Dto.Placa;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao.Placa;
 using System.Collections.Generic;
 

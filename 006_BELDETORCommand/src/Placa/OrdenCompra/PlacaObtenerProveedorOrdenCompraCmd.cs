@@ -1,5 +1,4 @@
 using BELDETOR.Dto;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao.Placa;
 using BELDETOR.Dto.Placa;
 

@@ -1,5 +1,4 @@
 using System.Collections.Generic;
-using log4net;
 using BELDETOR.Dao.Placa;
 using BELDETOR.Dao.Personal;
 using BELDETOR.Dto;

@@ -1,4 +1,3 @@
-using log4net;
 using BELDETOR.Dao.Placa;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Placa;

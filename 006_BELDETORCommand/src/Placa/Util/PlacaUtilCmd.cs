@@ -1,5 +1,4 @@
 using System;
-using BELDETOR.Framework.Command;
 using System.Data.SqlClient;
 using BELDETOR.Dao.Placa;
 using BELDETOR.Dto.Placa;
