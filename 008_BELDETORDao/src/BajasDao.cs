@@ -3,6 +3,7 @@ using BELDETOR.Dto;
 using BELDETOR.Dto.Bajas;
 using BELDETOR.Framework.Logger;
 using BELDETOR.Framework.Util;
+using Constants = BELDETOR.Framework.Util.Constants;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -5,6 +5,7 @@ using System.Data;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Alarmas;
 using BELDETOR.Framework.Util;
+using Constants = BELDETOR.Framework.Util.Constants;
 using Microsoft.VisualBasic;
 using BELDETOR.Framework.Exceptions;
 using BELDETOR.Dto.Sistema;

@@ -79,7 +79,7 @@ namespace CentralServices
                         string[] partes = { "baja", "nino", "sala", "asegurado", "empresa" };
                         for (int i = 0; i < partes.Length; i++)
                             foreach (var kv in Store.Flatten(a[i])) f[partes[i] + "." + kv.Key] = kv.Value;
-                        store.Add("BajasUnidad", f);
+                        store.AddOnce("BajasUnidad", f);
                         return new object[] { true };
                     }
                 case "DescargaSolicitudes":
@@ -117,7 +117,7 @@ namespace CentralServices
                     }
                 case "ReubicacionMenorInscrito":
                     // The child is enrolled (sent by a unit's sync and not withdrawn) at another unit.
-                    return new object[] { store.Rows("Ninos").Any(r => Store.Get(r, "sCURPNino") == (string)a[0] && !DeUnidad(r, u)
+                    return new object[] { store.Rows("SyncNinos").Any(r => Store.Get(r, "sCURPNino") == (string)a[0] && !DeUnidad(r, u)
                         && !store.Rows("BajasUnidad").Any(b => Store.Get(b, "baja.sCURPNino") == (string)a[0] && Store.Get(b, "CveNumeroUnidad") == Store.Get(r, "CveNumeroUnidad"))) };
                 case "ReubicacionDerivadoQueja":
                     return new object[] { store.Rows("Queja").Any(r => Store.Get(r, "CURPNino") == (string)a[0]) };
@@ -248,8 +248,7 @@ namespace CentralServices
                     foreach (object c in (Array)a[0])
                     {
                         string tabla = Store.MemberText(c, "NombreTable") ?? "";
-                        string guardada = store.TableNames.FirstOrDefault(n => string.Equals(n, tabla, StringComparison.OrdinalIgnoreCase)
-                            || string.Equals(n, tabla + "s", StringComparison.OrdinalIgnoreCase) || string.Equals(n, tabla + "es", StringComparison.OrdinalIgnoreCase));
+                        string guardada = store.TableNames.FirstOrDefault(n => Nombre(n) == Nombre(tabla));
                         int enCentral = guardada == null ? 0 : store.Rows(guardada).Count(r => DeUnidad(r, u));
                         Store.SetMember(c, "NumeroRegistrosCentral", enCentral);
                         Store.SetMember(c, "Estatus", enCentral == (int)Store.Member(c, "NumeroRegistros"));
@@ -262,7 +261,7 @@ namespace CentralServices
             // The typed Sync* methods: keep the rows the unit sends and return them flagged as done.
             if (op.Name.StartsWith("Sync") && op.InTypes.Length == 1 && op.InTypes[0].IsArray && op.InTypes[0] == op.ReturnType && op.ReturnType != typeof(string[]))
             {
-                string tabla = op.Name.Substring(4);
+                string tabla = op.Name;
                 foreach (object s in (Array)a[0] ?? new object[0])
                 {
                     Store.SetMember(s, "bEjecutado", true);
@@ -275,7 +274,7 @@ namespace CentralServices
             // The JSON Sync* methods: string[] of the unit's DTOs, kept and returned flagged as done.
             if (op.Name.StartsWith("Sync") && op.ReturnType == typeof(string[]) && op.InTypes.Length == 1 && op.InTypes[0] == typeof(string[]))
             {
-                string tabla = op.Name.Substring(4);
+                string tabla = op.Name;
                 var salida = new List<string>();
                 foreach (string s in (string[])a[0] ?? new string[0])
                 {
@@ -297,6 +296,15 @@ namespace CentralServices
             }
 
             throw new CentralFault("El servicio central no atiende " + op.Service + "." + op.Name + ".");
+        }
+
+        /// <summary>A table name as the unit's and central's names of it share it: "tbl_Nino" and "SyncNinos" give "nino".</summary>
+        private static string Nombre(string tabla)
+        {
+            string n = tabla.ToLowerInvariant();
+            if (n.StartsWith("tbl_")) n = n.Substring(4);
+            if (n.StartsWith("sync")) n = n.Substring(4);
+            return n.TrimEnd('s');
         }
 
         private void Quitar(string tabla, Func<DataRow, bool> cual)
@@ -384,6 +392,13 @@ namespace CentralServices
             return res;
         }
 
+        // The unit columns the unit reads (AldeVan DataSync.AsignaValoresUnidad, DBConfConfigurarBdCmd).
+        private static readonly string[] ColumnasUnidad = { "CveNumeroUnidad", "CveDelegacion", "CveLocalidad", "CveEsquema", "Nombre", "CvePresupuestal",
+            "Capacidad", "CveSubdelegacion", "Directora", "TelefonoD1", "Extension", "CorreoElectronico", "Calle", "NumeroExterior", "NumeroInterior",
+            "Colonia", "CodigoPostal", "UltimaSalaAse", "UltimaSalaDRARONO", "FechaFinCiclo", "Cuota", "RFC", "DomicilioFiscal", "DescLocalidad",
+            "FechaInicio", "CvePREI", "HoraEntrada", "HoraSalida", "cRegistroPatronal", "IncorporacionSEP", "RegistroSEP", "iCveEstatus",
+            "dCierreDefinitivo", "Turnos" };
+        private static readonly string[] ColumnasSala = { "CveNumeroSala", "CveNumeroUnidad", "CveDelegacion", "Capacidad" };
         private static readonly string[] Enteros = { "Capacidad", "Turnos", "iCveEstatus" };
         private static readonly string[] Fechas = { "FechaFinCiclo", "FechaInicio", "HoraEntrada", "HoraSalida", "dCierreDefinitivo" };
 
@@ -393,22 +408,21 @@ namespace CentralServices
             var ds = new DataSet("DatosUnidad");
             DataRow un = UnidadRow(delegacion, numUnidad);
             if (un == null) return ds;
-            ds.Tables.Add(Copia(new[] { un }, unidadTabla));
-            ds.Tables.Add(Copia(store.Rows("Salas").Where(r => Store.Get(r, "CveDelegacion") == delegacion && Store.Get(r, "CveNumeroUnidad") == numUnidad), "Salas"));
+            ds.Tables.Add(Copia(new[] { un }, unidadTabla, ColumnasUnidad));
+            ds.Tables.Add(Copia(store.Rows("Salas").Where(r => Store.Get(r, "CveDelegacion") == delegacion && Store.Get(r, "CveNumeroUnidad") == numUnidad), "Salas", ColumnasSala));
             return ds;
         }
 
-        private static DataTable Copia(IEnumerable<DataRow> rows, string nombre)
+        private static DataTable Copia(IEnumerable<DataRow> rows, string nombre, string[] columnas)
         {
             var t = new DataTable(nombre);
-            List<DataRow> list = rows.ToList();
-            if (list.Count == 0) return t;
-            foreach (DataColumn c in list[0].Table.Columns)
+            foreach (string c in columnas)
             {
-                Type tipo = Enteros.Contains(c.ColumnName) ? typeof(int) : Fechas.Contains(c.ColumnName) ? typeof(DateTime) : c.ColumnName == "Cuota" ? typeof(decimal) : typeof(string);
-                t.Columns.Add(c.ColumnName, tipo);
+                Type tipo = Enteros.Contains(c) ? typeof(int) : Fechas.Contains(c) ? typeof(DateTime) : c == "Cuota" ? typeof(decimal) : typeof(string);
+                DataColumn col = t.Columns.Add(c, tipo);
+                if (tipo == typeof(DateTime)) col.DateTimeMode = DataSetDateTime.Unspecified;
             }
-            foreach (DataRow r in list)
+            foreach (DataRow r in rows)
             {
                 DataRow n = t.NewRow();
                 foreach (DataColumn c in t.Columns)

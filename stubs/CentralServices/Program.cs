@@ -43,7 +43,11 @@ namespace CentralServices
             {
                 HttpListenerContext ctx = listener.GetContext();
                 try { lock (gate) Serve(ctx); }
-                catch (Exception ex) { Console.Error.WriteLine(ex); }
+                catch (Exception ex)
+                {
+                    Console.Error.WriteLine(ex);
+                    try { Fault(ctx, "soap:Server", ex.Message); } catch (Exception) { }
+                }
                 finally { ctx.Response.Close(); }
             }
         }

@@ -60,10 +60,25 @@ namespace CentralServices
             return r;
         }
 
-        /// <summary>Adds the row unless a row with the same values is already stored.</summary>
+        private readonly Dictionary<string, HashSet<string>> firmas = new Dictionary<string, HashSet<string>>();
+
+        private static string Firma(IEnumerable<KeyValuePair<string, string>> values)
+        {
+            return string.Join("\u0001", values.Where(kv => kv.Value != null).OrderBy(kv => kv.Key, StringComparer.Ordinal).Select(kv => kv.Key + "=" + kv.Value));
+        }
+
+        private static string Firma(DataRow r)
+        {
+            return Firma(r.Table.Columns.Cast<DataColumn>().Select(c => new KeyValuePair<string, string>(c.ColumnName, Get(r, c.ColumnName))));
+        }
+
+        /// <summary>Adds the row unless a row with the same values is already stored (rows of such tables are not changed afterwards).</summary>
         public bool AddOnce(string table, IDictionary<string, string> values)
         {
-            if (Rows(table).Any(r => values.All(kv => Get(r, kv.Key) == kv.Value))) return false;
+            HashSet<string> set;
+            if (!firmas.TryGetValue(table, out set))
+                firmas[table] = set = new HashSet<string>(Rows(table).Select(Firma));
+            if (!set.Add(Firma(values))) return false;
             Add(table, values);
             return true;
         }

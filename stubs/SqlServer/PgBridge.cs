@@ -30,6 +30,7 @@ namespace SqlServerStandIn
         public string[] ArgTypes;
         public string ReturnType;
         public int InputCount;
+        public int DefaultCount;
 
         public bool IsInput(int i) => ArgModes == null || ArgModes[i] == "i" || ArgModes[i] == "b" || ArgModes[i] == "v";
     }
@@ -63,11 +64,24 @@ namespace SqlServerStandIn
         static string ConnString(string database) =>
             new NpgsqlConnectionStringBuilder(Program.PgConnection) { Database = database }.ConnectionString;
 
+        static volatile int restores;
+        int generation;
+
         void Open()
         {
+            generation = restores;
             conn = new NpgsqlConnection(ConnString(PgDatabase(sqlDatabase)));
             conn.Open();
             SetDateStyle();
+        }
+
+        /// <summary>Opens a new PostgreSQL session when the old one was ended (by a RESTORE of its database, or a server restart).</summary>
+        void EnsureOpen()
+        {
+            if (conn.State == ConnectionState.Open && conn.FullState != ConnectionState.Broken && generation == restores) return;
+            tx = null;
+            conn.Dispose();
+            Open();
         }
 
         void SetDateStyle() => Run("SET DateStyle = 'ISO, " + dateOrder.ToUpperInvariant() + "'");
@@ -110,6 +124,7 @@ namespace SqlServerStandIn
 
         public byte[] Begin(int isolation)
         {
+            EnsureOpen();
             if (tx != null) throw new SqlError(50000, "A transaction is already open on this connection.");
             IsolationLevel level = isolation == 4 ? IsolationLevel.RepeatableRead : isolation >= 5 ? IsolationLevel.Serializable : IsolationLevel.ReadCommitted;
             tx = conn.BeginTransaction(level);
@@ -160,7 +175,7 @@ namespace SqlServerStandIn
         {
             const string q = @"SELECT p.proname, p.proargnames, p.proargmodes::text[],
   (SELECT array_agg(format_type(t, NULL) ORDER BY i) FROM unnest(coalesce(p.proallargtypes, p.proargtypes::oid[])) WITH ORDINALITY u(t, i)),
-  format_type(p.prorettype, NULL), p.pronargs
+  format_type(p.prorettype, NULL), p.pronargs, p.pronargdefaults
 FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace
 WHERE n.nspname NOT IN ('pg_catalog', 'information_schema') AND lower(p.proname) = $1
 ORDER BY p.pronargs";
@@ -178,6 +193,7 @@ ORDER BY p.pronargs";
                             ArgTypes = rd.IsDBNull(3) ? new string[0] : (string[])rd.GetValue(3),
                             ReturnType = rd.GetString(4),
                             InputCount = rd.GetInt16(5),
+                            DefaultCount = rd.GetInt16(6),
                         });
             }
             return found.FirstOrDefault(fits) ?? found.FirstOrDefault();
@@ -191,22 +207,33 @@ ORDER BY p.pronargs";
             return n.Trim('[', ']', '"').ToLowerInvariant();
         }
 
-        public ExecResult ExecProc(string procName, List<RpcParam> ps) => Guarded(() => CallProc(procName, ps));
+        public ExecResult ExecProc(string procName, List<RpcParam> ps)
+        {
+            EnsureOpen();
+            return Guarded(() => CallProc(procName, ps));
+        }
 
         ExecResult CallProc(string procName, List<RpcParam> ps)
         {
             string key = ProcKey(procName);
-            var sent = ps.Where(p => !p.IsDefault).ToList();
-            var fn = FindFunction(key, f => sent.All(p => f.ArgNames != null && Array.FindIndex(f.ArgNames, a => a.ToLowerInvariant() == p.Key) >= 0));
+            var sent = ps.ToList();
+            var fn = FindFunction(key, f => sent.All(p => p.Name == "" || f.ArgNames != null && Array.FindIndex(f.ArgNames, a => a.ToLowerInvariant() == p.Key) >= 0));
             if (fn == null) throw new SqlError(2812, $"Could not find stored procedure '{procName}'.");
 
             var args = new List<string>();
             var cmd = new NpgsqlCommand { Connection = conn, Transaction = tx };
-            foreach (var p in sent)
+            var inputs = Enumerable.Range(0, fn.ArgTypes.Length).Where(fn.IsInput).ToList();
+            for (int k = 0; k < sent.Count; k++)
             {
-                int i = fn.ArgNames == null ? -1 : Array.FindIndex(fn.ArgNames, a => a.ToLowerInvariant() == p.Key);
+                var p = sent[k];
+                int i = p.Name == "" ? (k < inputs.Count ? inputs[k] : -1)
+                    : fn.ArgNames == null ? -1 : Array.FindIndex(fn.ArgNames, a => a.ToLowerInvariant() == p.Key);
+                if (i >= 0 && p.Name == "" && fn.ArgNames == null) throw new SqlError(50000, $"Function {fn.Name} needs named parameters.");
+                if (i < 0 && p.Name == "") throw new SqlError(8144, $"Procedure or function {procName} has too many arguments specified.");
                 if (i < 0) throw new SqlError(8145, $"{p.Name} is not a parameter for procedure {procName}.");
                 if (!fn.IsInput(i)) continue;
+                // A parameter sent as "default" (C# null) takes the function's DEFAULT where it has one, else NULL.
+                if (p.IsDefault && inputs.IndexOf(i) >= inputs.Count - fn.DefaultCount) continue;
                 cmd.Parameters.Add(Coerce(p.Value, fn.ArgTypes[i], p.Type));
                 args.Add(Quote(fn.ArgNames[i]) + " => $" + cmd.Parameters.Count);
             }
@@ -496,6 +523,7 @@ ORDER BY p.pronargs";
 
         public ExecResult ExecText(string sql, List<RpcParam> ps)
         {
+            EnsureOpen();
             string s = sql.Trim();
             var res = new ExecResult();
             // Session settings at the start of a batch.
@@ -536,7 +564,51 @@ ORDER BY p.pronargs";
                 var r = CallFunction(call.Groups[1].Value, call.Groups[2].Value, ps);
                 if (r != null) return r;
             }
+            var execs = ParseExecs(s);
+            if (execs != null)
+                return Guarded(() =>
+                {
+                    foreach (var (proc, args) in execs)
+                    {
+                        var one = CallProc(proc, args);
+                        res.Sets.AddRange(one.Sets);
+                        if (one.RowsAffected.HasValue) res.RowsAffected = (res.RowsAffected ?? 0) + one.RowsAffected;
+                    }
+                    return res;
+                });
             return Guarded(() => PassThrough(s, ps));
+        }
+
+        /// <summary>A text made only of `EXEC [dbo.]proc [@p =] literal, ...` statements (as sync texts are); null otherwise.</summary>
+        static List<(string proc, List<RpcParam> args)> ParseExecs(string s)
+        {
+            var list = new List<(string, List<RpcParam>)>();
+            var head = new Regex(@"\G[\s;]*(?:EXEC|EXECUTE)\s+([\[\]\w.]+)", RX);
+            var arg = new Regex(@"\G\s*(?:(@\w+)\s*=\s*)?(N?'(?:[^']|'')*'|-?\d+(?:\.\d+)?|NULL\b)\s*", RX);
+            int pos = 0;
+            while (true)
+            {
+                if (Regex.IsMatch(s.Substring(pos), @"^[\s;]*$")) return list.Count > 0 ? list : null;
+                var m = head.Match(s, pos);
+                if (!m.Success) return null;
+                pos = m.Index + m.Length;
+                var args = new List<RpcParam>();
+                while (true)
+                {
+                    var a = arg.Match(s, pos);
+                    if (!a.Success) break;
+                    string lit = a.Groups[2].Value;
+                    object v;
+                    if (lit.Equals("NULL", StringComparison.OrdinalIgnoreCase)) v = null;
+                    else if (lit.EndsWith("'")) v = lit.Substring(lit.IndexOf('\'') + 1, lit.Length - lit.IndexOf('\'') - 2).Replace("''", "'");
+                    else if (lit.Contains(".")) v = decimal.Parse(lit, Inv);
+                    else v = long.Parse(lit, Inv);
+                    args.Add(new RpcParam { Name = a.Groups[1].Value, Value = v, Type = TdsType.VarChar(false), Ordinal = args.Count });
+                    pos = a.Index + a.Length;
+                    if (pos < s.Length && s[pos] == ',') pos++; else break;
+                }
+                list.Add((m.Groups[1].Value, args));
+            }
         }
 
         /// <summary>`SELECT dbo.fX(@a, @b)`: the function fx, its arguments converted to the types it declares.</summary>
@@ -629,6 +701,7 @@ ORDER BY p.pronargs";
             string db = PgDatabase(sqlDbName);
             bool own = conn.Database == db;
             if (own) { tx?.Dispose(); tx = null; conn.Dispose(); }
+            restores++;
             NpgsqlConnection.ClearAllPools();
             using (var admin = new NpgsqlConnection(ConnString("postgres")))
             {

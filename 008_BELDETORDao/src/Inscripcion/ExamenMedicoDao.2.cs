@@ -231,7 +231,7 @@ namespace BELDETOR.Dao.Inscripcion
                     dto2.sCURP = Convert.ToString(_dataReader["CURPAsegurado"]);
                     dto2.sDirectoraN = Convert.ToString(_dataReader["Directora"]);
                     dto2.sCveUnidadMedica = Convert.ToString(_dataReader["CveUnidadMedica"]);
-                    dto2.sNombreUMN = Convert.ToString(_dataReader["UMF"]);
+                    dto2.sNombreumN = Convert.ToString(_dataReader["UMF"]);
                     dto2.sGeneroN = Convert.ToString(_dataReader["Genero"]);
                 }
                 // The reader must be closed before the next command runs on this connection.
