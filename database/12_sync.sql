@@ -203,7 +203,7 @@ $$;
 -- GET_ALL_TABLE (Fill): the given columns (comma list, all when empty) of a table.
 create or replace function usp_readprocesartabla(p_ctabla varchar, p_ccampos varchar default null)
 returns setof refcursor language plpgsql as $$
-declare cols text; c refcursor := 'procesartabla';
+declare cols text; c refcursor;
 begin
   if coalesce(trim(p_ccampos), '') in ('', '*') then
     cols := '*';

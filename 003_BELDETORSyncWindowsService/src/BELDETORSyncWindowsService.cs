@@ -175,7 +175,8 @@ namespace BELDETORSyncWindowsService
 
             try
             {
-                rutaXmlServers = Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)) + @"\BeldetorSyncSrvW\Servers.xml";
+                // The service folder stands at the root of the system drive (SystemDrive, e.g. "C:").
+                rutaXmlServers = Environment.GetEnvironmentVariable("SystemDrive") + @"\BeldetorSyncSrvW\Servers.xml";
                 xml.Load(rutaXmlServers);
 
                 rootServers = xml.DocumentElement;

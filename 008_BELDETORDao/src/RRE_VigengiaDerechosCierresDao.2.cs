@@ -1,6 +1,7 @@
 using BELDETOR.Dto;
 using BELDETOR.Dto.WebServices;
 using BELDETOR.Framework.Util;
+using BELDETOR.Framework.Logger;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -692,6 +693,55 @@ namespace BELDETOR.Dao
             catch (SqlException ex)
             {
                 BELDETOR.Framework.Logger.CommonLogger.EscribeLog("RRE_VigengiaDerechosCierresDao - GET_FECHA_PRIMER_VIGENCIA_ULTIMA_VIGENCIA : " + lsQuery + " | Error: " + ex.Message);
+                throw ex;
+            }
+        }
+        /// <summary>
+        /// Método que obtiene la fecha del primer periodo de la primera y últimasa vigencias
+        /// </summary>
+        /// <returns></returns>
+        public PRE_VigenciaDerechoCierreDto GET_FECHA_PRIMER_VIGENCIA_ULTIMA_VIGENCIA()
+        {
+            String sQuery = "";
+
+            try
+            {
+                PRE_VigenciaDerechoCierreDto registroResultado = null;
+
+                SqlCommand seqc = GetNewCommand(SP_GET_FECHA_PRIMER_VIGENCIA_ULTIMA_VIGENCIA);
+                seqc.CommandType = CommandType.StoredProcedure;
+                
+                // The logged text starts with EXEC, unlike the other methods, but it is never
+                // executed. The command runs by procedure name.
+                sQuery = "EXEC usp_ReadRRE_VigengiaDerechosCierresInicioFinVigencia";
+
+                Int32 iContador = 0;
+
+                SqlDataReader sdr = seqc.ExecuteReader();
+                PRE_VigenciaDerechoCierreDto registro = new PRE_VigenciaDerechoCierreDto();
+                while (sdr.Read())
+                {
+                    Int32 i = 0;
+                    // Only the start and end dates are filled. Period, month, year and the flags
+                    // keep the defaults of a new PRE_VigenciaDerechoCierreDto.
+                    registro.dFechaInicio = DBNullToNotNull.GetDateTime(sdr, i++);
+                    registro.dFechaFin = DBNullToNotNull.GetDateTime(sdr, i++);
+
+                    iContador++;
+                }
+                sdr.Close();
+                // Null unless the procedure returned exactly one row, because the reused DTO would
+                // otherwise hold only the last row's dates.
+                if (iContador == 1)
+                    registroResultado = registro;
+                else
+                    registroResultado = null;
+
+                return registroResultado;
+            }
+            catch (SqlException ex)
+            {
+                CommonLogger.EscribeLog("RRE_VigengiaDerechosCierresDao - GET_FECHA_PRIMER_VIGENCIA_ULTIMA_VIGENCIA : " + sQuery + " | Error: " + ex.Message);
                 throw ex;
             }
         }

@@ -6,6 +6,10 @@ Public Class AbstractForm
     Dim paginaError As frmError = New frmError()
     Protected dc As BELDETOR.Framework.Exceptions.ExceptionList = New BELDETOR.Framework.Exceptions.ExceptionList()
     Dim exceptionForm As BELDETOR.Framework.Exceptions.AbstractException = New BELDETOR.Framework.Exceptions.AbstractException()
+    ' Result lists of the commands the forms run (errores, listErrores, ListErrors in the forms).
+    Protected errores As BELDETOR.Framework.Exceptions.ExceptionList
+    Protected listErrores As BELDETOR.Framework.Exceptions.ExceptionList
+    Protected ListErrors As BELDETOR.Framework.Exceptions.ExceptionList
 
 
     Public Sub RedirectToErrorForm(ByVal Titulo As String, ByVal Accion As String, ByVal listException As BELDETOR.Framework.Exceptions.ExceptionList)

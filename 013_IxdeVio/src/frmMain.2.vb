@@ -42,6 +42,72 @@ Partial Public Class frmMain
 #End Region
 
     ''' <summary>
+    ''' Keeps a picture box and a remembered visibility so an alarm icon can be hidden and later
+    ''' restored to what it was.
+    ''' </summary>
+    Private Class Alarma
+        Private picAlarma As PictureBox
+        Private estadoAlarma As Boolean
+
+        ''' <summary>
+        ''' Inicia must be called, or Pic set, before the other methods, since they use picAlarma
+        ''' directly.
+        ''' </summary>
+        Public Sub Inicia(ByRef pic As PictureBox, Optional estado As Boolean = False)
+            picAlarma = pic
+            estadoAlarma = estado
+        End Sub
+
+        Public Sub New()
+
+        End Sub
+
+        Public Property Pic As PictureBox
+            Get
+                Return picAlarma
+            End Get
+            Set(value As PictureBox)
+                picAlarma = value
+            End Set
+        End Property
+
+        Public Property Estado As Boolean
+            Get
+                Return estadoAlarma
+            End Get
+            Set(value As Boolean)
+                estadoAlarma = value
+            End Set
+        End Property
+
+        Public Sub Invisible()
+            picAlarma.Visible = False
+        End Sub
+
+        ''' <summary>
+        ''' Restores the remembered state, not necessarily visible.
+        ''' </summary>
+        Public Sub RecuperaEstadoPic()
+            picAlarma.Visible = estadoAlarma
+        End Sub
+
+        ''' <summary>
+        ''' Sets both the remembered state and the current visibility.
+        ''' </summary>
+        Public Sub RecuperaEstadoPic(edo As Boolean)
+            estadoAlarma = edo
+            picAlarma.Visible = edo
+        End Sub
+
+        ''' <summary>
+        ''' Call before Invisible so RecuperaEstadoPic can bring back the visibility the icon had.
+        ''' </summary>
+        Public Sub Recuerda()
+            estadoAlarma = picAlarma.Visible
+        End Sub
+    End Class
+
+    ''' <summary>
     ''' InitializeComponent builds the designer controls, so it must run before any of them are
     ''' used.
     ''' </summary>

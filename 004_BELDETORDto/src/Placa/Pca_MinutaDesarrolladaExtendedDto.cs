@@ -58,6 +58,10 @@ namespace BELDETOR.Dto.Placa
             set { this.bplaneado = value; }
         }
 
+        public Int16 iEstatusIntercambio { get; set; }
+
+        public Pca_ConcentradoRacionesDto Pca_ConcentradoRacionesDto { get; set; }
+
 
         /// <summary>
         /// Only the alert fields and pivot date follow the base text; iEstadoSustitucion and

@@ -4,6 +4,7 @@ using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Framework.Util;
+using Constants = BELDETOR.Framework.Util.Constants;
 using System;
 using System.Collections.Generic;
 

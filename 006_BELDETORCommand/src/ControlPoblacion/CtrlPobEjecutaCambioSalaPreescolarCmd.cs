@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
 using BELDETOR.Framework.Util;
+using Constants = BELDETOR.Framework.Util.Constants;
 using Microsoft.VisualBasic;
 
 using BELDETOR.Dao.WebServices;

@@ -37,7 +37,7 @@ namespace BELDETOR.Command.DataSync {
         protected override Boolean PerformOperation() {
             Boolean bResult = false;          
 
-            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(ref sqlConnection, ref sqlTransaction);
+            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(sqlConnection, sqlTransaction);
             // The command's result is the update result from the DAO, passed through unchanged.
             bResult = dataVersionUnidadDao.UPDATE_CLIENTESERVERSYNC(dtoDataVersionUnidad);
 

@@ -39,7 +39,7 @@ namespace BELDETOR.Command.DataSync {
         protected override Boolean PerformOperation() {
             Boolean bResult = false;            
 
-            DataVersionServerDao dataVersionServerDao = new DataVersionServerDao(ref sqlConnection, ref sqlTransaction);
+            DataVersionServerDao dataVersionServerDao = new DataVersionServerDao(sqlConnection, sqlTransaction);
             this.listArrDataVersionServer = dataVersionServerDao.EXEC_SYNC(this.sQuery);
 
             // The logic is inverted on purpose: success means the query returned no rows. Any

@@ -35,7 +35,7 @@ namespace BELDETOR.Command.DataSync {
         protected override Boolean PerformOperation() {
             Boolean bResult = false;            
 
-            BitacoraHistoricoSyncDao bitacoraHistoricoSyncDao = new BitacoraHistoricoSyncDao(ref sqlConnection, ref sqlTransaction);
+            BitacoraHistoricoSyncDao bitacoraHistoricoSyncDao = new BitacoraHistoricoSyncDao(sqlConnection, sqlTransaction);
             // The command's result is the insert result from the DAO.
             bResult = bitacoraHistoricoSyncDao.INSERT_BITACORAHISTORICOSYNC(dtoBitacoraHistoricoSync);
 

@@ -36,7 +36,7 @@ namespace BELDETOR.Command.DataSync {
         protected override Boolean PerformOperation() {
             Boolean bResult = false;            
 
-            DataVersionServerDao dataVersionServerDao = new DataVersionServerDao(ref sqlConnection, ref sqlTransaction);
+            DataVersionServerDao dataVersionServerDao = new DataVersionServerDao(sqlConnection, sqlTransaction);
             // The command succeeds exactly when the DAO reports that the insert succeeded.
             bResult = dataVersionServerDao.INSERT_DATA_VERSION_SERVER(dtoDataVersionServer);
 

@@ -77,7 +77,7 @@ namespace BELDETOR.Command.DataSync {
         private bool DetectaProcesoReload() {
             bool bResult = false;
 
-            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(ref sqlConnection, ref sqlTransaction);
+            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(sqlConnection, sqlTransaction);
             bResult = dataVersionUnidadDao.GET_DETECTA_PROCESO_RELOAD();
 
             return bResult;
@@ -86,7 +86,7 @@ namespace BELDETOR.Command.DataSync {
         private bool EliminaRegistroBanderaReload() {
             bool bResult = false;
 
-            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(ref sqlConnection, ref sqlTransaction);
+            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(sqlConnection, sqlTransaction);
             bResult = dataVersionUnidadDao.DELETE_REGISTRO_BANDERA_RELOAD();
 
             return bResult;
@@ -95,7 +95,7 @@ namespace BELDETOR.Command.DataSync {
         private Boolean BuscarVersionUnidad() {
             Boolean bResult = false;
 
-            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(ref sqlConnection, ref sqlTransaction);
+            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(sqlConnection, sqlTransaction);
             this.resultDataVersionView = dataVersionUnidadDao.SEARCH_VERSION_UNIDAD(dataVersionUnidadDto);
 
             // Returns true only when at least one version row matches the unit dto.
@@ -112,7 +112,7 @@ namespace BELDETOR.Command.DataSync {
         private bool BuscarNumeroRegistros() {
             bool bResult = true;
 
-            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(ref sqlConnection, ref sqlTransaction);
+            DataVersionUnidadDao dataVersionUnidadDao = new DataVersionUnidadDao(sqlConnection, sqlTransaction);
             this.iNumRegistros = dataVersionUnidadDao.COUNT_NUMERO_REGISTROS();
 
             return bResult;

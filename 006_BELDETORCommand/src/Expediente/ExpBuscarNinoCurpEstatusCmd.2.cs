@@ -5,6 +5,7 @@ using BELDETOR.Dao;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto.WebServices;
+using NinoExtendedDto = BELDETOR.Dto.Expediente.NinoExtendedDto;
 
 namespace BELDETOR.Command.Expediente
 {

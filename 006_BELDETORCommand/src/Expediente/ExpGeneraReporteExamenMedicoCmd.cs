@@ -5,6 +5,7 @@ using BELDETOR.Dto;
 using System.Data.Common;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto.Expediente;
+using NinoExtendedDto = BELDETOR.Dto.Inscripcion.NinoExtendedDto;
 
 namespace BELDETOR.Command.Expediente
 {

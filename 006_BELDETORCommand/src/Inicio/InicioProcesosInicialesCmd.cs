@@ -12,6 +12,7 @@ using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dao.Huella_Digital;
 using System.Security.Cryptography;
+using UnidadExtendedDto = BELDETOR.Dto.Expediente.UnidadExtendedDto;
 
 namespace BELDETOR.Command.Inicio
 {
@@ -439,7 +440,7 @@ namespace BELDETOR.Command.Inicio
             SalaNinoDao salaNinoDao = new SalaNinoDao(this.sqlConnection, this.sqlTransaction);
 
 
-            List<NinoDto> listaPrimerNoProgramadas = ninoDao.SEARCH_NINOS_BAJA_PROGRAMADA();
+            List<NinoDto> listaPrimerNoProgramadas = new List<NinoDto>(ninoDao.SEARCH_NINOS_BAJA_PROGRAMADA());
             List<NinoDto> listaSegundaNoProgramadas = ninoDao.SEARCH_NINOS_BAJA_FALTAS_CONSECUTIVAS();
             bool bEncontrado = false;
             NinoDto ninoDto;

@@ -4,6 +4,7 @@ using System.Collections.Generic;
 using System.Linq;
 using BELDETOR.Dto;
 using BELDETOR.Framework.Util;
+using Constants = BELDETOR.Framework.Util.Constants;
 using BELDETOR.Dao;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto.Inscripcion;

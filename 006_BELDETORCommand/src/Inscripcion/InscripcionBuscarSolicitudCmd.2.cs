@@ -9,6 +9,7 @@ using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Framework;
 using BELDETOR.Framework.Util;
+using Constants = BELDETOR.Framework.Util.Constants;
 
 
 namespace BELDETOR.Command.Inscripcion

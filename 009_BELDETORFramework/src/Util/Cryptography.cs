@@ -36,10 +36,12 @@ namespace BELDETOR.Framework.Util
 
         /// <summary>
         /// Throws (FormatException or CryptographicException) when the text was not written by
-        /// Encrypt with the same key and iv.
+        /// Encrypt with the same key and iv. An empty text (the empty conn.xml that DBConfig
+        /// writes on first use) reads as empty.
         /// </summary>
         public string Decrypt(string text)
         {
+            if (text == "") return "";
             byte[] cipher = Convert.FromBase64String(text);
             using (Aes aes = Aes.Create())
             using (ICryptoTransform decryptor = aes.CreateDecryptor(key, iv))

@@ -67,7 +67,7 @@ namespace BELDETOR.Command.Placa.ConcentradoDeRaciones
             // PlacaGenerarConcentradoReportCmd uses the same value, so change both together.
             personalDto.siCveCategoria = 10;
             PersonalDao personalDao = new PersonalDao(sqlConnection, sqlTransaction);
-            listPersonal = personalDao.SEARCH_PERSONAL_BY_CAT(personalDto);
+            listPersonal = personalDao.SEARCH_PERSONAL_BY_CAT(personalDto.siCveCategoria.Value);
 
             // Reported as success whatever the DAOs returned. Callers must check the lists
             // themselves.

@@ -63,7 +63,7 @@ namespace BELDETOR.Command.Placa.ConcentradoDeRaciones
             // Same staff category as PlacaGenerarConcentradoCensoCmd. Change both together.
             personalDto.siCveCategoria = 10;
             PersonalDao personalDao = new PersonalDao(sqlConnection, sqlTransaction);
-            listPersonal = personalDao.SEARCH_PERSONAL_BY_CAT(personalDto);
+            listPersonal = personalDao.SEARCH_PERSONAL_BY_CAT(personalDto.siCveCategoria.Value);
             // Reported as success whatever the DAOs returned.
             flag = true;
             return flag;

@@ -1,0 +1,236 @@
+Imports BELDETOR.Dto
+Imports BELDETOR.Dto.AccesoComun
+Imports BELDETOR.Dto.WebServices
+Imports BELDETOR.Command.Inicio
+Imports BELDETOR.Framework.Exceptions
+Imports BELDETOR.Framework.Util
+
+''' <summary>
+''' The start of the main window: log-in, the unit's variables, the permissions, the database
+''' version, the Windows service, the start-up processes and the status bar.
+''' </summary>
+Partial Public Class frmMain
+
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim login As New Main
+        If login.ShowDialog() <> DialogResult.OK Then
+            Me.Close()
+            Exit Sub
+        End If
+        identidadDtoM = login.Identidad
+        alPersonaDto = login.Personas
+
+        If Not CargaVariables() OrElse Not AsignaPermisos() OrElse Not VerificaVersionBD() Then
+            Me.Close()
+            Exit Sub
+        End If
+        VerificaServicioWindows()
+        ProcesosIniciales()
+        LlenaBarraEstado()
+        bInicio = False
+    End Sub
+
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Before the log-in has finished the window closes without asking.
+        If Not bInicio AndAlso e.CloseReason = CloseReason.UserClosing Then
+            If MessageBox.Show("¿Desea salir de BELDETOR SmartClient?", "Salir", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                e.Cancel = True
+                Exit Sub
+            End If
+        End If
+        MainTimer.Enabled = False
+    End Sub
+
+    Private Sub frmMain_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus
+        bConFoco = False
+    End Sub
+
+    ''' <summary>
+    ''' Shows each top-level menu whose index the user's profile is granted (Permisos.MergeIndex).
+    ''' </summary>
+    Public Function AsignaPermisos() As Boolean
+        Dim permisoDto As New PermisoExtendedDto
+        permisoDto.sOIDPerfil = identidadDtoM.sOIDPerfil
+        Dim asignaPermisoCmd As New InicioAsignaPermisoCmd(permisoDto)
+        dc = asignaPermisoCmd.Execute()
+        If dc.Count > 0 Then
+            MuestraErrores("- Asigna Permisos :")
+            Return False
+        End If
+
+        Dim permisos As List(Of PermisoDto) = asignaPermisoCmd.GetGetAllPermisosByPerfil()
+        For indice As Integer = 0 To MenuMain1.Items.Count - 1
+            Dim menu As Integer = indice
+            MenuMain1.Items(indice).Visible = permisos.Exists(Function(p) p.siMergeIndex = menu)
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Loads the unit's keys and names into Constants.
+    ''' </summary>
+    Private Function CargaVariables() As Boolean
+        Dim cargaVariablesCmd As New InicioCargaVariablesCmd(New UnidadDto)
+        dc = cargaVariablesCmd.Execute()
+        If dc.Count > 0 Then
+            MuestraErrores("- Carga Variables :")
+            Return False
+        End If
+
+        Dim unidad As UnidadDto = cargaVariablesCmd.GetCargaVariablesUnidad()
+        Constants.gsCveDelegacion = unidad.sCveDelegacion
+        Constants.gsCveNumeroUnidad = unidad.sCveNumeroUnidad
+        Constants.gsCveEsquema = unidad.sCveEsquema
+        Constants.gsCveLocalidad = unidad.sCveLocalidad
+        Constants.gsNombreDirectora = unidad.sDirectora
+        If cargaVariablesCmd.GetNombreDelegacion().Count > 0 Then
+            Constants.gsDescDelegacion = cargaVariablesCmd.GetNombreDelegacion()(0).sDescripcion
+        End If
+        If cargaVariablesCmd.GetDescripcionLocalidad() IsNot Nothing Then
+            Constants.gsDescLocalidad = cargaVariablesCmd.GetDescripcionLocalidad().sDescripcion
+        End If
+        If cargaVariablesCmd.GetDescripcionUnidad() IsNot Nothing Then
+            Constants.gsDescUnidad = cargaVariablesCmd.GetDescripcionUnidad().sNombre
+        End If
+        Constants.sFormatoFechaIdiomaServidor = cargaVariablesCmd.GetFormatoFechaIdiomaServidor()
+        Constants.gbSobreInscripcion = cargaVariablesCmd.GetSobreInscripcion()
+        If alPersonaDto.Count > 0 Then
+            Constants.Nombre = alPersonaDto(0).sNombre
+            Constants.NombreCompleto = (alPersonaDto(0).sNombre & " " & alPersonaDto(0).sAp_pat & " " & alPersonaDto(0).sAp_mat).Trim()
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The program's version as the database records it (major.minor).
+    ''' </summary>
+    Private Function VersionPrograma() As String
+        Dim version As Version = GetType(frmMain).Assembly.GetName().Version
+        Return version.Major.ToString() & "." & version.Minor.ToString()
+    End Function
+
+    ''' <summary>
+    ''' The database must hold its catalogue versions; the program's data version is recorded the
+    ''' first time this version starts.
+    ''' </summary>
+    Private Function VerificaVersionBD() As Boolean
+        Dim mainCmd As New InicioMainCmd(New DataVersionDto)
+        dc = mainCmd.Execute()
+        If dc.Count > 0 Then
+            MuestraErrores("- Versión de la Base de Datos :")
+            Return False
+        End If
+        If mainCmd.GetVersionCount() = 0 Then
+            MessageBox.Show("La base de datos no es compatible con esta versión del sistema.", "BELDETOR SmartClient", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End If
+
+        Dim dataVersionDto As New DataVersionDto
+        dataVersionDto.sVersion = VersionPrograma()
+        Dim compatibleCmd As New InicioCompatibleBDCmd(dataVersionDto)
+        dc = compatibleCmd.Execute()
+        If dc.Count > 0 Then
+            MuestraErrores("- Versión de la Base de Datos :")
+            Return False
+        End If
+        If compatibleCmd.GetDataVersionCount().Count = 0 Then
+            dataVersionDto.sComando = ""
+            Dim insertaCmd As New InicioInsertaDataVersionCmd(dataVersionDto)
+            dc = insertaCmd.Execute()
+            If dc.Count > 0 Then
+                MuestraErrores("- Versión de la Base de Datos :")
+                Return False
+            End If
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Records the sync service's version; a new one is installed through EjecutaServicioWin.
+    ''' </summary>
+    Private Sub VerificaServicioWindows()
+        Dim servicioDto As New InstalacionServicioWinExtendedDto
+        servicioDto.sTabla = "InstalacionServicioWin"
+        servicioDto.sVersion = VersionPrograma()
+        Dim verificaCmd As New InicioVerificaServicioWindowsCmd(servicioDto)
+        AddHandler verificaCmd.EjecutaServicioWin, AddressOf InstalaServicioWindows
+        dc = verificaCmd.Execute()
+        If dc.Count > 0 Then
+            MuestraErrores("- Servicio Windows :")
+        End If
+    End Sub
+
+    Private Sub InstalaServicioWindows(ByRef respuesta As Boolean)
+        respuesta = AldeVan.DataSync.InstalaServicioWindows()
+    End Sub
+
+    ''' <summary>
+    ''' The start-up processes (withdrawals, statuses, periods, reminders).
+    ''' </summary>
+    Private Sub ProcesosIniciales()
+        Dim unidad As New BELDETOR.Dto.Expediente.UnidadExtendedDto
+        unidad.sCveDelegacion = Constants.gsCveDelegacion
+        unidad.sCveNumeroUnidad = Constants.gsCveNumeroUnidad
+        unidad.sCveEsquema = Constants.gsCveEsquema
+        unidad.sCveLocalidad = Constants.gsCveLocalidad
+        Dim vigencia As New VigenciaDto
+        vigencia.sCveDelegacion = Constants.gsCveDelegacion
+        vigencia.sCveNumUnidad = Constants.gsCveNumeroUnidad
+
+        Dim procesosCmd As New InicioProcesosInicialesCmd(unidad, vigencia)
+        AddHandler procesosCmd.MandaMensaje, AddressOf MuestraMensajeInicio
+        dc = procesosCmd.Execute()
+        If dc.Count > 0 Then
+            MuestraErrores("- Procesos Iniciales :")
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Answers the start-up processes' questions: 1 is Yes.
+    ''' </summary>
+    Private Sub MuestraMensajeInicio(ByVal mensaje As String, ByVal tipoMensaje As Boolean, ByVal opcion As MsgBoxStyle, ByRef respuesta As Integer)
+        If MsgBox(mensaje, opcion, "BELDETOR SmartClient") = MsgBoxResult.Yes Then
+            respuesta = 1
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Version, person, last sync and the sync service's state.
+    ''' </summary>
+    Private Sub LlenaBarraEstado()
+        sbVersion1.Text = "BELDETOR SmartClient " & VersionPrograma()
+        sbPersona1.Text = Constants.NombreCompleto
+        ' The sync service keeps the date and the hour of its last run.
+        sbUltimaSync1.Text = "Última sincronización: -"
+        Try
+            arrayUltSync = objDSConfig.TraeUltimaSync()
+            If arrayUltSync.Count > 1 Then
+                sbUltimaSync1.Text = "Última sincronización: " & arrayUltSync(0) & " " & arrayUltSync(1)
+            End If
+        Catch ex As Exception
+            log.EscribeLogSync("No se pudo leer la última sincronización: " & ex.Message)
+        End Try
+        Try
+            Dim estado As String = "No Instalado"
+            For Each servicio As System.ServiceProcess.ServiceController In System.ServiceProcess.ServiceController.GetServices()
+                If servicio.ServiceName = "BELDETORSyncWindowsService" Then
+                    estado = servicio.Status.ToString()
+                End If
+            Next
+            sbStatusSrvW1.Text = "Status Servicio Windows: " & estado
+        Catch ex As Exception
+            sbStatusSrvW1.Text = "Status Servicio Windows: No Instalado"
+        End Try
+    End Sub
+
+    Private Sub MuestraErrores(ByVal accion As String)
+        If ErrorHandler.HasFatalErrors(dc) Then
+            dc.OrderBySeverity()
+            RedirectToErrorForm("Inicio", accion, dc)
+        Else
+            RedirectToValidationForm("Inicio", accion, dc)
+        End If
+    End Sub
+
+End Class
