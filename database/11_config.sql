@@ -78,17 +78,23 @@ language sql stable as $$
   select i.Version, i.Fecha, i.Estatus from instalacionserviciowin i order by i.Fecha desc nulls last limit 1;
 $$;
 
+-- INSERT_INSTALACION_SER_WIN: a new version of the service, not installed yet (Estatus false).
 create or replace function usp_createinstalacionserviciowin(p_cversion varchar)
 returns void language sql as $$
-  insert into instalacionserviciowin (Version, Fecha, Estatus) values (p_cversion, now(), true);
+  insert into instalacionserviciowin (Version, Fecha, Estatus) values (p_cversion, now(), false);
 $$;
 
--- UPDATE_INSTALACION_SER_WIN: the installed service now has this version.
+-- UPDATE_INSTALACION_SER_WIN: the service of this version is installed (Estatus true); with no row
+-- of this version the latest row takes it.
 create or replace function usp_updateinstalacionserviciowin(p_cversion varchar)
-returns void language sql as $$
-  update instalacionserviciowin set Version = p_cversion, Fecha = now(), Estatus = true
-   where Fecha is not distinct from (select max(Fecha) from instalacionserviciowin);
-$$;
+returns void language plpgsql as $$
+begin
+  update instalacionserviciowin set Estatus = true where Version = p_cversion;
+  if not found then
+    update instalacionserviciowin set Version = p_cversion, Fecha = now(), Estatus = true
+     where Fecha is not distinct from (select max(Fecha) from instalacionserviciowin);
+  end if;
+end $$;
 
 -- ===================== Biometric licence =====================
 create or replace function usp_readlicbiometricosdatos()

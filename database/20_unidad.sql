@@ -41,7 +41,7 @@ returns varchar language sql stable as $$
 $$;
 
 -- Full name of a child as the lists show it.
-create or replace function nombre_nino(p_curp varchar)
+create or replace function sala_nombre_nino(p_curp varchar)
 returns varchar language sql stable as $$
   select trim(concat_ws(' ', nullif(trim(n.Nombre), ''), nullif(trim(n.ApellidoPaterno), ''),
                         nullif(trim(n.ApellidoMaterno), '')))::varchar
@@ -55,13 +55,23 @@ returns varchar language sql stable as $$
   where sn.CURPNino = p_curp order by sn.MesIngreso desc, sn.FechaRegistro desc nulls last limit 1;
 $$;
 
+-- The record in force for a child in a month (yyyyMM).
+create or replace function sala_nino_mes(p_curp varchar, p_mes varchar)
+returns table (CURPNino varchar, CveTurno varchar, MesIngreso varchar, CveNumeroSala varchar,
+               CveNumeroUnidad varchar, CveDelegacion varchar, FechaRegistro timestamp)
+language sql stable as $$
+  select sn.CURPNino, sn.CveTurno, sn.MesIngreso, sn.CveNumeroSala, sn.CveNumeroUnidad, sn.CveDelegacion, sn.FechaRegistro
+  from salasnino sn where sn.CURPNino = p_curp and sn.MesIngreso <= p_mes
+  order by sn.MesIngreso desc limit 1;
+$$;
+
 -- ===================== Unidad =====================
 -- usp_ReadUnidades: GET_VARIABLES_INFO calls it with no keys and reads the unit's settings
 -- (18 columns); GET_VARIABLES sends delegation and unit number and reads name, director and
 -- contact (5 columns). One result set either way, so the function returns a cursor.
 create or replace function usp_readunidades(p_ccvedelegacion varchar default null, p_ccvenumerounidad varchar default null)
 returns setof refcursor language plpgsql as $$
-declare c refcursor := 'usp_readunidades';
+declare c refcursor;
 begin
   if p_ccvedelegacion is null and p_ccvenumerounidad is null then
     open c for
@@ -213,8 +223,8 @@ returns integer language sql stable as $$
               then 1 else 0 end;
 $$;
 
--- GET_GENERA_PREFACTURA: the unit's billing data for a month (yyyyMM): the children enrolled in
--- the month times the unit's fee, at the percentage p_ctipopago gives (100 when not a number),
+-- GET_GENERA_PREFACTURA: the unit's billing data for a month (yyyyMM): the children with a room
+-- record in force in the month times the unit's fee, at the percentage p_ctipopago gives (100 when not a number),
 -- VAT 16%. p_cfecha is the invoice date shown in the folio.
 create or replace function usp_readunidadesprefactura(p_ccvedelegacion varchar, p_ccvenumerounidad varchar,
   p_cmesconsulta varchar, p_cfecha varchar, p_ctipopago varchar)
@@ -225,16 +235,17 @@ returns table (Folio varchar, Nombre varchar, RFC varchar, CveNumeroUnidad varch
 language sql stable as $$
   with u as (
     select u.*, coalesce(case when trim(p_ctipopago) ~ '^[0-9]+(\.[0-9]+)?$' then trim(p_ctipopago)::numeric end, 100) as pct,
-           (select count(distinct sn.CURPNino) from salasnino sn
-             where sn.MesIngreso = p_cmesconsulta and sn.CveDelegacion = u.CveDelegacion
+           (select count(*) from ninos n cross join lateral sala_nino_mes(n.CURPNino, p_cmesconsulta) sn
+             where n.CveEstatus in (3, 4) and sn.CveDelegacion = u.CveDelegacion
                and sn.CveNumeroUnidad = u.CveNumeroUnidad) as ninos
     from unidad u
     where u.CveDelegacion = p_ccvedelegacion and u.CveNumeroUnidad = p_ccvenumerounidad)
   select (u.CveDelegacion || u.CveNumeroUnidad || '-' || p_cmesconsulta || '-' || coalesce(p_cfecha, ''))::varchar,
          u.Nombre, u.RFC, u.CveNumeroUnidad,
-         trim(concat_ws(' ', u.Calle, u.NumeroExterior, u.NumeroInterior, u.Colonia, u.CodigoPostal))::varchar,
+         trim(concat_ws(' ', nullif(trim(u.Calle), ''), nullif(trim(u.NumeroExterior), ''), nullif(trim(u.NumeroInterior), ''),
+                         nullif(trim(u.Colonia), ''), nullif(trim(u.CodigoPostal), '')))::varchar,
          u.Telefono, u.DomicilioFiscal, u.DescLocalidad, d.Descripcion, s.Descripcion, u.cRegistroPatronal,
-         trim(concat_ws(' ', s.Calle, s.NumeroExterior, s.NumeroInterior))::varchar, s.Ciudad, s.Colonia,
+         trim(concat_ws(' ', nullif(trim(s.Calle), ''), nullif(trim(s.NumeroExterior), ''), nullif(trim(s.NumeroInterior), '')))::varchar, s.Ciudad, s.Colonia,
          (u.pct::text || '%')::varchar,
          (coalesce(u.Cuota, 0) * u.ninos)::real,
          (coalesce(u.Cuota, 0) * u.ninos * u.pct / 100)::real,

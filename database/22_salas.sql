@@ -166,7 +166,7 @@ returns table (DispAutorizada integer) language sql stable as $$
 $$;
 
 -- SEARCH_SALASDISPONIBILIDAD: records the month's (yyyyMM) capacity, occupied and free places of
--- every room (children with a record of the month in the room) and returns them.
+-- every room (enrolled children whose record in force in the month is in the room) and returns them.
 create or replace function usp_createdisponibilidadsalas(p_caniomesactual varchar)
 returns table (CveNumeroSala varchar, Capacidad integer, Ocupados integer, Disponibles integer, MesInfo varchar)
 language plpgsql as $$
@@ -175,8 +175,9 @@ begin
   insert into disponibilidadsalas (MesInfo, CveNumeroSala, Capacidad, Ocupados, Disponibles)
   select p_caniomesactual, s.CveNumeroSala, coalesce(s.Capacidad, 0), o.n, coalesce(s.Capacidad, 0) - o.n
   from salas s
-  cross join lateral (select count(distinct sn.CURPNino)::integer as n from salasnino sn
-                      where sn.MesIngreso = p_caniomesactual and sn.CveNumeroSala = s.CveNumeroSala) o;
+  cross join lateral (select count(*)::integer as n from ninos c
+                      where c.CveEstatus = 3
+                        and (select m.CveNumeroSala from sala_nino_mes(c.CURPNino, p_caniomesactual) m) = s.CveNumeroSala) o;
   return query
     select d.CveNumeroSala, d.Capacidad, d.Ocupados, d.Disponibles, d.MesInfo
     from disponibilidadsalas d where d.MesInfo = p_caniomesactual order by d.CveNumeroSala;
@@ -209,7 +210,7 @@ language sql stable as $$
       and (coalesce(p_ccvenumerounidad, '') = '' or sn.CveNumeroUnidad = p_ccvenumerounidad)
     order by sn.CURPNino, sn.MesIngreso desc, sn.FechaRegistro desc nulls last),
   p as (
-    select n.CURPNino, nombre_nino(n.CURPNino) as nombre, n.FechaNacimiento, n.CveEstatus, u.CveNumeroSala, u.CveTurno,
+    select n.CURPNino, sala_nombre_nino(n.CURPNino) as nombre, n.FechaNacimiento, n.CveEstatus, u.CveNumeroSala, u.CveTurno,
            coalesce(sala_por_edad(n.FechaNacimiento, coalesce(p_dfechaproyeccion, now()::timestamp),
                                   p_ccvedelegacion, p_ccvenumerounidad), u.CveNumeroSala) as sig
     from ninos n join ult u on u.CURPNino = n.CURPNino

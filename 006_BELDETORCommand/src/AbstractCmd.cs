@@ -289,7 +289,7 @@ namespace BELDETOR.Command
             
             rutaXML = directorioEjecucion + "conn.xml";            
             xmlDocument.Load(rutaXML);
-            Cryptography crypto = new Cryptography("<ENCRYPTION_KEY>", "<ENCRYPTION_IV>");
+            Cryptography crypto = new Cryptography("<CRYPTO_PASSWORD>", "<CRYPTO_SALT>");
             XmlNode xmlNode;
 
             xmlNode = xmlDocument.DocumentElement;

@@ -15,7 +15,7 @@ Imports BELDETOR.Dto.Inscripcion
 Public Class frmBuscaNinoCurp
     Inherits AbstractForm
 
-    Private ninoExtendedDto As New NinoExtendedDto
+    Private ninoExtendedDto As New BELDETOR.Dto.Expediente.NinoExtendedDto
     Public mes As Int32
     Public anio As Int32
 
@@ -27,7 +27,7 @@ Public Class frmBuscaNinoCurp
         CargarNino(Me.ninoExtendedDto)
     End Sub
 
-    Private Sub CargarNino(ByVal dto As NinoExtendedDto)
+    Private Sub CargarNino(ByVal dto As BELDETOR.Dto.Expediente.NinoExtendedDto)
         Dim lstNinoExt As New List(Of NinoExtendedInscripcionDto)
 
         ' The filter option is chosen by matching the owner's Name string. An owner whose name is

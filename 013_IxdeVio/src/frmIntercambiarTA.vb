@@ -11,6 +11,8 @@ Partial Public Class frmIntercambiarTA
 
     'Requerido por el Diseñador de Windows Forms
     Private components As System.ComponentModel.IContainer
+    ' Result list of the commands this form runs (Me._listaErrores in frmIntercambiarTA.3).
+    Private _listaErrores As BELDETOR.Framework.Exceptions.ExceptionList
 
     Friend WithEvents tlpMenu22 As TableLayoutPanel
     Friend WithEvents lblNumeroMenu22 As Label

@@ -14,20 +14,28 @@ Partial Public Class frmMain
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim login As New Main
         If login.ShowDialog() <> DialogResult.OK Then
-            Me.Close()
+            Cierra()
             Exit Sub
         End If
         identidadDtoM = login.Identidad
         alPersonaDto = login.Personas
 
-        If Not CargaVariables() OrElse Not AsignaPermisos() OrElse Not VerificaVersionBD() Then
-            Me.Close()
+        If Not CargaVariables() OrElse Not AsignaPermisos(identidadDtoM.sOIDPerfil) OrElse Not VerificaVersionBD() Then
+            Cierra()
             Exit Sub
         End If
         VerificaServicioWindows()
         ProcesosIniciales()
         LlenaBarraEstado()
         bInicio = False
+    End Sub
+
+    ''' <summary>
+    ''' Closes the window once Load has finished: a window closed inside its own Load is disposed
+    ''' before Application.Run shows it.
+    ''' </summary>
+    Private Sub Cierra()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
     End Sub
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -46,11 +54,11 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Shows each top-level menu whose index the user's profile is granted (Permisos.MergeIndex).
+    ''' Shows each top-level menu whose index the profile is granted (Permisos.MergeIndex).
     ''' </summary>
-    Public Function AsignaPermisos() As Boolean
+    Public Function AsignaPermisos(ByVal sOIDPerfil As String) As Boolean
         Dim permisoDto As New PermisoExtendedDto
-        permisoDto.sOIDPerfil = identidadDtoM.sOIDPerfil
+        permisoDto.sOIDPerfil = sOIDPerfil
         Dim asignaPermisoCmd As New InicioAsignaPermisoCmd(permisoDto)
         dc = asignaPermisoCmd.Execute()
         If dc.Count > 0 Then

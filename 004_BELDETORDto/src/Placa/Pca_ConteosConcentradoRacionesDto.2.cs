@@ -25,6 +25,15 @@ namespace BELDETOR.Dto.Placa
         #endregion
 
         #region Class specific
+        public int iCveConcentradoRacionesExtended { get; set; }
+        public System.DateTime dFechaConteo { get; set; }
+        public int iNumeroSemana { get; set; }
+        public string sDiaSemana { get; set; }
+        public int iTotalBiberonesForMod { get; set; }
+        public decimal nTotalGramosForMod { get; set; }
+        public int iTotalBiberonesForSeg { get; set; }
+        public decimal nTotalGramosForSeg { get; set; }
+
         public int iRacLact1_Tom1 { get; set; }
         public int iRacLact1_Tom2 { get; set; }
         public int iRacLact1_Hid1 { get; set; }

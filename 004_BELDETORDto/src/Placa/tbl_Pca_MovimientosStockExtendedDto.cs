@@ -34,6 +34,8 @@ namespace BELDETOR.Dto.Placa
             get { return _cCantidadSolicitada; }
         }
 
+        public Pca_StockAlimentos_DetalleDto Pca_StockAlimentos_DetalleDto { get; set; }
+
         #endregion
 
         #region Constructores

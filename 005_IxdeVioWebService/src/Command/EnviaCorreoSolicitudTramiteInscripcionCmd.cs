@@ -7,13 +7,10 @@ using BELDETOR.Command;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dto;
 using BELDETOR.Dao;
-using BELDETOR.Dto.Sync;
 using BELDETOR.Dto.Inscripcion;
-using BELDETOR.Dao.Sync;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto.WebServices;
 
-using BELDETOR.Dao.Configuracion;
 
 namespace IxdeVio.Web.Service.Command
 {

@@ -2,22 +2,20 @@
 
 using BELDETOR.Command;
 using BELDETOR.Dao;
-using BELDETOR.Dao.Configuracion;
 using BELDETOR.Dao.EncBajas;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Bajas;
-using BELDETOR.Dto.Configuracion;
-using BELDETOR.Dto.CatalogosVarios;
 using BELDETOR.Dto.Expediente;
 using BELDETOR.Dto.Inscripcion;
 using BELDETOR.Dto.WebServices;
+using BELDETOR.Dto.EncBajas;
+using UnidadExtendedDto = BELDETOR.Dto.Expediente.UnidadExtendedDto;
 using BELDETOR.Framework.Util;
 using IxdeVio.Web.Service.wsVigencia;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using BELDETOR.Dto.Huella_Digital;
 using BELDETOR.Dao.Huella_Digital;
 
 #endregion

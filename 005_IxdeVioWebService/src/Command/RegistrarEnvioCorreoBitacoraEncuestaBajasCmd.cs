@@ -4,7 +4,6 @@ using Newtonsoft.Json;
 using tempuri = IxdeVio.Web.Service.wsInscripcion;
 
 using BELDETOR.Dao.EncBajas;
-using BELDETOR.Dao.Exceptions;
 using BELDETOR.Dto.EncBajas;
 using BELDETOR.Framework.Exceptions;
 using BELDETOR.Framework.Util;

@@ -5,7 +5,6 @@ using BELDETOR.Command;
 
 using IxdeVio.Web.Service.Proxy.Inscripcion;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.Depuracion;
 
 
 namespace IxdeVio.Web.Service.Command

@@ -6,10 +6,6 @@ using System.Collections.Generic;
 using BELDETOR.Dto.EncBajas;
 using BELDETOR.Dto.BDSIAGSync;
 using BELDETOR.Dao.EncBajas;
-using BELDETOR.Dao.Exceptions;
-using BELDETOR.Framework.Util.Infraestructure;
-using BELDETOR.Dao.Generales;
-using BELDETOR.Dto.Generales;
 using IxdeVio.Web.Service.Proxy.Sincronizacion;
 
 namespace IxdeVio.Web.Service.Command

@@ -1,7 +1,6 @@
 using System;
 using System.Net;
 using BELDETOR.Command;
-using BELDETOR.Framework.Management;
 using BELDETOR.Framework.Util;
 using System.Data.SqlClient;
 using WSTipoModalidad = IxdeVio.Web.Service.wsInscripcion;

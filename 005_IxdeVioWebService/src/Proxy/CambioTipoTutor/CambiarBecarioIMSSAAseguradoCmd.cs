@@ -2,13 +2,10 @@ using System;
 using System.Data.SqlClient;
 using System.Net;
 using BELDETOR.Command;
-using IxdeVio.Web.Service.Util;
 using BELDETOR.Framework.Util;
 using BELDETOR.Dao;
 using BELDETOR.Dto;
-using BELDETOR.BusinessManager;
 using System.Windows.Forms;
-using BELDETOR.Framework.Extend;
 using IxdeVio.Web.Service.wsVigencia;
 using System.Web.Services;
 
@@ -29,7 +26,7 @@ namespace IxdeVio.Web.Service.Proxy.CambioTipoTutor {
         /// One proxy per command. The constructor sets its Url and authorization header only when
         /// InformacionGuarderia reports no exceptions.
         /// </summary>
-        Vigencia wsVigencia = new Vigencia();
+        IxdeVio.Web.Service.wsVigencia.Vigencia wsVigencia = new IxdeVio.Web.Service.wsVigencia.Vigencia();
         
         public CambiarBecarioIMSSAAseguradoCmd(string actualNssTutor, string nuevoNssTutor, string registroPatronal, string razonSocial) {
 
@@ -139,7 +136,7 @@ namespace IxdeVio.Web.Service.Proxy.CambioTipoTutor {
                             aseguradoDto.StartNullDto();
                             aseguradoDto.sNSS = _nuevoNssTutor;
                             aseguradoDto.iIdCatTipoTutor = (Int16)CATTIPOTUTOR.ASEGURADO;
-                            int resultUpdate = aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
+                            bool resultUpdate = aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
 
                             /******* Se actualizan datos de empresa *******/
                             EmpresaAseguradoDto empresaAseguradoDto = new EmpresaAseguradoDto();

@@ -11,7 +11,6 @@ using BELDETOR.Dao;
 using BELDETOR.Dto;
 using BELDETOR.Dto.WebServices;
 using BELDETOR.Dao.WebServices;
-using BELDETOR.Dto.Configuracion;
 
 namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
 {
@@ -479,8 +478,8 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
                             item.Anio = listReporteEstadistico[j].siAnio;
                             item.Mes = listReporteEstadistico[j].iMes;
                             item.DiasLaborados = listReporteEstadistico[j].iDiasLaborados;
-                            item.AseguradosMadres = listReporteEstadistico[j].iAseguradosMadres;
-                            item.AseguradosPadres = listReporteEstadistico[j].iAseguradosPadres;
+                            item.AseguradosMadres = listReporteEstadistico[j].iMadresAsegurados;
+                            item.AseguradosPadres = listReporteEstadistico[j].iPadresAsegurados;
                             item.MadresDRARONO = listReporteEstadistico[j].iMadresDRARONO;
                             item.PadresDRARONO = listReporteEstadistico[j].iPadresDRARONO;
                             item.CveNumeroSala = listReporteEstadistico[j].sCveNumeroSala;
@@ -493,8 +492,8 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
                             item.UsuariosAsegurados = listReporteEstadistico[j].siUsuariosAsegurados;
                             item.Ninos = listReporteEstadistico[j].siNinos;
                             item.TotalDrarono = listReporteEstadistico[j].siTotalDRARONO;
-                            item.SolicitudesAsegurados = listReporteEstadistico[j].iSolicitudesAsegurados;
-                            item.SolicitudesDrarono = listReporteEstadistico[j].iSolicitudesDRARONO;
+                            item.SolicitudesAsegurados = listReporteEstadistico[j].iSolicitudesPendientesAsegurados;
+                            item.SolicitudesDrarono = listReporteEstadistico[j].iSolicitudesPendientesDRARONO;
                             item.FaltasJustificadas = listReporteEstadistico[j].iFaltasJustificadas;
                             item.MesSiguiente = listReporteEstadistico[j].sMesSiguiente;
                             item.PoblacionNinos = listReporteEstadistico[j].iPoblacionNinos;
@@ -1130,8 +1129,8 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
             cadena.Append(dto.iMes.ToString() + "', '");
             cadena.Append(dto.iDiasLaborados.ToString() + "', '");
             cadena.Append(Constants.gsCveDelegacion + "', '");
-            cadena.Append(dto.iAseguradosMadres.ToString() + "', '");
-            cadena.Append(dto.iAseguradosPadres.ToString() + "', '");
+            cadena.Append(dto.iMadresAsegurados.ToString() + "', '");
+            cadena.Append(dto.iPadresAsegurados.ToString() + "', '");
             cadena.Append(dto.iMadresDRARONO.ToString() + "', '");
             cadena.Append(dto.iPadresDRARONO.ToString() + "', '");
             cadena.Append(dto.sCveNumeroSala + "', '");
@@ -1144,8 +1143,8 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
             cadena.Append(dto.siUsuariosAsegurados.ToString() + "', '");
             cadena.Append(dto.siNinos.ToString() + "', '");
             cadena.Append(dto.siTotalDRARONO.ToString() + "', '");
-            cadena.Append(dto.iSolicitudesAsegurados.ToString() + "', '");
-            cadena.Append(dto.iSolicitudesDRARONO.ToString() + "', '");
+            cadena.Append(dto.iSolicitudesPendientesAsegurados.ToString() + "', '");
+            cadena.Append(dto.iSolicitudesPendientesDRARONO.ToString() + "', '");
             cadena.Append(dto.iFaltasJustificadas.ToString() + "', '");
             cadena.Append(dto.sMesSiguiente + "', '");
             cadena.Append(dto.iPoblacionNinos.ToString() + "', '");

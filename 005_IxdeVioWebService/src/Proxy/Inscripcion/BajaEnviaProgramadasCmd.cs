@@ -3,7 +3,6 @@ using BELDETOR.Dao;
 using BELDETOR.Dao.Inscripcion;
 using BELDETOR.Dto;
 using BELDETOR.Dto.Inscripcion;
-using BELDETOR.Framework.Services;
 using BELDETOR.Framework.Util;
 using IxdeVio.Web.Service.Proxy.Inscripcion;
 using System;

@@ -184,7 +184,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     NinoDto ninoDto = new NinoDto();
                     ninoDto.StartNullDto();
                     ninoDto.sCURPNino = bajasDto.sCURPNino;
-                    ninoDto.siCveEstatus = (short)EstatusNinoDto.EstatusNinoEnum.DADO_DE_BAJA;
+                    ninoDto.siCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
                     // bRealizada is overwritten by each update, so after this block it reflects
                     // only the last operation performed.
                     bRealizada = ninoDao.UPDATE_NINO(ninoDto);
@@ -193,14 +193,14 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     CredencialDto credencialDto = new CredencialDto();
                     credencialDto.StartNullDto();
                     credencialDto.sCURPNino = bajasDto.sCURPNino;
-                    credencialDto.iCveEstatus = (short)BELDETOR.Common.Enums.EstatusCredencial.DevueltaPIN;
+                    credencialDto.iCveEstatus = (short)BELDETOR.Framework.Util.Constants.ECredencial.BAJA;
                     bRealizada = credencialDao.UPDATE_ESTATUS_CREDENCIAL(credencialDto);
 
                     SolicitudDao solicitudDao = new SolicitudDao(sqlConnection, sqlTransaction);
                     SolicitudDto solicitudDto = new SolicitudDto();
                     solicitudDto.StartNullDto();
                     solicitudDto.sCURPNino = bajasDto.sCURPNino;
-                    solicitudDto.iCveEstatus = (short)SolicitudDto.EstatusSolicitudEnum.APLICADA;
+                    solicitudDto.iCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
                     bRealizada = solicitudDao.UPDATE_ESTATUS_SOLICITUD(solicitudDto);
 
                     NinoDto ninoDto2 = new NinoDto();
@@ -221,7 +221,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                                 AseguradoDto aseguradoDto = new AseguradoDto();
                                 aseguradoDto.StartNullDto();
                                 aseguradoDto.sNSS = ninoDto2.sNSS;
-                                aseguradoDto.siCveEstatus = (short)EstatusNinoDto.EstatusNinoEnum.DADO_DE_BAJA;
+                                aseguradoDto.siCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
                                 bRealizada = aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
                             }
                         }

@@ -1,15 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using BELDETOR.Debug;
 using System.Security.Cryptography;
 using System.Security.Cryptography.X509Certificates;
-using BELDETOR.Exceptions;
 using System.Net;
-using BELDETOR.Utils;
 using IxdeVio.Web.Service.wsInscripcion;
 using BELDETOR.Framework.Exceptions;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao;
 using BELDETOR.Command.Sistema;
 using BELDETOR.Dto;

@@ -4,7 +4,6 @@ using System.Net;
 
 using BELDETOR.Dao;
 using BELDETOR.Dao.Inscripcion;
-using BELDETOR.Dao.Cuadre;
 using BELDETOR.Framework.Util;
 using BELDETOR.Command;
 using BELDETOR.Dto;

@@ -1,13 +1,9 @@
 using System;
-using BELDETOR.Debug;
 using System.Security.Cryptography;
 using System.Security.Cryptography.X509Certificates;
-using BELDETOR.Exceptions;
 using System.Net;
-using BELDETOR.Utils;
 using IxdeVio.Web.Service.wsInscripcion;
 using BELDETOR.Framework.Exceptions;
-using BELDETOR.Framework.Command;
 using BELDETOR.Dao;
 
 namespace IxdeVio.Web.Service.Proxy.Inscripcion

@@ -1,22 +1,16 @@
 using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
-using IxdeVio.MensajeMngr;
 using System.Net;
 using BELDETOR.Framework;
 using System.Xml.XPath;
 using System.Xml.Xsl;
 using System.Xml.Serialization;
-using BELDETOR.Dto.Reports;
-using BELDETOR.Dto.Interfaces;
-using BELDETOR.Dto.Services;
-using BELDETOR.Dto;
-using IxdeVio.InicioMngr;
 using IxdeVio.Web.Service.wsBeldetorSyncSmartClient;
+using ConteoTablasDto = IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto;
 using BELDETOR.Dto.BDSIAGSync;
 using System.Web.Script.Serialization;
 using Newtonsoft.Json;
-using BELDETOR.Framework.Access;
 using BELDETOR.Framework.Exceptions;
 
 namespace IxdeVio.Web.Service.Proxy.Sincronizacion

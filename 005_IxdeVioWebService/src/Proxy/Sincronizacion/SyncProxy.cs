@@ -2,7 +2,6 @@ using System.Collections;
 using System.Data.SqlClient;
 using BELDETOR.Dto.BDSIAGSync;
 using BELDETOR.Framework.Exceptions;
-using BELDETOR.Dao.BDSIAGSync;
 using IxdeVio.Web.Service.wsBeldetorSyncSmartClient;
 using Newtonsoft.Json;
 

@@ -5,7 +5,6 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia {
     using System.Data.SqlClient;
     using IxdeVio.Web.Service.wsVigencia;
     using BELDETOR.Command;
-    using BELDETOR.Error;
     using BELDETOR.Dao;
     using BELDETOR.Dto.WebServices;
     using BELDETOR.Dao.WebServices;
