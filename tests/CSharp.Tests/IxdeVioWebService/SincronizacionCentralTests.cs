@@ -39,7 +39,7 @@ namespace CSharp.Tests.IxdeVioWebService
         public void Dispose()
         {
             if (unidadEscrita) Escalar("delete from unidad where CveNumeroUnidad = '0001' and CveDelegacion = '09'");
-            if (central != null && !central.HasExited) central.Kill();
+            if (central != null && !central.HasExited) { central.Kill(); central.WaitForExit(); }
         }
 
         static object Escalar(string texto)
