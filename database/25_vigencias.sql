@@ -9,11 +9,12 @@
 -- (InicioProcesosInicialesCmd). The validity result logged per child is the central service's
 -- TipoMovimiento (0 current, 2 withdrawn, 3 not current).
 
--- A report month: yyyyMM as it comes, or a bare month number of the current year.
+-- A report month: yyyyMM as it comes, a bare month number of the current year, or (none) the
+-- current month.
 create or replace function vig_mes(p_mes varchar)
-returns varchar language sql immutable as $$
-  select case when length(trim(coalesce(p_mes, ''))) <= 2 and trim(coalesce(p_mes, '')) ~ '^[0-9]+$'
-              then to_char(now(), 'YYYY') || lpad(trim(p_mes), 2, '0')
+returns varchar language sql stable as $$
+  select case when trim(coalesce(p_mes, '')) !~ '^[0-9]+$' then to_char(now(), 'YYYYMM')
+              when length(trim(p_mes)) <= 2 then to_char(now(), 'YYYY') || lpad(trim(p_mes), 2, '0')
               else trim(p_mes) end;
 $$;
 
@@ -250,7 +251,8 @@ $$;
 --     staff number, and by name the continuity reference of the child's latest request;
 --  4  closes the period (month yyyyMM and period) once the checks are done;
 --  5  the results of the period's checks (14 columns); 7 the same in 9 columns;
---  9  the children checked in the period.
+--  9  the children checked in the period;
+--  any other option (the start-up's VERIFICA_CIERRA_PERIODO sends none) reads and changes nothing.
 create or replace function usp_readvigencias(p_iopcion integer, p_ccvedelegacion varchar default null,
   p_ccvenumerounidad varchar default null, p_ccvenumerosala varchar default null, p_cmesreporte varchar default null,
   p_iperiodo integer default null, p_cnss varchar default null)
@@ -288,7 +290,8 @@ begin
       select v.CURPNino from vig_ninos(p_ccvenumerosala, p_cnss, p_cmesreporte, p_iperiodo) v where v.Verificado
       order by v.CURPNino;
   else
-    raise exception 'usp_ReadVigencias: opción % no válida', p_iopcion;
+    -- Any other option (the start-up's check sends none) reads and changes nothing.
+    open c for select 1 as sinresultado where false;
   end if;
   return next c;
 end $$;
@@ -307,8 +310,6 @@ begin
     return query
       select count(*)::smallint, (count(*) filter (where v.Verificado))::smallint
       from vig_ninos(ps_cvenumerosala, ps_nss, ps_mesreporte, pi_periodo) v;
-  else
-    raise exception 'conVigencias: opción % no válida', pi_opcion;
   end if;
 end $$;
 

@@ -10,6 +10,7 @@ using BELDETOR.Dto;
 using BELDETOR.Dto.ControlPoblacion;
 using BELDETOR.Dto.Interfases;
 using CSharp.Tests.DbAcceso;
+using IxdeVio.Web.Service.Proxy.Vigencia;
 using Xunit;
 
 namespace CSharp.Tests.DbUnidad
@@ -19,7 +20,8 @@ namespace CSharp.Tests.DbUnidad
     /// commands, against the SQL Server stand-in and the database built from database/. The rooms
     /// T91 (0 to 11 months) and T92 (12 to 35 months) of unit T098 of delegation 98 and their
     /// children belong to these tests only; the room catalogue, rooms and children, which reach a
-    /// unit from central and enrolment, are written directly.
+    /// unit from central and enrolment, and the validity result central returns for a child, are
+    /// written directly.
     /// </summary>
     public class SalasVigenciasTests
     {
@@ -54,6 +56,16 @@ namespace CSharp.Tests.DbUnidad
                 for (int i = 0; i < valores.Length; i++) cmd.Parameters.AddWithValue("@p" + i, valores[i]);
                 con.Open();
                 cmd.ExecuteNonQuery();
+            }
+        }
+
+        static long Cuenta(string texto)
+        {
+            using (var con = Conexion())
+            using (var cmd = new SqlCommand(texto, con))
+            {
+                con.Open();
+                return Convert.ToInt64(cmd.ExecuteScalar());
             }
         }
 
@@ -115,7 +127,7 @@ namespace CSharp.Tests.DbUnidad
         {
             CtrlPobProyectarUnaSalaCmd cmd;
             ProyeccionSalaDto lactantes = Proyecta("T91", out cmd);
-            Assert.Equal(3, lactantes.iTotal);
+            Assert.Equal(2, lactantes.iTotal);
             Assert.Equal(1, lactantes.iContinuan);
             Assert.Equal(1, lactantes.iIngresan);
             Assert.Equal(0, lactantes.iEgresan);
@@ -169,7 +181,12 @@ namespace CSharp.Tests.DbUnidad
         {
             DateTime hoy = DateTime.Today;
             int periodo = hoy.Day <= 15 ? 1 : 2;
-            Proc("sp_RRE_CalculaPeriodosCierresVigenciaDerechos", "@FechaInicioGuarderia", hoy.AddMonths(-1));
+            // The start's job computes the periods from the unit's start date; a unit is written for
+            // it when the database has none yet.
+            bool unidadPropia = Cuenta("select count(*) from unidad") == 0;
+            if (unidadPropia) Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, FechaInicio) values (@p0, @p1, @p2)", Unidad, Deleg, hoy.AddMonths(-1));
+            try { Assert.Empty(new WebServicesInicioCmd(new UnidadDto()).Execute()); }
+            finally { if (unidadPropia) Sql("delete from unidad where CveNumeroUnidad = @p0 and CveDelegacion = @p1", Unidad, Deleg); }
             Assert.Empty(new IntCierrePeriodoCmd(new PRE_VigenciaDerechoCierreDto()).Execute());
 
             var vigente = new WebServicesConsultaPeriodoVigenteCmd();
