@@ -9,14 +9,12 @@ using System.Windows.Forms;
 using Neurotec;
 using Neurotec.Biometrics;
 using Neurotec.Biometrics.Gui;
-using Neurotec.Devices;
 using Neurotec.Licensing;
 using Neurotec.Images;
 using Neurotec.DeviceManager;
 using BELDETOR.Biometria.Properties;
 using BELDETOR.Dto.HuellaDigital;
 using BELDETOR.Framework.Util;
-using BELDETOR.Framework.Mensajes;
 
 namespace BELDETOR.Biometria.Inscripcion
 {
@@ -178,7 +176,7 @@ namespace BELDETOR.Biometria.Inscripcion
         /// txtResultado.
         /// </summary>
         public Huella(ref Form formaInvocacion, ref PictureBox picResultado
-            , ref TextBox txtResultado, ref TextBox txtId)
+            , ref TextBox txtResultado, ref TextBox txtId, Constants.BiometricSubjectType tipoPersona)
         {
             InitializeComponent();
 
@@ -1120,6 +1118,14 @@ namespace BELDETOR.Biometria.Inscripcion
                     + "@" + iMano.ToString()
                     + "@" + iDedo.ToString();
             return str;
+        }
+
+        /// <summary>
+        /// Descarta las muestras capturadas y limpia la vista
+        /// </summary>
+        public void CancelarCaptura()
+        {
+            Clear();
         }
 
         /// <summary>

@@ -14,9 +14,7 @@ using Neurotec.Images;
 
 
 using BELDETOR.Dto;
-using BELDETOR.Framework.Parameters;
 using BELDETOR.Framework.Util;
-using BELDETOR.Biometria.Parameters;
 using BELDETOR.Biometria.Properties;
 
 namespace BELDETOR.Biometria.Personal
