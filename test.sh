@@ -10,10 +10,17 @@ bash stubs/SqlServer/start.sh
 bash database/create.sh >/dev/null
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0
-for dll in tests/CSharp.Tests/bin/Debug/CSharp.Tests.dll tests/VB.Tests/bin/Debug/VB.Tests.dll; do
-  [ -f "$dll" ] || continue
-  xvfb-run -a mono "$runner" "$dll" -parallel none -noshadow -xml "${dll%.dll}.results.xml" || status=1
-done
+rm -f tests/*/bin/Debug/*.results.xml
+# C# tests: drive-letter paths (SetupBELDETOR) need MONO_IOMAP off.
+xvfb-run -a mono "$runner" tests/CSharp.Tests/bin/Debug/CSharp.Tests.dll -parallel none -noshadow \
+  -xml tests/CSharp.Tests/bin/Debug/CSharp.Tests.results.xml || status=1
+# VB tests: the forms build paths with backslashes (MONO_IOMAP=all) and read conn.xml beside the
+# entry assembly, so the runner runs from the test folder in the default app domain.
+if [ -f tests/VB.Tests/bin/Debug/VB.Tests.dll ]; then
+  cp "$(dirname "$runner")"/* tests/VB.Tests/bin/Debug/
+  (cd tests/VB.Tests/bin/Debug && MONO_IOMAP=all xvfb-run -a mono xunit.console.exe VB.Tests.dll -parallel none \
+    -noshadow -appdomains denied -xml VB.Tests.results.xml) || status=1
+fi
 python3 - <<'PY'
 import glob, xml.etree.ElementTree as E
 p = f = s = 0

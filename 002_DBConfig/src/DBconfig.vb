@@ -63,7 +63,7 @@ Public Class DBConfig
         Dim _Cripto As BELDETOR.Framework.Util.Cryptography
         Try
             ' The password and salt must match those in Lee, or saved values cannot be decrypted.
-            _Cripto = New BELDETOR.Framework.Util.Cryptography("<ENCRYPTION_KEY>", "<ENCRYPTION_IV>")
+            _Cripto = New BELDETOR.Framework.Util.Cryptography("<CRYPTO_PASSWORD>", "<CRYPTO_SALT>")
             XmlConn.SelectSingleNode("/Conn/Server").InnerText = _Cripto.Encrypt(txtServer.Text)
             XmlConn.SelectSingleNode("/Conn/User").InnerText = _Cripto.Encrypt(txtUser.Text)
             XmlConn.SelectSingleNode("/Conn/DB").InnerText = _Cripto.Encrypt(txtDB.Text)
@@ -83,7 +83,7 @@ Public Class DBConfig
     Public Sub Lee()
         Dim _Cripto As BELDETOR.Framework.Util.Cryptography
         Try
-            _Cripto = New BELDETOR.Framework.Util.Cryptography("<ENCRYPTION_KEY>", "<ENCRYPTION_IV>")
+            _Cripto = New BELDETOR.Framework.Util.Cryptography("<CRYPTO_PASSWORD>", "<CRYPTO_SALT>")
 
             ' Clearing the resolver stops the load from fetching any external DTD or entity named
             ' in the file.

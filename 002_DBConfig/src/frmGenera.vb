@@ -132,7 +132,7 @@ Public Class frmGenera
         xmlDoc.Load(sFile)
         xmlNode = xmlDoc.DocumentElement
 
-        Dim c As New Cryptography("<ENCRYPTION_KEY>", "<ENCRYPTION_IV>")
+        Dim c As New Cryptography("<CRYPTO_PASSWORD>", "<CRYPTO_SALT>")
 
         cn.Append("Server=" & c.Decrypt(xmlNode.SelectSingleNode("/Conn/Server").InnerText) & ";")
         cn.Append("DataBase=master;")

@@ -23,7 +23,7 @@ Friend Module AyudaDBConfig
 
     ''' <summary>Writes conn.xml with the four values encrypted as DBConfig saves them.</summary>
     Public Sub EscribeConn()
-        Dim c As New Cryptography("<ENCRYPTION_KEY>", "<ENCRYPTION_IV>")
+        Dim c As New Cryptography("<CRYPTO_PASSWORD>", "<CRYPTO_SALT>")
         File.WriteAllText(RutaConn(), "<Conn><Server>" & c.Encrypt(Servidor) & "</Server><DB>" & c.Encrypt("BDSIAG") &
                           "</DB><User>" & c.Encrypt("sa") & "</User><Pwd>" & c.Encrypt("sa") & "</Pwd></Conn>")
     End Sub

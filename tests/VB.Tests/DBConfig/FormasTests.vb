@@ -55,9 +55,11 @@ Public Class FormasDBConfigTests
     Public Sub Job2_GenerarRestauraBDSIAGDesdeLaCarpetaDeSQLPath()
         Dim clave As String = "Software\Microsoft\Microsoft SQL Server\SQLEXPRESS\Setup"
         Dim carpeta As String = Path.Combine(Path.GetTempPath(), "DBConfigSQLPath")
-        Dim k As RegistryKey = Registry.LocalMachine.CreateSubKey(clave)
-        Dim anterior As Object = k.GetValue("SQLPath")
-        k.SetValue("SQLPath", carpeta)
+        Dim anterior As Object
+        Using k As RegistryKey = Registry.LocalMachine.CreateSubKey(clave)
+            anterior = k.GetValue("SQLPath")
+            k.SetValue("SQLPath", carpeta)
+        End Using
         Try
             Using conn As New ConnGuardado(), d As New Dialogos()
                 EscribeConn()
@@ -71,11 +73,17 @@ Public Class FormasDBConfigTests
             End Using
             Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=BDSIAG;User ID=sa;Password=sa;Pooling=false")
                 cn.Open()
-                Assert.Equal(1, Convert.ToInt32(New SqlCommand("SELECT COUNT(*) FROM usuario WHERE login = 'admin'", cn).ExecuteScalar()))
+                Assert.Equal(1, Convert.ToInt32(New SqlCommand("SELECT COUNT(*) FROM identidad WHERE strLogin = 'admin'", cn).ExecuteScalar()))
             End Using
         Finally
-            If anterior Is Nothing Then k.DeleteValue("SQLPath") Else k.SetValue("SQLPath", anterior)
-            k.Close()
+            ' Without the key the form lets the folder be typed: leave the machine as it was.
+            If anterior Is Nothing Then
+                Registry.LocalMachine.DeleteSubKeyTree(clave)
+            Else
+                Using k As RegistryKey = Registry.LocalMachine.CreateSubKey(clave)
+                    k.SetValue("SQLPath", anterior)
+                End Using
+            End If
         End Try
     End Sub
 
@@ -99,19 +107,30 @@ Public Class ConfiguraDBConfigTests
         Using conn As New ConnGuardado(), d As New Dialogos()
             EscribeConn()
             ' frmConfigura reads Servers.Config from the current folder: the one DBConfig ships.
+            Dim actual As String = Environment.CurrentDirectory
             Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
-            Dim frm As New Global.DBConfig.frmConfigura()
-            frm.Show()
-            Busca(Of TextBox)(frm, "txtUsuario").Text = usuario
-            Busca(Of TextBox)(frm, "txtPassword").Text = clave
-            Pulsa(frm, "btnConfigurar")
-            frm.Dispose()
+            Try
+                Dim frm As New Global.DBConfig.frmConfigura()
+                frm.Show()
+                Busca(Of TextBox)(frm, "txtUsuario").Text = usuario
+                Busca(Of TextBox)(frm, "txtPassword").Text = clave
+                Pulsa(frm, "btnConfigurar")
+                frm.Dispose()
+            Finally
+                Environment.CurrentDirectory = actual
+            End Try
             Return d.Textos.Single()
         End Using
     End Function
 
     <Fact>
     Public Sub Job3_ConfigurarEscribeLaUnidadLosTurnosLasSalasYLaVersion()
+        ' The first configuration runs on a freshly generated BDSIAG (the stand-in's RESTORE, as in Job 2).
+        Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=master;User ID=sa;Password=sa;Pooling=false")
+            cn.Open()
+            Dim restaura As New SqlCommand("RESTORE DATABASE BDSIAG FROM DISK = 'beldetor.bak'", cn)
+            restaura.ExecuteNonQuery()
+        End Using
         Assert.Equal("La configuración fue exitosa", Configura("guarderia0001", "Central2026"))
         Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=BDSIAG;User ID=sa;Password=sa;Pooling=false")
             cn.Open()
