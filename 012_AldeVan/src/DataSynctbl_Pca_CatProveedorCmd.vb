@@ -9,6 +9,7 @@ Imports IxdeVio.Web.Service
 Imports IxdeVio.Web.Service.Proxy
 Imports BELDETOR.Dto.BDSIAGSync
 Imports System.Net
+Imports Pca_CatProveedorDto = BELDETOR.Dto.Pca_CatProveedorDto
 
 ''' <summary>
 ''' Sincronización del Catálogo Proovedor Pla.C.A.

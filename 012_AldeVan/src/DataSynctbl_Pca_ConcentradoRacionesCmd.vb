@@ -8,6 +8,7 @@ Imports IxdeVio.Web.Service
 Imports BELDETOR.Framework.Exceptions
 Imports BELDETOR.Dto
 Imports System.Windows.Forms
+Imports Pca_ConcentradoRacionesDto = BELDETOR.Dto.Pca_ConcentradoRacionesDto
 
 ''' <summary>
 ''' Sync step for the concentrated ration plan table. It queues local records on the shared

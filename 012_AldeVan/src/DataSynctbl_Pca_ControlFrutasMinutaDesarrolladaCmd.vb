@@ -6,6 +6,7 @@ Imports BELDETOR.Dto
 Imports BELDETOR.Dto.BDSIAGSync
 Imports BELDETOR.Framework.Exceptions
 Imports IxdeVio.Web.Service
+Imports Pca_ControlFrutasMinutaDesarrolladaDto = BELDETOR.Dto.Pca_ControlFrutasMinutaDesarrolladaDto
 #End Region
 
 ''' <summary>

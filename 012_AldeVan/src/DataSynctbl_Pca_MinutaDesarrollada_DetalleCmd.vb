@@ -6,6 +6,7 @@ Imports BELDETOR.Command
 Imports BELDETOR.Dao
 Imports BELDETOR.Dto
 Imports BELDETOR.Dto.BDSIAGSync
+Imports Pca_MinutaDesarrollada_DetalleDto = BELDETOR.Dto.Pca_MinutaDesarrollada_DetalleDto
 
 ''' <summary>
 ''' Sends this table's detail rows to the central server through the shared

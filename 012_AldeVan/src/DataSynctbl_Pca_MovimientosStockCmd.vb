@@ -12,6 +12,7 @@ Imports IxdeVio.Web.Service
 Imports BELDETOR.Framework.Common.AppSettings.AppSettingsManager
 Imports BELDETOR.Command
 Imports BELDETOR.Dao.Sync
+Imports Pca_MovimientosStockDto = BELDETOR.Dto.Pca_MovimientosStockDto
 
 
 ''' <summary>

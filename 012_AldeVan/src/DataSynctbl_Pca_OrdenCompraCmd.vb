@@ -7,6 +7,7 @@ Imports System.Linq
 Imports System.Net
 Imports IxdeVio.Web.Service.Proxy
 Imports BELDETOR.Dto.BDSIAGSync
+Imports Pca_OrdenCompraDto = BELDETOR.Dto.Pca_OrdenCompraDto
 
 ''' <summary>
 ''' This command sends the branch's purchase orders through the shared EnvioInformacion instance,

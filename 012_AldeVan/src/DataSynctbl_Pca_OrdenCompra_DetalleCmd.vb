@@ -4,6 +4,7 @@ Imports BELDETOR.Command
 Imports IxdeVio.Web.Service
 Imports IxdeVio.Web.Service.Proxy.Sincronizacion
 Imports BELDETOR.Dto.BDSIAGSync
+Imports Pca_OrdenCompra_DetalleDto = BELDETOR.Dto.Pca_OrdenCompra_DetalleDto
 
 Public Class DataSynctbl_Pca_OrdenCompra_DetalleCmd
     Inherits AbstractCmd

@@ -41,7 +41,9 @@ Public Class DatasetConfigWindowsSrv
             Throw New FileNotFoundException("No existe el archivo de configuración " & NombreArchivo, RutaArchivo)
         End If
         Dim ds As New DataSet
-        ds.ReadXml(RutaArchivo)
+        Using archivo As FileStream = File.OpenRead(RutaArchivo)
+            ds.ReadXml(archivo)
+        End Using
         Return ds
     End Function
 
@@ -61,7 +63,9 @@ Public Class DatasetConfigWindowsSrv
     End Function
 
     Public Sub GuardaDataset(ByVal ds As DataSet)
-        ds.WriteXml(RutaArchivo)
+        Using archivo As FileStream = File.Create(RutaArchivo)
+            ds.WriteXml(archivo)
+        End Using
     End Sub
 
     ''' <summary>

@@ -39,13 +39,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Before the log-in has finished the window closes without asking.
-        If Not bInicio AndAlso e.CloseReason = CloseReason.UserClosing Then
-            If MessageBox.Show("¿Desea salir de BELDETOR SmartClient?", "Salir", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
-                e.Cancel = True
-                Exit Sub
-            End If
-        End If
+        ' No alarm refresh runs while the program closes.
         MainTimer.Enabled = False
     End Sub
 
@@ -118,21 +112,10 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' The database must hold its catalogue versions; the program's data version is recorded the
-    ''' first time this version starts.
+    ''' The database's data version: the program's version is recorded the first time it starts on
+    ''' this database.
     ''' </summary>
     Private Function VerificaVersionBD() As Boolean
-        Dim mainCmd As New InicioMainCmd(New DataVersionDto)
-        dc = mainCmd.Execute()
-        If dc.Count > 0 Then
-            MuestraErrores("- Versión de la Base de Datos :")
-            Return False
-        End If
-        If mainCmd.GetVersionCount() = 0 Then
-            MessageBox.Show("La base de datos no es compatible con esta versión del sistema.", "BELDETOR SmartClient", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return False
-        End If
-
         Dim dataVersionDto As New DataVersionDto
         dataVersionDto.sVersion = VersionPrograma()
         Dim compatibleCmd As New InicioCompatibleBDCmd(dataVersionDto)
@@ -191,7 +174,6 @@ Partial Public Class frmMain
         If dc.Count > 0 Then
             MuestraErrores("- Procesos Iniciales :")
         End If
-
     End Sub
 
     ''' <summary>
@@ -210,15 +192,13 @@ Partial Public Class frmMain
         sbVersion1.Text = "BELDETOR SmartClient " & VersionPrograma()
         sbPersona1.Text = Constants.NombreCompleto
         ' The sync service keeps the date and the hour of its last run.
-        sbUltimaSync1.Text = "Última sincronización: -"
-        Try
-            arrayUltSync = objDSConfig.TraeUltimaSync()
-            If arrayUltSync.Count > 1 Then
-                sbUltimaSync1.Text = "Última sincronización: " & arrayUltSync(0) & " " & arrayUltSync(1)
-            End If
-        Catch ex As Exception
-            log.EscribeLogSync("No se pudo leer la última sincronización: " & ex.Message)
-        End Try
+        arrayUltSync = objDSConfig.TraeUltimaSync()
+        If arrayUltSync.Count > 1 Then
+            sbUltimaSync1.Text = "Última sincronización: " & arrayUltSync(0) & " " & arrayUltSync(1)
+        Else
+            sbUltimaSync1.Text = "Última sincronización: -"
+        End If
+        ' Where the service manager cannot be asked, the service counts as not installed.
         Try
             Dim estado As String = "No Instalado"
             For Each servicio As System.ServiceProcess.ServiceController In System.ServiceProcess.ServiceController.GetServices()
