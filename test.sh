@@ -18,6 +18,8 @@ xvfb-run -a mono "$runner" tests/CSharp.Tests/bin/Debug/CSharp.Tests.dll -parall
 # entry assembly, so the runner runs from the test folder in the default app domain.
 if [ -f tests/VB.Tests/bin/Debug/VB.Tests.dll ]; then
   cp "$(dirname "$runner")"/* tests/VB.Tests/bin/Debug/
+  # The Framework's loggers write to C:\BELDETOR*Log, which MONO_IOMAP maps to C:/… in the current folder.
+  mkdir -p tests/VB.Tests/bin/Debug/C:/BELDETORLog tests/VB.Tests/bin/Debug/C:/BELDETORTramiteLog tests/VB.Tests/bin/Debug/C:/BELDETORRecGuardLog
   (cd tests/VB.Tests/bin/Debug && MONO_IOMAP=all xvfb-run -a mono xunit.console.exe VB.Tests.dll -parallel none \
     -noshadow -appdomains denied -xml VB.Tests.results.xml) || status=1
 fi

@@ -14,7 +14,7 @@ Imports BELDETOR.Framework.Util
 Friend Module AyudaDBConfig
 
     ''' <summary>The access values of the SQL Server stand-in on this machine.</summary>
-    Public ReadOnly Servidor As String = "127.0.0.1,1433"
+    Public ReadOnly Servidor As String = "127.0.0.1," & Puerto()
 
     ''' <summary>conn.xml as the forms build its path.</summary>
     Public Function RutaConn() As String
