@@ -58,10 +58,10 @@ returns table (CveVacuna varchar, Descripcion varchar, CveTipoVacuna integer) la
   select v.CveVacuna, v.Descripcion, v.CveTipoVacuna from vacuna v where v.CveVacuna = p_ccvevacuna;
 $$;
 
--- GET_ESQUEMA_VACUNACION
+-- GET_ESQUEMA_VACUNACION (0: none)
 create or replace function usp_exefnesquemavacunacion(p_ccurp varchar)
 returns integer language sql stable as $$
-  select vac_esquema(p_ccurp);
+  select coalesce(vac_esquema(p_ccurp), 0);
 $$;
 
 create or replace function usp_readdosiscount(p_ccvevacuna varchar, p_ccvedosis varchar, p_icveesquemavacunacion integer)

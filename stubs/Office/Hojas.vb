@@ -1,7 +1,11 @@
 ' Part of the stand-ins for Excel / Word (stubs/Office) and OpenOffice (stubs/OpenOffice), compiled
 ' into both: a sheet or text table as the report code fills it, the report templates those programs
-' open (small XML files, see Plantillas/README.md of 013), and the readable text file a shown
-' document is written to.
+' open, and the readable text file a shown document is written to.
+' A template (013_IxdeVio/src/Plantillas) is a small XML file named like the .xls or .doc the code
+' opens: <workbook> with a <sheet name="..."/> per sheet, or <document> with its <table name="..."/>
+' and <bookmark name="..."/>, in order. The output file starts with "# <template name>", then per
+' sheet or table a line "sheet|table <TAB> index <TAB> name" followed by one line per cell holding a
+' value ("B13 <TAB> text"), and per bookmark "bookmark <TAB> name <TAB> text".
 Imports System.Globalization
 Imports System.IO
 Imports System.Text
