@@ -125,7 +125,7 @@ $$;
 -- DELETE_PERSONAL: the withdrawal (the row stays, as the history and the sync need it).
 create or replace function usp_ipedeletepersonal(p_ccurp varchar)
 returns void language sql as $$
-  update tbl_personal set iCveEstatus = 0, dFechaBaja = ipe_hoy(), cCveNumeroSala = null, bEnviar = true where cCurp = p_ccurp;
+  update tbl_personal set iCveEstatus = 0, dFechaBaja = ipe_hoy(), bEnviar = true where cCurp = p_ccurp;
 $$;
 
 -- UPDATE_ACTIVAR_PERSONAL: the re-hire of a withdrawn person; the entry date is the new one.
@@ -153,10 +153,13 @@ $$;
 create or replace function usp_ipereadpersonaldatosgrales(p_ccurp varchar)
 returns setof ipe_datosgrales_t language sql stable as $$ select * from ipe_datos_generales(trim(p_ccurp)); $$;
 
--- SEARCH_PERSONAL_HUELLA_POR_CURP: the person a fingerprint belongs to (active staff only).
+-- SEARCH_PERSONAL_HUELLA_POR_CURP: the active staff whose CURP begins with the one typed (whom a
+-- fingerprint can be registered for).
 create or replace function usp_ipereadpersonalhuellacurp(p_ccurp varchar)
 returns setof ipe_datosgrales_t language sql stable as $$
-  select * from ipe_datos_generales(trim(p_ccurp)) d where d.iCveEstatus = 1;
+  select d.* from tbl_personal p cross join lateral ipe_datos_generales(p.cCurp) d
+  where coalesce(p.iCveEstatus, 1) = 1 and upper(p.cCurp) like upper(coalesce(trim(p_ccurp), '')) || '%'
+  order by p.cApellidoPaterno, p.cApellidoMaterno, p.cNombre;
 $$;
 
 -- GET_PERSONAL_CURP: the stored row of one person (24 columns), active or withdrawn.
@@ -568,9 +571,9 @@ language sql stable as $$
   order by p.cApellidoPaterno, p.cApellidoMaterno, p.cNombre;
 $$;
 
--- The staff days of a month (yyyyMM): each person employed in the month and each working day of
--- it, with 'A' (attended: a mark that day), 'F' (absent: employed that day, not in the future,
--- no mark) or '0' (not employed that day, or a day still to come).
+-- The staff days of a month (yyyyMM): each person employed in the month and each day of it, with
+-- 'A' (attended: a mark that day, also on a non-working day), 'F' (absent: a working day on which
+-- the person was employed, not in the future, with no mark) or '0' (none of these).
 create or replace function ipe_dias_mes(p_aniomes varchar)
 returns table (cCurp varchar, dDia timestamp, cTipoAsistencia varchar)
 language sql stable as $$
@@ -578,11 +581,11 @@ language sql stable as $$
     select d::date as dia
     from generate_series(to_date(p_aniomes || '01', 'YYYYMMDD'),
                          (to_date(p_aniomes || '01', 'YYYYMMDD') + interval '1 month' - interval '1 day')::date,
-                         interval '1 day') d
-    where dnl_dia_laborable(d::date))
+                         interval '1 day') d)
   select p.cCurp, dias.dia::timestamp,
          (case when exists (select 1 from tbl_indicadorpersonal i where i.cCurp = p.cCurp and i.dFecha = dias.dia::timestamp) then 'A'
-               when dias.dia > current_date
+               when not dnl_dia_laborable(dias.dia)
+                 or dias.dia > current_date
                  or dias.dia < coalesce((select min(g.dFechaIngreso) from tbl_personalingreso g where g.cCurp = p.cCurp), p.dFechaAlta)::date
                  or (p.dFechaBaja is not null and dias.dia > p.dFechaBaja::date) then '0'
                else 'F' end)::varchar
@@ -643,7 +646,7 @@ returns bigint language sql stable as $$
 $$;
 
 -- SEARCH_PERSONAL_RPT_INDPERCONT: per room of the shift and staff category of its plan, the
--- theoretical staff (tbl_plantillateorica, for the enrolled children) against the active staff
+-- theoretical staff (tbl_plantillateorica, for the room's capacity) against the active staff
 -- assigned, the places not covered, this month's attendances and absences (working days up to
 -- today), the indicator (attendances over attendances plus absences, a fraction) and the month's
 -- entries and withdrawals.
@@ -660,7 +663,7 @@ language sql stable as $$
     left join tbl_catcategoria c on c.iCveCategoria = pt.iCveCategoria
     where coalesce(trim(p_ccveturno), '') = '' or st.CveTurno = trim(p_ccveturno)),
   d as (
-    select r.*, sala_plantilla_teorica(r.inscritos, r.iNinosPorPersona) as teorica,
+    select r.*, sala_plantilla_teorica(r.Capacidad, r.iNinosPorPersona) as teorica,
       (select count(*) from tbl_personal p where coalesce(p.iCveEstatus, 1) = 1 and p.cCveNumeroSala = r.CveNumeroSala
          and p.iCveCategoria = r.iCveCategoria and (p.cCveTurno is null or p.cCveTurno = r.CveTurno))::integer as contratada,
       (select count(*) from ipe_dias_mes(to_char(localtimestamp, 'YYYYMM')) m join tbl_personal p on p.cCurp = m.cCurp
