@@ -8,6 +8,8 @@ dotnet build BELDETOR.sln -c Debug -nologo -v q -clp:ErrorsOnly
 [ -f /tmp/sqlstandin.pid ] && kill "$(cat /tmp/sqlstandin.pid)" 2>/dev/null || true
 bash stubs/SqlServer/start.sh
 bash database/create.sh >/dev/null
+# The central services stand-in starts from its seed (the tests start it when nothing listens on 8090).
+rm -rf stubs/CentralServices/bin/Debug/store
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0
 rm -f tests/*/bin/Debug/*.results.xml

@@ -39,7 +39,7 @@ Public Class ClienteAServerSync
         For Each fila As DataRowView In DatosCliente
             Dim registro As New RegistroSync
             registro.Comando = CStr(fila("Comando"))
-            registro.Version = CStr(fila("Version"))
+            registro.Version = fila("Version").ToString()
             registros.Add(registro)
             versionIni = Math.Min(versionIni, CInt(fila("IdDataVersionUnidad")))
             versionFin = Math.Max(versionFin, CInt(fila("IdDataVersionUnidad")))

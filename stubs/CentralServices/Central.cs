@@ -244,6 +244,26 @@ namespace CentralServices
                         Store.SetMember(datos, "Registro", Arreglo(regT, regs));
                         return new object[] { datos };
                     }
+                case "SyncUnidadACentral":
+                    {
+                        // The unit's changes (Comando, Version) kept under one central log entry per call:
+                        // IdBitacoraCentral numbers the entries of all units, IdBitacoraLocal those of this unit.
+                        string idCentral = (store.Rows("BitacoraSyncUnidad").Count() + 1).ToString();
+                        int idLocal = store.Rows("BitacoraSyncUnidad").Count(r => DeUnidad(r, u)) + 1;
+                        Array regs = (Array)Store.Member(a[0], "Registro") ?? new object[0];
+                        foreach (object reg in regs)
+                        {
+                            Dictionary<string, string> f = Fila(reg, u);
+                            f["IdBitacoraCentral"] = idCentral;
+                            store.Add("SyncUnidadACentral", f);
+                        }
+                        store.Add("BitacoraSyncUnidad", new Dictionary<string, string> { { "CveDelegacion", u.Delegacion }, { "CveNumeroUnidad", u.NumUnidad },
+                            { "IdBitacoraCentral", idCentral }, { "IdBitacoraLocal", idLocal.ToString() }, { "Registros", regs.Length.ToString() }, { "Fecha", Store.Text(DateTime.Now) } });
+                        object res = Activator.CreateInstance(op.ReturnType);
+                        Store.SetMember(res, "IdBitacoraLocal", idLocal);
+                        Store.SetMember(res, "IdBitacoraCentral", idCentral);
+                        return new object[] { res };
+                    }
                 case "InsertaRegistroSync":
                     foreach (object c in (Array)a[0])
                     {

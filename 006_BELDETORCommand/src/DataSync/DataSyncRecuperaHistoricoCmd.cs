@@ -10,7 +10,7 @@ namespace BELDETOR.Command.DataSync
     public class DataSyncRecuperaHistoricoCmd : AbstractCmd
     {
         private ControlHistoricoDto controlHistoricoDto;
-        List<BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto> listControlHistoricoDto;
+        List<BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto> listControlHistoricoDto = new List<BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto>();
 
 
         public DataSyncRecuperaHistoricoCmd(ControlHistoricoDto dto)
@@ -52,7 +52,7 @@ namespace BELDETOR.Command.DataSync
             if (controlHistoricoDto != null)
             {
                 // History is loaded only when iCuarteto is 1; any other value leaves the result
-                // false and the list null.
+                // false and the list empty.
                 if (controlHistoricoDto.iCuarteto == 1)//el cuarteto esta abierto
                 {
                     listControlHistoricoDto = controlHistoricoDaoo.SEARCH_RECUPERA_HISTORICO();

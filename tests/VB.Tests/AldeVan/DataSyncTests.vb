@@ -5,7 +5,8 @@ Namespace AldeVanTests
     ''' <summary>
     ''' One sync through DataSync.SincronizaIxdeVio against the SQL Server stand-in (BaseDatos) and the
     ''' central services stand-in on 127.0.0.1:8090, whose seed registers unit 0001 of delegación 09 with
-    ''' rooms and two SQL commands for it. The unit row is written before and removed after.
+    ''' rooms and two SQL commands for it. The unit row, one unsent change of each kind (a justification,
+    ''' a data version) and a closed history recovery are written before and removed after.
     ''' </summary>
     Public Class DataSyncTests
         Private Const Central As String = "http://127.0.0.1:8090/SIAGC_WS/BeldetorSyncSmartClient.asmx"
@@ -22,7 +23,10 @@ Namespace AldeVanTests
             ConexionBd()
             Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
             Ejecuta("delete from unidad; delete from turno where CveTurno = '02'; delete from version where OIDVersion = 'CAT2026'; delete from dataversionserver; " &
-                    "insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'SIN SINCRONIZAR', 1, '01')")
+                    "insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'SIN SINCRONIZAR', 1, '01'); " &
+                    "delete from justificaciones; insert into justificaciones (MesIngreso, CURPNino, Fecha, Observaciones) values ('202612', 'HEGM220505HDFRMR05', '2026-12-01', 'CITA MEDICA'); " &
+                    "delete from dataversionunidad; insert into dataversionunidad (Fecha, Comando) values (now(), 'SELECT 1'); " &
+                    "delete from controlhistorico; insert into controlhistorico (Cuarteto) values (0)")
             Try
                 Dim resultado As String = New Global.AldeVan.DataSync().SincronizaIxdeVio(Central, Nothing, Nothing, Nothing, Central)
 
@@ -30,8 +34,11 @@ Namespace AldeVanTests
                 Assert.Equal("GUARDERIA ORDINARIA 0001", Ejecuta("select Nombre from unidad"))
                 Assert.Equal("VESPERTINO", Ejecuta("select Descripcion from turno where CveTurno = '02'"))
                 Assert.Equal(2, CInt(Ejecuta("select max(Version) from dataversionserver")))
+                ' The unit's unsent rows went up: central flagged them done and the unit marked them sent.
+                Assert.False(CBool(Ejecuta("select bEnviar from justificaciones")))
+                Assert.True(CBool(Ejecuta("select Ejecutado and Parametros is not null from dataversionunidad")))
             Finally
-                Ejecuta("delete from unidad")
+                Ejecuta("delete from unidad; delete from justificaciones; delete from dataversionunidad; delete from controlhistorico")
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
             End Try
         End Sub
