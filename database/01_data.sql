@@ -42,6 +42,7 @@ insert into entidadfederativa (CveEntidadFederativa, Descripcion) values
   (30, 'VERACRUZ'), (31, 'YUCATAN'), (32, 'ZACATECAS');
 
 -- Food-planning parameters: InicioProcesosIniciales reads the last row on every start and divides
--- by iMinutasPorCiclo / 5 (a six-week cycle of five menus a week, as its comments work it out).
+-- by iMinutasPorCiclo / 5 (a six-week cycle of five menus a week, as its comments work it out);
+-- READ_PARAMETROS converts every date of the row, so the planning date is set too.
 insert into tbl_pca_parametros (iCveParametro, dPlaneacion, dPrimeraMinuta, iMinutasPorCiclo, iMinutasPorPeriodo, cDescripcion)
-  values (1, null, '2018-01-01', 30, 5, 'CICLO DE MINUTAS');
+  values (1, '2018-01-01', '2018-01-01', 30, 5, 'CICLO DE MINUTAS');

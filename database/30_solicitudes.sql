@@ -227,7 +227,7 @@ language sql stable as $$
          s.Observaciones, s.CveEstatus, s.FechaInscripcion, s.iRedictaminacion, s.FechaTramite, s.cFolioInternet,
          coalesce(s.bDiscapacidad, false), s.cCveNumeroSalaDiscapacidad, s.dFechaExamenNoRequisitado
   from solicitudes s
-  where s.Anio::text = trim(p_canio) and s.Folio = nullif(trim(p_cfolio), '')::numeric
+  where s.Anio::text = trim(p_canio) and trim(p_cfolio) ~ '^[0-9]{1,10}$' and s.Folio = trim(p_cfolio)::numeric
     and (coalesce(p_ccveestatus, '') = '' or s.CveEstatus::text = trim(p_ccveestatus)
          or s.CveEstatus::text = trim(coalesce(p_ccveestatus_1, '')));
 $$;
@@ -470,3 +470,4 @@ language sql stable as $$
   left join lateral (select * from unidad limit 1) u on true
   where s.Anio = p_anio and s.Folio = p_folio;
 $$;
+

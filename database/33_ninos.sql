@@ -5,6 +5,18 @@
 -- keep a column whose parameter comes null (the commands send DTOs started null with only the
 -- status, or without the birth date).
 
+-- A date the code sends as text (DateTime converted by SqlClient in the thread's culture, or
+-- formatted by the code): year first (yyyy-MM-dd, yyyy/MM/dd), else day and month told apart by
+-- the one above 12; when both could be either, month first, as the stand-in's us_english reads it.
+create or replace function ins_fecha_texto(p_texto varchar)
+returns date language sql immutable as $$
+  select case when m is null then null
+              when length(m[1]) = 4 then make_date(m[1]::integer, m[2]::integer, m[3]::integer)
+              when m[1]::integer > 12 then make_date(m[3]::integer, m[2]::integer, m[1]::integer)
+              else make_date(m[3]::integer, m[1]::integer, m[2]::integer) end
+  from (select regexp_match(trim(coalesce(p_texto, '')), '^([0-9]{1,4})[^0-9]([0-9]{1,2})[^0-9]([0-9]{1,4})') as m) x;
+$$;
+
 -- ===================== Writes =====================
 create or replace function usp_createnino(p_ccurpnino varchar, p_capellidopaterno varchar, p_capellidomaterno varchar,
   p_cnombre varchar, p_dfechanacimiento timestamp, p_dfechainscripcion timestamp, p_cnss varchar, p_cgenero varchar,
@@ -285,8 +297,9 @@ language sql stable as $$
   where n.CURPNino = p_ccurpnino;
 $$;
 
--- SEARCH_REPORTE_CTRL_POB_NINO_NUEVO_INGRESO: children who entered the room (and shift) from the
--- report's start: a month yyyyMM (its entries) or a day dd/MM/yyyy (the seven days from it).
+-- SEARCH_REPORTE_CTRL_POB_NINO_NUEVO_INGRESO: children who entered the room (and shift) in the
+-- week from the report's start day (frmReportes sends it as yyyy/MM/dd; a month yyyyMM gives the
+-- month's entries).
 create or replace function usp_readingresossemanales(p_ccvedelegacion varchar, p_ccvenumerounidad varchar,
   p_ccvenumerosala varchar, p_ccveturno varchar, p_cinicioreporte varchar)
 returns table (NombreCompleto varchar, FechaNacimiento timestamp, FechaInscripcion timestamp, MesIngreso varchar,
@@ -294,10 +307,10 @@ returns table (NombreCompleto varchar, FechaNacimiento timestamp, FechaInscripci
 language sql stable as $$
   with r as (
     select case when trim(p_cinicioreporte) ~ '^[0-9]{6}$' then to_date(trim(p_cinicioreporte), 'YYYYMM')
-                else to_date(regexp_replace(trim(p_cinicioreporte), '[^0-9]+', '/', 'g'), 'DD/MM/YYYY') end as ini,
+                else ins_fecha_texto(p_cinicioreporte) end as ini,
            case when trim(p_cinicioreporte) ~ '^[0-9]{6}$'
                 then (to_date(trim(p_cinicioreporte), 'YYYYMM') + interval '1 month' - interval '1 day')::date
-                else to_date(regexp_replace(trim(p_cinicioreporte), '[^0-9]+', '/', 'g'), 'DD/MM/YYYY') + 6 end as fin)
+                else ins_fecha_texto(p_cinicioreporte) + 6 end as fin)
   select sala_nombre_nino(n.CURPNino), n.FechaNacimiento, n.FechaInscripcion, s.MesIngreso, ins_desc_sala(s.CveNumeroSala)
   from r cross join ninos n
   join salasnino s on s.CURPNino = n.CURPNino and s.MesIngreso = to_char(n.FechaInscripcion, 'YYYYMM')
@@ -360,14 +373,13 @@ returns void language sql as $$
   values (p_ccurpnino, p_dfechainscripcionanterior, p_dfechainscripcionnueva, coalesce(p_dfechacambio, now()::timestamp(0)));
 $$;
 
--- GET_FECHA_INSC_ANTERIOR: the enrolment date the change to that new date replaced (latest change).
+-- GET_FECHA_INSC_ANTERIOR: the enrolment date that the change to the new date (sent as text)
+-- replaced, latest change first.
 create or replace function usp_readhistorialfechainscripcionfecha(p_ccurpnino varchar, p_dfechainscripcionnueva varchar)
 returns table (FechaInscripcionAnterior timestamp) language sql stable as $$
   select h.FechaInscripcionAnterior from historialfechainscripcion h
   where h.CURPNino = p_ccurpnino
     and (coalesce(trim(p_dfechainscripcionnueva), '') = ''
-         or h.FechaInscripcionNueva::date = case when trim(p_dfechainscripcionnueva) ~ '^[0-9]{4}-'
-                                                  then left(trim(p_dfechainscripcionnueva), 10)::date
-                                                  else to_date(regexp_replace(trim(p_dfechainscripcionnueva), '[^0-9]+', '/', 'g'), 'DD/MM/YYYY') end)
+         or h.FechaInscripcionNueva::date = ins_fecha_texto(p_dfechainscripcionnueva))
   order by h.FechaCambio desc nulls last limit 1;
 $$;

@@ -16,6 +16,12 @@ returns numeric language sql immutable as $$
   select coalesce(nullif(substring(p_cpresentacion from '^\s*([0-9]+(\.[0-9]+)?)'), '')::numeric, 0);
 $$;
 
+-- A quantity as text without trailing decimal zeros (2.500 gives "2.5", 10.000 gives "10").
+create or replace function pca_numero_texto(p_numero numeric)
+returns varchar language sql immutable as $$
+  select case when position('.' in p_numero::text) > 0 then rtrim(rtrim(p_numero::text, '0'), '.') else p_numero::text end::varchar;
+$$;
+
 -- SEARCH_STOCK_INGREDIENTES: the items of a stock.
 create or replace function usp_pca_readingredientesstock(p_icvetipostock integer)
 returns table (iCveStockAlimentos integer, cIngrediente varchar) language sql stable as $$
@@ -116,8 +122,7 @@ begin
     return;
   end if;
   if coalesce(p_btipomovimiento, true) then
-    presentacion := nullif(btrim(coalesce(trim(trailing '.' from trim(trailing '0' from coalesce(p_dpresentacion, 0)::text)), '')
-                                 || ' ' || coalesce(p_cunidadpresentacion, '')), '');
+    presentacion := nullif(btrim(pca_numero_texto(coalesce(p_dpresentacion, 0)) || ' ' || coalesce(p_cunidadpresentacion, '')), '');
     if coalesce(p_dpresentacion, 0) = 0 then
       select s.cPresentacion into presentacion from tbl_pca_stockalimentos s where s.iCveStockAlimentos = p_icvestockalimentos;
     end if;
@@ -184,7 +189,7 @@ returns table (NombreIngrediente varchar, Presentacion varchar, Folio varchar, F
                CantidadSolicitada varchar, Justificcion varchar)
 language sql stable as $$
   select i.cDescripcion, s.cPresentacion, m.cFolio, pca_fecha_larga(m.dFecha), d.cPresentacion,
-         (trim(trailing '.' from trim(trailing '0' from m.dCantidad::text)) || coalesce(' ' || s.cUnidadMedidaPresentacion, ''))::varchar,
+         (pca_numero_texto(m.dCantidad) || coalesce(' ' || s.cUnidadMedidaPresentacion, ''))::varchar,
          m.cJustificacion
   from tbl_pca_movimientosstock m
   join tbl_pca_stockalimentos_detalle d on d.iCveStockAlimentosDetalle = m.iCveStockAlimentosDetalle

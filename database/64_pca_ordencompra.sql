@@ -59,8 +59,8 @@ $$;
 -- ===================== Purchase orders =====================
 -- INSERT_ORDENES_COMPRA / SET_GENERACION_ORDENES_COMPRA: one order for the developed menus applied
 -- on the dates given that no order covers yet; its lines sum each ingredient (the substitute where
--- one was chosen) and each assigned fruit per day. Answers the new order's key, or 'False' when no
--- menu is left to order.
+-- one was chosen) and each assigned fruit per day. Answers 'True', or 'False' when no menu is left
+-- to order (frmOrdenCompra shows "True", "False" or else the text itself).
 create or replace function usp_pca_generarordenescompra(p_iopcionsurtido integer default null,
   p_dfechaminuta_lunes timestamp default null, p_dfechaminuta_martes timestamp default null,
   p_dfechaminuta_miercoles timestamp default null, p_dfechaminuta_jueves timestamp default null,
@@ -114,7 +114,7 @@ begin
   left join pca_unidad() u on true;
   update tbl_pca_minutadesarrollada md set iCveOrdenCompra = orden, bEnviar = true
   from pca_tmp_minutas t where t.iCveMinutaDesarrollada = md.iCveMinutaDesarrollada;
-  return query select orden::varchar;
+  return query select 'True'::varchar;
 end $$;
 
 -- SEARCH_ORDENES_COMPRA_PERIODO_SURTIDO: the orders to be supplied within the period.
