@@ -8,13 +8,17 @@ dotnet build BELDETOR.sln -c Debug -nologo -v q -clp:ErrorsOnly
 [ -f /tmp/sqlstandin.pid ] && kill "$(cat /tmp/sqlstandin.pid)" 2>/dev/null || true
 bash stubs/SqlServer/start.sh
 bash database/create.sh >/dev/null
-# The central services stand-in starts from its seed (the tests start it when nothing listens on 8090).
+# The central services stand-in (127.0.0.1:8090), fresh from its seed.
+[ -f /tmp/centralstandin.pid ] && kill "$(cat /tmp/centralstandin.pid)" 2>/dev/null && sleep 1 || true
 rm -rf stubs/CentralServices/bin/Debug/store
+nohup mono stubs/CentralServices/bin/Debug/CentralServices.exe >/tmp/centralstandin.log 2>&1 &
+echo $! >/tmp/centralstandin.pid
+for _ in $(seq 1 60); do (exec 3<>/dev/tcp/127.0.0.1/8090) 2>/dev/null && break; sleep 0.5; done
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0
 rm -f tests/*/bin/Debug/*.results.xml
 # C# tests: drive-letter paths (SetupBELDETOR) need MONO_IOMAP off.
-xvfb-run -a mono "$runner" tests/CSharp.Tests/bin/Debug/CSharp.Tests.dll -parallel none -noshadow \
+timeout -k 10 1200 xvfb-run -a mono "$runner" tests/CSharp.Tests/bin/Debug/CSharp.Tests.dll -parallel none -noshadow \
   -xml tests/CSharp.Tests/bin/Debug/CSharp.Tests.results.xml || status=1
 # VB tests: the forms build paths with backslashes (MONO_IOMAP=all) and read conn.xml beside the
 # entry assembly, so the runner runs from the test folder in the default app domain.
@@ -22,7 +26,7 @@ if [ -f tests/VB.Tests/bin/Debug/VB.Tests.dll ]; then
   cp "$(dirname "$runner")"/* tests/VB.Tests/bin/Debug/
   # The Framework's loggers write to C:\BELDETOR*Log, which MONO_IOMAP maps to C:/… in the current folder.
   mkdir -p tests/VB.Tests/bin/Debug/C:/BELDETORLog tests/VB.Tests/bin/Debug/C:/BELDETORTramiteLog tests/VB.Tests/bin/Debug/C:/BELDETORRecGuardLog
-  (cd tests/VB.Tests/bin/Debug && MONO_IOMAP=all xvfb-run -a mono xunit.console.exe VB.Tests.dll -parallel none \
+  (cd tests/VB.Tests/bin/Debug && MONO_IOMAP=all timeout -k 10 2400 xvfb-run -a mono xunit.console.exe VB.Tests.dll -parallel none \
     -noshadow -appdomains denied -xml VB.Tests.results.xml) || status=1
 fi
 python3 - <<'PY'

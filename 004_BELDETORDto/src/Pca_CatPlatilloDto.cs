@@ -11,6 +11,8 @@ namespace BELDETOR.Dto
         public int iCveCatPlatillo { get; set; }
         public string cDescripcion { get; set; }
         public bool bEliminado { get; set; }
+        /// <summary>A suggested dish: the developed-menu report lists it without quantities (no query fills it).</summary>
+        public bool bPlatilloSugerido { get; set; }
         //Foraneas
         public List<Pca_MinutaDesarrollada_DetalleDto> Lista_Pca_MinutaDesarrollada_DetalleDto { get; set; }
         public List<Pca_MenuPlatilloDesarrolladoDto> Lista_Pca_MenuPlatilloDesarrollado { get; set; }

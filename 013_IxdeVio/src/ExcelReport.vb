@@ -53,7 +53,7 @@ Partial Public Class frmReporteMinutaRDS
 
                 ' Filters by dish only, not by hour. The same ingredient with another substitute
                 ' or fruit flag gets its own row.
-                Dim Ingredientes = detalleMinuta.Where(Function(x) x.Pca_CatPlatilloDto.iCvePlatillo = Platillo.iCveCatPlatillo).Select(Function(ing) New With {Key .cClaveCBA = ing.Pca_IngredienteDto.cClaveCBA, _
+                Dim Ingredientes = detalleMinuta.Where(Function(x) x.iCveCatPlatillo = Platillo.iCveCatPlatillo).Select(Function(ing) New With {Key .cClaveCBA = ing.Pca_IngredienteDto.cClaveCBA, _
                                                                                                                               Key .iCveIngrediente = ing.iCveIngrediente, _
                                                                                                                               Key .cNombreIngrediente = ing.Pca_IngredienteDto.cDescripcion, _
                                                                                                                               Key .iCveCatIngredienteSustitucion = ing.iCveCatIngredienteSustitucion, _
@@ -83,9 +83,9 @@ Partial Public Class frmReporteMinutaRDS
                         If item.iCveCatIngredienteSustitucion > 0 Then
                             ' Substituted rows match on the substitution key instead of the
                             ' ingredient. Suggested dishes are listed but never get quantities.
-                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.Pca_CatPlatilloDto.iCvePlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveCatIngredienteSustitucion = item.iCveCatIngredienteSustitucion).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
+                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveCatIngredienteSustitucion = item.iCveCatIngredienteSustitucion).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
                         Else
-                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.Pca_CatPlatilloDto.iCvePlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.Pca_IngredienteDto.iCveIngrediente = item.iCveIngrediente).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
+                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveIngrediente = item.iCveIngrediente).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
                         End If
 
 
@@ -136,7 +136,7 @@ Partial Public Class frmReporteMinutaRDS
 
                         _hojaExcel.Cells.Item(FilaExcel, "E") = item.cUnidadMedida
 
-                        Dim Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.Pca_CatPlatilloDto.iCvePlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.Pca_IngredienteDto.iCveIngrediente = item.iCveIngrediente).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
+                        Dim Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveIngrediente = item.iCveIngrediente).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
 
                         For Each registro In Totales
                             total = registro.dTotalIngrediente

@@ -261,6 +261,54 @@ Public Class frmAlarmaEncuestaBajas
 
     End Function
 
+    ''' <summary>
+    ''' The Word version of ReporteEncuestaBajas_OO: the same template, cells and rows.
+    ''' </summary>
+    Private Function ReporteEncuestaBajas() As Object
+        Dim bReporte As Object = False
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            Dim oWord As Microsoft.Office.Interop.Word.Application = Reports.GetWordApplication(Constants.gsAppPath & "rptAlarmaEncuestaBajas.doc")
+            Dim oDoc As Microsoft.Office.Interop.Word.Document = oWord.Documents(1)
+
+            oDoc.Tables(1).Cell(1, 2).Range.Text = sDescDelegacion
+            oDoc.Tables(1).Cell(2, 2).Range.Text = sDescLocalidad
+            oDoc.Tables(1).Cell(3, 2).Range.Text = Constants.gsCveEsquema + "-" + Constants.gsCveNumeroUnidad
+
+            Dim iCont As Integer = 0
+            Dim iDates As Integer = 2
+            For Each encBaja As EncBajaProgramacionDto In listEncuestaBajas
+                If iDates > 2 Then oDoc.Tables(2).Rows.Add()
+                oDoc.Tables(2).Cell(iDates, 1).Range.Text = CStr(iCont + 1)
+                oDoc.Tables(2).Cell(iDates, 2).Range.Text = encBaja.Solicitud.sNombre.Trim()
+                oDoc.Tables(2).Cell(iDates, 3).Range.Text = encBaja.Solicitud.sCURPNino.Trim()
+                If encBaja.CveMotivoBaja = "04" Then
+                    oDoc.Tables(2).Cell(iDates, 4).Range.Text = "VOLUNTARIO"
+                Else
+                    oDoc.Tables(2).Cell(iDates, 4).Range.Text = "POR FALTAS CONSECUTIVAS"
+                End If
+                If encBaja.Baja = Date.MinValue Then
+                    oDoc.Tables(2).Cell(iDates, 5).Range.Text = ""
+                Else
+                    oDoc.Tables(2).Cell(iDates, 5).Range.Text = encBaja.Baja.ToShortDateString()
+                End If
+                oDoc.Tables(2).Cell(iDates, 6).Range.Text = encBaja.Vencimiento.Trim()
+                iCont = iCont + 1
+                iDates = iDates + 1
+            Next
+
+            oWord.Visible = True
+            bReporte = True
+        Catch ex As Exception
+            Throw New Exception("Error al Generar el Reporte de Alarma de Encuesta Bajas en Word. " & _
+                                "Descripción del Error: " + ex.Message)
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+
+        Return bReporte
+    End Function
+
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
         'Colorear Renglón de Rojo
         Dim row As DataGridViewRow

@@ -334,10 +334,10 @@ Partial Public Class frmAcciones
                     bTieneRevaloracion = False
                 Else
                     dtpFechaRevaloracion.Value = CType(ExamenMedicoExtendedList.Item(0), ExamenMedicoDto).dFechaProximaRevaloracion
-                    ' Both dates go through ToShortDateString, so the time of day is ignored.
+                    ' Both dates are taken at midnight (.Date), so the time of day is ignored.
                     ' Today the 10th and a revaluation on the 15th give 5; a past date gives a
                     ' negative count.
-                    txtDiasRevaloracion.Text = DateDiff(DateInterval.Day, DateTime.Now.ToShortDateString, CType(ExamenMedicoExtendedList.Item(0), ExamenMedicoDto).dFechaProximaRevaloracion.Value.ToShortDateString)
+                    txtDiasRevaloracion.Text = DateDiff(DateInterval.Day, DateTime.Now.Date, CType(ExamenMedicoExtendedList.Item(0), ExamenMedicoDto).dFechaProximaRevaloracion.Value.Date)
                     bTieneRevaloracion = True
                 End If
 

@@ -172,9 +172,8 @@ Partial Public Class frmAcciones
 
         Else
             entidadesFederativas = cmd.GetResult()
-            ' A VB array bound is the upper index. For 32 states the array has 33 slots: CopyTo
-            ' fills 0 to 31 and slot 32 stays Nothing.
-            Dim efArray(entidadesFederativas.Count) As EntidadFederativaDto
+            ' A VB array bound is the upper index, so Count - 1 gives one slot per state.
+            Dim efArray(entidadesFederativas.Count - 1) As EntidadFederativaDto
             entidadesFederativas.CopyTo(efArray)
             cbAEntidadFederativa.ValueMember = "siCveEntidadFederativa"
             cbAEntidadFederativa.DisplayMember = "sDescripcion"

@@ -402,7 +402,7 @@ Partial Public Class frmAcciones
                     If fechaUltimaBaja.HasValue Then
                         ' A withdrawal 30 days or less before the processing date counts as
                         ' recent. That includes the same day and withdrawals dated after it.
-                        If DateDiff(DateInterval.Day, fechaUltimaBaja, lista(0).dFechaTramite) <= 30 Then
+                        If DateDiff(DateInterval.Day, fechaUltimaBaja.Value, lista(0).dFechaTramite.Value) <= 30 Then
                             bajaMenorA30dias = True
                         End If
                     End If

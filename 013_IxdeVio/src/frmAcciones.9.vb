@@ -658,7 +658,7 @@ Partial Public Class frmAcciones
             ' The Tag chooses the branch in btnAceptarHuella_Click, so it must be set before
             ' Aceptar is enabled for use.
             btnAceptarHuella.Tag = "Modificar"
-            ActivarHuella(CAPTURA)
+            ActivarHuella(BiometricMode.Enroll)
         End If
     End Sub
 
@@ -688,7 +688,7 @@ Partial Public Class frmAcciones
             frmHuella.dispose()
             frmHuella = Nothing
         End If
-        Dim encendido As Boolean = ActivarHuella(CAPTURA)
+        Dim encendido As Boolean = ActivarHuella(BiometricMode.Enroll)
     End Sub
 
     ''' <summary>

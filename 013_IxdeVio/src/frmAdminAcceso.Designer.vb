@@ -30,7 +30,7 @@ Partial Class frmAdminAcceso
         Me.dgvPerfiles = New System.Windows.Forms.DataGridView()
         Me.sDescripcion = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.chkExpira = New System.Windows.Forms.CheckBox()
-        Me.txtNombre = New IxdeVio.Text.TextValidator(Me.components)
+        Me.txtNombre = New IxdeVio.TextValidator(Me.components)
         Me.lblNombre = New System.Windows.Forms.Label()
         Me.tbPrivilegios = New System.Windows.Forms.TabPage()
         Me.gbPrivilegios = New System.Windows.Forms.GroupBox()
@@ -45,11 +45,11 @@ Partial Class frmAdminAcceso
         Me.gbPersonas = New System.Windows.Forms.GroupBox()
         Me.btnBuscarPersona = New System.Windows.Forms.Button()
         Me.dtFechaAltaPersona = New System.Windows.Forms.DateTimePicker()
-        Me.txtEmailPersona = New IxdeVio.Text.TextValidator(Me.components)
-        Me.txtAMaternoPersona = New IxdeVio.Text.TextValidator(Me.components)
-        Me.txtAPaternoPersona = New IxdeVio.Text.TextValidator(Me.components)
-        Me.txtNombrePersona = New IxdeVio.Text.TextValidator(Me.components)
-        Me.txtOIDPersona = New IxdeVio.Text.TextValidator(Me.components)
+        Me.txtEmailPersona = New IxdeVio.TextValidator(Me.components)
+        Me.txtAMaternoPersona = New IxdeVio.TextValidator(Me.components)
+        Me.txtAPaternoPersona = New IxdeVio.TextValidator(Me.components)
+        Me.txtNombrePersona = New IxdeVio.TextValidator(Me.components)
+        Me.txtOIDPersona = New IxdeVio.TextValidator(Me.components)
         Me.lblFechaAltaPersona = New System.Windows.Forms.Label()
         Me.lblEMailPersona = New System.Windows.Forms.Label()
         Me.lblAMaternoPersona = New System.Windows.Forms.Label()
@@ -60,9 +60,9 @@ Partial Class frmAdminAcceso
         Me.gbAsignacion = New System.Windows.Forms.GroupBox()
         Me.btnBuscar = New System.Windows.Forms.Button()
         Me.dtpExpPwd = New System.Windows.Forms.DateTimePicker()
-        Me.txtPwd2 = New IxdeVio.Text.TextValidator(Me.components)
-        Me.txtPwd = New IxdeVio.Text.TextValidator(Me.components)
-        Me.txtLogin = New IxdeVio.Text.TextValidator(Me.components)
+        Me.txtPwd2 = New IxdeVio.TextValidator(Me.components)
+        Me.txtPwd = New IxdeVio.TextValidator(Me.components)
+        Me.txtLogin = New IxdeVio.TextValidator(Me.components)
         Me.cboPerfil = New System.Windows.Forms.ComboBox()
         Me.cboPersona = New System.Windows.Forms.ComboBox()
         Me.Label6 = New System.Windows.Forms.Label()
@@ -163,7 +163,7 @@ Partial Class frmAdminAcceso
         Me.txtNombre.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtNombre.Location = New System.Drawing.Point(59, 20)
         Me.txtNombre.MaskSize = 30
-        Me.txtNombre.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtNombre.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtNombre.MaxLength = 30
         Me.txtNombre.Name = "txtNombre"
         Me.txtNombre.Pattern = Nothing
@@ -330,7 +330,7 @@ Partial Class frmAdminAcceso
         Me.txtEmailPersona.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtEmailPersona.Location = New System.Drawing.Point(128, 136)
         Me.txtEmailPersona.MaskSize = 60
-        Me.txtEmailPersona.MaskType = IxdeVio.Text.TextValidator.Types.Email
+        Me.txtEmailPersona.MaskType = IxdeVio.TextValidator.Types.Email
         Me.txtEmailPersona.MaxLength = 30
         Me.txtEmailPersona.Name = "txtEmailPersona"
         Me.txtEmailPersona.Pattern = ""
@@ -344,7 +344,7 @@ Partial Class frmAdminAcceso
         Me.txtAMaternoPersona.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtAMaternoPersona.Location = New System.Drawing.Point(128, 104)
         Me.txtAMaternoPersona.MaskSize = 20
-        Me.txtAMaternoPersona.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtAMaternoPersona.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtAMaternoPersona.MaxLength = 20
         Me.txtAMaternoPersona.Name = "txtAMaternoPersona"
         Me.txtAMaternoPersona.Pattern = ""
@@ -358,7 +358,7 @@ Partial Class frmAdminAcceso
         Me.txtAPaternoPersona.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtAPaternoPersona.Location = New System.Drawing.Point(128, 72)
         Me.txtAPaternoPersona.MaskSize = 20
-        Me.txtAPaternoPersona.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtAPaternoPersona.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtAPaternoPersona.MaxLength = 20
         Me.txtAPaternoPersona.Name = "txtAPaternoPersona"
         Me.txtAPaternoPersona.Pattern = ""
@@ -372,7 +372,7 @@ Partial Class frmAdminAcceso
         Me.txtNombrePersona.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtNombrePersona.Location = New System.Drawing.Point(128, 40)
         Me.txtNombrePersona.MaskSize = 20
-        Me.txtNombrePersona.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtNombrePersona.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtNombrePersona.MaxLength = 20
         Me.txtNombrePersona.Name = "txtNombrePersona"
         Me.txtNombrePersona.Pattern = ""
@@ -386,7 +386,7 @@ Partial Class frmAdminAcceso
         Me.txtOIDPersona.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtOIDPersona.Location = New System.Drawing.Point(128, 24)
         Me.txtOIDPersona.MaskSize = 10
-        Me.txtOIDPersona.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtOIDPersona.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtOIDPersona.Name = "txtOIDPersona"
         Me.txtOIDPersona.Pattern = Nothing
         Me.txtOIDPersona.ReadOnly = true
@@ -510,7 +510,7 @@ Partial Class frmAdminAcceso
         Me.txtPwd2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtPwd2.Location = New System.Drawing.Point(130, 179)
         Me.txtPwd2.MaskSize = 10
-        Me.txtPwd2.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtPwd2.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtPwd2.MaxLength = 10
         Me.txtPwd2.Name = "txtPwd2"
         Me.txtPwd2.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
@@ -526,7 +526,7 @@ Partial Class frmAdminAcceso
         Me.txtPwd.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtPwd.Location = New System.Drawing.Point(130, 140)
         Me.txtPwd.MaskSize = 10
-        Me.txtPwd.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtPwd.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtPwd.MaxLength = 10
         Me.txtPwd.Name = "txtPwd"
         Me.txtPwd.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
@@ -542,7 +542,7 @@ Partial Class frmAdminAcceso
         Me.txtLogin.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtLogin.Location = New System.Drawing.Point(130, 103)
         Me.txtLogin.MaskSize = 10
-        Me.txtLogin.MaskType = IxdeVio.Text.TextValidator.Types.Texto
+        Me.txtLogin.MaskType = IxdeVio.TextValidator.Types.Texto
         Me.txtLogin.MaxLength = 10
         Me.txtLogin.Name = "txtLogin"
         Me.txtLogin.Pattern = Nothing
@@ -713,15 +713,15 @@ End Sub
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents dtpExpPwd As System.Windows.Forms.DateTimePicker
-    Friend WithEvents txtPwd2 As IxdeVio.Text.TextValidator
-    Friend WithEvents txtPwd As IxdeVio.Text.TextValidator
-    Friend WithEvents txtLogin As IxdeVio.Text.TextValidator
+    Friend WithEvents txtPwd2 As IxdeVio.TextValidator
+    Friend WithEvents txtPwd As IxdeVio.TextValidator
+    Friend WithEvents txtLogin As IxdeVio.TextValidator
     Friend WithEvents cboPerfil As System.Windows.Forms.ComboBox
     Friend WithEvents btnBuscar As System.Windows.Forms.Button
     Friend WithEvents gbAgregarPerfiles As System.Windows.Forms.GroupBox
     Friend WithEvents dgvPerfiles As System.Windows.Forms.DataGridView
     Friend WithEvents chkExpira As System.Windows.Forms.CheckBox
-    Friend WithEvents txtNombre As IxdeVio.Text.TextValidator
+    Friend WithEvents txtNombre As IxdeVio.TextValidator
     Friend WithEvents lblNombre As System.Windows.Forms.Label
     Friend WithEvents dgvPrivilegios As System.Windows.Forms.DataGridView
     Friend WithEvents cmbPerfiles As System.Windows.Forms.ComboBox
@@ -739,11 +739,11 @@ End Sub
     Friend WithEvents lblAMaternoPersona As System.Windows.Forms.Label
     Friend WithEvents lblEMailPersona As System.Windows.Forms.Label
     Friend WithEvents lblFechaAltaPersona As System.Windows.Forms.Label
-    Friend WithEvents txtOIDPersona As IxdeVio.Text.TextValidator
-    Friend WithEvents txtNombrePersona As IxdeVio.Text.TextValidator
-    Friend WithEvents txtAPaternoPersona As IxdeVio.Text.TextValidator
-    Friend WithEvents txtAMaternoPersona As IxdeVio.Text.TextValidator
-    Friend WithEvents txtEmailPersona As IxdeVio.Text.TextValidator
+    Friend WithEvents txtOIDPersona As IxdeVio.TextValidator
+    Friend WithEvents txtNombrePersona As IxdeVio.TextValidator
+    Friend WithEvents txtAPaternoPersona As IxdeVio.TextValidator
+    Friend WithEvents txtAMaternoPersona As IxdeVio.TextValidator
+    Friend WithEvents txtEmailPersona As IxdeVio.TextValidator
     Friend WithEvents dtFechaAltaPersona As System.Windows.Forms.DateTimePicker
     Friend WithEvents btnBuscarPersona As System.Windows.Forms.Button
 End Class

@@ -90,6 +90,60 @@ Public Class frmAlarmaBajasSINDO
 
     End Function
 
+
+    ''' <summary>
+    ''' The Word version of ReporteBajaSINDO_OO: the same template, cells and rows.
+    ''' </summary>
+    Private Function ReporteBajaSINDO() As Object
+        Dim bReporte As Object = False
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            Dim oWord As Microsoft.Office.Interop.Word.Application = Reports.GetWordApplication(gsAppPath & "rptAlarmaBajaSINDO.doc")
+            Dim oDoc As Microsoft.Office.Interop.Word.Document = oWord.Documents(1)
+
+            oDoc.Tables(1).Cell(1, 2).Range.Text = sDescDelegacion
+            oDoc.Tables(1).Cell(2, 2).Range.Text = sDescLocalidad
+            oDoc.Tables(1).Cell(3, 2).Range.Text = gsCveEsquema & "-" & gsCveNumeroUnidad
+            oDoc.Tables(1).Cell(4, 2).Range.Text = Format(DateTime.Now, "MMMM")
+
+            Dim i As Integer = 2
+            For Each aseguradoDto As AseguradoExtendedDto In listAlarmaBajaSINDO
+                If i > 2 Then oDoc.Tables(2).Rows.Add()
+                oDoc.Tables(2).Cell(i, 1).Range.Text = aseguradoDto.sNSS
+                oDoc.Tables(2).Cell(i, 2).Range.Text = aseguradoDto.sCURP
+                oDoc.Tables(2).Cell(i, 3).Range.Text = aseguradoDto.sNombre
+
+                If aseguradoDto.dFechaBajaSINDO = Nothing Then
+                    oDoc.Tables(2).Cell(i, 4).Range.Text = ""
+                Else
+                    oDoc.Tables(2).Cell(i, 4).Range.Text = aseguradoDto.dFechaUltimaVerificacion.Value.ToShortDateString
+                End If
+
+                If CDate(aseguradoDto.sUltimoDiaServicio) = Nothing Then
+                    oDoc.Tables(2).Cell(i, 5).Range.Text = ""
+                Else
+                    oDoc.Tables(2).Cell(i, 5).Range.Text = aseguradoDto.dFechaBajaSINDO.Value.ToShortDateString
+                End If
+
+                If aseguradoDto.iDiasRestantes = Nothing Then
+                    oDoc.Tables(2).Cell(i, 6).Range.Text = ""
+                Else
+                    oDoc.Tables(2).Cell(i, 6).Range.Text = aseguradoDto.sUltimoDiaServicio.ToString
+                End If
+                i = i + 1
+            Next
+
+            oWord.Visible = True
+            bReporte = True
+        Catch ex As Exception
+            Throw New Exception("Error al Generar el Reporte de alarma baja SINDO en Word. Descripción del Error: " & ex.Message)
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+
+        Return bReporte
+    End Function
+
 #End Region
 
 #Region "Load & Actions"

@@ -91,6 +91,51 @@ Public Class frmAlarmaInmunizaciones
 
     End Function
 
+
+    ''' <summary>
+    ''' The Word version of ReporteVacunas_OO: the same template, cells and rows.
+    ''' </summary>
+    Private Function ReporteVacunas() As Object
+        Dim bRes As Object = False
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            Dim oWord As Microsoft.Office.Interop.Word.Application = Reports.GetWordApplication(gsAppPath & "rptAlarmaInmunizaciones.doc")
+            Dim oDoc As Microsoft.Office.Interop.Word.Document = oWord.Documents(1)
+
+            oDoc.Tables(1).Cell(1, 2).Range.Text = sDescDelegacion
+            oDoc.Tables(1).Cell(2, 2).Range.Text = sDescLocalidad
+            oDoc.Tables(1).Cell(3, 2).Range.Text = gsCveEsquema + "-" + gsCveNumeroUnidad
+            oDoc.Tables(1).Cell(4, 2).Range.Text = Format(Date.Now, "MMMM")
+
+            Dim lCont As Integer = 0
+            Dim lFila As Integer = 2
+            For Each alarma As BELDETOR.Dto.Expediente.CartillaVacunacionExtendedDto In listAlarmaVacunas
+                If lFila > 2 Then oDoc.Tables(2).Rows.Add()
+                oDoc.Tables(2).Cell(lFila, 1).Range.Text = CStr(lCont + 1)
+                oDoc.Tables(2).Cell(lFila, 2).Range.Text = alarma.sCURPNino.Trim()
+                oDoc.Tables(2).Cell(lFila, 3).Range.Text = alarma.sNombreCompleto.Trim()
+                oDoc.Tables(2).Cell(lFila, 4).Range.Text = alarma.sDescDosis.Trim()
+                If (Not alarma.dFechaProg.HasValue OrElse alarma.dFechaProg.Value = Nothing) Then
+                    oDoc.Tables(2).Cell(lFila, 5).Range.Text = ""
+                Else
+                    oDoc.Tables(2).Cell(lFila, 5).Range.Text = alarma.dFechaProg.Value.ToShortDateString
+                End If
+                lCont = lCont + 1
+                lFila = lFila + 1
+            Next alarma
+
+            oWord.Visible = True
+            bRes = True
+        Catch ex As Exception
+            Throw New Exception("Error al Generar el Reporte de Alarma de Vacunas en Word. " & _
+                "Descripción del Error: " & ex.Message)
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+
+        Return bRes
+    End Function
+
 #Region "Metodos"
 
     Private Sub frmAlarmaInmunizaciones_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

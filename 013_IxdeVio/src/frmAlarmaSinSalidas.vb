@@ -96,6 +96,47 @@ Partial Public Class frmAlarmaSinSalidas
         Return bEstatus
     End Function
 
+    ''' <summary>
+    ''' The Word version of ReporteSinSalidas_OO: the same template, cells and rows.
+    ''' </summary>
+    Private Function ReporteSinSalidas() As Object
+        Dim bEstatus As Object = False
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            Dim oWord As Microsoft.Office.Interop.Word.Application = Reports.GetWordApplication(Constants.gsAppPath & "rptAlarmaSinSalidas.doc")
+            Dim oDoc As Microsoft.Office.Interop.Word.Document = oWord.Documents(1)
+
+            oDoc.Tables(1).Cell(1, 2).Range.Text = sDescDelegacion
+            oDoc.Tables(1).Cell(2, 2).Range.Text = sDescLocalidad
+            oDoc.Tables(1).Cell(3, 2).Range.Text = Constants.gsCveEsquema + "-" + Constants.gsCveNumeroUnidad
+            oDoc.Tables(1).Cell(4, 2).Range.Text = Format(DateTime.Now, "MMMM")
+
+            Dim i As Integer = 2
+            For iCont As Integer = 0 To listAlarmaSinSalidas.Count - 1
+                If i > 2 Then oDoc.Tables(2).Rows.Add()
+                oDoc.Tables(2).Cell(i, 1).Range.Text = CStr(iCont + 1)
+                oDoc.Tables(2).Cell(i, 2).Range.Text = listAlarmaSinSalidas.Item(iCont).sCURPNino
+                oDoc.Tables(2).Cell(i, 3).Range.Text = listAlarmaSinSalidas.Item(iCont).sNombreNino
+                oDoc.Tables(2).Cell(i, 4).Range.Text = listAlarmaSinSalidas.Item(iCont).sDescSala
+                If listAlarmaSinSalidas.Item(iCont).dFecha = DateTime.MinValue Then
+                    oDoc.Tables(2).Cell(i, 5).Range.Text = ""
+                Else
+                    oDoc.Tables(2).Cell(i, 5).Range.Text = listAlarmaSinSalidas.Item(iCont).dFecha.Value.ToShortDateString
+                End If
+                i = i + 1
+            Next
+
+            oWord.Visible = True
+            bEstatus = True
+        Catch ex As Exception
+            Throw New Exception("Error al Generar el Reporte de Alarma de Niños Sin Salida en Word. Descripción del Error: " & ex.Message)
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+
+        Return bEstatus
+    End Function
+
 #End Region
 
     Private Sub frmAlarmaSinSalidas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

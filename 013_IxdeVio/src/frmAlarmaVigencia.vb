@@ -74,6 +74,52 @@ Partial Public Class frmAlarmaVigencia
 
     End Function
 
+    ''' <summary>
+    ''' The Word version of ReporteVigencias_OO: the same template, cells and rows.
+    ''' </summary>
+    Private Function ReporteVigencias() As Object
+        ReporteVigencias = False
+        Try
+            Cursor.Current = Cursors.WaitCursor
+            Dim oWord As Microsoft.Office.Interop.Word.Application = Reports.GetWordApplication(Constants.gsAppPath & "rptAlarmaVigencia.doc")
+            Dim oDoc As Microsoft.Office.Interop.Word.Document = oWord.Documents(1)
+            Dim sSemana As String
+
+            If DateTime.Now.Day < 15 Then
+                sSemana = "Segundo periodo de " & Format(DateTime.Now, "MMMM")
+            Else
+                sSemana = "Primer periodo de " & Format(DateTime.Now, "MMMM")
+            End If
+
+            oDoc.Tables(1).Cell(1, 2).Range.Text = sDescDelegacion
+            oDoc.Tables(1).Cell(2, 2).Range.Text = sDescLocalidad
+            oDoc.Tables(1).Cell(3, 2).Range.Text = Constants.gsCveEsquema & "-" & Constants.gsCveNumeroUnidad
+            oDoc.Tables(1).Cell(4, 2).Range.Text = sSemana
+
+            Dim j As Integer = 2
+            For iFila As Integer = 0 To listAlarmaVigencias.Count - 1
+                If j > 2 Then oDoc.Tables(2).Rows.Add()
+                oDoc.Tables(2).Cell(j, 1).Range.Text = CStr(iFila + 1)
+                oDoc.Tables(2).Cell(j, 2).Range.Text = listAlarmaVigencias(iFila).sNSS
+                oDoc.Tables(2).Cell(j, 3).Range.Text = listAlarmaVigencias(iFila).sCURP
+                oDoc.Tables(2).Cell(j, 4).Range.Text = listAlarmaVigencias(iFila).sNombre
+                If listAlarmaVigencias(iFila).dFechaUltimaVerificacion.GetValueOrDefault() = Nothing Then
+                    oDoc.Tables(2).Cell(j, 5).Range.Text = ""
+                Else
+                    oDoc.Tables(2).Cell(j, 5).Range.Text = listAlarmaVigencias(iFila).dFechaUltimaVerificacion.Value.ToShortDateString
+                End If
+                j += 1
+            Next
+
+            oWord.Visible = True
+            ReporteVigencias = True
+        Catch ex As Exception
+            Throw New Exception("Error al Generar el Reporte de Alarma de Vigencias en Word. Descripción del Error: " & ex.Message())
+        Finally
+            Cursor.Current = Cursors.Default
+        End Try
+    End Function
+
     Private Sub frmAlarmaVigencia_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim aseguradoExDto As New AseguradoExtendedDto

@@ -616,7 +616,8 @@ Public Class frmBajaRegistro
     End Sub
 
     Private Sub dgBajas_CurrentCellChanged(sender As System.Object, e As System.EventArgs) Handles dgBajas.CurrentCellChanged
-        If Not bLimpia Then
+        ' Mono raises the event while the empty grid is created; SeleccionaRegistro reads the bound rows.
+        If Not bLimpia AndAlso dgBajas.DataSource IsNot Nothing Then
             SeleccionaRegistro(fechaInscripcion)
         End If
 

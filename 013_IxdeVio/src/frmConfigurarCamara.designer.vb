@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class frmConfigurarCamara
+Partial Class frmConfigCamara
     Inherits AbstractForm
 
     'Form reemplaza a Dispose para limpiar la lista de componentes.
@@ -26,6 +26,7 @@ Partial Class frmConfigurarCamara
         Me.lblCamara = New System.Windows.Forms.Label()
         Me.cbxCamaras = New System.Windows.Forms.ComboBox()
         Me.btnSeleccionarCamara = New System.Windows.Forms.Button()
+        Me.picFoto = New System.Windows.Forms.PictureBox()
         Me.gpbCamaras.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -67,17 +68,25 @@ Partial Class frmConfigurarCamara
         Me.btnSeleccionarCamara.Text = "Guardar Valores"
         Me.btnSeleccionarCamara.UseVisualStyleBackColor = True
         '
-        'frmConfigurarCamara
+        'picFoto
+        '
+        Me.picFoto.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.picFoto.Location = New System.Drawing.Point(310, 12)
+        Me.picFoto.Name = "picFoto"
+        Me.picFoto.Size = New System.Drawing.Size(100, 110)
+        '
+        'frmConfigCamara
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.ClientSize = New System.Drawing.Size(322, 125)
+        Me.ClientSize = New System.Drawing.Size(422, 134)
         Me.Controls.Add(Me.gpbCamaras)
         Me.Controls.Add(Me.btnSeleccionarCamara)
+        Me.Controls.Add(Me.picFoto)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmConfigurarCamara"
+        Me.Name = "frmConfigCamara"
         Me.ShowIcon = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Seleccionar Cámara de Video para BELDETOR SmartClient"
@@ -90,4 +99,5 @@ Partial Class frmConfigurarCamara
     Friend WithEvents cbxCamaras As System.Windows.Forms.ComboBox
     Friend WithEvents btnSeleccionarCamara As System.Windows.Forms.Button
     Friend WithEvents lblCamara As System.Windows.Forms.Label
+    Public WithEvents picFoto As System.Windows.Forms.PictureBox
 End Class

@@ -1,7 +1,10 @@
 Imports DirectShowLib
 Imports System.Xml
+Imports Microsoft.Win32
 
-Public Class frmConfigurarCamara
+Public Class frmConfigCamara
+    'frmCamara lee de esta llave la cámara y su formato
+    Const keyName = "HKEY_LOCAL_MACHINE\SOFTWARE\DRARONO\BELDETOR"
     Private Sub frmConfigurarCamara_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Se cargan las cámaras instaladas
         Dim devices As DsDevice() = getDevices2()
@@ -83,6 +86,10 @@ Public Class frmConfigurarCamara
             nodeCamara.ChildNodes(0).InnerText = Convert.ToString(indexDevice)
         End If
         xmlDoc.Save("ConfigCamara.xml")
+        Registry.SetValue(keyName, "deviceIndex", indexDevice, RegistryValueKind.DWord)
+        Registry.SetValue(keyName, "frameSize", CInt(SIAGvideo.FrameSizes.S320x240), RegistryValueKind.DWord)
+        Registry.SetValue(keyName, "mediaSubType", MediaSubType.RGB24.ToString, RegistryValueKind.String)
+        Registry.SetValue(keyName, "pixelFormat", CInt(Imaging.PixelFormat.Format24bppRgb), RegistryValueKind.DWord)
     End Sub
 
 End Class

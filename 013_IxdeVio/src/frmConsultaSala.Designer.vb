@@ -214,7 +214,7 @@ Partial Class frmConsultaSala
         Me.dgvNinosEgresados.ReadOnly = True
         Me.dgvNinosEgresados.Size = New System.Drawing.Size(603, 96)
         Me.dgvNinosEgresados.TabIndex = 0
-        Me.dgvNinosEgresados.DataSource = False
+        Me.dgvNinosEgresados.DataSource = Nothing
         '
         'sCURPNino1
         '

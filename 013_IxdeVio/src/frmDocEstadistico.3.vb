@@ -89,6 +89,8 @@ Partial Public Class frmDocEstadistico
 
 
                 bValidaInicio = ValidaContinuidadServicio()
+                ' The sheet fillers below run on their own tasks and read these fields.
+                libroEstadistico = wb : datosEstadistico = datosReporte : reciboEstadisticoEnvio = reciboEstadistico : fechaEnvioEstadistico = fechaEnvio
 
 
                 ' Hide every sheet first; sheet 3 is always shown, while sheets 2 and 4 are shown

@@ -21,7 +21,7 @@ Public Class frmDocumentosEntregados
             ' Any returned message, fatal or not, stops here, so the tree keeps whatever it showed
             ' before; on first load it stays empty.
             If dc.Count > 0 Then
-                If dc.HasFatalErrors Then
+                If ErrorHandler.HasFatalErrors(dc) Then
                     dc.OrderBySeverity()
                     Me.RedirectToErrorForm("CargarDocumentosExistentes", "- CargarDocumentosExistentes :", dc)
                     Exit Sub
@@ -113,7 +113,7 @@ Public Class frmDocumentosEntregados
             Dim wCmd As New BELDETOR.Command.Inscripcion.InscripcionCargarDocumentosExistentesPadecidasCmd(wDocumento)
             dc = wCmd.Execute()
             If dc.Count > 0 Then
-                If dc.HasFatalErrors Then
+                If ErrorHandler.HasFatalErrors(dc) Then
                     dc.OrderBySeverity()
                     Me.RedirectToErrorForm("CargarDocumentosPadecidas", "- CargarDocumentosPadecidas :", dc)
                     Exit Sub
@@ -149,7 +149,7 @@ Public Class frmDocumentosEntregados
                 wDocEntregarDto.sCURPNino = Curp
                 dc = wCmd.Execute()
                 If dc.Count > 0 Then
-                    If dc.HasFatalErrors Then
+                    If ErrorHandler.HasFatalErrors(dc) Then
                         dc.OrderBySeverity()
                         Me.RedirectToErrorForm("Inscripción", "- Inscripción :", dc)
                         Exit Sub
@@ -169,7 +169,7 @@ Public Class frmDocumentosEntregados
                     ' the trees are not reloaded.
                     dc = wCmd.Execute()
                     If dc.Count > 0 Then
-                        If dc.HasFatalErrors Then
+                        If ErrorHandler.HasFatalErrors(dc) Then
                             dc.OrderBySeverity()
                             Me.RedirectToErrorForm("Inscripción", "- Inscripción :", dc)
                             Exit Sub
@@ -204,7 +204,7 @@ Public Class frmDocumentosEntregados
                 wDocEntregarDto.sCURPNino = Curp
                 dc = wCmd.Execute()
                 If dc.Count > 0 Then
-                    If dc.HasFatalErrors Then
+                    If ErrorHandler.HasFatalErrors(dc) Then
                         dc.OrderBySeverity()
                         Me.RedirectToErrorForm("Inscripción", "- Inscripción :", dc)
                         Exit Sub
@@ -224,7 +224,7 @@ Public Class frmDocumentosEntregados
                     ' trees are not reloaded.
                     dc = wCmd.Execute()
                     If dc.Count > 0 Then
-                        If dc.HasFatalErrors Then
+                        If ErrorHandler.HasFatalErrors(dc) Then
                             dc.OrderBySeverity()
                             Me.RedirectToErrorForm("Inscripción", "- Inscripción :", dc)
                             Exit Sub

@@ -8,7 +8,7 @@ Partial Public Class frmIntercambiarTA
     Inherits AbstractForm
 
 #Region "Load"
-    Private Sub frmIntercambiarTA_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmIntercambiarTA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' One command returns both the developed minutas and the regimes, so the form loads with a
         ' single query.
         Dim placaObtenerMinutasDesarrolladasRegimenesIntTieAliCmd As PlacaObtenerMinutasDesarrolladasRegimenesIntTieAliCmd = ObtenerCmdInformacionInicial()

@@ -96,7 +96,7 @@ Partial Public Class frmIntercambiarTA
     End Sub
 
     Private Sub LlenarTableLayoutPanelMenus(iCveHorarioAlimentacion As Integer)
-        For Each menu In _listaMenusRegimen
+        For Each menu As Pca_MenuDto In _listaMenusRegimen
             ' Only dishes for the chosen meal time count. A menu without any shows empty text and
             ' 0.00.
             Dim listaMenuPlatillosDesarrollados = menu.Lista_Pca_MenuPlatilloDesarrollado.Where(Function(mpd) mpd.Pca_HorarioAlimentacionDto.iCveHorarioAlimentacion = iCveHorarioAlimentacion).ToList()

@@ -153,30 +153,35 @@ Partial Class frmJustificacion
         '
         Me.sCURPNino.HeaderText = "CURP"
         Me.sCURPNino.Name = "sCURPNino"
+        Me.sCURPNino.DataPropertyName = "sCURPNino"
         Me.sCURPNino.ReadOnly = True
         '
         'sObservaciones
         '
         Me.sObservaciones.HeaderText = "Observacion"
         Me.sObservaciones.Name = "sObservaciones"
+        Me.sObservaciones.DataPropertyName = "sObservaciones"
         Me.sObservaciones.ReadOnly = True
         '
         'sApellidoPaterno
         '
         Me.sApellidoPaterno.HeaderText = "Paterno"
         Me.sApellidoPaterno.Name = "sApellidoPaterno"
+        Me.sApellidoPaterno.DataPropertyName = "sApellidoPaterno"
         Me.sApellidoPaterno.ReadOnly = True
         '
         'sApellidoMaterno
         '
         Me.sApellidoMaterno.HeaderText = "Materno"
         Me.sApellidoMaterno.Name = "sApellidoMaterno"
+        Me.sApellidoMaterno.DataPropertyName = "sApellidoMaterno"
         Me.sApellidoMaterno.ReadOnly = True
         '
         'sNombre
         '
         Me.sNombre.HeaderText = "Nombre"
         Me.sNombre.Name = "sNombre"
+        Me.sNombre.DataPropertyName = "sNombre"
         Me.sNombre.ReadOnly = True
         '
         'btnAgregar

@@ -16,7 +16,6 @@ Partial Public Class frmMain
     Inherits AbstractForm
 #Region "Declaración de Variables"
     Dim nombre As String
-    Dim encenderAlarmas As Boolean
 
 #End Region
 
@@ -199,7 +198,8 @@ Partial Public Class frmMain
     Private Sub opcPersRegistroHuella_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles opcPersRegistroHuella.Click
         Dim frmToLoad As New frmIndicadorPersonal
         frmToLoad.MdiParent = Me
-        ' The stored nombre is handed to the form before it is shown.
+        ' The user's name, as log-in leaves it, is handed to the form before it is shown.
+        nombre = Constants.NombreCompleto
         frmToLoad.snombrePersona = nombre
 
         frmToLoad.Show()

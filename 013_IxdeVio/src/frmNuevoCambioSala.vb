@@ -127,6 +127,10 @@ Public Class frmNuevoCambioSala
             ComboTextCol.MappingName = mappingname
             ComboTextCol.HeaderText = header
             ComboTextCol.ColumnComboBox.Name = name
+            ' The shifts of cboTurno, in a list of its own so the two combos don't move together.
+            ComboTextCol.ColumnComboBox.ValueMember = "sCveTurno"
+            ComboTextCol.ColumnComboBox.DisplayMember = "sDescripcion"
+            ComboTextCol.ColumnComboBox.DataSource = New List(Of BELDETOR.Dto.TurnoDto)(CType(cboTurno.DataSource, List(Of BELDETOR.Dto.TurnoDto)))
             ComboTextCol.Width = 100
 
             AddHandler ComboTextCol.ColumnComboBox.SelectedValueChanged, AddressOf Me.ComboSelectedValueChanged

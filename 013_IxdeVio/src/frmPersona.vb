@@ -52,7 +52,7 @@ Public Class frmPersona
 
     Private Sub btnEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEliminar.Click
         Dim dto As BELDETOR.Dto.PersonaDto = New BELDETOR.Dto.PersonaDto
-        Dim cmd As AccesoComun.AccesoComunInsertarPersonaCmd = New AccesoComun.AccesoComunInsertarPersonaCmd(dto)
+        Dim cmd As AccesoComun.AccesoComunEliminarPersonaCmd = New AccesoComun.AccesoComunEliminarPersonaCmd(dto)
 
         ' Only the key is sent on delete, so it must be filled in.
         If txtOIDPersona.Text = String.Empty Then
@@ -82,7 +82,7 @@ Public Class frmPersona
 
     Private Sub btnModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnModificar.Click
         Dim dto As BELDETOR.Dto.PersonaDto = New BELDETOR.Dto.PersonaDto
-        Dim cmd As AccesoComun.AccesoComunInsertarPersonaCmd = New AccesoComun.AccesoComunInsertarPersonaCmd(dto)
+        Dim cmd As AccesoComun.AccesoComunActualizarPersonaCmd = New AccesoComun.AccesoComunActualizarPersonaCmd(dto)
 
         ' Unlike delete, an empty key is not checked here.
         dto.sOIDPersona = txtOIDPersona.Text

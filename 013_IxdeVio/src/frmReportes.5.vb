@@ -63,11 +63,11 @@ Partial Public Class frmReportes
 
         While i < max
             reporteAux = listaReporteEstadistico(i)
-            If salasRegulares.Any(Function(s) s = reporteAux.iCveRol) Then
+            If salasRegulares.Any(Function(s) s = reporteAux.sCveNumeroSala) Then
                 valorNino(j) = Val(reporteAux.iAsistencias)
                 j = j + 1
             End If
-            If salasEspeciales.Any(Function(s) s = reporteAux.iCveRol) Then
+            If salasEspeciales.Any(Function(s) s = reporteAux.sCveNumeroSala) Then
                 valorNinoBecados(k) = Val(reporteAux.iAsistencias)
                 k = k + 1
             End If
@@ -134,11 +134,11 @@ Partial Public Class frmReportes
             ' A room in neither list gets 0. A room in both lists takes the special value, because
             ' that assignment comes second, yet it still consumes a regular slot.
             Dim valorSala As Integer = 0
-            If salasRegulares.Any(Function(s) s = reporteAux.iCveRol) Then
+            If salasRegulares.Any(Function(s) s = reporteAux.sCveNumeroSala) Then
                 valorSala = valorNino2(j)
                 j = j + 1
             End If
-            If salasEspeciales.Any(Function(s) s = reporteAux.iCveRol) Then
+            If salasEspeciales.Any(Function(s) s = reporteAux.sCveNumeroSala) Then
                 valorSala = valorNino2Becado(k)
                 k = k + 1
             End If

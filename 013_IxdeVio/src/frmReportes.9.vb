@@ -18,7 +18,7 @@ Partial Public Class frmReportes
     Private Function ReporteIndicadores_OO() As Boolean
 
         Dim arrEstados As New System.Collections.ArrayList
-        Dim errors As BELDETOR.Framework.Exceptions.ErrorList
+        Dim errors As BELDETOR.Framework.Exceptions.ExceptionList
         Dim sArchPath As String
 
         Dim oDoc As Object

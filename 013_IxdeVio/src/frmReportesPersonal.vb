@@ -897,6 +897,7 @@ Public Class frmReportesPersonal
                 formBajasPersonal.ShowDialog()
             ElseIf rbIndicadoresPC.Checked = True Then
                 Try
+                    CargaIndPersContratado()
                     If OOoTools.IsAppInstalled("OpenOffice.org.doc") Then
                         ReporteIndPersContratado_OO()
                     Else

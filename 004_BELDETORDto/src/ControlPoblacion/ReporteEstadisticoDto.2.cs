@@ -505,6 +505,15 @@ namespace BELDETOR.Dto.ControlPoblacion
         public int iClasificacionReporte { get; set; }
 
         /// <summary>
+        /// The room's level as the statistics sheets classify it (regular or special rooms): the
+        /// room text of the report row without surrounding blanks.
+        /// </summary>
+        public static string ConstruyeTipoNivelEstadistico(string sDescripcionSala)
+        {
+            return (sDescripcionSala ?? "").Trim();
+        }
+
+        /// <summary>
         /// Renders the base class text, then one value per field, each ending in "|", so the line
         /// ends with a separator and a reader splitting on "|" gets an empty last element. Values
         /// are not escaped, so a "|" inside any string value shifts every later column. Field order

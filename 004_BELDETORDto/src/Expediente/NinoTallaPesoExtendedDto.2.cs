@@ -10,7 +10,8 @@ namespace BELDETOR.Dto.Expediente
     public class NinoTallaPesoExtendedDto : NinoTallaPesoDto
     {
         #region constants
-
+        /// <summary>Property names, for binding grid columns by name.</summary>
+        public enum Fields { sCURPNino, sNombreNino, sSala, sPeso, sTalla, dFechaMedicion }
         #endregion constants
 
         #region constructors

@@ -1,0 +1,43 @@
+''' <summary>
+''' The menu items of Expediente: the CURP and NSS corrections, the month's vaccines, weight and
+''' height control, the WHO tables and the tutors' list.
+''' </summary>
+Partial Public Class frmMain
+
+    Private Sub opcExpModificarCURP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpModificarCURP.Click
+        Dim frmToLoad As New frmCambiaCURP
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcExpModificarNSS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpModificarNSS.Click
+        Dim frmToLoad As New frmCambiaNSS
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcExpCtrlInmunizaciones_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpCtrlInmunizaciones.Click, opcExpConsultaVacunas.Click
+        Dim frmToLoad As New frmControlVacunaMes
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcExpCtrlPesoYTalla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpCtrlPesoYTalla.Click
+        Dim frmToLoad As New frmReportePesoTalla
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcExpConsultaPesoYTalla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpConsultaPesoYTalla.Click
+        Dim frmToLoad As New frmTablasOMS
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcExpListaAsegurados_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpListaAsegurados.Click
+        Dim frmToLoad As New frmListaAsegurado
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+End Class

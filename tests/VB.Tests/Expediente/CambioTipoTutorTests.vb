@@ -1,0 +1,65 @@
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace Expediente
+
+    ''' <summary>
+    ''' Cambio Tipo Tutor (frmCambioTipoTutor, frmRealizarCambioTipoTutor, frmConfirmarFolioCambioTipoTutor)
+    ''' against the central services stand-in.
+    ''' </summary>
+    Public Class CambioTipoTutorTests
+
+        <Fact>
+        Public Sub CambioABecario_PideDatosYFolio_YConsultaCentral()
+            Unidad()
+            Dim unidadNueva As Boolean = FilaUnidad()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            BELDETOR.Framework.Util.Constants.gsServerInscripcion = "http://127.0.0.1:8090/SIAGC_WS/Inscripcion.asmx"
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Dim folio As Integer = 9000 + New Random().Next(999)
+            Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaInscripcion) values (2026, @p0, @p1, 3, @p2)", folio, curp, Date.Today.AddMonths(-2))
+            Dim folioTexto As String = CStr(Sql("select ins_folio(2026::smallint, @p0)", folio))
+            Dim atendidas As New HashSet(Of Form)
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    dialogos.Responde = Function(f As Form)
+                                            If Si(dialogos, f) Then Return True
+                                            If atendidas.Contains(f) Then Return True
+                                            If TypeOf f Is Global.IxdeVio.frmRealizarCambioTipoTutor Then
+                                                atendidas.Add(f)
+                                                Pulsa(f, "btnAceptar")
+                                                Busca(Of Global.IxdeVio.TextValidator)(f, "txtDRMatricula").Text = "9912345678"
+                                                Busca(Of Global.IxdeVio.TextValidator)(f, "txtDRRazonSocial").Text = "UNIVERSIDAD PRUEBA"
+                                                Pulsa(f, "btnAceptar")
+                                                Pulsa(f, "btnSalir")
+                                                Return True
+                                            ElseIf TypeOf f Is Global.IxdeVio.frmConfirmarFolioCambioTipoTutor Then
+                                                atendidas.Add(f)
+                                                Busca(Of TextBox)(f, "txtFolio").Text = "000000000000"
+                                                Pulsa(f, "btnAceptar")
+                                                Busca(Of TextBox)(f, "txtFolio").Text = folioTexto
+                                                Pulsa(f, "btnAceptar")
+                                                Return True
+                                            End If
+                                            Return False
+                                        End Function
+                    Dim frm As Global.IxdeVio.frmCambioTipoTutor = AbreMenu(Of Global.IxdeVio.frmCambioTipoTutor)(main, "opcExpCambioTipoTutor_Click")
+                    Busca(Of TextBox)(frm, "txtFolio").Text = folioTexto
+                    Assert.Equal(curp, Busca(Of TextBox)(frm, "txtCurp").Text)
+                    Pulsa(frm, "btnModificar")
+                    Assert.Equal({"Se requiere la Matricula", "Se requiere la Razón Social", "¿Desea cambiar a Becario DRARONO?",
+                                  "El Folio no coincide con el de la solicitud.",
+                                  "El tutor no se encuentra registrado como becario, favor de verificar el número de matrícula."}, dialogos.Textos)
+                End Using
+            Finally
+                Sql("delete from solicitudes where Anio = 2026 and Folio = @p0", folio)
+                Borra(curp)
+                If unidadNueva Then Sql("delete from unidad")
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace

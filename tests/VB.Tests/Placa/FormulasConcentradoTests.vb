@@ -1,0 +1,99 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace Placa
+
+    ''' <summary>
+    ''' Milk formulas, the served-ration concentrate and its monthly report through the forms frmMain
+    ''' opens: the checks that keep a wrong entry out, against the SQL Server stand-in.
+    ''' </summary>
+    Public Class FormulasConcentradoTests
+
+        Public Sub New()
+            ConexionBd()
+        End Sub
+
+        <Fact>
+        Public Sub FormulasLacteas_RechazaCurpInvalidaYMenorNoCandidato()
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmFormulasLacteas)(main, "opcPcaCalcularFormulasLacteas_Click")
+                Dim pestanas = Busca(Of TabControl)(frm, "tcFormulas")
+                pestanas.SelectedTab = pestanas.TabPages("tpLecheMaterna")
+                Dim curp = Busca(Of TextBox)(frm, "txtCurp")
+                curp.Text = "ABC"
+                Pulsa(frm, "btnAgregar")
+                Assert.Contains("CURP del menor", avisos.Textos.Last())
+
+                ' A CURP of no child in an infant regimen: the command refuses it.
+                curp.Text = "ZZZZ000000HDFZZZ01"
+                Pulsa(frm, "btnAgregar")
+                Assert.Contains("no es candidato", avisos.Textos.Last())
+                Assert.Equal(0, Busca(Of DataGridView)(frm, "dgvLecheMaterna").Rows.Cast(Of DataGridViewRow)().Count(Function(r) CStr(r.Cells(0).Value) = "ZZZZ000000HDFZZZ01"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ConcentradoRaciones_ValidaElPeriodoYLasAsistencias()
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmConcentradoRaciones)(main, "opcPcaConcentradoRacionesServ_Click")
+                Busca(Of DateTimePicker)(frm, "dtpFechaInicio").Value = New Date(2030, 3, 8)
+                Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2030, 3, 4)
+                Pulsa(frm, "btnCalcularCenso")
+                Assert.Contains("no puede ser mayor", avisos.Textos.Last())
+
+                Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2030, 3, 12)
+                Pulsa(frm, "btnCalcularCenso")
+                Assert.Contains("No hay asistencias", avisos.Textos.Last())
+                Assert.False(Busca(Of Button)(frm, "btnGenerarPlaneacionAtomatica").Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ReporteConcentradoMensual_RechazaUnMesFuturo()
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmReporteConcentradoMensual)(main, "opcPcaRptConcentradoRaciones_Click")
+                Busca(Of DateTimePicker)(frm, "dtpMes").Value = Date.Today.AddMonths(2)
+                Pulsa(frm, "btnGenerar")
+                Assert.Contains("posterior al mes actual", avisos.Textos.Last())
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ConcentradoRaciones_CalculaElCensoYGeneraLaPlaneacion()
+            ' Every meal time of the rations (1 to 72) in the catalogue, and a child's attendance in
+            ' the counting week (Monday 3 March 2025).
+            Catalogos()
+            Sql("insert into tbl_pca_horarioalimentacion select n, 1, 9901, '09:00', 0, 0, 'HORARIO ' || n from generate_series(2, 72) n where n <> 13")
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH29PLACA000000001', 'LACTANTE', '2024-12-01', 3)")
+            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH29PLACA000000001')")
+            Dim concentradoPrevio As Integer = UltimoConcentrado()
+            ' The cycle starts this Monday: the current week is its first, a planning week.
+            Dim primeraMinuta As Object = Sql("select dPrimeraMinuta from tbl_pca_parametros where iCveParametro = 1")
+            Sql("update tbl_pca_parametros set dPrimeraMinuta = @p0 where iCveParametro = 1", BELDETOR.Framework.Util.CommonUtils.GetDateFirstDayWeek(Date.Now).Date)
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmConcentradoRaciones)(main, "opcPcaConcentradoRacionesServ_Click")
+                    Busca(Of DateTimePicker)(frm, "dtpFechaInicio").Value = New Date(2025, 3, 3)
+                    Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2025, 3, 9)
+                    Pulsa(frm, "btnCalcularCenso")
+                    Assert.True(Busca(Of Button)(frm, "btnVisualizarCenso").Enabled)
+                    Assert.NotNull(frm.ConteosCenso)
+
+                    Pulsa(frm, "btnGenerarPlaneacionAtomatica")
+                    Assert.Contains("correctamente", avisos.Textos.Last())
+                    Assert.True(UltimoConcentrado() > concentradoPrevio)
+                    Assert.False(Busca(Of Button)(frm, "btnGenerarPlaneacionAtomatica").Enabled)
+                End Using
+            Finally
+                Sql("update tbl_pca_parametros set dPrimeraMinuta = @p0 where iCveParametro = 1", primeraMinuta)
+                BorraPlaneacion(concentradoPrevio)
+                Sql("delete from asistencias where CURPNino = 'TH29PLACA000000001'")
+                Sql("delete from ninos where CURPNino = 'TH29PLACA000000001'")
+                BorraCatalogos()
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,168 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace Placa
+
+    ''' <summary>
+    ''' The planned developed menus through the forms frmMain opens: the administration of developed
+    ''' menus (meal-time swaps, fruit, substitution), purchase orders, the developed-menu report and
+    ''' the census report; against the SQL Server stand-in, after a planning of week 1 of the cycle.
+    ''' </summary>
+    Public Class MinutasTests
+        Implements IDisposable
+
+        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "h29_minutas_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly concentradoPrevio As Integer
+        Private ReadOnly concentrado As Integer
+
+        Public Sub New()
+            ConexionBd()
+            BELDETOR.Framework.Util.Constants.gsCveEsquema = "O"
+            Directory.CreateDirectory(salida)
+            Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", salida)
+            Catalogos()
+            concentradoPrevio = UltimoConcentrado()
+            concentrado = Planea()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            BorraPlaneacion(concentradoPrevio)
+            BorraCatalogos()
+            Directory.Delete(salida, True)
+        End Sub
+
+        Private Function Minuta(ByVal fecha As Date) As Integer
+            Return CInt(Sql("select iCveMinutaDesarrollada from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = @p0 and dFechaAplicacion = @p1", concentrado, fecha))
+        End Function
+
+        Private Shared Function Fila(ByVal grid As DataGridView, ByVal columna As Integer, ByVal valor As Object) As DataGridViewRow
+            Dim encontrada = grid.Rows.Cast(Of DataGridViewRow)().FirstOrDefault(Function(r) CStr(r.Cells(columna).Value) = CStr(valor))
+            If encontrada Is Nothing Then Throw New InvalidOperationException(CStr(valor) & " not in: " & String.Join(";", grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(columna).Value))))
+            Return encontrada
+        End Function
+
+        <Fact>
+        Public Sub AdministrarMinutas_IntercambioFrutasYSustitucion()
+            Dim primera As Integer = Minuta(LunesPlaneado())
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmAdminMinDesarrolladas)(main, "opcPcaAdminMinDesarrolladas_Click")
+                Dim pestanas = Busca(Of TabControl)(frm, "tcAdminMinDesarrolladas")
+
+                ' The meal-time swap: its 40 menu panels and the menus of the current planning.
+                Dim intercambio = CType(pestanas.TabPages("tpIntercambiarTiemposAlimentacion").Controls(0), Global.IxdeVio.frmIntercambiarTA)
+                Assert.Equal(40, Busca(Of TableLayoutPanel)(intercambio, "tlpMenus").Controls.Count)
+                Assert.True(Busca(Of DataGridView)(intercambio, "dgvMinutasDesarrolladas").Rows.Count > 0)
+
+                ' Fruit: none chosen is refused; apple in the breakfast water is saved.
+                pestanas.SelectedTab = pestanas.TabPages("tpAsignarFrutasAguaPlatillo")
+                Dim frutas = CType(pestanas.SelectedTab.Controls(0), Global.IxdeVio.frmSeleccionFrutas)
+                Dim minutas = Busca(Of DataGridView)(frutas, "dgvMinutas")
+                minutas.CurrentCell = Fila(minutas, 0, primera).Cells(1)
+                Pulsa(frutas, "btnGuardar")
+                Assert.Contains("al menos una fruta", avisos.Textos.Last())
+                Dim asignaciones = Busca(Of DataGridView)(frutas, "dgvAsignaciones")
+                asignaciones.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(0).Value) = 13 AndAlso CInt(r.Cells(1).Value) = 1).Cells(3).Value = 9980
+                Pulsa(frutas, "btnGuardar")
+                Assert.Contains("correctamente", avisos.Textos.Last())
+                Assert.True(CBool(Sql("select bFrutaAsignada from tbl_pca_minutadesarrollada where iCveMinutaDesarrollada = @p0", primera)))
+
+                ' Substitution of the puree's carrot by a substitute of its group.
+                pestanas.SelectedTab = pestanas.TabPages("tpSustituirIngredientes")
+                Dim sust = CType(pestanas.SelectedTab.Controls(0), Global.IxdeVio.frmSustitucionIngredientes)
+                Busca(Of ComboBox)(sust, "cmbMinuta").SelectedValue = primera
+                Busca(Of ComboBox)(sust, "cmbRegimen").SelectedValue = CShort(3)
+                Busca(Of ComboBox)(sust, "cmbHorario").SelectedValue = 13
+                Busca(Of ComboBox)(sust, "cmbPlatillo").SelectedValue = 9951
+                Dim ingredientes = Busca(Of DataGridView)(sust, "dgvIngredientes")
+                ingredientes.CurrentCell = Fila(ingredientes, 0, 9911).Cells(1)
+                Busca(Of ComboBox)(sust, "cmbSustituto").SelectedValue = 9970
+                Pulsa(sust, "btnSustituir")
+                Assert.Contains("correctamente", avisos.Textos.Last())
+                Assert.Equal("CALABAZA PRUEBA", CStr(Fila(ingredientes, 0, 9911).Cells(2).Value))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OrdenCompra_PideCincoMinutasYGeneraLaDeLaSemana()
+            Dim lunes As Date = LunesPlaneado()
+            Sql("update tbl_pca_minutadesarrollada set bFrutaAsignada = true where iCveConcentradoRaciones = @p0", concentrado)
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmOrdenCompra)(main, "opcPcaGenerarOrdenCompra_Click")
+                Dim minutas = Busca(Of DataGridView)(frm, "dgvMinutasDesarrolladas")
+                Busca(Of RadioButton)(frm, "rdbOpcionSurtido1").Checked = True
+
+                minutas.ClearSelection()
+                Fila(minutas, 3, lunes).Selected = True
+                Pulsa(frm, "btnGenerarOrdenCompra")
+                Assert.Contains("Requiere de 5", avisos.Textos.Last())
+
+                minutas.ClearSelection()
+                For d As Integer = 0 To 4
+                    Fila(minutas, 3, lunes.AddDays(d)).Selected = True
+                Next
+                Pulsa(frm, "btnGenerarOrdenCompra")
+                Assert.Contains("satisfactoriamente", avisos.Textos.Last())
+                Assert.NotNull(Sql("select iCveOrdenCompra from tbl_pca_minutadesarrollada where iCveMinutaDesarrollada = @p0", Minuta(lunes.AddDays(4))))
+                Assert.Equal("√", CStr(Fila(minutas, 3, lunes).Cells(6).Value))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ReporteMinutaRDS_EscribeLosPlatillosEIngredientesDelRango()
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmReporteMinutaRDS)(main, "opcPcaRptMinutasRDS_Click")
+                Dim periodos = Busca(Of DataGridView)(frm, "dgvPeriodosMinutas")
+                periodos.CurrentCell = Fila(periodos, 0, concentrado).Cells(0)
+                Dim inicial = Busca(Of ComboBox)(frm, "cmbMinutaInicial")
+                Dim final = Busca(Of ComboBox)(frm, "cmbMinutaFinal")
+                inicial.SelectedIndex = 1
+                final.SelectedIndex = 0
+                Pulsa(frm, "btnVerMinuta")
+                Assert.Contains("no puede ser posterior", avisos.Textos.Last())
+
+                final.SelectedIndex = 1
+                Pulsa(frm, "btnVerMinuta")
+                Dim texto As String = Reporte(salida, "rptMinutaRDS.xls")
+                Assert.Contains("Minuta 12", texto)
+                Assert.DoesNotContain("Minuta 11", texto)
+                Assert.Contains("PAPILLA PRUEBA", texto)
+                Assert.Contains("ZANAHORIA PRUEBA", texto)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ReporteConcentradoCenso_EscribeElCensoDelConcentrado()
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmReportConcentadoCenso)(main, "opcPcaRptConcentradoYCenso_Click")
+                Dim concentrados = Busca(Of DataGridView)(frm, "dgvConcentrados")
+                concentrados.CurrentCell = Fila(concentrados, 0, concentrado).Cells(0)
+                Pulsa(frm, "btnCenso")
+                Dim texto As String = Reporte(salida, "rptConcentradoCenso.xls")
+                Assert.Contains("H13", texto)
+                Assert.Contains("Censo del concentrado " & concentrado, texto)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ReporteOrdenCompra_EscribeLasLineasDeLaOrden()
+            Dim lunes As Date = LunesPlaneado()
+            Dim orden As New BELDETOR.Command.Placa.OrdenCompra.PlacaGenerarOrdenesCompraCmd(1, lunes, lunes.AddDays(1), Nothing, Nothing, Nothing)
+            Assert.Empty(orden.Execute())
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmReporteOrdenCompra)(main, "opcPcaRptOrdenCompra_Click")
+                Busca(Of DateTimePicker)(frm, "dtpFechaInicial").Value = lunes.AddDays(-7)
+                Busca(Of DateTimePicker)(frm, "dtpFechaFinal").Value = lunes.AddDays(7)
+                Pulsa(frm, "btnBuscar")
+                Dim ordenes = Busca(Of DataGridView)(frm, "dgvOrdenesCompra")
+                Assert.Equal(1, ordenes.Rows.Count)
+                Pulsa(frm, "btnImprimir")
+                Dim texto As String = Reporte(salida, "rptOrdenCompra.xls")
+                Assert.Contains("ZANAHORIA PRUEBA", texto)
+                Assert.Contains("LECHE PRUEBA", texto)
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,181 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace Reportes
+
+    ''' <summary>
+    ''' frmReportes, opened from Expediente › Reportes and Control de Población › Reportes: each
+    ''' report its radio buttons offer, printed on the OpenOffice stand-in (the path the program takes
+    ''' when OpenOffice is there) and on the Office stand-in (the other path), against the SQL Server
+    ''' stand-in and the database.
+    ''' </summary>
+    Public Class ReportesTests
+        Implements IDisposable
+
+        Private Const NSS As String = "99887766553"
+        Private Const CURP As String = "PRUR200101HDFRRL07"
+        Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "h24_reportes_" & Guid.NewGuid().ToString("N"))
+
+        Public Sub New()
+            ConexionBd()
+            Directory.CreateDirectory(carpeta)
+            Environment.SetEnvironmentVariable("OPENOFFICE_OUTPUT_DIR", carpeta)
+            Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", carpeta)
+            Borra()
+            ' A tutor with no insurance of its own (tipo de tutor 2) and an enrolled child.
+            Ejecuta("insert into asegurados (NSS, Nombre, ApellidoPaterno, ApellidoMaterno, CURP, Adscripcion, iIdCatTipoTutor) values (@nss, 'EVA', 'PRUEBA', 'REPORTE', 'PURE900101MDFRLV02', 'OFICINA', 2)",
+                    "insert into ninos (CURPNino, Nombre, ApellidoPaterno, ApellidoMaterno, FechaNacimiento, NSS, CveEstatus) values (@curp, 'JUAN', 'PRUEBA', 'REPORTE', '2020-01-01', @nss, 3)")
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If unidad IsNot Nothing Then
+                Ejecuta(limpiaSala)
+                BELDETOR.Framework.Util.Constants.gsCveNumeroUnidad = unidad
+                BELDETOR.Framework.Util.Constants.gsCveDelegacion = delegacion
+            End If
+            Borra()
+            Directory.Delete(carpeta, True)
+        End Sub
+
+        Private Shared Sub Borra()
+            Ejecuta("delete from ninos where CURPNino = @curp", "delete from asegurados where NSS = @nss")
+        End Sub
+
+        Private Shared Sub Ejecuta(ParamArray sqls As String())
+            AyudaMain.Ejecuta(sqls, "@nss", NSS, "@curp", CURP)
+        End Sub
+
+        Private Function Salida(ByVal plantilla As String) As String
+            Return File.ReadAllText(Path.Combine(carpeta, plantilla & ".txt"))
+        End Function
+
+        ''' <summary>frmReportes as the menu item opens it.</summary>
+        Private Shared Function AbreReportes(ByVal frm As Global.IxdeVio.frmMain) As Form
+            Llama(frm, "opcExpReportes_Click")
+            Return frm.MdiChildren.Single(Function(f) TypeOf f Is Global.IxdeVio.frmReportes)
+        End Function
+
+        <Fact>
+        Public Sub SinTipoDeReporte_LoPide()
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Assert.Contains("Falta seleccionar tipo de reporte", dialogos.Textos)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub MadresDRARONO_EnOpenOfficeYEnWord()
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of RadioButton)(reportes, "rbMadresDRARONO").Checked = True
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim oo As String = Salida("rptMadresDRARONO.doc")
+                Assert.Contains("A2" & vbTab & NSS, oo)
+                Assert.Contains("B2" & vbTab & "PRUEBA REPORTE EVA", oo)
+
+                File.Delete(Path.Combine(carpeta, "rptMadresDRARONO.doc.txt"))
+                Assert.True(CBool(Invoca(reportes, "ReporteMadresDRARONO")))
+                Dim word As String = Salida("rptMadresDRARONO.doc")
+                Assert.Contains("A2" & vbTab & NSS, word)
+                Assert.Contains("E2" & vbTab & "OFICINA", word)
+                Assert.Empty(dialogos.Textos)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub RecogenNinos_EnOpenOfficeYEnWord()
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of RadioButton)(reportes, "rbRecogenNinos").Checked = True
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim oo As String = Salida("rptRecogenNinos.doc")
+                Assert.Contains(CURP, oo)
+                Assert.Contains("EVA PRUEBA REPORTE", oo)
+
+                File.Delete(Path.Combine(carpeta, "rptRecogenNinos.doc.txt"))
+                Assert.True(CBool(Invoca(reportes, "ReporteRecogenNinos")))
+                Assert.Contains(CURP, Salida("rptRecogenNinos.doc"))
+                Assert.Empty(dialogos.Textos)
+            End Using
+        End Sub
+
+        Private Shared ReadOnly limpiaSala As String() = {"delete from salasnino where CURPNino = @curp", "delete from asistencias where CURPNino = @curp",
+                                                         "delete from salas where CveNumeroSala = 'P924'", "delete from numerossala where CveNumeroSala = 'P924'",
+                                                         "delete from turno where CveTurno = 'P9'"}
+
+        ''' <summary>
+        ''' The child in room P924 (shift P9) of unit 99-9924 this month, enrolled on the given date,
+        ''' present today; the unit's keys are the program's (Constants) until Dispose puts them back.
+        ''' </summary>
+        Private Sub NinoEnSala(ByVal inscripcion As String)
+            unidad = BELDETOR.Framework.Util.Constants.gsCveNumeroUnidad
+            delegacion = BELDETOR.Framework.Util.Constants.gsCveDelegacion
+            BELDETOR.Framework.Util.Constants.gsCveNumeroUnidad = "9924"
+            BELDETOR.Framework.Util.Constants.gsCveDelegacion = "99"
+            Ejecuta(limpiaSala)
+            Ejecuta("insert into numerossala (CveNumeroSala, Descripcion) values ('P924', 'SALA PRUEBA')",
+                    "insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('P924', '9924', '99', 10)",
+                    "insert into turno (CveTurno, Descripcion) values ('P9', 'TURNO PRUEBA')",
+                    "update ninos set FechaInscripcion = " & inscripcion & " where CURPNino = @curp",
+                    "insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion) values (@curp, to_char(now(), 'YYYYMM'), 'P9', 'P924', '9924', '99')",
+                    "insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino, EsManual, Hora, CveTipoPersona) values (1, now()::date, to_char(now(), 'YYYYMM'), @curp, 0, '08:00', 1)")
+        End Sub
+
+        Private unidad As String = Nothing
+        Private delegacion As String
+
+        ''' <summary>
+        ''' The month's attendance list of a room and shift: the child's row, in Calc and in Excel
+        ''' (whose sheets GenerarHojaAsync fills).
+        ''' </summary>
+        <Fact>
+        Public Sub Asistencia_EnOpenOfficeYEnExcel()
+            NinoEnSala("'2025-01-01'")
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of RadioButton)(reportes, "rbAsistencia").Checked = True
+                Busca(Of ComboBox)(reportes, "cbSala").SelectedValue = "P924"
+                Busca(Of ComboBox)(reportes, "cbturno").SelectedValue = "P9"
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim oo As String = Salida("rptListaAsistencias.xls")
+                Assert.Contains("D13" & vbTab & "PRUEBA REPORTE JUAN", oo)
+                Assert.Contains("AB6" & vbTab & "SALA PRUEBA", oo)
+
+                File.Delete(Path.Combine(carpeta, "rptListaAsistencias.xls.txt"))
+                Invoca(reportes, "ReporteAsistencia")
+                Dim excel As String = Salida("rptListaAsistencias.xls")
+                Assert.Contains("D13" & vbTab & "PRUEBA REPORTE JUAN", excel)
+                Assert.Empty(dialogos.Textos)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' The week's new enrolments of a room, from the week picker's day, in Writer and in Word.
+        ''' </summary>
+        <Fact>
+        Public Sub NuevoIngreso_EnOpenOfficeYEnWord()
+            NinoEnSala("now()::date")
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of RadioButton)(reportes, "rbNuevoIngreso").Checked = True
+                Busca(Of DateTimePicker)(reportes, "dtSemana").Value = Date.Today
+                Busca(Of ComboBox)(reportes, "cbSala").SelectedValue = "P924"
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim oo As String = Salida("rptRelacionSemanalNinosReingreso.doc")
+                Assert.Contains("B2" & vbTab & "JUAN PRUEBA REPORTE", oo)
+                Assert.Contains("D2" & vbTab & "SALA PRUEBA", oo)
+
+                File.Delete(Path.Combine(carpeta, "rptRelacionSemanalNinosReingreso.doc.txt"))
+                Invoca(reportes, "ReporteNuevoIngreso")
+                Dim word As String = Salida("rptRelacionSemanalNinosReingreso.doc")
+                Assert.Contains("B2" & vbTab & "JUAN PRUEBA REPORTE", word)
+                Assert.Contains("bookmark" & vbTab & "diaInicial" & vbTab & Date.Today.Day.ToString(), word)
+                Assert.Empty(dialogos.Textos)
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace

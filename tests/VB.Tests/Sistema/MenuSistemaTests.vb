@@ -1,0 +1,232 @@
+Imports System.IO
+Imports System.Linq
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace Sistema
+
+    ''' <summary>
+    ''' The Sistema menu's jobs that frmMain runs itself: month close (frmMesCierre), sync now
+    ''' (frmAvance, AldeVan's SincronizaIxdeVio against the central services stand-in), the sync log
+    ''' files, and the sync service screen (frmSrvWindows on the service-manager stand-in).
+    ''' </summary>
+    Public Class MenuSistemaTests
+
+        Private Const Central As String = "http://127.0.0.1:8090/SIAGC_WS/BeldetorSyncSmartClient.asmx"
+
+        ''' <summary>Runs a method of frmMain that a handler starts on its own thread.</summary>
+        Private Shared Sub Ejecuta(ByVal frm As Global.IxdeVio.frmMain, ByVal metodo As String)
+            frm.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+        End Sub
+
+        ''' <summary>
+        ''' Answers the modal windows from inside their message loop: frmMesCierre takes the month
+        ''' given and Aceptar, frmAviso is accepted; message boxes are closed and their texts kept.
+        ''' </summary>
+        Private Class Respuestas
+            Implements IDisposable
+            Public ReadOnly Textos As New List(Of String)
+            Private ReadOnly mes As Date
+            Private WithEvents reloj As New Timer With {.Interval = 100}
+
+            Public Sub New(ByVal mes As Date)
+                Me.mes = mes
+                reloj.Start()
+            End Sub
+
+            Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not f.Modal Then Continue For
+                    If TypeOf f Is Global.IxdeVio.frmMesCierre Then
+                        Busca(Of DateTimePicker)(f, "dtMes").Value = mes
+                        Pulsa(f, "btnAceptar")
+                    ElseIf TypeOf f Is Global.IxdeVio.frmAviso Then
+                        Pulsa(f, "btnAceptar")
+                    ElseIf TypeOf f Is Global.IxdeVio.frmBackUpBD Then
+                        ' Closes itself when its job ends.
+                    Else
+                        Dim texto As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                        If texto IsNot Nothing Then Textos.Add(CStr(texto.GetValue(f)))
+                        f.Close()
+                    End If
+                Next
+            End Sub
+
+            Public Sub Dispose() Implements IDisposable.Dispose
+                reloj.Dispose()
+            End Sub
+        End Class
+
+        <Fact>
+        Public Sub CierreMes_CierraElMesElegido_YLoRegistraEnLaBitacora()
+            ConexionBd()
+            AccesoTests.Ejecuta("delete from bitacoracierre where MesCierre = '202001'; delete from bitacoraenvios where MesInfo = '202001'")
+            Try
+                Using respuestas As New Respuestas(New Date(2020, 1, 15)), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "opcSistCierreMes")
+                    Assert.Contains("El cierre del mes Enero de 2020 se realizó correctamente.", respuestas.Textos)
+                End Using
+                Assert.True(CBool(AccesoTests.Ejecuta("select Estatus from bitacoracierre where MesCierre = '202001' order by ID desc limit 1")))
+            Finally
+                AccesoTests.Ejecuta("delete from bitacoracierre where MesCierre = '202001'")
+            End Try
+        End Sub
+
+        ''' <summary>A month with an entry without exit, or whose statistics report was sent, is not closed.</summary>
+        <Fact>
+        Public Sub CierreMes_ConAsistenciaSinSalidaOReporteEnviado_NoSeCierra()
+            ConexionBd()
+            AccesoTests.Ejecuta("delete from bitacoracierre where MesCierre in ('202002', '202003'); delete from bitacoraenvios where MesInfo = '202002'; " &
+                                "delete from asistencias where CURPNino = 'PRUE200101HDFXXX01'; " &
+                                "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values (now(), '202002', 'RE', 'F1', 1); " &
+                                "insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino, EsManual, Hora, CveTipoPersona) values (1, '2020-03-10 08:00', '202003', 'PRUE200101HDFXXX01', 0, '08:00', 1)")
+            Try
+                Using respuestas As New Respuestas(New Date(2020, 3, 1)), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "opcSistCierreMes")
+                    Assert.True(respuestas.Textos.Exists(Function(t) t.StartsWith("Existen niños con asistencia sin registro de salida en el mes:")))
+                End Using
+                Using respuestas As New Respuestas(New Date(2020, 2, 1)), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "opcSistCierreMes")
+                    Assert.DoesNotContain("El cierre del mes Febrero de 2020 se realizó correctamente.", respuestas.Textos)
+                End Using
+                Assert.Equal(0, CInt(AccesoTests.Ejecuta("select count(*) from bitacoracierre where MesCierre in ('202002', '202003') and Estatus")))
+            Finally
+                AccesoTests.Ejecuta("delete from bitacoracierre where MesCierre in ('202002', '202003'); delete from bitacoraenvios where MesInfo = '202002'; " &
+                                    "delete from asistencias where CURPNino = 'PRUE200101HDFXXX01'")
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Sincronizar_BajaLaUnidadDeCentral_YListaLosArchivosLog()
+            ConexionBd()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            Dim anterior As String = BELDETOR.Framework.Util.Constants.gsServerBELDETORSync
+            AccesoTests.Ejecuta("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'SIN SINCRONIZAR', 1, '01')")
+            Try
+                BELDETOR.Framework.Util.Constants.gsServerBELDETORSync = Central
+                Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
+                    Assert.NotEqual(IntPtr.Zero, frm.Handle)
+                    Ejecuta(frm, "PantallaSincronizar")
+                    Assert.Contains("La sincronización terminó correctamente.", respuestas.Textos)
+                    Assert.Equal("GUARDERIA ORDINARIA 0001", AccesoTests.Ejecuta("select Nombre from unidad"))
+                    Assert.Empty(Application.OpenForms.OfType(Of Global.IxdeVio.frmAvance)())
+
+                    ' The status bar's sync icon lists the log files.
+                    Dim log As New Global.AldeVan.LogSync
+                    log.EscribeLogSync("prueba de sistema")
+                    Dim archivos As ArrayList = CType(frm.GetType().GetMethod("VerificaArchivosLog", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing), ArrayList)
+                    Assert.Contains(Path.GetFileName(log.PathCarpetaLogs), archivos.Cast(Of String)())
+                End Using
+            Finally
+                BELDETOR.Framework.Util.Constants.gsServerBELDETORSync = anterior
+                AccesoTests.Ejecuta("delete from unidad")
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
+        Private Shared Function Espera(ByVal condicion As Func(Of Boolean)) As Boolean
+            For i As Integer = 1 To 100
+                If condicion() Then Return True
+                Threading.Thread.Sleep(100)
+            Next
+            Return False
+        End Function
+
+        <Fact>
+        Public Sub ServicioWindows_SeIniciaPausaYDetiene()
+            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "ServiceManager")
+            Dim archivo As String = Path.Combine(carpeta, "BELDETORSyncWindowsService")
+            Directory.CreateDirectory(carpeta)
+            Dim dirExe As String = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location)
+            Dim creados As New List(Of String)
+            For Each nombre As String In {"conn.xml", "Servers.xml"}
+                If Not File.Exists(Path.Combine(dirExe, nombre)) Then File.WriteAllText(Path.Combine(dirExe, nombre), "<x/>") : creados.Add(Path.Combine(dirExe, nombre))
+            Next
+            ' The service's folder, made where the program resolves it (AldeVan's service install makes it).
+            Dim carpetaServicio As String = Path.GetDirectoryName(Path.GetFullPath("C:\BeldetorSyncSrvW\conn.xml"))
+            Dim creaCarpeta As Boolean = Not Directory.Exists(carpetaServicio)
+            Directory.CreateDirectory(carpetaServicio)
+            ' The sync service's program, which the stand-in runs under mono-service.
+            Dim raiz As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until Directory.Exists(Path.Combine(raiz.FullName, "stubs"))
+                raiz = raiz.Parent
+            Loop
+            Dim programa As String = Path.Combine(raiz.FullName, "003_BELDETORSyncWindowsService/src/bin/Debug/BELDETORSyncWindowsService.exe")
+            File.WriteAllText(archivo, "Stopped" & vbLf & programa)
+            Try
+                Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmSrvWindows()
+                    frm.Show()
+                    Assert.Equal("Stopped", Busca(Of TextBox)(frm, "txtEstadoServicio").Text)
+                    Pulsa(frm, "btnIniciar")
+                    Assert.Equal("Running", Busca(Of TextBox)(frm, "txtEstadoServicio").Text)
+                    Assert.True(Espera(Function() File.Exists(archivo & ".lock") AndAlso File.ReadAllText(archivo & ".lock").Trim() <> ""))
+                    Dim proceso As String = "/proc/" & File.ReadAllText(archivo & ".lock").Trim()
+                    Assert.True(Directory.Exists(proceso))
+                    Pulsa(frm, "btnPausar")
+                    Assert.Equal("Paused", Busca(Of TextBox)(frm, "txtEstadoServicio").Text)
+                    Pulsa(frm, "btnDetener")
+                    Assert.Equal("Stopped", File.ReadAllLines(archivo)(0))
+                    Assert.True(Espera(Function() Not Directory.Exists(proceso)))
+                    Assert.False(Busca(Of Button)(frm, "btnDetener").Enabled)
+                End Using
+            Finally
+                If File.Exists(archivo & ".lock") AndAlso Directory.Exists("/proc/" & File.ReadAllText(archivo & ".lock").Trim()) Then Process.Start("kill", File.ReadAllText(archivo & ".lock").Trim()).WaitForExit()
+                File.Delete(archivo & ".lock")
+                File.Delete(archivo)
+                For Each c As String In creados
+                    File.Delete(c)
+                Next
+                If creaCarpeta Then Directory.Delete(carpetaServicio, True)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub ServicioWindows_NoInstalado_LoAvisa()
+            File.Delete(Path.Combine(Path.Combine(Path.GetTempPath(), "ServiceManager"), "BELDETORSyncWindowsService"))
+            Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmSrvWindows()
+                frm.Show()
+                Assert.Contains("El Servicio no se encuentra instalado o dado de alta en la máquina", respuestas.Textos)
+                Assert.False(Busca(Of Button)(frm, "btnIniciar").Enabled)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Generar Respaldo: frmAviso's Aceptar runs frmBackUpBD (iAccion 2), which stops the SQL Server
+        ''' service and copies the data files named by the SQLPath registry value to C:\.
+        ''' </summary>
+        <Fact>
+        Public Sub Respaldo_DetieneElServicioYCopiaLosArchivosDeDatos()
+            Dim servicios As String = Path.Combine(Path.GetTempPath(), "ServiceManager")
+            Directory.CreateDirectory(servicios)
+            File.WriteAllText(Path.Combine(servicios, "MSSQL$BELDETOR"), "Running")
+            Dim sqlPath As String = Path.Combine(Path.GetTempPath(), "h31_sqlpath")
+            Directory.CreateDirectory(Path.Combine(sqlPath, "Data"))
+            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.mdf"), "datos")
+            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.ldf"), "bitacora")
+            Using clave As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Microsoft\Microsoft SQL Server\BELDETOR\Setup")
+                clave.SetValue("SQLPath", sqlPath)
+            End Using
+            ' C:\ as the program resolves it here (a folder named C: in the working folder).
+            Dim respaldo As String = Path.GetFullPath("C:\bdsiag.mdf")
+            Dim creaRaiz As Boolean = Not Directory.Exists(Path.GetDirectoryName(respaldo))
+            Directory.CreateDirectory(Path.GetDirectoryName(respaldo))
+            Try
+                Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "opcSistGenerarRespaldo")
+                End Using
+                Assert.Equal("datos", File.ReadAllText(respaldo))
+                Assert.Equal("bitacora", File.ReadAllText(Path.GetFullPath("C:\bdsiag.ldf")))
+                Assert.Equal("Stopped", File.ReadAllLines(Path.Combine(servicios, "MSSQL$BELDETOR"))(0))
+            Finally
+                File.Delete(Path.Combine(servicios, "MSSQL$BELDETOR"))
+                Directory.Delete(sqlPath, True)
+                File.Delete(respaldo)
+                File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
+                If creaRaiz Then Directory.Delete(Path.GetDirectoryName(respaldo), True)
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
