@@ -170,10 +170,10 @@ returns bigint language sql stable as $$
   select count(*) from bajas b where b.CURPNino = p_ccurpnino and b.FechaBaja::date > current_date;
 $$;
 
--- GET_MAX_FECHA_BAJA: the child's latest withdrawal date (no row when it has none).
+-- GET_MAX_FECHA_BAJA: the child's latest withdrawal date (one row, null when it has none: the request search reads it always).
 create or replace function usp_readbajamax(p_ccurpnino varchar)
 returns table (FechaBaja timestamp) language sql stable as $$
-  select max(b.FechaBaja) from bajas b where b.CURPNino = p_ccurpnino having max(b.FechaBaja) is not null;
+  select max(b.FechaBaja) from bajas b where b.CURPNino = p_ccurpnino;
 $$;
 
 -- ConsultaBajasPorPedidaDerechos: 1 when the child has a withdrawal for loss of rights.
@@ -214,7 +214,8 @@ returns void language sql as $$
 $$;
 
 -- ===================== Reads and reports =====================
--- SEARCH_CONSULTA_BAJAS: the child's withdrawals, latest first.
+-- SEARCH_CONSULTA_BAJAS: the child's withdrawals, latest first; a child never withdrawn gives its
+-- enrolment row alone (frmBajaRegistro fills the child's data only when there is a row).
 create or replace function usp_readconsultabaja(p_ccurpnino varchar)
 returns table (FechaInscripcion timestamp, DescripcionSala varchar, FechaBaja timestamp, FechaReingreso timestamp,
                DescripcionTipoBaja varchar, DescripcionMotivo varchar, CveTipoBaja varchar, CveMotivoBaja varchar,
@@ -222,13 +223,13 @@ returns table (FechaInscripcion timestamp, DescripcionSala varchar, FechaBaja ti
 language sql stable as $$
   select n.FechaInscripcion, ns.Descripcion, b.FechaBaja, b.FechaReingreso, t.Descripcion, m.Descripcion,
          b.CveTipoBaja, b.CveMotivoBaja, b.Observaciones, a.FechaBajaSINDO, b.Consecutivo
-  from bajas b join ninos n on n.CURPNino = b.CURPNino
+  from ninos n left join bajas b on b.CURPNino = n.CURPNino
   left join asegurados a on a.NSS = n.NSS
   left join tipobaja t on t.CveTipoBaja = b.CveTipoBaja
   left join motivobaja m on m.CveMotivoBaja = b.CveMotivoBaja
-  left join numerossala ns on ns.CveNumeroSala = coalesce(rpt_sala(b.CURPNino, to_char(b.FechaBaja, 'YYYYMM')), sala_actual_nino(b.CURPNino))
-  where b.CURPNino = p_ccurpnino
-  order by b.Consecutivo desc;
+  left join numerossala ns on ns.CveNumeroSala = coalesce(rpt_sala(n.CURPNino, to_char(b.FechaBaja, 'YYYYMM')), sala_actual_nino(n.CURPNino))
+  where n.CURPNino = p_ccurpnino
+  order by b.Consecutivo desc nulls last;
 $$;
 
 -- SEARCH_REPORTE_BAJAS: withdrawals between two days (dd/MM/yyyy), of one type or all.

@@ -340,17 +340,17 @@ Partial Public Class frmAcciones
                     txtFolioInternet.Text = lista(0).sFolioInternet
 
                     'SOLICITUD
-                    If lista(0).dFechaEmision = Nothing Then
+                    If lista(0).dFechaEmision.GetValueOrDefault() = Nothing Then
                         txtSFechaEmision.Text = ""
                         dtSFechaNotificacion.Text = ""
                     Else
                         txtSFechaEmision.Text = lista(0).dFechaEmision
-                        dtSFechaNotificacion.Text = lista(0).dFechaEmision
+                        dtSFechaNotificacion.Value = lista(0).dFechaEmision
                     End If
 
                     ' Deadlines are only recomputed for a processing date after 1900.
                     ' Otherwise dtnFechaTramite and dtSFechaLimite keep their previous values.
-                    If lista(0).dFechaTramite <> Nothing And lista(0).dFechaTramite.Value.Year > 1900 Then
+                    If lista(0).dFechaTramite IsNot Nothing AndAlso lista(0).dFechaTramite.Value.Year > 1900 Then
                         dtnFechaTramite.Value = lista(0).dFechaTramite.Value.Date 'para comparar
                         FechaTramiteSolicitud = lista(0).dFechaTramite.Value.Date
                         Dim Fecha As New List(Of Date)
@@ -414,14 +414,14 @@ Partial Public Class frmAcciones
                         If bajaMenorA30dias Then
                             dtSFechaPlatica.Value = fechaOrientacionInicialUltimaSolicitud.Value
                         Else
-                            If lista(0).dFechaOrientacionInicial = Nothing Then
+                            If lista(0).dFechaOrientacionInicial.GetValueOrDefault() = Nothing Then
                                 dtSFechaPlatica.Text = ""
                             Else
                                 dtSFechaPlatica.Value = lista(0).dFechaOrientacionInicial
                             End If
                         End If
                     Else
-                        If lista(0).dFechaOrientacionInicial = Nothing Then
+                        If lista(0).dFechaOrientacionInicial.GetValueOrDefault() = Nothing Then
                             dtSFechaPlatica.Text = ""
                         Else
                             dtSFechaPlatica.Value = lista(0).dFechaOrientacionInicial
@@ -450,7 +450,7 @@ Partial Public Class frmAcciones
                         ' The minimum is lowered before Value is assigned, because a date
                         ' below the control's MinDate would throw.
                         dtSFechaInscripcion.MinDate = New Date(1981, 1, 1)
-                        If objnino.dFechaInscripcion = Nothing Then
+                        If objnino.dFechaInscripcion.GetValueOrDefault() = Nothing Then
                             dtSFechaInscripcion.Text = ""
                         Else
                             dtSFechaInscripcion.Value = objnino.dFechaInscripcion

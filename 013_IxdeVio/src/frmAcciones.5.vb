@@ -183,7 +183,7 @@ Partial Class frmAcciones
                     rbAMasculino.Checked = True
                 End If
                 ' A missing drop date blanks the picker text instead of assigning a value.
-                If asegurado.dFechaBajaSINDO Is Nothing OrElse asegurado.dFechaBajaSINDO = Nothing Then
+                If asegurado.dFechaBajaSINDO Is Nothing OrElse asegurado.dFechaBajaSINDO.Value = Nothing Then
                     dtAFechaBajaSINDO.Text = ""
                 Else
                     dtAFechaBajaSINDO.Value = asegurado.dFechaBajaSINDO

@@ -202,12 +202,14 @@ Partial Class frmBuscaNinoCurp
         '
         Me.sTipoTutor.HeaderText = "Tipo de Tutor"
         Me.sTipoTutor.Name = "sTipoTutor"
+        Me.sTipoTutor.DataPropertyName = "sTipoTutor"
         Me.sTipoTutor.ReadOnly = True
         '
         'sCurpNino
         '
         Me.sCurpNino.HeaderText = "CURP Niño"
         Me.sCurpNino.Name = "sCurpNino"
+        Me.sCurpNino.DataPropertyName = "sCurpNino"
         Me.sCurpNino.ReadOnly = True
         Me.sCurpNino.Width = 140
         '
@@ -215,6 +217,7 @@ Partial Class frmBuscaNinoCurp
         '
         Me.sApellidoPaterno.HeaderText = "Apellido Paterno"
         Me.sApellidoPaterno.Name = "sApellidoPaterno"
+        Me.sApellidoPaterno.DataPropertyName = "sApellidoPaterno"
         Me.sApellidoPaterno.ReadOnly = True
         Me.sApellidoPaterno.Width = 130
         '
@@ -222,6 +225,7 @@ Partial Class frmBuscaNinoCurp
         '
         Me.sApellidoMaterno.HeaderText = "Apellido Materno"
         Me.sApellidoMaterno.Name = "sApellidoMaterno"
+        Me.sApellidoMaterno.DataPropertyName = "sApellidoMaterno"
         Me.sApellidoMaterno.ReadOnly = True
         Me.sApellidoMaterno.Width = 130
         '
@@ -229,6 +233,7 @@ Partial Class frmBuscaNinoCurp
         '
         Me.sNombre.HeaderText = "Nombre"
         Me.sNombre.Name = "sNombre"
+        Me.sNombre.DataPropertyName = "sNombre"
         Me.sNombre.ReadOnly = True
         Me.sNombre.Width = 150
         '

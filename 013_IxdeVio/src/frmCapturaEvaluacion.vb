@@ -7,8 +7,9 @@ Imports BELDETOR.Framework.Exceptions
 
 ''' <summary>
 ''' Capture of a child's development evaluation: the child (searched with frmBuscaNinoCurp, option
-''' 4, which writes txtCurp and lblNombreNino), the evaluation due today or, with none due, the next
-''' one, captured ahead of its period (EvDCargaDatosCapturaCmd); its answers are saved, or changed
+''' 4, which writes txtCurp and lblNombreNino), the evaluation due today (the one picked in
+''' frmEvaluacionesEmpalmadas when several are) or, with none due, the next one, captured ahead of its
+''' period (EvDCargaDatosCapturaCmd); its answers are saved, or changed
 ''' while the month is open (EvDInsertaRespuestaExamenCmd).
 ''' </summary>
 Public Class frmCapturaEvaluacion
@@ -54,17 +55,38 @@ Public Class frmCapturaEvaluacion
         lblEvaluacion.Text = ""
         If txtCurp.Text.Trim = "" Then Return
 
+        ' With more than one evaluation due today, the user picks one in frmEvaluacionesEmpalmadas.
+        Dim empalmadasDto As New CargaEvaluacionesEmpalmadasDto
+        empalmadasDto.sCURPNino = txtCurp.Text.Trim
+        Dim empalmadas As New EvDCargaEvaluacionesEmpalmadasCmd(empalmadasDto)
+        dc = empalmadas.Execute()
+        If MuestraErrores("- Cargar Evaluación :") Then Return
+
         Dim dto As New CargaCapturaEvaluacionDto
         dto.sCURPNino = txtCurp.Text.Trim
-        Dim cmd As New EvDCargaDatosCapturaCmd(dto)
-        dc = cmd.Execute()
-        If MuestraErrores("- Cargar Evaluación :") Then Return
-        If cmd.GetResult() IsNot Nothing Then lstPreguntas = cmd.GetResult()
+        If empalmadas.GetResult() IsNot Nothing AndAlso empalmadas.GetResult().Count > 1 Then
+            Dim frmEmpalmadas As New frmEvaluacionesEmpalmadas
+            frmEmpalmadas.sCURPNino = txtCurp.Text.Trim
+            frmEmpalmadas.ShowDialog()
+            If String.IsNullOrEmpty(frmEmpalmadas.sCveExamen) Then Return
+            dto.iConsecutivo = frmEmpalmadas.iConsecutivo
+            dto.iCveTipoEvaluacion = frmEmpalmadas.iCveTipoEvaluacion
+            dto.sCveExamen = frmEmpalmadas.sCveExamen
+            Dim elegidaCmd As New EvDCargaEvaluacionXTipoEvaluacionCmd(dto)
+            dc = elegidaCmd.Execute()
+            If MuestraErrores("- Cargar Evaluación :") Then Return
+            If elegidaCmd.GetResult() IsNot Nothing Then lstPreguntas = elegidaCmd.GetResult()
+        Else
+            Dim cmd As New EvDCargaDatosCapturaCmd(dto)
+            dc = cmd.Execute()
+            If MuestraErrores("- Cargar Evaluación :") Then Return
+            If cmd.GetResult() IsNot Nothing Then lstPreguntas = cmd.GetResult()
+            bEvaluacionAdelantada = cmd.GetEvaluacionAdelantada()
+        End If
         If lstPreguntas.Count = 0 Then
             MsgBox("El niño(a) no tiene evaluaciones por capturar.", MsgBoxStyle.Information, Me.Text)
             Return
         End If
-        bEvaluacionAdelantada = cmd.GetEvaluacionAdelantada()
 
         lblEvaluacion.Text = Trim(lstPreguntas(0).sDsTipoEvaluacion) & " - " & Trim(lstPreguntas(0).sConcatenado) & If(bEvaluacionAdelantada, " (adelantada)", "")
         For Each pregunta As CargaCapturaEvaluacionDto In lstPreguntas

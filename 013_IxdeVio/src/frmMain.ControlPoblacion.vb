@@ -1,8 +1,16 @@
 ''' <summary>
-''' The menu items of Control de Población that open its forms: attendance in block, the
-''' projection of one and of three rooms, absence justifications and the entries and exits.
+''' The menu items of Control de Población that open its forms: attendance by hand or bar code
+''' and in block, the projection of one and of three rooms, absence justifications and the
+''' entries and exits.
 ''' </summary>
 Partial Public Class frmMain
+
+    Private Sub opcCtrlPobAsistenciaManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcCtrlPobAsistenciaManual.Click
+        Dim frmToLoad As New frmAsistenciaManual
+        frmToLoad.snombrePersona = nombre
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
 
     Private Sub opcCtrlPobAsistenciaBloque_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcCtrlPobAsistenciaBloque.Click
         Dim frmToLoad As New frmAsistenciaBloque

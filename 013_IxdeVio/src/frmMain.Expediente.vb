@@ -1,8 +1,31 @@
 ''' <summary>
-''' The menu items of Expediente: the CURP and NSS corrections, the month's vaccines, weight and
-''' height control, the WHO tables and the tutors' list.
+''' The menu items of Expediente: the enrolled children's record (frmAcciones on status 3), a new
+''' authorised person, the credentials, the CURP and NSS corrections, the month's vaccines, weight
+''' and height control, the WHO tables and the tutors' list.
 ''' </summary>
 Partial Public Class frmMain
+
+    Private Sub opcExpRegistro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpRegistro.Click
+        Dim frmToLoad As New frmAcciones
+        frmToLoad.setEstado("3")
+        frmToLoad.setNomPersona(BELDETOR.Framework.Util.Constants.NombreCompleto)
+        frmToLoad.MdiParent = Me
+        frmToLoad.Text = "Registro de Expediente"
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcExpPersonasAutorizadas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpPersonasAutorizadas.Click
+        Dim frmToLoad As New frmDetalleAutorizado
+        frmToLoad.MdiParent = Me
+        frmToLoad.MostrarModal()
+    End Sub
+
+    Private Sub opcExpCredenciales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpCredenciales.Click
+        Dim frmToLoad As New frmEmisionCredencial
+        frmToLoad.setNomPersona(BELDETOR.Framework.Util.Constants.NombreCompleto)
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
 
     Private Sub opcExpModificarCURP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpModificarCURP.Click
         Dim frmToLoad As New frmCambiaCURP

@@ -260,7 +260,8 @@ namespace BELDETOR.Framework.Cryptography
                 // Passing true exports the private parameters too, not just the public key.
                 myRSA.ImportCspBlob(RSAcsp.ExportCspBlob(true));
                 //' Add it to the certificate, so that it can be used for signing and signature verification
-                CertX509.PrivateKey = myRSA;
+                // Mono refuses the PrivateKey setter (PlatformNotSupportedException); CopyWithPrivateKey attaches the same key.
+                CertX509 = CertX509.CopyWithPrivateKey(myRSA);
                 return CertX509;
             }
             catch (Exception e)

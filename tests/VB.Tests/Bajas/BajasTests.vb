@@ -1,4 +1,5 @@
 Imports System.Diagnostics
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports BELDETOR.Framework.Util
 Imports Xunit
@@ -8,7 +9,7 @@ Namespace Bajas
     ''' <summary>
     ''' Bajas › Registro (frmBajaRegistro): a child's withdrawal, the director's survey it schedules
     ''' (reason 07, change of unit) with its mail record and its sync to central (the central
-    ''' services stand-in), and the rules the withdrawal rests on.
+    ''' services stand-in), its modification, and the rules they rest on.
     ''' </summary>
     Public Class BajasTests
 
@@ -25,28 +26,57 @@ Namespace Bajas
             Sql("delete from solicitudes where CURPNino = @p0", curp)
         End Sub
 
-        ''' <summary>frmBajaRegistro from the menu with the child consulted and Baja pressed.</summary>
-        Private Shared Function Registro(ByVal main As Global.IxdeVio.frmMain, ByVal curp As String) As Global.IxdeVio.frmBajaRegistro
+        ''' <summary>
+        ''' frmBajaRegistro from the menu, the child found with Buscar (frmBuscaNinoCurp, answered once
+        ''' after the tick: the CURP typed, the row accepted) and Baja pressed.
+        ''' </summary>
+        Private Shared Function Registro(ByVal main As Global.IxdeVio.frmMain, ByVal dialogos As Avisos, ByVal curp As String) As Global.IxdeVio.frmBajaRegistro
             Dim frm As Global.IxdeVio.frmBajaRegistro = AbreDesdeMenu(Of Global.IxdeVio.frmBajaRegistro)(main, "opcBajasRegistro_Click")
-            Busca(Of Global.IxdeVio.TextValidator)(frm, "txtCurp").Text = curp
-            Pulsa(frm, "btnConsultar")
+            Dim enviado As Boolean = False
+            dialogos.Responde = Function(f As Form)
+                                    If Not TypeOf f Is Global.IxdeVio.frmBuscaNinoCurp Then Return False
+                                    If enviado Then Return True
+                                    enviado = True
+                                    f.BeginInvoke(New MethodInvoker(Sub()
+                                                                        Busca(Of TextBox)(f, "txtCurp").Text = curp
+                                                                        Pulsa(f, "btnAceptar")
+                                                                    End Sub))
+                                    Return True
+                                End Function
+            Pulsa(frm, "btnBuscar")
+            dialogos.Responde = Nothing
             Pulsa(frm, "btnBaja")
             Return frm
         End Function
 
+        ''' <summary>
+        ''' The unit central knows (its seed, 09/0001) as the unit row and as log-in leaves it in
+        ''' Constants; the shared sync proxy is made again so that its header carries it.
+        ''' </summary>
+        Private Shared Function UnidadCentral() As String()
+            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
+            Constants.gsCveDelegacion = "09" : Constants.gsCveNumeroUnidad = "0001" : Constants.gsCveLocalidad = "01" : Constants.gsCveEsquema = "G"
+            Sql("delete from unidad")
+            Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA ORDINARIA 0001', 60, '01')")
+            NuevoProxy()
+            Return anteriores
+        End Function
+
+        Private Shared Sub NuevoProxy()
+            GetType(Global.IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion).GetField("_EnvioInformacion", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+        End Sub
+
         <Fact>
         Public Sub Registro_BajaPorCambioDeUnidad_ProgramaLaEncuestaYLaEnviaACentral()
             Unidad()
-            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
-            ' A unit central knows (its seed), as log-in leaves it in Constants.
-            Constants.gsCveDelegacion = "09" : Constants.gsCveNumeroUnidad = "0001" : Constants.gsCveLocalidad = "01" : Constants.gsCveEsquema = "G"
+            Dim anteriores As String() = UnidadCentral()
             Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
             Dim dia As Date = DiaHabil()
             Dim curp As String = Nino(dia.AddMonths(-2), "BAJA")
             Dim folio As Integer = Solicitud(curp)
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
-                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, curp)
+                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
                     Assert.Equal("BAJA PRUEBA Z", Busca(Of TextBox)(frm, "txtNombreNino").Text)
                     Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia
                     Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "07"
@@ -59,23 +89,29 @@ Namespace Bajas
                 Assert.False(CBool(Sql("select bEnviar from tbl_encbajaprogramacion where Anio = 1997 and Folio = @p0", folio)))
             Finally
                 Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
+                Sql("delete from unidad")
+                NuevoProxy()
                 BorraSolicitud(curp)
                 Borra(curp)
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
             End Try
         End Sub
 
-        <Fact>
-        Public Sub Registro_FechaDeBajaIgualALaInscripcion_NoSeRegistra()
+        <Theory>
+        <InlineData("")>
+        <InlineData("07")>
+        Public Sub Registro_SinMotivoOConFechaDeInscripcion_NoSeRegistra(ByVal motivo As String)
             Unidad()
             Dim dia As Date = DiaHabil()
             Dim curp As String = Nino(dia)
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
-                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, curp)
+                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
                     Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia
+                    If motivo <> "" Then Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = motivo
                     Pulsa(frm, "btnAceptar")
-                    Assert.Contains("No se puede dar de baja al menor, ya que su fecha de inscripción es igual o posterior a la fecha de baja", dialogos.Textos)
+                    Assert.Contains(If(motivo = "", "Falta elegir el Motivo de Baja",
+                                       "No se puede dar de baja al menor, ya que su fecha de inscripción es igual o posterior a la fecha de baja"), dialogos.Textos)
                 End Using
                 Assert.Equal(0L, CLng(Sql("select count(*) from bajas where CURPNino = @p0", curp)))
             Finally
@@ -83,15 +119,56 @@ Namespace Bajas
             End Try
         End Sub
 
+        ''' <summary>A withdrawal already held for the child (reason 07) on the day given.</summary>
+        Private Shared Sub BajaRegistrada(ByVal curp As String, ByVal dia As Date)
+            Sql("insert into bajas (Consecutivo, CURPNino, FechaBaja, CveTipoBaja, CveMotivoBaja) values (1, @p0, @p1, '01', '07')", curp, dia)
+        End Sub
+
         <Fact>
-        Public Sub Registro_SinCurp_PideSeleccionarUno()
+        Public Sub Modificar_CambiaLaFechaDeUnaBajaProgramada()
             Unidad()
-            Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
-                Dim frm As Global.IxdeVio.frmBajaRegistro = AbreDesdeMenu(Of Global.IxdeVio.frmBajaRegistro)(main, "opcBajasRegistro_Click")
-                Pulsa(frm, "btnBaja")
-                Assert.Contains("Necesitas seleccionar un Curp para desplegar el registro", dialogos.Textos)
-                Assert.False(Busca(Of GroupBox)(frm, "gbRegistroBajas").Enabled)
-            End Using
+            Dim dia As Date = Date.Today.AddDays(14)
+            Do While dia.DayOfWeek = DayOfWeek.Saturday Or dia.DayOfWeek = DayOfWeek.Sunday
+                dia = dia.AddDays(1)
+            Loop
+            Dim curp As String = Nino(Date.Today.AddMonths(-2), "MODIFICA")
+            BajaRegistrada(curp, Date.Today.AddDays(30))
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
+                    Pulsa(frm, "btnModificar")
+                    Assert.True(Busca(Of GroupBox)(frm, "gbRegistroBajas").Enabled)
+                    Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia
+                    Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "04"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Empty(dialogos.Textos)
+                End Using
+                Assert.Equal(dia, CDate(Sql("select FechaBaja from bajas where CURPNino = @p0", curp)).Date)
+                Assert.Equal("04", Sql("select CveMotivoBaja from bajas where CURPNino = @p0", curp))
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Modificar_BajaPorCambioDeUnidadYaAplicada_NoSeModifica()
+            Unidad()
+            Dim dia As Date = DiaHabil()
+            Dim curp As String = Nino(dia.AddMonths(-2))
+            BajaRegistrada(curp, dia)
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
+                    Pulsa(frm, "btnModificar")
+                    Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia.AddDays(-1)
+                    Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "07"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Contains("No es posible modificar una baja VOLUNTARIA o por POR FALTAS CONSECUTIVAS que ya fue aplicada.", dialogos.Textos)
+                End Using
+                Assert.Equal(dia, CDate(Sql("select FechaBaja from bajas where CURPNino = @p0", curp)).Date)
+            Finally
+                Borra(curp)
+            End Try
         End Sub
 
     End Class

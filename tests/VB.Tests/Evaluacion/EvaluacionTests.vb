@@ -92,6 +92,35 @@ Namespace Evaluacion
         End Sub
 
         <Fact>
+        Public Sub Captura_ConDosEvaluacionesDelDia_CapturaLaElegida()
+            Sql("insert into tbl_evdtipoevaluacion values (2, 'Evaluación Intermedia') on conflict do nothing")
+            Programa(Date.Today.AddDays(-2), Date.Today.AddDays(5), 0)
+            Sql("insert into tbl_evdprogramacionninoexamen (iConsecutivo, cCveExamen, cCURPNino, iCveTipoEvaluacion, dProgramadoDel, dProgramadoAl, lAplicado, cCveNumeroSala) " &
+                "values (1, 'ZT1', @p0, 2, @p1, @p2, 0, 'Z91')", curp, Date.Today.AddDays(-1), Date.Today.AddDays(5))
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmCapturaEvaluacion = Abre(Of Global.IxdeVio.frmCapturaEvaluacion)(main, "opcEvDCapturaEvaluacion_Click")
+                ' frmEvaluacionesEmpalmadas: the second evaluation (the intermediate one) is picked.
+                dialogos.Responde = Function(f)
+                                        If Not TypeOf f Is Global.IxdeVio.frmEvaluacionesEmpalmadas Then Return False
+                                        Dim lista As DataGridView = Busca(Of DataGridView)(f, "EntryGrid1")
+                                        lista.CurrentCell = lista.Rows(1).Cells(1)
+                                        Llama(f, "EntryGrid1_Click")
+                                        Pulsa(f, "btnAceptar")
+                                        Return True
+                                    End Function
+                Busca(Of TextBox)(frm, "txtCurp").Text = curp
+                Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgvPreguntas")
+                Assert.Equal(2, grid.Rows.Count)
+                grid.Rows(0).Cells("colRespuesta").Value = "ZS"
+                grid.Rows(1).Cells("colRespuesta").Value = "ZS"
+                Pulsa(frm, "btnGuardar")
+                Assert.Contains("La evaluación se guardó correctamente.", dialogos.Textos)
+            End Using
+            Assert.Equal(2, CInt(Sql("select lAplicado from tbl_evdprogramacionninoexamen where cCURPNino = @p0 and iCveTipoEvaluacion = 2", curp)))
+            Assert.Equal(0, CInt(Sql("select lAplicado from tbl_evdprogramacionninoexamen where cCURPNino = @p0 and iCveTipoEvaluacion = 1", curp)))
+        End Sub
+
+        <Fact>
         Public Sub Atrasada_SeRegistraNoAplicadaConSuMotivo()
             Dim mesPasado As Date = New Date(Date.Today.Year, Date.Today.Month, 1).AddMonths(-1)
             Programa(mesPasado, mesPasado.AddDays(10), 0)

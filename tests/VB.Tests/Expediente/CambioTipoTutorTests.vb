@@ -17,6 +17,8 @@ Namespace Expediente
             Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
             BELDETOR.Framework.Util.Constants.gsServerInscripcion = "http://127.0.0.1:8090/SIAGC_WS/Inscripcion.asmx"
             Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Dim nss As String = CStr(Sql("select NSS from ninos where CURPNino = @p0", curp))
+            Sql("insert into empresaasegurado (NSS, RegistroPatronal, RazonSocial) values (@p0, 'Z1234567890', 'EMPRESA PRUEBA')", nss)
             Dim folio As Integer = 9000 + New Random().Next(999)
             Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaInscripcion) values (2026, @p0, @p1, 3, @p2)", folio, curp, Date.Today.AddMonths(-2))
             Dim folioTexto As String = CStr(Sql("select ins_folio(2026::smallint, @p0)", folio))
@@ -28,18 +30,22 @@ Namespace Expediente
                                             If atendidas.Contains(f) Then Return True
                                             If TypeOf f Is Global.IxdeVio.frmRealizarCambioTipoTutor Then
                                                 atendidas.Add(f)
-                                                Pulsa(f, "btnAceptar")
-                                                Busca(Of Global.IxdeVio.TextValidator)(f, "txtDRMatricula").Text = "9912345678"
-                                                Busca(Of Global.IxdeVio.TextValidator)(f, "txtDRRazonSocial").Text = "UNIVERSIDAD PRUEBA"
-                                                Pulsa(f, "btnAceptar")
-                                                Pulsa(f, "btnSalir")
+                                                f.BeginInvoke(New Action(Sub()
+                                                                             Pulsa(f, "btnAceptar")
+                                                                             Escribe(f, "txtDRMatricula", "9912345678")
+                                                                             Escribe(f, "txtDRRazonSocial", "UNIVERSIDAD PRUEBA")
+                                                                             Pulsa(f, "btnAceptar")
+                                                                             Pulsa(f, "btnSalir")
+                                                                         End Sub))
                                                 Return True
                                             ElseIf TypeOf f Is Global.IxdeVio.frmConfirmarFolioCambioTipoTutor Then
                                                 atendidas.Add(f)
-                                                Busca(Of TextBox)(f, "txtFolio").Text = "000000000000"
-                                                Pulsa(f, "btnAceptar")
-                                                Busca(Of TextBox)(f, "txtFolio").Text = folioTexto
-                                                Pulsa(f, "btnAceptar")
+                                                f.BeginInvoke(New Action(Sub()
+                                                                             Busca(Of TextBox)(f, "txtFolio").Text = "000000000000"
+                                                                             Pulsa(f, "btnAceptar")
+                                                                             Busca(Of TextBox)(f, "txtFolio").Text = folioTexto
+                                                                             Pulsa(f, "btnAceptar")
+                                                                         End Sub))
                                                 Return True
                                             End If
                                             Return False
@@ -54,6 +60,7 @@ Namespace Expediente
                 End Using
             Finally
                 Sql("delete from solicitudes where Anio = 2026 and Folio = @p0", folio)
+                Sql("delete from empresaasegurado where NSS = @p0", nss)
                 Borra(curp)
                 If unidadNueva Then Sql("delete from unidad")
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()

@@ -15,12 +15,15 @@ Namespace Expediente
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     Dim frm As Global.IxdeVio.frmCambiaCURP = AbreDesdeMenu(Of Global.IxdeVio.frmCambiaCURP)(main, "opcExpModificarCURP_Click")
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtCurp").Text = curp
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtCURPNuevo").Text = nuevo.Substring(0, 17)
+                    Escribe(frm, "txtCurp", curp)
+                    Dim nuevoTxt As Global.IxdeVio.TextValidator = Busca(Of Global.IxdeVio.TextValidator)(frm, "txtCURPNuevo")
+                    Escribe(frm, "txtCURPNuevo", nuevo.Substring(0, 17))
                     Pulsa(frm, "btnModificar")
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtCURPNuevo").Text = nuevo
+                    Assert.StartsWith("El formato de CURP es:", nuevoTxt.ep.GetError(nuevoTxt))
+                    Assert.Equal(0L, CLng(Sql("select count(*) from ninos where CURPNino = @p0", nuevo)))
+                    Escribe(frm, "txtCURPNuevo", nuevo)
                     Pulsa(frm, "btnModificar")
-                    Assert.Equal({"El CURP nuevo no está correcto", "Cambio realizado con éxito"}, dialogos.Textos)
+                    Assert.Equal({"Cambio realizado con éxito"}, dialogos.Textos)
                 End Using
                 Assert.Equal(1L, CLng(Sql("select count(*) from ninos where CURPNino = @p0", nuevo)))
                 Assert.Equal(1L, CLng(Sql("select count(*) from salasnino where CURPNino = @p0", nuevo)))
@@ -39,10 +42,10 @@ Namespace Expediente
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     Dim frm As Global.IxdeVio.frmCambiaNSS = AbreDesdeMenu(Of Global.IxdeVio.frmCambiaNSS)(main, "opcExpModificarNSS_Click")
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtNSSAnterior").Text = nss
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtNSSNuevo").Text = nss
+                    Escribe(frm, "txtNSSAnterior", nss)
+                    Escribe(frm, "txtNSSNuevo", nss)
                     Pulsa(frm, "btnModificar")
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtNSSNuevo").Text = nuevo
+                    Escribe(frm, "txtNSSNuevo", nuevo)
                     Pulsa(frm, "btnModificar")
                     Assert.Equal({"El NSS es el mismo a modificar, deben de ser diferentes los valores", "Cambio realizado con éxito"}, dialogos.Textos)
                 End Using
@@ -63,9 +66,9 @@ Namespace Expediente
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     Dim frm As Global.IxdeVio.frmListaAsegurado = AbreDesdeMenu(Of Global.IxdeVio.frmListaAsegurado)(main, "opcExpListaAsegurados_Click")
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtNSS").Text = "00000000000"
+                    Escribe(frm, "txtNSS", "00000000000")
                     Pulsa(frm, "btnImprime")
-                    Busca(Of Global.IxdeVio.TextValidator)(frm, "txtNSS").Text = nss
+                    Escribe(frm, "txtNSS", nss)
                     Assert.Equal(1, Busca(Of DataGridView)(frm, "dgvAsegurados").Rows.Count)
                     Pulsa(frm, "btnImprime")
                     Assert.Equal({"No hay información de Tutores"}, dialogos.Textos)

@@ -9,10 +9,10 @@ Imports System.Windows.Forms
 ''' </summary>
 Friend Module DatosExpediente
 
-    ''' <summary>Unit Z999 of delegation 99 as a row of unidad, when none is there; True when added.</summary>
+    ''' <summary>Unit 0001 of delegation 09 (registered at the central stand-in) as the row of unidad, when none is there; True when added.</summary>
     Public Function FilaUnidad() As Boolean
         If CLng(Sql("select count(*) from unidad")) > 0 Then Return False
-        Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('Z999', '99', 'G', '01', 'GUARDERIA PRUEBA', 10, '01')")
+        Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA PRUEBA', 10, '01')")
         Return True
     End Function
 
@@ -44,6 +44,13 @@ Friend Module DatosExpediente
         Return ((10 - suma Mod 10) Mod 10).ToString()
     End Function
 
+    ''' <summary>Types into a field and leaves it, as the user does (the field checks itself on leaving).</summary>
+    Public Sub Escribe(ByVal frm As Form, ByVal nombre As String, ByVal texto As String)
+        Dim campo As Global.IxdeVio.TextValidator = Busca(Of Global.IxdeVio.TextValidator)(frm, nombre)
+        campo.Text = texto
+        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(campo, New Object() {EventArgs.Empty})
+    End Sub
+
     Public Sub Parentescos()
         Sql("insert into parentesco (CveParentesco, Descripcion, AplicaAsegurado, AplicaAutorizado) values " &
             "('01', 'PADRE', true, true), ('02', 'MADRE', true, true), ('03', 'ABUELO(A)', false, true) on conflict do nothing")
@@ -63,10 +70,10 @@ Friend Module DatosExpediente
     Public Function Si(ByVal dialogos As Avisos, ByVal f As Form) As Boolean
         Dim texto As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         If texto Is Nothing Then Return False
-        Dim boton As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes)
-        If boton Is Nothing Then Return False
+        Dim botones As FieldInfo = f.GetType().GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If botones Is Nothing OrElse CType(botones.GetValue(f), MessageBoxButtons) <> MessageBoxButtons.YesNo Then Return False
         dialogos.Textos.Add(CStr(texto.GetValue(f)))
-        boton.PerformClick()
+        f.DialogResult = DialogResult.Yes
         Return True
     End Function
 

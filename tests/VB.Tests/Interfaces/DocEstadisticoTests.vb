@@ -1,6 +1,8 @@
 Imports System.Data
+Imports System.Diagnostics
 Imports System.IO
 Imports System.Windows.Forms
+Imports BELDETOR.Framework.Util
 Imports Xunit
 
 Namespace Interfaces
@@ -47,6 +49,73 @@ Namespace Interfaces
                 Assert.Contains("El R.F.C. debe de ser de 12 caracteres", dialogos.Textos)
                 Assert.True(Busca(Of Button)(doc, "btEnvia").Enabled)
             End Using
+        End Sub
+
+        ''' <summary>
+        ''' A test certificate (.cer, DER) and its private key (.key: PKCS #8 encrypted with PBES2,
+        ''' PBKDF2 and 3DES, as the unit's key files come) with the password "clave".
+        ''' </summary>
+        Private Sub Certificado()
+            For Each argumentos As String In {"req -x509 -newkey rsa:2048 -nodes -keyout llave.pem -out cert.pem -days 30 -subj /CN=GOR010101AB1",
+                                              "x509 -in cert.pem -outform DER -out unidad.cer",
+                                              "pkcs8 -topk8 -in llave.pem -v2 des3 -v2prf hmacWithSHA1 -outform DER -out unidad.key -passout pass:clave"}
+                Dim inicio As New ProcessStartInfo("openssl", argumentos) With {.WorkingDirectory = carpeta, .UseShellExecute = False, .RedirectStandardError = True}
+                Using p As Process = Process.Start(inicio)
+                    p.StandardError.ReadToEnd()
+                    p.WaitForExit()
+                End Using
+            Next
+        End Sub
+
+        <Fact>
+        Public Sub Envio_FirmaYEnviaLosDocumentosACentral()
+            ' Unit 0002 as central knows it (its seed), with one room, a child enrolled in it and
+            ' February 2006 closed.
+            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
+            Constants.gsCveDelegacion = "09" : Constants.gsCveNumeroUnidad = "0002" : Constants.gsCveLocalidad = "01" : Constants.gsCveEsquema = "G"
+            Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
+            Ejecuta({"delete from unidad", "delete from bitacoracierre where MesCierre = '200602'", "delete from bitacoraenvios where MesInfo = '200602'",
+                     "insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0002', '09', 'G', '01', 'GUARDERIA ORDINARIA 0002', 10, '01')",
+                     "insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima) values ('Z33', 'SALA ENVIO', 0, 'M', 71, 'M') on conflict do nothing",
+                     "insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('Z33', '0002', '09', 10) on conflict do nothing",
+                     "insert into turno (CveTurno, Descripcion) select '01', 'MATUTINO' where not exists (select 1 from turno where CveTurno = '01')",
+                     "insert into ninos (CURPNino, Nombre, ApellidoPaterno, ApellidoMaterno, FechaNacimiento, FechaInscripcion, Genero, CveEstatus) values (@curp, 'ENVIO', 'PRUEBA', 'Z', '2004-01-05', '2006-01-02', 'H', 3)",
+                     "insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion, FechaRegistro) values (@curp, '200601', '01', 'Z33', '0002', '09', '2006-01-02')",
+                     "insert into asistencias (CURPNino, MesIngreso, Fecha, Hora, Consecutivo, CveTipoPersona, EsManual) values (@curp, '200601', '2006-02-06', '08:00', 1, 1, 0)",
+                     "insert into bitacoracierre (MesCierre, Estatus) values ('200602', true)"}, "@curp", curp)
+            Certificado()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            Try
+                Using avisos As New Avisos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
+                    Busca(Of DateTimePicker)(doc, "dtMes").Value = New Date(2006, 2, 1)
+                    Busca(Of TextBox)(doc, "tbArchivoCertificado").Text = Path.Combine(carpeta, "unidad.cer")
+                    Busca(Of TextBox)(doc, "tbArchivoLlavePrivada").Text = Path.Combine(carpeta, "unidad.key")
+                    Busca(Of TextBox)(doc, "tbPwdCertificado").Text = "clave"
+                    Busca(Of TextBox)(doc, "txtRFC").Text = "GOR010101AB1"
+                    Busca(Of Button)(doc, "btEnvia").PerformClick()
+                    ' The send's thread ends by listing the sends again.
+                    Dim envios As DataGridView = Busca(Of DataGridView)(doc, "dgEnvios")
+                    Dim limite As Date = Date.Now.AddSeconds(120)
+                    Do Until envios.Rows.Cast(Of DataGridViewRow)().Any(Function(r) CStr(r.Cells(0).Value) = "200602") OrElse Date.Now > limite
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    Loop
+                    Assert.Contains("Los envíos se realizaron satisfactoriamente", avisos.Textos)
+                End Using
+                ' Central's receipt (delegación, unit, date, process number), kept for the
+                ' attendance list and printed on its receipt.
+                Dim folio As String = CStr(Sql("select Folio from bitacoraenvios where MesInfo = '200602' and TipoDocumento = '02' and EstatusEnvio = 1"))
+                Assert.StartsWith("090002" & Date.Today.ToString("yyyyMMdd"), folio)
+                Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & folio, File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
+            Finally
+                Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
+                Borra(curp)
+                Ejecuta({"delete from unidad", "delete from bitacoracierre where MesCierre = '200602'", "delete from bitacoraenvios where MesInfo = '200602'",
+                         "delete from salas where CveNumeroSala = 'Z33'", "delete from numerossala where CveNumeroSala = 'Z33'",
+                         "delete from bitacora where Tipo in ('EnviaReporteEstadistico', 'EnviaListaAsistencia')"})
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
         End Sub
 
         <Fact>

@@ -13,34 +13,6 @@ Namespace Solicitudes
     ''' </summary>
     Public Class SolicitudesTests
 
-        Private Shared Function Sql(ByVal texto As String, ParamArray valores As Object()) As Object
-            Return Sistema.AccesoTests.Ejecuta(texto, valores)
-        End Function
-
-        ''' <summary>Closes the message boxes from inside their message loop and keeps their texts.</summary>
-        Private Class Mensajes
-            Implements IDisposable
-            Public ReadOnly Textos As New List(Of String)
-            Private WithEvents reloj As New Timer With {.Interval = 100}
-
-            Public Sub New()
-                reloj.Start()
-            End Sub
-
-            Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If Not f.Modal Then Continue For
-                    Dim texto As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    If texto IsNot Nothing Then Textos.Add(CStr(texto.GetValue(f)))
-                    f.Close()
-                Next
-            End Sub
-
-            Public Sub Dispose() Implements IDisposable.Dispose
-                reloj.Dispose()
-            End Sub
-        End Class
-
         ''' <summary>The Office and OpenOffice stand-ins' output folder, fresh for the test.</summary>
         Private Shared Function CarpetaOffice() As String
             Dim carpeta As String = Path.Combine(Path.GetTempPath(), "h22_office_" & Guid.NewGuid().ToString("N"))
@@ -67,13 +39,13 @@ Namespace Solicitudes
             Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaEmision, cFolioInternet) values (1998, 9101, 'PEND980101HDFXXX01', 1, now(), 'INT-9101')")
             Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaEmision, cFolioInternet) values (1998, 9102, 'TRAM980101HDFXXX02', 2, now(), 'INT-9102')")
             Try
-                Using mensajes As New Mensajes(), main As New Global.IxdeVio.frmMain()
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     main.Show()
                     MenuDeMain(main, "opcSolPenListadoSolPendientes_Click")
                     Dim lista As Global.IxdeVio.frmListaSolicitud = main.MdiChildren.OfType(Of Global.IxdeVio.frmListaSolicitud)().Single()
                     Dim grid As DataGridView = Busca(Of DataGridView)(lista, "dgvSolicitudes")
                     Dim curps As List(Of String) = grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(CType(r.DataBoundItem, DataRowView)("sCURPNino"))).ToList()
-                    Assert.Empty(mensajes.Textos)
+                    Assert.Empty(avisos.Textos)
                     Assert.Contains("PEND980101HDFXXX01", curps)
                     Assert.DoesNotContain("TRAM980101HDFXXX02", curps)
 
@@ -96,12 +68,12 @@ Namespace Solicitudes
             Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaEmision, dFechaCancelacion, cFolioInternet) values (1997, 9201, 'CANC970101HDFXXX01', 6, '2020-03-01', '2020-03-10', 'INT-9201')")
             Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaEmision, dFechaCancelacion, cFolioInternet) values (1997, 9202, 'CANC970101HDFXXX02', 6, '2020-03-01', '2020-04-10', 'INT-9202')")
             Try
-                Using mensajes As New Mensajes(), frm As New Global.IxdeVio.frmReportesSolicitudesTramite()
+                Using avisos As New Avisos(), frm As New Global.IxdeVio.frmReportesSolicitudesTramite()
                     frm.Show()
                     Busca(Of DateTimePicker)(frm, "dtpFechaInicio").Value = New Date(2020, 3, 1)
                     Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2020, 3, 31)
                     Pulsa(frm, "btnVistaPrevia")
-                    Assert.Empty(mensajes.Textos)
+                    Assert.Empty(avisos.Textos)
                 End Using
                 Dim texto As String = Salida(carpeta, "rptSolicitudesCanceladas")
                 Assert.Contains("A14" & vbTab & "INT-9201", texto)
@@ -116,12 +88,12 @@ Namespace Solicitudes
         Public Sub ReporteCanceladas_FechaFinAnteriorALaDeInicio_SeRechazaSinAbrirExcel()
             ConexionBd()
             Dim carpeta As String = CarpetaOffice()
-            Using mensajes As New Mensajes(), frm As New Global.IxdeVio.frmReportesSolicitudesTramite()
+            Using avisos As New Avisos(), frm As New Global.IxdeVio.frmReportesSolicitudesTramite()
                 frm.Show()
                 Busca(Of DateTimePicker)(frm, "dtpFechaInicio").Value = New Date(2020, 3, 31)
                 Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2020, 3, 1)
                 Pulsa(frm, "btnVistaPrevia")
-                Assert.Contains("Fecha Fin no puede ser menor a Fecha Inicio.", mensajes.Textos)
+                Assert.Contains("Fecha Fin no puede ser menor a Fecha Inicio.", avisos.Textos)
             End Using
             Assert.Equal("", Salida(carpeta, "rptSolicitudesCanceladas"))
         End Sub

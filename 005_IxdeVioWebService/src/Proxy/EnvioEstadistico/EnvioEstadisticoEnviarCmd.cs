@@ -247,6 +247,8 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
             reporteDto.sMesConsulta = envioDocumentoDto.sMesInfo;
             reporteDto.sCveTipoMovimiento = envioDocumentoDto.sTipoMovimiento;
             this.listReporteEstadistico = reporteDao.SEARCH_REPORTE_ESTADISTICO(reporteDto);
+            // The DAO returns the three classifications in one list; this send is of the general one (1), per room.
+            this.listReporteEstadistico = this.listReporteEstadistico.FindAll(r => r.iClasificacionReporte == 1);
             // Every room gets the same last-service date, which is sent with each room's
             // statistics.
             foreach (ReporteEstadisticoDto dto in listReporteEstadistico)

@@ -1,0 +1,82 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace ControlPoblacion
+
+    ''' <summary>
+    ''' Registro de Asistencias › Manual/Código de Barras (frmAsistenciaManual): the credential's code
+    ''' (CURP and folio) registers the child's entry, then its exit, with who brings or takes it.
+    ''' </summary>
+    Public Class AsistenciaManualTests
+
+        ''' <summary>The credential of the insured holder (folio 1, active) and the room of this month.</summary>
+        Private Shared Sub Credencial(ByVal curp As String)
+            Sql("insert into credenciales (CURPNino, Folio, CveEstatus, CveTipoPersona) values (@p0, 1, 6, 1)", curp)
+            Sql("insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion, FechaRegistro) " &
+                "values (@p0, @p1, '01', 'Z91', 'Z999', '99', now()) on conflict do nothing", curp, Date.Today.ToString("yyyyMM"))
+        End Sub
+
+        Private Shared Function Registra(ByVal frm As Form, ByVal codigo As String) As String
+            Busca(Of TextBox)(frm, "txtCodigo").Text = codigo
+            Pulsa(frm, "btnRegistrar")
+            Return Busca(Of Label)(frm, "lblMovimiento").Text
+        End Function
+
+        <Fact>
+        Public Sub Manual_RegistraEntradaYSalidaConLaCredencial()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2), "MANUAL")
+            Credencial(curp)
+            Try
+                Using dialogos As New Avisos() With {.Confirma = True}, main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAsistenciaManual = AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaManual_Click")
+                    Assert.StartsWith("Entrada", Registra(frm, curp & "1"))
+                    Assert.Equal("MANUAL PRUEBA Z", Busca(Of Label)(frm, "lblNombreNino").Text)
+                    Assert.StartsWith("Salida", Registra(frm, curp & "1"))
+                    Assert.DoesNotContain(dialogos.Textos, Function(t) t <> "confirma")
+                End Using
+                Assert.Equal(2L, CLng(Sql("select count(*) from asistencias where CURPNino = @p0 and Fecha::date = current_date and EsManual = 1", curp)))
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Manual_CodigoIncompletoOCredencialInexistente_NoRegistra()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAsistenciaManual = AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaManual_Click")
+                    Registra(frm, curp)
+                    Assert.Contains("Capture el código de la credencial: el CURP del niño seguido del folio.", dialogos.Textos)
+                    Registra(frm, curp & "7")
+                    Assert.Contains("La credencial no existe.", dialogos.Textos)
+                End Using
+                Assert.Equal(0L, CLng(Sql("select count(*) from asistencias where CURPNino = @p0", curp)))
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Manual_NinoDadoDeBaja_NoRegistra()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Credencial(curp)
+            Sql("update ninos set CveEstatus = 4 where CURPNino = @p0", curp)
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAsistenciaManual = AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaManual_Click")
+                    Registra(frm, curp & "1")
+                    Assert.Contains("El niño se encuentra dado de baja.", dialogos.Textos)
+                End Using
+                Assert.Equal(0L, CLng(Sql("select count(*) from asistencias where CURPNino = @p0", curp)))
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace

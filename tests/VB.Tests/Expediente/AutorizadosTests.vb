@@ -1,0 +1,96 @@
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace Expediente
+
+    ''' <summary>
+    ''' A child's authorised persons (frmListaAutorizadosMenor, opened by the child's record, and
+    ''' frmAutorizadosParentesco): added with a credential still to be issued, removed, at most three.
+    ''' </summary>
+    Public Class AutorizadosTests
+
+        Private Shared Function Lista(ByVal curp As String) As Global.IxdeVio.frmListaAutorizadosMenor
+            Dim frm As New Global.IxdeVio.frmListaAutorizadosMenor()
+            frm.sCURPMenor = curp
+            frm.sNombreMenor = "NINO PRUEBA Z"
+            frm.sParentescoNinoSeleccionado = "02"
+            frm.Show()
+            Return frm
+        End Function
+
+        Private Shared Function Filas(ByVal grid As DataGridView) As Integer
+            Return grid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow)
+        End Function
+
+        <Fact>
+        Public Sub Autorizado_SeAgregaConSuCredencial_YSeQuita()
+            Unidad()
+            Parentescos()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Dim cve As String = "ZB" & curp.Substring(2, 10)
+            Sql("insert into personasautorizadas (CvePersonaAutorizada, Nombre, ApellidoPaterno, ApellidoMaterno) values (@p0, 'ABUELO', 'PRUEBA', 'Z')", cve)
+            Dim atendidas As New HashSet(Of Form)
+            Try
+                Using dialogos As New Avisos()
+                    dialogos.Responde = Function(f As Form)
+                                            If Si(dialogos, f) Then Return True
+                                            If atendidas.Contains(f) Then Return True
+                                            If Not TypeOf f Is Global.IxdeVio.frmAutorizadosParentesco Then Return False
+                                            atendidas.Add(f)
+                                            Dim parentesco As ComboBox = Busca(Of ComboBox)(f, "cbParentesco")
+                                            dialogos.Textos.Add(String.Join(",", parentesco.Items.Cast(Of BELDETOR.Dto.ParentescoDto)().Select(Function(p) p.sCveParentesco)))
+                                            Busca(Of ComboBox)(f, "cbAutorizados").SelectedValue = cve
+                                            parentesco.SelectedValue = "03"
+                                            f.BeginInvoke(New Action(Sub() Pulsa(f, "btnAgregar")))
+                                            Return True
+                                        End Function
+                    Using frm As Global.IxdeVio.frmListaAutorizadosMenor = Lista(curp)
+                        Pulsa(frm, "btnAgregar")
+                        Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgAutorizados")
+                        Assert.Equal(cve, CStr(grid(0, 0).Value))
+                        Assert.Equal("03", CStr(Sql("select CveParentesco from ninosresponsable where CURPNino = @p0 and CvePersonaAutorizada = @p1", curp, cve)))
+                        Assert.Equal(cve, CStr(Sql("select r.CvePersonaAutorizada from credenciales c join credencialresponsable r on r.CURPNino = c.CURPNino and r.Folio = c.Folio " &
+                                                   "where c.CURPNino = @p0 and c.CveTipoPersona = 2 and c.CveEstatus = 0", curp)))
+
+                        grid.CurrentCell = grid(1, 0)
+                        Pulsa(frm, "btnEliminar")
+                        Assert.Equal(0, Filas(grid))
+                    End Using
+                    ' The tutor is the mother (02): only father (01) and the others are offered.
+                    Assert.Equal("01,03", dialogos.Textos(0))
+                    Assert.StartsWith("Eliminar a ", dialogos.Textos(1))
+                End Using
+                Assert.Equal(0L, CLng(Sql("select count(*) from ninosresponsable where CURPNino = @p0", curp)))
+            Finally
+                Borra(curp)
+                Sql("delete from personasautorizadas where CvePersonaAutorizada = @p0", cve)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Autorizado_NoMasDeTres()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Try
+                For i As Integer = 1 To 3
+                    Dim cve As String = "Z" & i & curp.Substring(2, 10)
+                    Sql("insert into personasautorizadas (CvePersonaAutorizada, Nombre, ApellidoPaterno, ApellidoMaterno) values (@p0, 'PERSONA', 'PRUEBA', 'Z')", cve)
+                    Sql("insert into ninosresponsable (CURPNino, CvePersonaAutorizada, CveParentesco) values (@p0, @p1, '03')", curp, cve)
+                Next
+                Using dialogos As New Avisos(), frm As Global.IxdeVio.frmListaAutorizadosMenor = Lista(curp)
+                    Assert.Equal(3, Filas(Busca(Of DataGridView)(frm, "dgAutorizados")))
+                    Pulsa(frm, "btnAgregar")
+                    Assert.Equal({"Sólo se pueden registrar 3 personas autorizadas por niño"}, dialogos.Textos)
+                End Using
+            Finally
+                Borra(curp)
+                For i As Integer = 1 To 3
+                    Sql("delete from personasautorizadas where CvePersonaAutorizada = @p0", "Z" & i & curp.Substring(2, 10))
+                Next
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
