@@ -42,8 +42,8 @@ $$;
 create or replace function vac_omitida(p_lista varchar, p_cvevacuna varchar, p_tipo integer)
 returns boolean language sql immutable as $$
   select coalesce(trim(p_lista), '') <> ''
-     and (trim(p_cvevacuna) = any (select trim(x) from unnest(string_to_array(p_lista, ',')) x)
-          or p_tipo::text = any (select trim(x) from unnest(string_to_array(p_lista, ',')) x));
+     and coalesce(trim(p_cvevacuna) = any (select trim(x) from unnest(string_to_array(p_lista, ',')) x)
+          or p_tipo::text = any (select trim(x) from unnest(string_to_array(p_lista, ',')) x), false);
 $$;
 
 -- ===================== Catalogues =====================
@@ -180,7 +180,8 @@ returns void language sql as $$
 $$;
 
 -- ===================== Reports =====================
--- SEARCH_REPORTE_VACUNAS: doses applied in the month (one vaccine, or all when none is given).
+-- SEARCH_REPORTE_VACUNAS: doses applied in the month, but for the omitted vaccines (the command sends
+-- their keys joined by commas, or '' quoted-empty when there are none).
 create or replace function usp_readreportevacuna(p_cmes varchar, p_canio varchar, p_ccvedelegacion varchar,
   p_ccvenumerounidad varchar, p_ccvevacuna varchar)
 returns table (Nombre varchar, DescSala varchar, DescVacuna varchar, FechaAplic timestamp, DescLocalidad varchar,
@@ -197,7 +198,7 @@ language sql stable as $$
   where c.FechaAplic is not null
     and extract(month from c.FechaAplic) = nullif(trim(p_cmes), '')::integer
     and extract(year from c.FechaAplic) = nullif(trim(p_canio), '')::integer
-    and (coalesce(p_ccvevacuna, '') = '' or c.CveVacuna = p_ccvevacuna)
+    and not vac_omitida(p_ccvevacuna, c.CveVacuna, v.CveTipoVacuna)
   order by 1, c.FechaAplic;
 $$;
 

@@ -18,8 +18,9 @@ Partial Class frmAsistenciaManual
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.lblCodigo = New System.Windows.Forms.Label
-        Me.txtCodigo = New System.Windows.Forms.TextBox
+        Me.txtCveCredencial = New System.Windows.Forms.TextBox
         Me.btnRegistrar = New System.Windows.Forms.Button
+        Me.btnBuscar = New System.Windows.Forms.Button
         Me.gbDatos = New System.Windows.Forms.GroupBox
         Me.lblNombreNino = New System.Windows.Forms.Label
         Me.lblSala = New System.Windows.Forms.Label
@@ -36,14 +37,14 @@ Partial Class frmAsistenciaManual
         Me.lblCodigo.Name = "lblCodigo"
         Me.lblCodigo.Text = "Credencial (CURP y folio)"
         '
-        'txtCodigo
+        'txtCveCredencial
         '
-        Me.txtCodigo.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
-        Me.txtCodigo.Location = New System.Drawing.Point(160, 12)
-        Me.txtCodigo.MaxLength = 22
-        Me.txtCodigo.Name = "txtCodigo"
-        Me.txtCodigo.Size = New System.Drawing.Size(200, 20)
-        Me.txtCodigo.TabIndex = 0
+        Me.txtCveCredencial.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.txtCveCredencial.Location = New System.Drawing.Point(160, 12)
+        Me.txtCveCredencial.MaxLength = 22
+        Me.txtCveCredencial.Name = "txtCveCredencial"
+        Me.txtCveCredencial.Size = New System.Drawing.Size(200, 20)
+        Me.txtCveCredencial.TabIndex = 0
         '
         'btnRegistrar
         '
@@ -52,6 +53,14 @@ Partial Class frmAsistenciaManual
         Me.btnRegistrar.Size = New System.Drawing.Size(75, 23)
         Me.btnRegistrar.TabIndex = 1
         Me.btnRegistrar.Text = "Registrar"
+        '
+        'btnBuscar
+        '
+        Me.btnBuscar.Location = New System.Drawing.Point(289, 165)
+        Me.btnBuscar.Name = "btnBuscar"
+        Me.btnBuscar.Size = New System.Drawing.Size(75, 23)
+        Me.btnBuscar.TabIndex = 4
+        Me.btnBuscar.Text = "Buscar Niño"
         '
         'gbDatos
         '
@@ -106,8 +115,9 @@ Partial Class frmAsistenciaManual
         Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(457, 198)
         Me.Controls.Add(Me.lblCodigo)
-        Me.Controls.Add(Me.txtCodigo)
+        Me.Controls.Add(Me.txtCveCredencial)
         Me.Controls.Add(Me.btnRegistrar)
+        Me.Controls.Add(Me.btnBuscar)
         Me.Controls.Add(Me.gbDatos)
         Me.Controls.Add(Me.btnSalir)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -123,8 +133,9 @@ Partial Class frmAsistenciaManual
 
     End Sub
     Friend WithEvents lblCodigo As System.Windows.Forms.Label
-    Friend WithEvents txtCodigo As System.Windows.Forms.TextBox
+    Friend WithEvents txtCveCredencial As System.Windows.Forms.TextBox
     Friend WithEvents btnRegistrar As System.Windows.Forms.Button
+    Friend WithEvents btnBuscar As System.Windows.Forms.Button
     Friend WithEvents gbDatos As System.Windows.Forms.GroupBox
     Friend WithEvents lblNombreNino As System.Windows.Forms.Label
     Friend WithEvents lblSala As System.Windows.Forms.Label

@@ -9,12 +9,17 @@ Imports BELDETOR.Command.ControlPoblacion
 ''' Registro Manual/Código de Barras: the credential's code (the child's CURP followed by the
 ''' credential folio), typed or read by the bar-code reader (which ends with Enter), checked with
 ''' CtrlPobValidarCredAManualCmd and registered as the child's next entry or exit with who brings
-''' or takes it (CtrlPobRegistrarAsistenciaCmd).
+''' or takes it (CtrlPobRegistrarAsistenciaCmd). Without the credential at hand (Registro por
+''' Emergencia), the child and the person are chosen in frmBuscaMenor, which writes the same code
+''' into txtCveCredencial.
 ''' </summary>
 Public Class frmAsistenciaManual
 
     ''' <summary>The user who registers, for the log of manual movements (set by frmMain).</summary>
     Public snombrePersona As String = ""
+
+    ''' <summary>Registro por Emergencia: the child is chosen in frmBuscaMenor when the form opens.</summary>
+    Public bEmergencia As Boolean
 
     Private Sub Limpia()
         lblNombreNino.Text = ""
@@ -24,11 +29,11 @@ Public Class frmAsistenciaManual
     End Sub
 
     Private Sub Registrar()
-        Dim codigo As String = Trim(txtCodigo.Text)
+        Dim codigo As String = Trim(txtCveCredencial.Text)
         Limpia()
         If codigo.Length < 19 OrElse Not IsNumeric(codigo.Substring(18)) Then
             MsgBox("Capture el código de la credencial: el CURP del niño seguido del folio.", MsgBoxStyle.Information, "Registro de Asistencia")
-            txtCodigo.Focus()
+            txtCveCredencial.Focus()
             Return
         End If
 
@@ -109,12 +114,29 @@ Public Class frmAsistenciaManual
 
         ' A child's movements of a day alternate: odd numbers are entries, even numbers exits.
         lblMovimiento.Text = If(registraCmd.GetResultOIDClave Mod 2 = 1, "Entrada", "Salida") & " " & dto.sHora
-        txtCodigo.Clear()
-        txtCodigo.Focus()
+        txtCveCredencial.Clear()
+        txtCveCredencial.Focus()
+    End Sub
+
+    ''' <summary>The child and who brings or takes it, chosen from the lists; Registrar follows.</summary>
+    Private Sub BuscarMenor()
+        txtCveCredencial.Clear()
+        Dim frm As New frmBuscaMenor
+        frm.Owner = Me
+        frm.ShowDialog()
+        If txtCveCredencial.Text <> "" Then Registrar()
     End Sub
 
     Private Sub frmAsistenciaManual_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpia()
+    End Sub
+
+    Private Sub frmAsistenciaManual_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        If bEmergencia Then BuscarMenor()
+    End Sub
+
+    Private Sub btnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscar.Click
+        BuscarMenor()
     End Sub
 
     Private Sub btnRegistrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegistrar.Click

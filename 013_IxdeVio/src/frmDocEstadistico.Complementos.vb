@@ -8,8 +8,8 @@ Imports BELDETOR.Framework.Util
 
 ''' <summary>
 ''' What frmDocEstadistico calls and its pieces lack: the sheet fillers that ReporteEstadistico runs
-''' on tasks, the OpenOffice version of the signature file and the Word version of the attendance
-''' receipt.
+''' on tasks, the OpenOffice version of the signature file, the Word version of the attendance
+''' receipt and the attendance lists' button.
 ''' </summary>
 Partial Public Class frmDocEstadistico
 
@@ -113,6 +113,34 @@ Partial Public Class frmDocEstadistico
             Thread.CurrentThread.CurrentCulture = salvaFormatoMoneda
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Saves the chosen month's attendance lists (every shift and room of the unit, as the send
+    ''' builds them) to the file the user picks, as XML.
+    ''' </summary>
+    Private Sub btnGenerarListasAsistencias_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGenerarListasAsistencias.Click
+        Dim envio As New BELDETOR.Dto.WebServices.EnvioDocumentoDto()
+        envio.sMesInfo = dtMes.Value.Year.ToString + dtMes.Value.Month.ToString.PadLeft(2, "0")
+        Dim cmdListas As New BELDETOR.Command.Interfases.IntGenerarListasAsistenciasCmd(envio)
+        dc = cmdListas.Execute()
+        If dc.Count > 0 Then
+            If BELDETOR.Framework.Exceptions.ErrorHandler.HasFatalErrors(dc) Then
+                dc.OrderBySeverity()
+                RedirectToErrorForm("Envio de Documentos", "- Generar Listas de Asistencias :", dc)
+            Else
+                RedirectToValidationForm("Envio de Documentos", "- Generar Listas de Asistencias :", dc)
+            End If
+            Exit Sub
+        End If
+        SFDSUA.FileName = "ListaAsistencia" & envio.sMesInfo & ".xml"
+        SFDSUA.Filter = "Listas de Asistencias (*.xml) | *.xml"
+        If SFDSUA.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Using archivo As New System.IO.StreamWriter(SFDSUA.FileName)
+            Dim serializador As New System.Xml.Serialization.XmlSerializer(GetType(List(Of BELDETOR.Dto.WebServices.ListaAsistenciaDto)))
+            serializador.Serialize(archivo, cmdListas.GetResultListaAsistencias())
+        End Using
+        lblMsgGenerarLA.Text = "Las listas de asistencias se generaron en " & SFDSUA.FileName
     End Sub
 
 End Class

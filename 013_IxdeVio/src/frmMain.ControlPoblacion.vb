@@ -1,6 +1,6 @@
 ''' <summary>
-''' The menu items of Control de Población that open its forms: attendance by hand or bar code
-''' and in block, the projection of one and of three rooms, absence justifications and the
+''' The menu items of Control de Población that open its forms: attendance by hand or bar code,
+''' by emergency (the child chosen without its credential) and in block, the projection of one and of three rooms, absence justifications and the
 ''' entries and exits.
 ''' </summary>
 Partial Public Class frmMain
@@ -8,6 +8,15 @@ Partial Public Class frmMain
     Private Sub opcCtrlPobAsistenciaManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcCtrlPobAsistenciaManual.Click
         Dim frmToLoad As New frmAsistenciaManual
         frmToLoad.snombrePersona = nombre
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcCtrlPobAsistenciaEmergencia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcCtrlPobAsistenciaEmergencia.Click
+        Dim frmToLoad As New frmAsistenciaManual
+        frmToLoad.snombrePersona = nombre
+        frmToLoad.bEmergencia = True
+        frmToLoad.Text = "Registro por Emergencia"
         frmToLoad.MdiParent = Me
         frmToLoad.Show()
     End Sub

@@ -5,7 +5,8 @@ Namespace ControlPoblacion
 
     ''' <summary>
     ''' Registro de Asistencias › Manual/Código de Barras (frmAsistenciaManual): the credential's code
-    ''' (CURP and folio) registers the child's entry, then its exit, with who brings or takes it.
+    ''' (CURP and folio) registers the child's entry, then its exit, with who brings or takes it;
+    ''' Registro por Emergencia, the child chosen in frmBuscaMenor.
     ''' </summary>
     Public Class AsistenciaManualTests
 
@@ -17,7 +18,7 @@ Namespace ControlPoblacion
         End Sub
 
         Private Shared Function Registra(ByVal frm As Form, ByVal codigo As String) As String
-            Busca(Of TextBox)(frm, "txtCodigo").Text = codigo
+            Busca(Of TextBox)(frm, "txtCveCredencial").Text = codigo
             Pulsa(frm, "btnRegistrar")
             Return Busca(Of Label)(frm, "lblMovimiento").Text
         End Function
@@ -72,6 +73,36 @@ Namespace ControlPoblacion
                     Assert.Contains("El niño se encuentra dado de baja.", dialogos.Textos)
                 End Using
                 Assert.Equal(0L, CLng(Sql("select count(*) from asistencias where CURPNino = @p0", curp)))
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Emergencia_ElNinoSeEligeSinCredencial_YSeRegistraSuEntrada()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2), "EMERGENCIA")
+            Credencial(curp)
+            Try
+                Using dialogos As New Avisos() With {.Confirma = True}, main As New Global.IxdeVio.frmMain()
+                    Dim enviado As Boolean = False
+                    ' frmBuscaMenor: the child and its holder chosen, once, after the tick.
+                    dialogos.Responde = Function(f As Form)
+                                            If Not TypeOf f Is Global.IxdeVio.frmBuscaMenor Then Return False
+                                            If enviado Then Return True
+                                            enviado = True
+                                            f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                Busca(Of ComboBox)(f, "cbNinos").SelectedValue = curp
+                                                                                Pulsa(f, "btnAceptar")
+                                                                            End Sub))
+                                            Return True
+                                        End Function
+                    Dim frm As Global.IxdeVio.frmAsistenciaManual = AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaEmergencia_Click")
+                    Application.DoEvents()
+                    Assert.True(enviado)
+                    Assert.StartsWith("Entrada", Busca(Of Label)(frm, "lblMovimiento").Text)
+                End Using
+                Assert.Equal(1L, CLng(Sql("select count(*) from asistencias where CURPNino = @p0 and Fecha::date = current_date", curp)))
             Finally
                 Borra(curp)
             End Try

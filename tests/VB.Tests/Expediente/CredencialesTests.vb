@@ -4,14 +4,14 @@ Imports Xunit
 
 Namespace Expediente
 
-    ''' <summary>Credenciales (frmEmisionCredencial): an authorised person's credential cancelled, the tutor's issued.</summary>
+    ''' <summary>Credenciales (frmEmisionCredencial): an authorised person's credential cancelled and a new one issued in its place.</summary>
     Public Class CredencialesTests
 
         <Fact>
-        Public Sub Credencial_SeCancelaLaDelAutorizado_YSeEmiteLaDelTutor()
+        Public Sub Credencial_AlCancelarseSeEmiteOtra_SoloConCredencialesExistentes()
             Unidad()
             Dim curp As String = Nino(Date.Today.AddMonths(-2))
-            Autorizado(curp)
+            Dim cve As String = Autorizado(curp)
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     dialogos.Responde = Function(f As Form) Si(dialogos, f)
@@ -23,15 +23,14 @@ Namespace Expediente
                     ' Row 0 is the tutor's (no credential yet), row 1 the authorised person's (active).
                     Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgvCredenciales")
                     grid.CurrentCell = grid(0, 1)
+                    GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {EventArgs.Empty})
                     Pulsa(frm, "btnCancelarCredencial")
-                    Assert.Equal(8S, CShort(Sql("select CveEstatus from credenciales where CURPNino = @p0 and Folio = 2", curp)))
-
-                    grid.CurrentCell = grid(0, 0)
-                    Pulsa(frm, "btnCrearCredencial")
                     Assert.Equal({"No existen credenciales para este CURP.",
-                                  "Se cancelará la credencial, ¿está seguro que desea continuar?"}, dialogos.Textos.Take(2).Select(Function(t) t.Trim()).ToArray())
+                                  "Se cancelará la credencial, ¿está seguro que desea continuar?"}, dialogos.Textos.Select(Function(t) t.Trim()).ToArray())
                 End Using
-                Assert.Equal(1L, CLng(Sql("select count(*) from credenciales where CURPNino = @p0 and CveTipoPersona = 1 and CveEstatus = 7 and PuedeImprimirse", curp)))
+                ' The cancelled one stays with status 8; a new one (status 7, printable) replaces it.
+                Assert.Equal("2-2-8-false,3-2-7-true", CStr(Sql("select string_agg(Folio || '-' || CveTipoPersona || '-' || CveEstatus || '-' || PuedeImprimirse, ',' order by Folio) from credenciales where CURPNino = @p0", curp)))
+                Assert.Equal(cve, CStr(Sql("select CvePersonaAutorizada from credencialresponsable where CURPNino = @p0 and Folio = 3", curp)))
             Finally
                 Borra(curp)
             End Try

@@ -9,10 +9,10 @@ Imports System.Windows.Forms
 ''' </summary>
 Friend Module DatosExpediente
 
-    ''' <summary>Unit 0001 of delegation 09 (registered at the central stand-in) as the row of unidad, when none is there; True when added.</summary>
-    Public Function FilaUnidad() As Boolean
+    ''' <summary>The unit row (by default 0001 of delegation 09, registered at the central stand-in), when none is there; True when added.</summary>
+    Public Function FilaUnidad(Optional ByVal numero As String = "0001", Optional ByVal delegacion As String = "09") As Boolean
         If CLng(Sql("select count(*) from unidad")) > 0 Then Return False
-        Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA PRUEBA', 10, '01')")
+        Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values (@p0, @p1, 'G', '01', 'GUARDERIA PRUEBA', 10, '01')", numero, delegacion)
         Return True
     End Function
 

@@ -1,6 +1,7 @@
 Imports System.Data
 Imports System.Diagnostics
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports BELDETOR.Framework.Util
 Imports Xunit
@@ -67,13 +68,12 @@ Namespace Interfaces
             Next
         End Sub
 
-        <Fact>
-        Public Sub Envio_FirmaYEnviaLosDocumentosACentral()
-            ' Unit 0002 as central knows it (its seed), with one room, a child enrolled in it and
-            ' February 2006 closed.
-            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
+        ''' <summary>
+        ''' Unit 0002 as central knows it (its seed) and as log-in leaves it in Constants, with one room,
+        ''' a child enrolled in it who came one day of February 2006, and that month closed.
+        ''' </summary>
+        Private Shared Sub DatosEnvio(ByVal curp As String)
             Constants.gsCveDelegacion = "09" : Constants.gsCveNumeroUnidad = "0002" : Constants.gsCveLocalidad = "01" : Constants.gsCveEsquema = "G"
-            Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
             Ejecuta({"delete from unidad", "delete from bitacoracierre where MesCierre = '200602'", "delete from bitacoraenvios where MesInfo = '200602'",
                      "insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0002', '09', 'G', '01', 'GUARDERIA ORDINARIA 0002', 10, '01')",
                      "insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima) values ('Z33', 'SALA ENVIO', 0, 'M', 71, 'M') on conflict do nothing",
@@ -83,6 +83,20 @@ Namespace Interfaces
                      "insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion, FechaRegistro) values (@curp, '200601', '01', 'Z33', '0002', '09', '2006-01-02')",
                      "insert into asistencias (CURPNino, MesIngreso, Fecha, Hora, Consecutivo, CveTipoPersona, EsManual) values (@curp, '200601', '2006-02-06', '08:00', 1, 1, 0)",
                      "insert into bitacoracierre (MesCierre, Estatus) values ('200602', true)"}, "@curp", curp)
+        End Sub
+
+        Private Shared Sub BorraEnvio(ByVal curp As String)
+            Borra(curp)
+            Ejecuta({"delete from unidad", "delete from bitacoracierre where MesCierre = '200602'", "delete from bitacoraenvios where MesInfo = '200602'",
+                     "delete from salas where CveNumeroSala = 'Z33'", "delete from numerossala where CveNumeroSala = 'Z33'",
+                     "delete from bitacora where Tipo in ('EnviaReporteEstadistico', 'EnviaListaAsistencia')"})
+        End Sub
+
+        <Fact>
+        Public Sub Envio_FirmaYEnviaLosDocumentosACentral()
+            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
+            Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
+            DatosEnvio(curp)
             Certificado()
             Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
             Try
@@ -110,11 +124,42 @@ Namespace Interfaces
                 Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & folio, File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
             Finally
                 Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
-                Borra(curp)
-                Ejecuta({"delete from unidad", "delete from bitacoracierre where MesCierre = '200602'", "delete from bitacoraenvios where MesInfo = '200602'",
-                         "delete from salas where CveNumeroSala = 'Z33'", "delete from numerossala where CveNumeroSala = 'Z33'",
-                         "delete from bitacora where Tipo in ('EnviaReporteEstadistico', 'EnviaListaAsistencia')"})
+                BorraEnvio(curp)
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub GenerarListasAsistencias_GuardaLasListasDelMesCerrado()
+            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
+            Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
+            DatosEnvio(curp)
+            Dim archivo As String = Path.Combine(carpeta, "listas.xml")
+            Try
+                Using avisos As New Avisos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
+                    ' March 2006 is not closed.
+                    Busca(Of DateTimePicker)(doc, "dtMes").Value = New Date(2006, 3, 1)
+                    Busca(Of Button)(doc, "btnGenerarListasAsistencias").PerformClick()
+                    Assert.Contains("Por favor corra el proceso de Cierre de Mes para el mes que seleccionó. " & Environment.NewLine, avisos.Textos)
+
+                    ' The save dialog: the file's name typed and the save button pressed.
+                    Dim dialogo As SaveFileDialog = CType(doc.GetType().GetProperty("SFDSUA", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(doc), SaveFileDialog)
+                    avisos.Responde = Function(f As Form)
+                                          If f.GetType().Name <> "DialogForm" Then Return False
+                                          CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialogo), ComboBox).Text = archivo
+                                          CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialogo), Button).PerformClick()
+                                          Return True
+                                      End Function
+                    Busca(Of DateTimePicker)(doc, "dtMes").Value = New Date(2006, 2, 1)
+                    Busca(Of Button)(doc, "btnGenerarListasAsistencias").PerformClick()
+                    Assert.Equal("Las listas de asistencias se generaron en " & archivo, Busca(Of Label)(doc, "lblMsgGenerarLA").Text)
+                End Using
+                ' One entry per working day of February 2006 for the child.
+                Assert.Equal(20, File.ReadAllText(archivo).Split({"<sCURPNino>" & curp & "</sCURPNino>"}, StringSplitOptions.None).Length - 1)
+            Finally
+                Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
+                BorraEnvio(curp)
             End Try
         End Sub
 

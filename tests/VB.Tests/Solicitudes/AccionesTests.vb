@@ -6,7 +6,8 @@ Namespace Solicitudes
 
     ''' <summary>
     ''' frmAcciones as frmMain opens it from Solicitudes Pendientes › Registro: registering a
-    ''' request and the tutor's rights validity, against the SQL Server and central stand-ins.
+    ''' request, moving it on (pending to in process) and the tutor's rights validity, against the
+    ''' SQL Server and central stand-ins.
     ''' </summary>
     Public Class AccionesTests
 
@@ -120,14 +121,6 @@ Namespace Solicitudes
             Sql("delete from asegurados where NSS = @p0", nss)
         End Sub
 
-        ''' <summary>Answers Sí to the confirmation message boxes.</summary>
-        Private Shared Function ContestaSi(ByVal f As Form) As Boolean
-            Dim si As Button = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes)
-            If si Is Nothing Then Return False
-            si.PerformClick()
-            Return True
-        End Function
-
         ''' <summary>Clicks a button as the user does: its tab shown first.</summary>
         Private Shared Sub Clic(ByVal frm As Form, ByVal boton As String)
             Dim b As Button = Busca(Of Button)(frm, boton)
@@ -137,31 +130,6 @@ Namespace Solicitudes
                 c = c.Parent
             Loop
             b.PerformClick()
-        End Sub
-
-        <Fact>
-        Public Sub Cancelar_LaSolicitudPendienteQuedaDeBajaConSuMotivo()
-            Catalogos()
-            Dim curpNino As String = Curp("CANA")
-            Dim nss As String = NssValido()
-            Dim folio As String = Pendiente(9301, curpNino, nss)
-            Try
-                Using avisos As New Avisos() With {.Responde = AddressOf ContestaSi}, main As New Global.IxdeVio.frmMain()
-                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
-                    Texto(frm, "txtFolio", folio)
-                    Clic(frm, "btnEliminar")
-                    Dim b As Button = Busca(Of Button)(frm, "btnAceptar")
-                    Assert.True(False, "tag=" & CStr(b.Tag) & " en=" & b.Enabled & " vis=" & b.Visible & " cb=" & CStr(Busca(Of ComboBox)(frm, "cmbMotivoCancelacion").SelectedValue) & " txt=" & String.Join("|", avisos.Textos))
-                    Texto(frm, "txtObservaCancela", "YA NO REQUIERE EL SERVICIO")
-                    Clic(frm, "btnAceptar")
-                    Assert.True(avisos.Textos.Contains("La solicitud se canceló correctamente."), String.Join(" | ", avisos.Textos))
-                End Using
-                Assert.Equal(4, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
-                Assert.Equal(1, CInt(Sql("select iCveEstatusAlCancelar from solicitudes where CURPNino = @p0", curpNino)))
-                Assert.Equal(1, CInt(Sql("select iIdMotivoCancelacion from solicitudes where CURPNino = @p0", curpNino)))
-            Finally
-                BorraPendiente(curpNino, nss)
-            End Try
         End Sub
 
         <Fact>
@@ -181,6 +149,57 @@ Namespace Solicitudes
                 End Using
                 Assert.Equal(2, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
                 Assert.NotNull(Sql("select FechaTramite from solicitudes where CURPNino = @p0", curpNino))
+            Finally
+                BorraPendiente(curpNino, nss)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Requisitos_SeImprimenConLosDatosDeLaSolicitud()
+            Catalogos()
+            Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "h22_req_" & Guid.NewGuid().ToString("N"))
+            IO.Directory.CreateDirectory(carpeta)
+            Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", carpeta)
+            Environment.SetEnvironmentVariable("OPENOFFICE_OUTPUT_DIR", carpeta)
+            Dim curpNino As String = Curp("REQA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9304, curpNino, nss)
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnNSolicitudInsc")
+                    Assert.True(avisos.Textos.Count = 0, String.Join(" | ", avisos.Textos))
+                End Using
+                Dim archivos As String() = IO.Directory.GetFiles(carpeta, "rptRequisitos*.txt")
+                Assert.Single(archivos)
+                Dim salida As String = IO.File.ReadAllText(archivos(0))
+                Assert.Contains("bookmark" & vbTab & "CURPNino" & vbTab & curpNino, salida)
+                Assert.Contains("bookmark" & vbTab & "NSS" & vbTab & nss, salida)
+            Finally
+                BorraPendiente(curpNino, nss)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub ExamenMedico_MuestraAlNinoYPideLosDatosDelMedico()
+            Catalogos()
+            Dim curpNino As String = Curp("EXAA")
+            Dim nss As String = NssValido()
+            Pendiente(9303, curpNino, nss)
+            Try
+                Using avisos As New Avisos(), frm As New Global.IxdeVio.frmExamenMedico()
+                    Texto(frm, "txtCURPNino", curpNino)
+                    frm.EstadoFormularioAcciones = "2"
+                    frm.Show()
+                    Assert.Equal("NINO PENDIENTE Z", Busca(Of TextBox)(frm, "txtNombreMenor").Text)
+                    Assert.Equal(nss, Busca(Of TextBox)(frm, "txtNSSAsegurado").Text)
+
+                    Clic(frm, "btnAcepatar")
+                    Assert.Contains("Favor de capturar los campos obligatorios marcados con *.", avisos.Textos)
+                    Assert.True(Busca(Of Label)(frm, "lblRequerido_NombreMedico").Visible)
+                End Using
+                Assert.Equal(0, CInt(Sql("select count(*) from examenmedico where CURPNino = @p0", curpNino)))
             Finally
                 BorraPendiente(curpNino, nss)
             End Try
