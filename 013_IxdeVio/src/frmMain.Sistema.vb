@@ -186,6 +186,8 @@ Partial Public Class frmMain
                                         Else
                                             MessageBox.Show("La sincronización terminó correctamente.", "Sincronizar", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         End If
+                                        ' The alarms, put away by opcSistSincronizar while the sync runs, come back.
+                                        encenderAlarmas = True
                                     End Sub))
     End Sub
 

@@ -6,7 +6,8 @@ Namespace Expediente
 
     ''' <summary>
     ''' A child's authorised persons (frmListaAutorizadosMenor, opened by the child's record, and
-    ''' frmAutorizadosParentesco): added with a credential still to be issued, removed, at most three.
+    ''' frmAutorizadosParentesco): added with a credential still to be issued, removed, at most three;
+    ''' a new person registered from the menu (frmDetalleAutorizado).
     ''' </summary>
     Public Class AutorizadosTests
 
@@ -65,6 +66,32 @@ Namespace Expediente
             Finally
                 Borra(curp)
                 Sql("delete from personasautorizadas where CvePersonaAutorizada = @p0", cve)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub PersonaAutorizada_SeRegistraDesdeElMenu_ConSusDatosRequeridos()
+            ConexionBd()
+            Dim r As New Random()
+            Dim curp As String = "TZ" & ChrW(AscW("A"c) + r.Next(26)) & ChrW(AscW("A"c) + r.Next(26)) & "800101MDFZZZ0" & r.Next(10)
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmDetalleAutorizado = AbreDesdeMenu(Of Global.IxdeVio.frmDetalleAutorizado)(main, "opcExpPersonasAutorizadas_Click")
+                    Escribe(frm, "txtNombre", "ROSA")
+                    Pulsa(frm, "btnAceptar")
+                    Assert.False(frm.IsDisposed)
+                    Escribe(frm, "txtCurp", curp)
+                    Escribe(frm, "txtApellidoPaterno", "PRUEBA")
+                    Escribe(frm, "txtCalle", "REFORMA")
+                    Escribe(frm, "txtNumExterior", "10")
+                    Escribe(frm, "txtColonia", "CENTRO")
+                    Pulsa(frm, "btnAceptar")
+                    Assert.True(frm.IsDisposed, String.Join(" | ", dialogos.Textos))
+                    Assert.StartsWith("Incidencia", dialogos.Textos(0))
+                End Using
+                Assert.Equal("ROSA", CStr(Sql("select Nombre from personasautorizadas where CURP = @p0", curp)))
+            Finally
+                Sql("delete from personasautorizadas where CURP = @p0", curp)
             End Try
         End Sub
 

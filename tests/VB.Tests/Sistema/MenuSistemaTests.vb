@@ -107,8 +107,12 @@ Namespace Sistema
                 BELDETOR.Framework.Util.Constants.gsServerBELDETORSync = Central
                 Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
                     Assert.NotEqual(IntPtr.Zero, frm.Handle)
+                    ' opcSistSincronizar puts the alarms away before it starts the sync.
+                    Dim alarmas As FieldInfo = GetType(Global.IxdeVio.frmMain).GetField("encenderAlarmas", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    alarmas.SetValue(frm, False)
                     Ejecuta(frm, "PantallaSincronizar")
                     Assert.Contains("La sincronización terminó correctamente.", respuestas.Textos)
+                    Assert.True(CBool(alarmas.GetValue(frm)))
                     Assert.Equal("GUARDERIA ORDINARIA 0001", AccesoTests.Ejecuta("select Nombre from unidad"))
                     Assert.Empty(Application.OpenForms.OfType(Of Global.IxdeVio.frmAvance)())
 
