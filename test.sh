@@ -23,6 +23,8 @@ timeout -k 10 1200 xvfb-run -a mono "$runner" tests/CSharp.Tests/bin/Debug/CShar
 # VB tests: the forms build paths with backslashes (MONO_IOMAP=all) and read conn.xml beside the
 # entry assembly, so the runner runs from the test folder in the default app domain.
 if [ -f tests/VB.Tests/bin/Debug/VB.Tests.dll ]; then
+  # A fresh bdsiag again: the C# tests leave their children, tutors and rooms behind.
+  bash database/create.sh >/dev/null
   cp "$(dirname "$runner")"/* tests/VB.Tests/bin/Debug/
   # The Framework's loggers write to C:\BELDETOR*Log, which MONO_IOMAP maps to C:/… in the current folder.
   mkdir -p tests/VB.Tests/bin/Debug/C:/BELDETORLog tests/VB.Tests/bin/Debug/C:/BELDETORTramiteLog tests/VB.Tests/bin/Debug/C:/BELDETORRecGuardLog

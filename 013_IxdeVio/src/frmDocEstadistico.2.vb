@@ -346,7 +346,7 @@ Partial Public Class frmDocEstadistico
     ''' Fills the public unit fields from the first row only. An empty result, or any message from
     ''' the command, leaves them as they were. It always returns Nothing.
     ''' </summary>
-    Private Function Buscadatos()
+    Friend Function Buscadatos()
         Dim usuarioDto As New BELDETOR.Dto.ControlPoblacion.ReporteEstadisticoDto
         Dim datosCmd As BELDETOR.Command.ControlPoblacion.CtrlPobDatosReporteCmd
         Dim lista As List(Of BELDETOR.Dto.ControlPoblacion.DatosReporteDto)

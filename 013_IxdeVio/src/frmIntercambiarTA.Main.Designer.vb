@@ -4,7 +4,8 @@ Partial Class frmIntercambiarTA
     ''' <summary>
     ''' The form's main designer part, written from its pieces: InitializeComponent creates the 412
     ''' controls the pieces declare, sets up those no piece sets up (the menu grid tlpMenus, menus 38
-    ''' to 40 as menu 37, the lists, combos and buttons), and runs InitializeComponentPart2 to Part7.
+    ''' to 40 as menu 37, the lists, combos and buttons), and runs InitializeComponentPart2 to Part7
+    ''' (Part2 sets up menu 38's labels from lblNumeroMenu38's alignment on).
     ''' </summary>
     Public Sub New()
         InitializeComponent()
@@ -684,110 +685,6 @@ Partial Class frmIntercambiarTA
         Me.lblNumeroMenu38.Size = New System.Drawing.Size(162, 13)
         Me.lblNumeroMenu38.TabIndex = 0
         Me.lblNumeroMenu38.Text = "Menú 37"
-        Me.lblNumeroMenu38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        '
-        'lblKilocaloriasMenu38
-        '
-        Me.lblKilocaloriasMenu38.AutoSize = True
-        Me.tlpMenu38.SetColumnSpan(Me.lblKilocaloriasMenu38, 3)
-        Me.lblKilocaloriasMenu38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblKilocaloriasMenu38.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblKilocaloriasMenu38.Location = New System.Drawing.Point(1, 102)
-        Me.lblKilocaloriasMenu38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblKilocaloriasMenu38.Name = "lblKilocaloriasMenu38"
-        Me.lblKilocaloriasMenu38.Size = New System.Drawing.Size(162, 16)
-        Me.lblKilocaloriasMenu38.TabIndex = 1
-        Me.lblKilocaloriasMenu38.Text = "Kilocalorías: 0"
-        Me.lblKilocaloriasMenu38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        '
-        'lblPlatillosMenu38
-        '
-        Me.lblPlatillosMenu38.AutoSize = True
-        Me.lblPlatillosMenu38.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.lblPlatillosMenu38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblPlatillosMenu38.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel, CType(0, Byte))
-        Me.lblPlatillosMenu38.Location = New System.Drawing.Point(1, 15)
-        Me.lblPlatillosMenu38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblPlatillosMenu38.Name = "lblPlatillosMenu38"
-        Me.tlpMenu38.SetRowSpan(Me.lblPlatillosMenu38, 3)
-        Me.lblPlatillosMenu38.Size = New System.Drawing.Size(112, 86)
-        Me.lblPlatillosMenu38.TabIndex = 2
-        Me.lblPlatillosMenu38.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        '
-        'lblD38
-        '
-        Me.lblD38.AutoSize = True
-        Me.lblD38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblD38.Location = New System.Drawing.Point(114, 15)
-        Me.lblD38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblD38.Name = "lblD38"
-        Me.lblD38.Size = New System.Drawing.Size(19, 28)
-        Me.lblD38.TabIndex = 3
-        Me.lblD38.Text = "D"
-        Me.lblD38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        '
-        'lblC38
-        '
-        Me.lblC38.AutoSize = True
-        Me.lblC38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblC38.Location = New System.Drawing.Point(114, 44)
-        Me.lblC38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblC38.Name = "lblC38"
-        Me.lblC38.Size = New System.Drawing.Size(19, 28)
-        Me.lblC38.TabIndex = 4
-        Me.lblC38.Text = "C"
-        Me.lblC38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        '
-        'lblM38
-        '
-        Me.lblM38.AutoSize = True
-        Me.lblM38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblM38.Location = New System.Drawing.Point(114, 73)
-        Me.lblM38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblM38.Name = "lblM38"
-        Me.lblM38.Size = New System.Drawing.Size(19, 28)
-        Me.lblM38.TabIndex = 5
-        Me.lblM38.Text = "M"
-        Me.lblM38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        '
-        'lblMID38
-        '
-        Me.lblMID38.AutoSize = True
-        Me.lblMID38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblMID38.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblMID38.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.lblMID38.Location = New System.Drawing.Point(134, 15)
-        Me.lblMID38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblMID38.Name = "lblMID38"
-        Me.lblMID38.Size = New System.Drawing.Size(29, 28)
-        Me.lblMID38.TabIndex = 6
-        Me.lblMID38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        '
-        'lblMIC38
-        '
-        Me.lblMIC38.AutoSize = True
-        Me.lblMIC38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblMIC38.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblMIC38.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.lblMIC38.Location = New System.Drawing.Point(134, 44)
-        Me.lblMIC38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblMIC38.Name = "lblMIC38"
-        Me.lblMIC38.Size = New System.Drawing.Size(29, 28)
-        Me.lblMIC38.TabIndex = 7
-        Me.lblMIC38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        '
-        'lblMIM38
-        '
-        Me.lblMIM38.AutoSize = True
-        Me.lblMIM38.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.lblMIM38.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblMIM38.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.lblMIM38.Location = New System.Drawing.Point(134, 73)
-        Me.lblMIM38.Margin = New System.Windows.Forms.Padding(0)
-        Me.lblMIM38.Name = "lblMIM38"
-        Me.lblMIM38.Size = New System.Drawing.Size(29, 28)
-        Me.lblMIM38.TabIndex = 8
-        Me.lblMIM38.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'tlpMenu39
         '

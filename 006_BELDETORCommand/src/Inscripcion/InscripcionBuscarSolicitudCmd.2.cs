@@ -76,7 +76,7 @@ namespace BELDETOR.Command.Inscripcion
                     correcto = true;
                     // DateTime.MinValue here means the child has no enrolment date, so no
                     // classroom lookups are done.
-                    if (ninoDto.dFechaInscripcion != DateTime.MinValue)
+                    if (resultNinoDto.dFechaInscripcion != DateTime.MinValue)
                     {
                         this.BuscarSalaNinoByCurpMesIngreso();
                         if (this.solicitudExtendedDto.iCveEstatus == Convert.ToInt16(Constants.EEstatus.Inscrito))
@@ -167,7 +167,7 @@ namespace BELDETOR.Command.Inscripcion
             salaNinoDto.sCURPNino = ninoDto.sCURPNino;
             // Month key as year plus two-digit month, e.g. enrolment on 7 March 2023 gives
             // "202303".
-            salaNinoDto.sMesIngreso = ninoDto.dFechaInscripcion.Value.Year.ToString() + ninoDto.dFechaInscripcion.Value.Month.ToString("00");
+            salaNinoDto.sMesIngreso = resultNinoDto.dFechaInscripcion.Value.Year.ToString() + resultNinoDto.dFechaInscripcion.Value.Month.ToString("00");
             resultSalaNinoDto = salaNinoDao.GET_SALA_BY_CURP_MESING(salaNinoDto);
             if (resultSalaNinoDto != null)
             {
@@ -201,8 +201,8 @@ namespace BELDETOR.Command.Inscripcion
                 // day. Enrolled 1 Jun 2023 and born 1 Jan 2022 gives -516 - 1 = -517, so about 517
                 // days before today.
                 this.salaNinoExtendedDto.dFechaNacimiento = DateTime.Now.AddDays(
-                    (DateAndTime.DateDiff(DateInterval.Day, this.ninoDto.dFechaInscripcion.Value.Date,
-                        this.ninoDto.dFechaNacimiento.Value.Date, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) -
+                    (DateAndTime.DateDiff(DateInterval.Day, this.resultNinoDto.dFechaInscripcion.Value.Date,
+                        this.resultNinoDto.dFechaNacimiento.Value.Date, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) -
                      1));
 
                 // The status code picks the calculation: 1 and 3 use the general calculation, 2

@@ -32,13 +32,14 @@ Namespace Camara
             ConexionBd()
             Const curp As String = "CAMF200101HDFRTS01"
             Const nss As String = "20200000101"
-            For Each sql As String In {"delete from credenciales where CURPNino = @p0", "delete from ninos where CURPNino = @p0",
-                                       "delete from asegurados where NSS = @p1", "delete from bitacora where Descripcion like @p0 || '%'",
-                                       "insert into asegurados (NSS, ApellidoPaterno, ApellidoMaterno, Nombre, CveEstatus) values (@p1, 'LOPEZ', 'RUIZ', 'ANA', 3)",
+            Dim borra As String() = {"delete from credenciales where CURPNino = @p0", "delete from ninos where CURPNino = @p0",
+                                     "delete from asegurados where NSS = @p1", "delete from bitacora where Descripcion like @p0 || '%'"}
+            For Each sql As String In borra.Concat({"insert into asegurados (NSS, ApellidoPaterno, ApellidoMaterno, Nombre, CveEstatus) values (@p1, 'LOPEZ', 'RUIZ', 'ANA', 3)",
                                        "insert into ninos (CURPNino, ApellidoPaterno, ApellidoMaterno, Nombre, NSS, CveEstatus) values (@p0, 'LOPEZ', 'RUIZ', 'LUIS', @p1, 3)",
-                                       "insert into credenciales (CURPNino, Folio, PuedeImprimirse, CveEstatus, CveTipoPersona) values (@p0, 1, true, 7, 1)"}
+                                       "insert into credenciales (CURPNino, Folio, PuedeImprimirse, CveEstatus, CveTipoPersona) values (@p0, 1, true, 7, 1)"})
                 Consulta(sql, curp, nss)
             Next
+            Try
             Using dialogos As New Dialogos()
                 EligeCamara(Path.Combine(Path.GetTempPath(), "vbtests_configcamara"))
                 Dim impresion As Object = Forma("frmImpresionCredencial")
@@ -69,6 +70,12 @@ Namespace Camara
                 Assert.Equal(New Size(100, 110), foto.Size)
                 otra.Close()
             End Using
+            Finally
+                ' The enrolled child would stay in the rights alarm's list of the tests that follow.
+                For Each sql As String In borra
+                    Consulta(sql, curp, nss)
+                Next
+            End Try
         End Sub
 
         <Fact>
@@ -81,6 +88,7 @@ Namespace Camara
                                        "values (@p0, 'GARM800101MDFRRR01', 'GARCIA', 'MORA', 'MARIA', 'REFORMA', '10', 'CENTRO', '06000', 9)"}
                 Consulta(sql, clave)
             Next
+            Try
             Using dialogos As New Dialogos()
                 EligeCamara(Path.Combine(Path.GetTempPath(), "vbtests_configcamara"))
                 Dim detalle As Object = Forma("frmDetalleAutorizado")
@@ -101,6 +109,9 @@ Namespace Camara
                 Assert.Equal(New Size(100, 110), foto.Size)
                 otro.Close()
             End Using
+            Finally
+                Consulta("delete from personasautorizadas where CvePersonaAutorizada = @p0", clave)
+            End Try
         End Sub
 
     End Class
