@@ -14,7 +14,8 @@ Namespace ControlPoblacion
             Unidad()
             Using dialogos As New Avisos(), frm As New Global.IxdeVio.frmNuevoCambioSala()
                 frm.Show()
-                Assert.Equal(1, Busca(Of ComboBox)(frm, "cboTurno").Items.Count)
+                ' Every shift of the catalogue (a sync run by another test may have brought more than 01).
+                Assert.Equal(CInt(Sql("select count(*) from turno")), Busca(Of ComboBox)(frm, "cboTurno").Items.Count)
                 Pulsa(frm, "btnEjecuta")
                 Assert.Contains("No hay niños para efectuar el cambio de sala.", dialogos.Textos)
             End Using

@@ -95,14 +95,21 @@ Friend Class Avisos
     ''' <summary>Fills and closes a modal form of the job (True when it took the form).</summary>
     Public Responde As Func(Of Form, Boolean)
     Private WithEvents reloj As New Timer With {.Interval = 100}
+    ''' <summary>
+    ''' The modal forms seen, disposed once closed while their owner still stands: the program leaves
+    ''' them to the finalizer, where Mono's Form.Dispose lays out the gone owner and ends the process.
+    ''' </summary>
+    Private ReadOnly vistas As New List(Of Form)
 
     Public Sub New()
         reloj.Start()
     End Sub
 
     Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
+        DisposeCerradas()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If Not f.Modal Then Continue For
+            If Not vistas.Contains(f) Then vistas.Add(f)
             If Responde IsNot Nothing AndAlso Responde(f) Then Continue For
             Dim texto As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If texto IsNot Nothing Then
@@ -118,7 +125,14 @@ Friend Class Avisos
         Next
     End Sub
 
+    Private Sub DisposeCerradas()
+        For Each f As Form In vistas.Where(Function(v) Not v.Visible AndAlso Not v.IsDisposed AndAlso (v.Owner Is Nothing OrElse Not v.Owner.IsDisposed)).ToList()
+            f.Dispose()
+        Next
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         reloj.Dispose()
+        DisposeCerradas()
     End Sub
 End Class

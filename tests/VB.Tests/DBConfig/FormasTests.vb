@@ -131,12 +131,20 @@ Public Class ConfiguraDBConfigTests
             Dim restaura As New SqlCommand("RESTORE DATABASE BDSIAG FROM DISK = 'beldetor.bak'", cn)
             restaura.ExecuteNonQuery()
         End Using
-        Assert.Equal("La configuración fue exitosa", Configura("guarderia0001", "Central2026"))
-        Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=BDSIAG;User ID=sa;Password=sa;Pooling=false")
-            cn.Open()
-            Assert.Equal("Configuracion inicial", New SqlCommand("SELECT Descripcion FROM version WHERE Actual = 1", cn).ExecuteScalar())
-            Assert.Equal(3, Convert.ToInt32(New SqlCommand("SELECT COUNT(*) FROM salas WHERE CveNumeroUnidad = '0001'", cn).ExecuteScalar()))
-        End Using
+        Try
+            Assert.Equal("La configuración fue exitosa", Configura("guarderia0001", "Central2026"))
+            Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=BDSIAG;User ID=sa;Password=sa;Pooling=false")
+                cn.Open()
+                Assert.Equal("Configuracion inicial", New SqlCommand("SELECT Descripcion FROM version WHERE Actual = 1", cn).ExecuteScalar())
+                Assert.Equal(3, Convert.ToInt32(New SqlCommand("SELECT COUNT(*) FROM salas WHERE CveNumeroUnidad = '0001'", cn).ExecuteScalar()))
+            End Using
+        Finally
+            ' The tests that follow expect BDSIAG without a unit row (they add their own).
+            Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=BDSIAG;User ID=sa;Password=sa;Pooling=false")
+                cn.Open()
+                Call New SqlCommand("DELETE FROM unidad", cn).ExecuteNonQuery()
+            End Using
+        End Try
     End Sub
 
     <Fact>

@@ -138,7 +138,8 @@ Namespace Personal
         <Fact>
         Public Sub CambioDeCurp_RechazaLaMisma_YCambiaLaCurp()
             Empleado(1)
-            Dim nueva As String = "TQ" & curp.Substring(2)
+            ' Another second letter than the random CURP's (one in 26 of them has a Q there).
+            Dim nueva As String = "T" & If(curp(1) = "Q"c, "R", "Q") & curp.Substring(2)
             Sql("delete from tbl_personal where cCurp = @p0", nueva)
             Try
                 Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()

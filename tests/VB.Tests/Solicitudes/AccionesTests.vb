@@ -10,6 +10,14 @@ Namespace Solicitudes
     ''' SQL Server and central stand-ins.
     ''' </summary>
     Public Class AccionesTests
+        Implements IDisposable
+
+        ''' <summary>Whether Catalogos added the unit row (removed after: the tests that follow add their own).</summary>
+        Private unidadNueva As Boolean
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If unidadNueva Then Sql("delete from unidad")
+        End Sub
 
         ''' <summary>A CURP that passes the field's check (birth date 200101, sex H).</summary>
         Private Shared Function Curp(ByVal inicio As String) As String
@@ -49,9 +57,9 @@ Namespace Solicitudes
         End Sub
 
         ''' <summary>The catalogues the form's combos load (a fresh unit gets them from central).</summary>
-        Private Shared Sub Catalogos()
+        Private Sub Catalogos()
             Unidad()
-            FilaUnidad()
+            unidadNueva = FilaUnidad()
             Parentescos()
             Sql("insert into estadocivil (CveEstadoCivil, Descripcion) select '1', 'SOLTERO' where not exists (select 1 from estadocivil)")
             Sql("insert into delegacion (CveDelegacion, Descripcion, DescripcionCorta) select '99', 'DELEGACION PRUEBA', 'PRUEBA' where not exists (select 1 from delegacion where CveDelegacion = '99')")
