@@ -3,7 +3,8 @@
 // Settings (environment): SQLSTANDIN_PORT, SQLSTANDIN_PGCONN (Npgsql connection string without the
 // database, default Host=127.0.0.1;Port=5432;Username=postgres), SQLSTANDIN_DATABASE_DIR (the database/
 // folder that RESTORE DATABASE runs), SQLSTANDIN_LANGUAGE (what @@LANGUAGE answers, default us_english),
-// SQLSTANDIN_TRACE=1 (log every request to stderr).
+// SQLSTANDIN_TRACE=1 (log every request to stderr), SQLSTANDIN_SSRP_PORT (UDP port of the SQL Server Browser
+// answer that names this TCP port for every instance, e.g. localhost\BELDETOR; default 1434).
 using System;
 using System.IO;
 using System.Net;
@@ -38,12 +39,35 @@ namespace SqlServerStandIn
             return null;
         }
 
+        // SQL Server Browser ([MC-SQLR]): CLNT_UCAST_INST (0x04 + instance name) gets SVR_RESP (0x05, length, text).
+        static void AnswerBrowser(int ssrpPort, int tcpPort)
+        {
+            try
+            {
+                var udp = new UdpClient(new IPEndPoint(IPAddress.Loopback, ssrpPort));
+                while (true)
+                {
+                    var from = new IPEndPoint(IPAddress.Any, 0);
+                    byte[] request = udp.Receive(ref from);
+                    if (request.Length < 2 || request[0] != 0x04) continue;
+                    string instance = System.Text.Encoding.ASCII.GetString(request, 1, request.Length - 1).TrimEnd('\0');
+                    byte[] text = System.Text.Encoding.ASCII.GetBytes($"ServerName;{ServerName};InstanceName;{instance};IsClustered;No;Version;15.0.2000.5;tcp;{tcpPort};;");
+                    var answer = new byte[text.Length + 3];
+                    answer[0] = 0x05; answer[1] = (byte)text.Length; answer[2] = (byte)(text.Length >> 8);
+                    text.CopyTo(answer, 3);
+                    udp.Send(answer, answer.Length, from);
+                }
+            }
+            catch (SocketException e) { Console.Error.WriteLine($"SQL Server Browser answer off (UDP {ssrpPort}): {e.Message}"); }
+        }
+
         static int Main(string[] args)
         {
             int port = int.Parse(args.Length > 0 ? args[0] : Env("SQLSTANDIN_PORT", "1433"));
             var listener = new TcpListener(IPAddress.Loopback, port);
             listener.Start();
             Console.WriteLine($"SQL Server stand-in listening on 127.0.0.1,{port} (PostgreSQL: {PgConnection})");
+            new Thread(() => AnswerBrowser(int.Parse(Env("SQLSTANDIN_SSRP_PORT", "1434")), port)) { IsBackground = true }.Start();
             int spid = 50;
             while (true)
             {
