@@ -98,6 +98,9 @@ Namespace Interfaces
             Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
             DatosEnvio(curp)
             Certificado()
+            ' The send reads conn.xml beside the program, as a configured unit has it.
+            Dim conn As New ConnGuardado()
+            EscribeConn()
             Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
             Try
                 Using avisos As New Avisos(), frm As Global.IxdeVio.frmMain = MainIniciado()
@@ -125,6 +128,7 @@ Namespace Interfaces
             Finally
                 Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
                 BorraEnvio(curp)
+                conn.Dispose()
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
             End Try
         End Sub
