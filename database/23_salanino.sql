@@ -200,12 +200,16 @@ returns bigint language sql stable as $$
                    from sala_nino_mes(p_ccurpnino, to_char(coalesce(p_dfechabaja, now()::timestamp), 'YYYYMM')) s), 0);
 $$;
 
--- SEARCH_CAMBIO_SALA: the unit's rooms (with a capacity) a child of the room may move to.
+-- SEARCH_CAMBIO_SALA: the room changes recorded for the month of entry (salasninocambio, applied
+-- by the month's close) that leave the room or enter it; while there are any, an enrolment into
+-- the room or a request's change of status waits for the close (the callers refuse on any row).
 create or replace function usp_readcambiosala(p_cmesingreso varchar, p_ccvenumerosala varchar)
 returns table (CveNumeroSala varchar, Descripcion varchar) language sql stable as $$
-  select s.CveNumeroSala, n.Descripcion from salas s join numerossala n on n.CveNumeroSala = s.CveNumeroSala
-  where coalesce(s.Capacidad, 0) > 0 and s.CveNumeroSala <> coalesce(p_ccvenumerosala, '')
-  order by s.CveNumeroSala;
+  select c.CveNumeroSalaSiguiente, n.Descripcion from salasninocambio c
+  left join numerossala n on n.CveNumeroSala = c.CveNumeroSalaSiguiente
+  where c.Anio || lpad(c.Mes::text, 2, '0') = p_cmesingreso
+    and p_ccvenumerosala in (c.CveNumeroSala, c.CveNumeroSalaSiguiente)
+  order by c.CveNumeroSalaSiguiente;
 $$;
 
 -- SEARCH_SALA_EVD: the rooms offered for the child's evaluation: the unit's rooms its age fits

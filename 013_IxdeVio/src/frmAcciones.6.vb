@@ -164,9 +164,9 @@ Partial Public Class frmAcciones
     Function ExisteConexion() As Boolean
 
         Dim req As HttpWebRequest
-        req = WebRequest.Create("http://www.drarono.gob.mx")
+        req = WebRequest.Create(Constants.gsServerInscripcion)
         Try
-            req = WebRequest.Create("http://www.drarono.gob.mx")
+            req = WebRequest.Create(Constants.gsServerInscripcion)
             Dim resp As HttpWebResponse = req.GetResponse
             req.Abort()
             ' With HttpWebRequest an error status usually throws instead of returning. A timeout
@@ -203,6 +203,9 @@ Partial Public Class frmAcciones
                 Else
                     Me.RedirectToValidationForm("S I A G", "- Descarga solicitudes :", dc)
                 End If
+            ElseIf cmd.GetListaCorrectas().Count > 0 Then
+                Dim frmProcesadas As New frmListaSolicitudesProcesadas(cmd.GetListaCorrectas())
+                frmProcesadas.ShowDialog(Me)
             End If
 
 

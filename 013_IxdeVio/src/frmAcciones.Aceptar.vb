@@ -114,11 +114,27 @@ Partial Public Class frmAcciones
         Return True
     End Function
 
+    ''' <summary>
+    ''' With central at hand (ExisteConexion) the request is saved by DescargaSolicitudes, among
+    ''' the online requests central holds for the unit, in the order of its priority
+    ''' (InscripcionTipoPrioridadSolicitudCmd); without it, on its own.
+    ''' </summary>
     Private Sub AceptarAgregar()
         If Not CamposValidos() Then Exit Sub
-        Dim cmd As New InscripcionAceptarAgregarCmd(obtieneAseguradoAgregar(), obtieneNinoAgregar(), obtieneEmpresaAseguradoAgregar(), obtieneSolicitudAgregar())
-        dc = cmd.Execute()
-        If HuboErrores("- Agregar :") Then Exit Sub
+        If ExisteConexion() Then
+            Dim asegurado As AseguradoDto = obtieneAseguradoAgregar(), nino As NinoDto = obtieneNinoAgregar()
+            Dim empresa As EmpresaAseguradoDto = obtieneEmpresaAseguradoAgregar(), solicitud As SolicitudDto = obtieneSolicitudAgregar()
+            Dim prioridad As New InscripcionTipoPrioridadSolicitudCmd(asegurado, nino, empresa, solicitud)
+            dc = prioridad.Execute()
+            If HuboErrores("- Agregar :") Then Exit Sub
+            solicitud.iPrioridad = prioridad.GetPrioridadSolicitud()
+            DescargaSolicitudes(asegurado, nino, empresa, solicitud)
+            If dc.Count > 0 Then Exit Sub
+        Else
+            Dim cmd As New InscripcionAceptarAgregarCmd(obtieneAseguradoAgregar(), obtieneNinoAgregar(), obtieneEmpresaAseguradoAgregar(), obtieneSolicitudAgregar())
+            dc = cmd.Execute()
+            If HuboErrores("- Agregar :") Then Exit Sub
+        End If
         MsgBox("La solicitud se registró correctamente.", MsgBoxStyle.Information, "Solicitudes")
         LimpiarFormaSolicitudes()
     End Sub

@@ -67,8 +67,6 @@ Public Class frmAutorizaDisponibilidadLugares
 
             dtListaNuevos = ListToTable(Of SalaExtendedDto).ListToDatatable(listaSalaDto)
 
-            dgvDisponibilidadSalas.DataSource = dtListaNuevos
-
             ' Columns are bound by position, and this order must match the designer's AddRange.
             ' All other code reads cells by these indexes: 2 capacity, 3 enrolled, 4/5 changes, 8
             ' scholarship, 9 pending, 10 suggested, 11 authorized.
@@ -84,6 +82,8 @@ Public Class frmAutorizaDisponibilidadLugares
             dgvDisponibilidadSalas.Columns(9).DataPropertyName = "iSolTramite"
             dgvDisponibilidadSalas.Columns(10).DataPropertyName = "iDispSugerida"
             dgvDisponibilidadSalas.Columns(11).DataPropertyName = "iDispAutorizada"
+            ' Bound once the columns name their fields: Mono binds a column only when the source is set.
+            dgvDisponibilidadSalas.DataSource = dtListaNuevos
 
             dgvDisponibilidadSalas.Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
             dgvDisponibilidadSalas.Columns(1).SortMode = DataGridViewColumnSortMode.NotSortable

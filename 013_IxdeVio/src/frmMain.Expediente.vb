@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The menu items of Expediente: the enrolled children's record (frmAcciones on status 3), a new
 ''' authorised person, the credentials, the CURP and NSS corrections, the month's vaccines, weight
-''' and height control, the WHO tables and the tutors' list.
+''' and height control, a child's vaccination card and its weight and height (Consulta de Controles)
+''' and the tutors' list.
 ''' </summary>
 Partial Public Class frmMain
 
@@ -39,8 +40,14 @@ Partial Public Class frmMain
         frmToLoad.Show()
     End Sub
 
-    Private Sub opcExpCtrlInmunizaciones_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpCtrlInmunizaciones.Click, opcExpConsultaVacunas.Click
+    Private Sub opcExpCtrlInmunizaciones_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpCtrlInmunizaciones.Click
         Dim frmToLoad As New frmControlVacunaMes
+        frmToLoad.MdiParent = Me
+        frmToLoad.Show()
+    End Sub
+
+    Private Sub opcExpConsultaVacunas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpConsultaVacunas.Click
+        Dim frmToLoad As New frmVacunacion
         frmToLoad.MdiParent = Me
         frmToLoad.Show()
     End Sub
@@ -52,7 +59,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub opcExpConsultaPesoYTalla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcExpConsultaPesoYTalla.Click
-        Dim frmToLoad As New frmTablasOMS
+        Dim frmToLoad As New frmPesoTalla
         frmToLoad.MdiParent = Me
         frmToLoad.Show()
     End Sub

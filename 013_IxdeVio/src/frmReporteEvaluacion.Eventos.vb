@@ -145,6 +145,16 @@ Partial Public Class frmReporteEvaluacion
             Else
                 MsgBox("No cuenta con Office u OpenOffice Instalado", MsgBoxStyle.Critical, "Reporte Evaluación")
             End If
+        ElseIf rbMenorNoEvaluado.Checked Then
+            ReporteMenoresNoEvaluados()
+        ElseIf rbMenoresCambioSala.Checked Then
+            ReporteCambioSala()
+        ElseIf rbResultadosEvaluacion.Checked Then
+            ReporteMenoresEvaluados()
+        ElseIf rbEvaluacionEliminada.Checked Then
+            ReporteEvaluacionesEliminadas()
+        ElseIf rbMenoresAEvaluar.Checked Then
+            ReporteMenoresAEvaluar()
         Else
             MsgBox("Falta seleccionar tipo de reporte", MsgBoxStyle.Information, "Reporte Evaluación")
         End If

@@ -40,8 +40,8 @@ Public Class frmReprogramaVacuna
 
             Dim cartillaDto As New CartillaVacunacionDto
 
-            ' Formatting and parsing again keeps only the day, dropping the time.
-            cartillaDto.dFechaProg = CDate(dtFechaAplicacion.Value.ToString("dd/MM/yyyy"))
+            ' Only the day, dropping the time.
+            cartillaDto.dFechaProg = dtFechaAplicacion.Value.Date
             cartillaDto.sObservaciones = txtObservaciones.Text.Trim()
             cartillaDto.sCURPNino = sCURPNino
             cartillaDto.sCveVacuna = sCveVacuna

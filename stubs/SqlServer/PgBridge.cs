@@ -1,6 +1,9 @@
 // Stand-in for SQL Server: hands each request of one connection to PostgreSQL (database bdsiag, see
 // database/README.md): a stored procedure becomes the function of the same name called with named
 // parameters, the few fixed SQL texts the code sends are answered here, other text passes through.
+// Log-file upkeep (DBCC SHRINKFILE, ALTER DATABASE … REBUILD LOG) runs a CHECKPOINT, which frees the used
+// WAL; USE, other DBCC and ALTER DATABASE texts (database states such as EMERGENCY) and OPEN/CLOSE
+// SYMMETRIC KEY have no PostgreSQL counterpart and are accepted without doing anything.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -540,9 +543,14 @@ ORDER BY p.pronargs";
                 s = s.Substring(m.Length);
             }
             if (s == "") return res;
-            // SQL Server's own key encryption, log files and database states have no counterpart here.
+            // SQL Server's own key encryption, data files and database states have no counterpart here;
+            // shrinking or rebuilding the log file is a CHECKPOINT, which lets PostgreSQL's log (the WAL) go.
             if (Regex.IsMatch(s, @"^(OPEN|CLOSE)\s+SYMMETRIC\s+KEY\b", RX)) return res;
-            if (Regex.IsMatch(s, @"^(DBCC\s|USE\s|ALTER\s+DATABASE\s)", RX)) return res;
+            if (Regex.IsMatch(s, @"^(DBCC\s|USE\s|ALTER\s+DATABASE\s)", RX))
+            {
+                if (Regex.IsMatch(s, @"^DBCC\s+SHRINKFILE\b|\bREBUILD\s+LOG\b", RX)) Run("CHECKPOINT");
+                return res;
+            }
             if (Regex.IsMatch(s, @"^SELECT\s+@@LANGUAGE\s*;?$", RX))
             {
                 var rs = new ResultSet { Names = new[] { "" }, Types = new[] { TdsType.VarChar(false) } };

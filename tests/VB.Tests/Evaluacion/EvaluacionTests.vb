@@ -186,6 +186,66 @@ Namespace Evaluacion
         End Sub
 
         <Fact>
+        Public Sub Reporte_MenoresEvaluados_ListaLasAreasDelMesYSala()
+            Capturada()
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmReporteEvaluacion = Abre(Of Global.IxdeVio.frmReporteEvaluacion)(main, "opcEvDReportes_Click")
+                Busca(Of RadioButton)(frm, "rbResultadosEvaluacion").Checked = True
+                Busca(Of DateTimePicker)(frm, "dtMes").Value = New Date(2001, 1, 1)
+                Pulsa(frm, "btnVistaPrevia")
+                Assert.Contains("No hay información para generar el Reporte", dialogos.Textos)
+
+                Busca(Of DateTimePicker)(frm, "dtMes").Value = Date.Today.AddDays(-1)
+                Busca(Of ComboBox)(frm, "cmbSalaGral").SelectedValue = "Z91"
+                Pulsa(frm, "btnVistaPrevia")
+            End Using
+            Dim texto As String = File.ReadAllText(Path.Combine(salida, "rptMenoresEvaluados.xls.txt"))
+            Assert.Contains(curp, texto)
+            Assert.Contains("LENGUAJE", texto)
+        End Sub
+
+        ''' <summary>
+        ''' The other reports of the month: the child with an evaluation pending, another deleted
+        ''' and a move from room Z91 to Z92 in the month.
+        ''' </summary>
+        <Fact>
+        Public Sub Reportes_DelMes_ListanAlMenor()
+            Dim mes As New Date(Date.Today.Year, Date.Today.Month, 1)
+            Programa(mes, mes.AddDays(10), 0)
+            Sql("insert into tbl_evdprogramacionninoexamen (iConsecutivo, cCveExamen, cCURPNino, iCveTipoEvaluacion, dProgramadoDel, dProgramadoAl, dFechaAplicacion, lAplicado, cCveNumeroSala, cObservacionEliminada) " &
+                "values (2, 'ZT1', @p0, 1, @p1, @p2, @p1, 3, 'Z91', 'CAPTURA EQUIVOCADA')", curp, mes, mes.AddDays(10))
+            Sql("insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion, FechaRegistro) " &
+                "values (@p0, @p1, '01', 'Z92', 'Z999', '99', @p2)", curp, mes.ToString("yyyyMM"), mes)
+            Dim reportes As New Dictionary(Of String, String) From {{"rbMenorNoEvaluado", "rptMenoresNoEvaluados"}, {"rbMenoresCambioSala", "rptMenoresCambioSala"},
+                                                                    {"rbEvaluacionEliminada", "rptEvaluacionesEliminadas"}, {"rbMenoresAEvaluar", "rptMenoresAEvaluar"}}
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmReporteEvaluacion = Abre(Of Global.IxdeVio.frmReporteEvaluacion)(main, "opcEvDReportes_Click")
+                Busca(Of DateTimePicker)(frm, "dtMes").Value = mes
+                For Each reporte As KeyValuePair(Of String, String) In reportes
+                    Busca(Of RadioButton)(frm, reporte.Key).Checked = True
+                    Pulsa(frm, "btnVistaPrevia")
+                    Assert.Contains("EVALUADO PRUEBA Z", File.ReadAllText(Path.Combine(salida, reporte.Value & ".xls.txt")))
+                Next
+                Assert.Empty(dialogos.Textos)
+            End Using
+            Assert.Contains("SALA PRUEBA Z", File.ReadAllText(Path.Combine(salida, "rptMenoresCambioSala.xls.txt")))
+            Assert.Contains("CAPTURA EQUIVOCADA", File.ReadAllText(Path.Combine(salida, "rptEvaluacionesEliminadas.xls.txt")))
+        End Sub
+
+        ''' <summary>The lists' Excel version, where OpenOffice is missing.</summary>
+        <Fact>
+        Public Sub Reporte_ConExcel_EscribeElListado()
+            Using frm As New Global.IxdeVio.frmReporteEvaluacion()
+                Dim filas As New List(Of String()) From {New String() {curp, "EVALUADO PRUEBA Z"}}
+                frm.GetType().GetMethod("ImprimeListado", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(frm, New Object() {"rptMenoresAEvaluar.xls", "Menores candidatos a evaluar", New String() {"CURP", "Nombre"}, filas})
+            End Using
+            Dim texto As String = File.ReadAllText(Path.Combine(salida, "rptMenoresAEvaluar.xls.txt"))
+            Assert.Contains("Menores candidatos a evaluar", texto)
+            Assert.Contains(curp, texto)
+        End Sub
+
+        <Fact>
         Public Sub Preescolares_PideAlMenor()
             Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                 Dim frm As Global.IxdeVio.frmImpEvaluacionPreescolares = Abre(Of Global.IxdeVio.frmImpEvaluacionPreescolares)(main, "opcEvDImprimirEvDPreescolares_Click")

@@ -42,13 +42,15 @@ Namespace Sistema
                         Busca(Of DateTimePicker)(f, "dtMes").Value = mes
                         Pulsa(f, "btnAceptar")
                     ElseIf TypeOf f Is Global.IxdeVio.frmAviso Then
-                        Pulsa(f, "btnAceptar")
+                        ' Accepted once this tick ends, so that later ticks answer the job's messages.
+                        If f.Visible Then f.BeginInvoke(New MethodInvoker(Sub() Pulsa(f, "btnAceptar")))
                     ElseIf TypeOf f Is Global.IxdeVio.frmBackUpBD Then
                         ' Closes itself when its job ends.
                     Else
                         Dim texto As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                         If texto IsNot Nothing Then Textos.Add(CStr(texto.GetValue(f)))
-                        f.Close()
+                        ' frmBackUpBD's messages run on its worker thread: closed on theirs.
+                        If f.InvokeRequired Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close)) Else f.Close()
                     End If
                 Next
             End Sub
@@ -195,39 +197,94 @@ Namespace Sistema
             End Using
         End Sub
 
+        Private Shared ReadOnly Servicio As String = Path.Combine(Path.GetTempPath(), "ServiceManager", "MSSQL$BELDETOR")
+        Private Const ClaveSql As String = "Software\Microsoft\Microsoft SQL Server\BELDETOR\Setup"
+
+        ''' <summary>
+        ''' The SQL Server service running (service-manager stand-in) and its data folder, named by the
+        ''' SQLPath registry value, holding both files; C:\ made where the program resolves it (a folder
+        ''' named C: in the working folder). Returns the data folder.
+        ''' </summary>
+        Private Shared Function PreparaServidor() As String
+            Directory.CreateDirectory(Path.GetDirectoryName(Servicio))
+            File.WriteAllText(Servicio, "Running")
+            Dim sqlPath As String = Path.Combine(Path.GetTempPath(), "h31_sqlpath")
+            Directory.CreateDirectory(Path.Combine(sqlPath, "Data"))
+            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.mdf"), "datos")
+            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.ldf"), "bitacora")
+            Using clave As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(ClaveSql)
+                clave.SetValue("SQLPath", sqlPath)
+            End Using
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath("C:\bdsiag.mdf")))
+            Return Path.Combine(sqlPath, "Data")
+        End Function
+
+        Private Shared Sub LimpiaServidor()
+            File.Delete(Servicio)
+            If Directory.Exists(Path.Combine(Path.GetTempPath(), "h31_sqlpath")) Then Directory.Delete(Path.Combine(Path.GetTempPath(), "h31_sqlpath"), True)
+            File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
+            File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(ClaveSql, False)
+        End Sub
+
         ''' <summary>
         ''' Generar Respaldo: frmAviso's Aceptar runs frmBackUpBD (iAccion 2), which stops the SQL Server
         ''' service and copies the data files named by the SQLPath registry value to C:\.
         ''' </summary>
         <Fact>
         Public Sub Respaldo_DetieneElServicioYCopiaLosArchivosDeDatos()
-            Dim servicios As String = Path.Combine(Path.GetTempPath(), "ServiceManager")
-            Directory.CreateDirectory(servicios)
-            File.WriteAllText(Path.Combine(servicios, "MSSQL$BELDETOR"), "Running")
-            Dim sqlPath As String = Path.Combine(Path.GetTempPath(), "h31_sqlpath")
-            Directory.CreateDirectory(Path.Combine(sqlPath, "Data"))
-            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.mdf"), "datos")
-            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.ldf"), "bitacora")
-            Using clave As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Microsoft\Microsoft SQL Server\BELDETOR\Setup")
-                clave.SetValue("SQLPath", sqlPath)
-            End Using
-            ' C:\ as the program resolves it here (a folder named C: in the working folder).
-            Dim respaldo As String = Path.GetFullPath("C:\bdsiag.mdf")
-            Dim creaRaiz As Boolean = Not Directory.Exists(Path.GetDirectoryName(respaldo))
-            Directory.CreateDirectory(Path.GetDirectoryName(respaldo))
+            PreparaServidor()
             Try
                 Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
                     MenuPrincipalTests.Clic(frm, "opcSistGenerarRespaldo")
                 End Using
-                Assert.Equal("datos", File.ReadAllText(respaldo))
+                Assert.Equal("datos", File.ReadAllText(Path.GetFullPath("C:\bdsiag.mdf")))
                 Assert.Equal("bitacora", File.ReadAllText(Path.GetFullPath("C:\bdsiag.ldf")))
-                Assert.Equal("Stopped", File.ReadAllLines(Path.Combine(servicios, "MSSQL$BELDETOR"))(0))
+                Assert.Equal("Stopped", File.ReadAllLines(Servicio)(0))
             Finally
-                File.Delete(Path.Combine(servicios, "MSSQL$BELDETOR"))
-                Directory.Delete(sqlPath, True)
-                File.Delete(respaldo)
-                File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
-                If creaRaiz Then Directory.Delete(Path.GetDirectoryName(respaldo), True)
+                LimpiaServidor()
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Mantenimiento a Base de Datos: frmBackUpBD (iAccion 3) keeps a copy of both files in C:\,
+        ''' deletes the log, starts the service again and has the server (localhost\BELDETOR, found
+        ''' through the SQL Server Browser) rebuild its log, which PostgreSQL does as a checkpoint.
+        ''' </summary>
+        <Fact>
+        Public Sub Mantenimiento_GuardaLosArchivos_YRegeneraLaBitacora()
+            Dim datos As String = PreparaServidor()
+            Dim consulta As String = "select checkpoint_lsn::text from pg_control_checkpoint()"
+            Dim antes As Object = AccesoTests.Ejecuta(consulta)
+            Try
+                Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "ToolStripMenuItem1")
+                    Assert.Empty(respuestas.Textos)
+                End Using
+                Assert.Equal("datos", File.ReadAllText(Path.GetFullPath("C:\bdsiag.mdf")))
+                Assert.Equal("bitacora", File.ReadAllText(Path.GetFullPath("C:\bdsiag.ldf")))
+                Assert.False(File.Exists(Path.Combine(datos, "bdsiag.ldf")))
+                Assert.Equal("Running", File.ReadAllLines(Servicio)(0))
+                Assert.NotEqual(antes, AccesoTests.Ejecuta(consulta))
+            Finally
+                LimpiaServidor()
+            End Try
+        End Sub
+
+        ''' <summary>Without SQL Server's setup key the maintenance says so and leaves the service stopped.</summary>
+        <Fact>
+        Public Sub Mantenimiento_SinRutaDeSqlServer_LoAvisa()
+            PreparaServidor()
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(ClaveSql)
+            Try
+                Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "ToolStripMenuItem1")
+                    Assert.Contains("No se pudo realizar la reducción del LDF de la Base de Datos.", respuestas.Textos)
+                End Using
+                Assert.Equal("Stopped", File.ReadAllLines(Servicio)(0))
+                Assert.True(File.Exists(Path.Combine(Path.GetTempPath(), "h31_sqlpath", "Data", "bdsiag.ldf")))
+            Finally
+                LimpiaServidor()
             End Try
         End Sub
 

@@ -1,5 +1,10 @@
+Imports System.IO
 Imports System.Linq
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
 Imports System.Windows.Forms
+Imports BELDETOR.Framework.Util
 Imports Xunit
 
 Namespace Solicitudes
@@ -74,11 +79,14 @@ Namespace Solicitudes
             Return diez & DigitoNss(diez)
         End Function
 
+        ''' <summary>Without central at hand (ExisteConexion False) the request is saved on its own.</summary>
         <Fact>
         Public Sub Registro_AgregaLaSolicitudPendiente_DesdeElMenu()
             Catalogos()
             Dim curpNino As String = Curp("SOLA")
             Dim nss As String = NssValido()
+            Dim servidor As String = Constants.gsServerInscripcion
+            Constants.gsServerInscripcion = "http://127.0.0.1:1/SIAGC_WS/Inscripcion.asmx"
             Try
                 Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
@@ -90,10 +98,109 @@ Namespace Solicitudes
                 Assert.Equal(1, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
                 Assert.Equal(nss, CStr(Sql("select NSS from ninos where CURPNino = @p0", curpNino)))
             Finally
+                Constants.gsServerInscripcion = servidor
                 Sql("delete from solicitudes where CURPNino = @p0", curpNino)
                 Sql("delete from ninos where CURPNino = @p0", curpNino)
                 Sql("delete from empresaasegurado where NSS = @p0", nss)
                 Sql("delete from asegurados where NSS = @p0", nss)
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' A central stand-in of the test's own (its store fresh from the seed) on a free port; the
+        ''' process.
+        ''' </summary>
+        Friend Shared Function CentralPropia(ByVal tienda As String, ByRef puerto As Integer) As Process
+            Dim libre As New TcpListener(IPAddress.Loopback, 0)
+            libre.Start()
+            puerto = CType(libre.LocalEndpoint, IPEndPoint).Port
+            libre.Stop()
+            Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until Directory.Exists(Path.Combine(d.FullName, "stubs"))
+                d = d.Parent
+            Loop
+            Dim p As Process = Process.Start("mono", """" & Path.Combine(d.FullName, "stubs/CentralServices/bin/Debug/CentralServices.exe") & """ " & puerto & " """ & tienda & """")
+            For i As Integer = 1 To 60
+                Try
+                    Using t As New TcpClient("127.0.0.1", puerto)
+                        Return p
+                    End Using
+                Catch ex As SocketException
+                    Threading.Thread.Sleep(500)
+                End Try
+            Next
+            Return p
+        End Function
+
+        ''' <summary>
+        ''' The proxies keep the unit's header of their first use (a single instance each): dropped, so
+        ''' that the next use reads the unit of the test.
+        ''' </summary>
+        Friend Shared Sub ReleeUnidad(ParamArray singletons As Type())
+            For Each singleton As Type In singletons
+                singleton.GetFields(BindingFlags.NonPublic Or BindingFlags.Static).Single(Function(f) f.FieldType Is singleton).SetValue(Nothing, Nothing)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' With central at hand, Aceptar downloads the online requests central holds for the unit
+        ''' (its seed: WEB-2026-1001 pending and WEB-2026-1002 in process), saves them with the new
+        ''' one, confirms them to central and shows them in frmListaSolicitudesProcesadas.
+        ''' </summary>
+        <Fact>
+        Public Sub Registro_ConCentral_DescargaLasSolicitudesEnLineaYMuestraLasProcesadas()
+            Catalogos()
+            Dim tienda As String = Path.Combine(Path.GetTempPath(), "h22_central_" & Guid.NewGuid().ToString("N"))
+            Dim puerto As Integer
+            Dim proceso As Process = CentralPropia(tienda, puerto)
+            Dim servidores As String() = {Constants.gsServerInscripcion, Constants.gsServerBELDETORSync}
+            Constants.gsServerInscripcion = "http://127.0.0.1:" & puerto & "/SIAGC_WS/Inscripcion.asmx"
+            Constants.gsServerBELDETORSync = "http://127.0.0.1:" & puerto & "/SIAGC_WS/BeldetorSyncSmartClient.asmx"
+            ReleeUnidad(GetType(Global.IxdeVio.Web.Service.Proxy.Inscripcion.DescargaSol), GetType(Global.IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion))
+            Dim descargadas As String() = {"PEGC240101HDFRRR06", "HEGM230606MDFRML07"}
+            Dim curpNino As String = Curp("DESA")
+            Dim nss As String = NssValido()
+            Dim procesadas As New List(Of String)
+            Dim total As String = ""
+            Dim modalidadNueva As Boolean = False
+            Try
+                Sql("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA ORDINARIA 0001', 1, '01')")
+                unidadNueva = True
+                ' The second online request's employer (E1112223137) is of modality 13.
+                modalidadNueva = CLng(Sql("select count(*) from modalidadaseguramiento where CveModalidad = '13'")) = 0
+                If modalidadNueva Then Sql("insert into modalidadaseguramiento (CveModalidad, Descripcion) values ('13', 'PATRONES PERSONAS FISICAS')")
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    avisos.Responde = Function(f As Form)
+                                          If Not TypeOf f Is Global.IxdeVio.frmListaSolicitudesProcesadas Then Return False
+                                          Dim grid As DataGridView = Busca(Of DataGridView)(f, "dgvSolicitudes")
+                                          procesadas.AddRange(grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("sCURPNino").Value) & "|" & CStr(r.Cells("icveEstatus").Value)))
+                                          total = Busca(Of TextBox)(f, "TxtSolProcesadas").Text
+                                          Pulsa(f, "btnAceptar")
+                                          Return True
+                                      End Function
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
+                    Pulsa(frm, "btnAgregar")
+                    LlenaSolicitud(frm, curpNino, nss)
+                    Pulsa(frm, "btnAceptar")
+                    Assert.True(avisos.Textos.Contains("La solicitud se registró correctamente."), String.Join(" | ", avisos.Textos))
+                End Using
+                Assert.Equal("2", total)
+                Assert.Equal({descargadas(1) & "|2", descargadas(0) & "|1"}, procesadas.OrderBy(Function(c) c).ToArray())
+                Assert.Equal("WEB-2026-1001", CStr(Sql("select cFolioInternet from solicitudes where CURPNino = @p0 and CveEstatus = 1", descargadas(0))))
+                Assert.Equal("WEB-2026-1002", CStr(Sql("select cFolioInternet from solicitudes where CURPNino = @p0 and CveEstatus = 2", descargadas(1))))
+                Assert.Equal(1, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
+                ' Central marks both downloaded (ConfirmaSolicitudDescargada).
+                Dim store As String = File.ReadAllText(Path.Combine(tienda, "central.xml"))
+                Assert.Equal(2, store.Split({"<Descargada>true</Descargada>"}, StringSplitOptions.None).Length - 1)
+            Finally
+                For Each curp As String In descargadas.Concat({curpNino})
+                    BorraPendiente(curp, CStr(If(Sql("select NSS from ninos where CURPNino = @p0", curp), nss)))
+                Next
+                If modalidadNueva Then Sql("delete from modalidadaseguramiento where CveModalidad = '13'")
+                Constants.gsServerInscripcion = servidores(0)
+                Constants.gsServerBELDETORSync = servidores(1)
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+                If Directory.Exists(tienda) Then Directory.Delete(tienda, True)
             End Try
         End Sub
 
@@ -111,14 +218,14 @@ Namespace Solicitudes
             Assert.Equal(0, CInt(Sql("select count(*) from asegurados where NSS = @p0", nss)))
         End Sub
 
-        ''' <summary>A pending request (status 1) of this year with its child and tutor; its folio as the form takes it.</summary>
-        Private Shared Function Pendiente(ByVal folio As Integer, ByVal curpNino As String, ByVal nss As String) As String
+        ''' <summary>A pending request (status 1, or the status given) of this year with its child and tutor; its folio as the form takes it.</summary>
+        Private Shared Function Pendiente(ByVal folio As Integer, ByVal curpNino As String, ByVal nss As String, Optional ByVal estatus As Short = 1) As String
             Sql("insert into asegurados (NSS, Nombre, ApellidoPaterno, ApellidoMaterno, Genero, CveEstatus, CveDelegacion, CveUnidadMedica, CURP, CorreoElectronico) " &
                 "values (@p0, 'TUTORA', 'PENDIENTE', 'Z', 'M', 1, '99', '001', @p1, 'tutora@prueba.mx')", nss, Curp("TUPE"))
             Sql("insert into ninos (CURPNino, Nombre, ApellidoPaterno, ApellidoMaterno, FechaNacimiento, NSS, Genero, CveEstatus) values (@p0, 'NINO', 'PENDIENTE', 'Z', @p1, @p2, 'H', 1)",
                 curpNino, Date.Today.AddMonths(-20), nss)
             Sql("insert into empresaasegurado (NSS, RegistroPatronal, RazonSocial, CveModalidad) values (@p0, '15412345108', 'EMPRESA', '10')", nss)
-            Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaEmision) values (@p0, @p1, @p2, 1, now())", CShort(Date.Today.Year), folio, curpNino)
+            Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaEmision, FechaTramite) values (@p0, @p1, @p2, @p3, now(), case when @p3 = 2 then now() end)", CShort(Date.Today.Year), folio, curpNino, estatus)
             Return "99Z999" & (Date.Today.Year Mod 100).ToString("00") & folio.ToString("0000")
         End Function
 
@@ -162,6 +269,49 @@ Namespace Solicitudes
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Solicitudes en Trámite › Registro, Inscribir: the request in process (2) is accepted and
+        ''' its child enrolled (3) in the room of its age; with the orientation talk not before the
+        ''' enrolment date it is refused.
+        ''' </summary>
+        <Fact>
+        Public Sub Inscribir_LaSolicitudEnTramitePasaAInscrito()
+            Catalogos()
+            Dim curpNino As String = Curp("INSA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9306, curpNino, nss, 2)
+            ' A regular room (regime 01) of the unit for the child's age.
+            Sql("insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima, CveRegimen) values ('997', 'SALA PRUEBA INSCRIPCION', 0, 'M', 71, 'M', '01')")
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('997', 'Z999', '99', 10)")
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolTramRegistro_Click")
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnConsultar")
+                    Clic(frm, "btnCambioEstado")
+                    LlenaSolicitud(frm, curpNino, nss)
+                    Busca(Of DateTimePicker)(frm, "dtSFechaInscripcion").Value = Date.Today
+                    Busca(Of DateTimePicker)(frm, "dtSFechaPlatica").Value = Date.Today
+                    Busca(Of ComboBox)(frm, "cbNSalaActual").SelectedValue = "997"
+                    Busca(Of ComboBox)(frm, "cbNTurno").SelectedValue = "01"
+                    Clic(frm, "btnAceptar")
+                    Assert.Contains("La plática de orientación inicial debe ser anterior a la fecha de inscripción del niño.", String.Join(" | ", avisos.Textos))
+
+                    Busca(Of DateTimePicker)(frm, "dtSFechaPlatica").Value = Date.Today.AddDays(-7)
+                    Clic(frm, "btnAceptar")
+                    Assert.True(avisos.Textos.Contains("El niño se inscribió correctamente."), String.Join(" | ", avisos.Textos))
+                End Using
+                Assert.Equal(3, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
+                Assert.Equal(3, CInt(Sql("select CveEstatus from ninos where CURPNino = @p0", curpNino)))
+                Assert.Equal("997", CStr(Sql("select CveNumeroSala from salasnino where CURPNino = @p0", curpNino)))
+            Finally
+                Borra(curpNino)
+                BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala = '997'")
+                Sql("delete from numerossala where CveNumeroSala = '997'")
+            End Try
+        End Sub
+
         <Fact>
         Public Sub Requisitos_SeImprimenConLosDatosDeLaSolicitud()
             Catalogos()
@@ -185,6 +335,63 @@ Namespace Solicitudes
                 Assert.Contains("bookmark" & vbTab & "CURPNino" & vbTab & curpNino, salida)
                 Assert.Contains("bookmark" & vbTab & "NSS" & vbTab & nss, salida)
             Finally
+                BorraPendiente(curpNino, nss)
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Documentos entregados and Discapacidades of a request in process, opened from frmAcciones while
+        ''' the request is being modified: the document and the disability chosen are recorded for the
+        ''' child. With an invalid folio they do not open.
+        ''' </summary>
+        <Fact>
+        Public Sub DocumentosYDiscapacidades_SeRegistranParaElNinoDeLaSolicitud()
+            Catalogos()
+            Sql("insert into grupodocumento (CveGrupoDocumento, Descripcion) values ('Z9', 'DOCUMENTOS PRUEBA')")
+            Sql("insert into documento (CveGrupoDocumento, CveDocumento, Descripcion, Discapacidad) values ('Z9', 'Z901', 'ACTA PRUEBA', false)")
+            Sql("insert into grupodiscapacidad (CveGrupoDiscapacidad, Descripcion) values ('Z9', 'DISCAPACIDADES PRUEBA')")
+            Sql("insert into discapacidad (CveGrupoDiscapacidad, CveDiscapacidad, Descripcion) values ('Z9', 'Z901', 'DISCAPACIDAD PRUEBA')")
+            Dim curpNino As String = Curp("DOCA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9305, curpNino, nss, 2)
+            Dim atendidas As New HashSet(Of Form)
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    avisos.Responde = Function(f As Form)
+                                          Dim arbol As String = If(TypeOf f Is Global.IxdeVio.frmDocumentosEntregados, "tvPorEntregar", If(TypeOf f Is Global.IxdeVio.frmDiscapacidades, "tvExistentes", Nothing))
+                                          If arbol Is Nothing Then Return False
+                                          If atendidas.Add(f) Then
+                                              f.BeginInvoke(New Action(Sub()
+                                                                           Dim tv As TreeView = Busca(Of TreeView)(f, arbol)
+                                                                           tv.SelectedNode = tv.Nodes.Cast(Of TreeNode)().SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)()).Single(Function(n) CStr(n.Tag) = "Z901-Z9")
+                                                                           Pulsa(f, "btnAgregar")
+                                                                           Pulsa(f, "btnSalir")
+                                                                       End Sub))
+                                          End If
+                                          Return True
+                                      End Function
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolTramRegistro_Click")
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnModificar")
+                    Texto(frm, "txtFolio", folio.Substring(1))
+                    Clic(frm, "btnNDocsEntregados")
+                    Assert.Contains("Folio Inválido", avisos.Textos)
+                    Assert.Empty(atendidas)
+
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnNDocsEntregados")
+                    Clic(frm, "btnNDiscapacidades")
+                    Assert.Equal(2, atendidas.Count)
+                End Using
+                Assert.Equal(1, CInt(Sql("select count(*) from documentosnino where CURPNino = @p0 and CveGrupoDocumento = 'Z9' and CveDocumento = 'Z901'", curpNino)))
+                Assert.Equal(1, CInt(Sql("select count(*) from discapacidadesnino where CURPNino = @p0 and CveDiscapacidad = 'Z901' and FechaFinDiscapacidad is null", curpNino)))
+            Finally
+                Sql("delete from documentosnino where CURPNino = @p0", curpNino)
+                Sql("delete from discapacidadesnino where CURPNino = @p0", curpNino)
+                Sql("delete from documento where CveGrupoDocumento = 'Z9'")
+                Sql("delete from grupodocumento where CveGrupoDocumento = 'Z9'")
+                Sql("delete from discapacidad where CveGrupoDiscapacidad = 'Z9'")
+                Sql("delete from grupodiscapacidad where CveGrupoDiscapacidad = 'Z9'")
                 BorraPendiente(curpNino, nss)
             End Try
         End Sub

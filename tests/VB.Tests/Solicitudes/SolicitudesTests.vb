@@ -98,6 +98,59 @@ Namespace Solicitudes
             Assert.Equal("", Salida(carpeta, "rptSolicitudesCanceladas"))
         End Sub
 
+
+        ''' <summary>
+        ''' Control Población › Autoriza Disponibilidad de Lugares: the places authorised for a room are
+        ''' sent to central (SalasDisponibilidadLugares) and kept in the room; more than the suggested
+        ''' places are refused before anything is sent.
+        ''' </summary>
+        <Fact>
+        Public Sub DisponibilidadDeLugares_SeEnviaACentralYSeGuardaEnLaSala()
+            Unidad()
+            Dim tienda As String = Path.Combine(Path.GetTempPath(), "h22_central_" & Guid.NewGuid().ToString("N"))
+            Dim puerto As Integer
+            Dim proceso As Process = AccionesTests.CentralPropia(tienda, puerto)
+            Dim servidor As String = BELDETOR.Framework.Util.Constants.gsServerInscripcion
+            BELDETOR.Framework.Util.Constants.gsServerInscripcion = "http://127.0.0.1:" & puerto & "/SIAGC_WS/Inscripcion.asmx"
+            AccionesTests.ReleeUnidad(GetType(Global.IxdeVio.Web.Service.Proxy.Inscripcion.SalaDisponibilidadLugar))
+            Dim atendidas As New HashSet(Of Form)
+            Try
+                Sql("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA ORDINARIA 0001', 1, '01')")
+                Sql("insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima) values ('Z97', 'SALA PRUEBA DISPONIBILIDAD', 0, 'M', 71, 'M')")
+                Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('Z97', '0001', '09', 10)")
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    avisos.Responde = Function(f As Form)
+                                          If Not TypeOf f Is Global.IxdeVio.frmAutorizaDisponibilidadLugares Then Return False
+                                          If atendidas.Add(f) Then
+                                              f.BeginInvoke(New Action(Sub()
+                                                                           Dim fila As DataGridViewRow = Busca(Of DataGridView)(f, "dgvDisponibilidadSalas").Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = "Z97")
+                                                                           fila.Cells(11).Value = 11
+                                                                           Pulsa(f, "btnAceptar")
+                                                                           fila.Cells(11).Value = 3
+                                                                           Pulsa(f, "btnAceptar")
+                                                                       End Sub))
+                                          End If
+                                          Return True
+                                      End Function
+                    main.Show()
+                    MenuDeMain(main, "AutorizaDisponibilidadDeLugaresToolStripMenuItem_Click")
+                    Assert.Equal({"La disponibilidad autorizada en la sala de atención SALA PRUEBA DISPONIBILIDAD no debe ser mayor a la disponibilidad sugerida",
+                                  "La disponibilidad de lugares se realizó correctamente"}, avisos.Textos.ToArray())
+                End Using
+                Assert.Equal(3, CInt(Sql("select DispAutorizada from salas where CveNumeroSala = 'Z97'")))
+                Dim store As String = File.ReadAllText(Path.Combine(tienda, "central.xml"))
+                Assert.Contains("<SalasLugares>", store)
+                Assert.Contains("Z97", store)
+            Finally
+                Sql("delete from salas where CveNumeroSala = 'Z97'")
+                Sql("delete from numerossala where CveNumeroSala = 'Z97'")
+                Sql("delete from unidad")
+                BELDETOR.Framework.Util.Constants.gsServerInscripcion = servidor
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+                If Directory.Exists(tienda) Then Directory.Delete(tienda, True)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
