@@ -28,8 +28,15 @@ if [ -f tests/VB.Tests/bin/Debug/VB.Tests.dll ]; then
   cp "$(dirname "$runner")"/* tests/VB.Tests/bin/Debug/
   # The Framework's loggers write to C:\BELDETOR*Log, which MONO_IOMAP maps to C:/… in the current folder.
   mkdir -p tests/VB.Tests/bin/Debug/C:/BELDETORLog tests/VB.Tests/bin/Debug/C:/BELDETORTramiteLog tests/VB.Tests/bin/Debug/C:/BELDETORRecGuardLog
-  (cd tests/VB.Tests/bin/Debug && MONO_IOMAP=all timeout -k 10 2400 xvfb-run -a mono xunit.console.exe VB.Tests.dll -parallel none \
-    -noshadow -appdomains denied -xml VB.Tests.results.xml) || status=1
+  # libgdiplus now and then frees a font twice (a native abort, no results file): with no crash
+  # report (MONO_DEBUG) the runner ends at once, and the suite runs once more on a fresh database.
+  for attempt in 1 2; do
+    (cd tests/VB.Tests/bin/Debug && MONO_IOMAP=all MONO_DEBUG=no-gdb-backtrace timeout -k 10 1200 xvfb-run -a mono xunit.console.exe \
+      VB.Tests.dll -parallel none -noshadow -appdomains denied -xml VB.Tests.results.xml) && vb=0 || vb=1
+    [ -f tests/VB.Tests/bin/Debug/VB.Tests.results.xml ] && break
+    bash database/create.sh >/dev/null
+  done
+  [ "$vb" = 0 ] || status=1
 fi
 python3 - <<'PY'
 import glob, xml.etree.ElementTree as E
