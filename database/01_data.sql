@@ -18,6 +18,7 @@ insert into estatus (CveEstatus, Descripcion) values
   (3, 'INSCRITO'),     -- child/request enrolled, insured person active
   (4, 'BAJA'),         -- withdrawn
   (6, 'ACTIVA'),       -- active credential
+  (7, 'EMITIDA'),      -- credential issued by frmEmisionCredencial, ready to print
   (8, 'BAJA');         -- withdrawn credential
 
 -- Withdrawal types (frmBajaReporte: 01 DEFINITIVAS, 02 TEMPORALES).
