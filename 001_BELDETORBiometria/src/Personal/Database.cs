@@ -1,6 +1,4 @@
 using System;
-using System.Collections.Generic;
-using System.Linq;
 using BELDETOR.Command.Personal;
 using BELDETOR.Dto.Personal;
 using BELDETOR.Framework.Exceptions;
@@ -12,7 +10,7 @@ namespace BELDETOR.Biometria.Personal
     /// </summary>
     public class Database
     {
-        private RecordCollection records;
+        private RecordCollection<PersonalHuellaDigitalExtendedDto> records;
 
         public Database()
         {
@@ -22,43 +20,12 @@ namespace BELDETOR.Biometria.Personal
             {
                 throw new ApplicationException(String.Format("Error cargando las huellas: {0}", errores.Exceptions[0].Description));
             }
-            records = new RecordCollection(cmd.GetResultHuella());
+            records = new RecordCollection<PersonalHuellaDigitalExtendedDto>(cmd.GetResultHuella(), () => DataPersonal.NMatcher, r => r.bHuella);
         }
 
-        public RecordCollection Records
+        public RecordCollection<PersonalHuellaDigitalExtendedDto> Records
         {
             get { return records; }
-        }
-
-        public class RecordCollection : List<PersonalHuellaDigitalExtendedDto>
-        {
-            internal RecordCollection(IEnumerable<PersonalHuellaDigitalExtendedDto> records)
-                : base(records)
-            {
-            }
-
-            /// <summary>
-            /// The records ordered by the matcher's score against the template, best first (a stable
-            /// order among equal scores), so that a search of only the first records sees the likeliest.
-            /// </summary>
-            public IEnumerable<PersonalHuellaDigitalExtendedDto> GetEnumerator(byte[] template)
-            {
-                List<KeyValuePair<int, PersonalHuellaDigitalExtendedDto>> scored = new List<KeyValuePair<int, PersonalHuellaDigitalExtendedDto>>();
-                DataPersonal.NMatcher.IdentifyStart(template);
-                try
-                {
-                    foreach (PersonalHuellaDigitalExtendedDto record in this)
-                    {
-                        int score = record.bHuella != null && record.bHuella.Length > 0 ? DataPersonal.NMatcher.IdentifyNext(record.bHuella) : 0;
-                        scored.Add(new KeyValuePair<int, PersonalHuellaDigitalExtendedDto>(score, record));
-                    }
-                }
-                finally
-                {
-                    DataPersonal.NMatcher.IdentifyEnd();
-                }
-                return scored.OrderByDescending(p => p.Key).Select(p => p.Value).ToList();
-            }
         }
     }
 }
