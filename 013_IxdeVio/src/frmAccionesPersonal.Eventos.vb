@@ -118,6 +118,7 @@ Partial Public Class frmAccionesPersonal
         btnAgregar.Enabled = (Estado = "")
         btnModificar.Enabled = (Estado = "" And sCurpSel <> "")
         btnEliminar.Enabled = (Estado = "" And sCurpSel <> "")
+        btnAgregarHuella.Enabled = (sCurpSel <> "")
     End Sub
 
     Private Sub Limpia()

@@ -111,18 +111,20 @@ namespace BELDETOR.Framework.Util
 
         /// <summary>
         /// True, after telling the user, when another open window already holds the fingerprint
-        /// capture (a control named pbHuella), since the scanner serves one window at a time.
+        /// capture (its own control named pbHuella, shown), since the scanner serves one window at a
+        /// time. frmMain finds its MDI children's pbHuella too; those count as the child's.
         /// </summary>
         public static bool PantallaHuellaActiva(Form pantalla)
         {
             foreach (Form abierta in Application.OpenForms)
             {
-                if (abierta != pantalla && abierta.Controls.Find("pbHuella", true).Length > 0)
-                {
-                    MessageBox.Show("La captura de huella está activa en la pantalla \"" + abierta.Text + "\". Ciérrela antes de continuar.",
-                        "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information);
-                    return true;
-                }
+                foreach (Control huella in abierta.Controls.Find("pbHuella", true))
+                    if (abierta != pantalla && huella.FindForm() == abierta && huella.Visible)
+                    {
+                        MessageBox.Show("La captura de huella está activa en la pantalla \"" + abierta.Text + "\". Ciérrela antes de continuar.",
+                            "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information);
+                        return true;
+                    }
             }
             return false;
         }

@@ -95,6 +95,24 @@ Namespace Expediente
             End Try
         End Sub
 
+        ''' <summary>
+        ''' The fingerprint tab of a person opened from the menu is the only capture window: its own
+        ''' pbHuella does not count. Registro por Huella, whose capture runs from its opening, does.
+        ''' </summary>
+        <Fact>
+        Public Sub PersonaAutorizada_Huella_SoloOtraCapturaActivaLaDetiene()
+            ConexionBd()
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmDetalleAutorizado = AbreDesdeMenu(Of Global.IxdeVio.frmDetalleAutorizado)(main, "opcExpPersonasAutorizadas_Click")
+                Busca(Of TabControl)(frm, "TbControlPersonasA").SelectedIndex = 1
+                Assert.False(BELDETOR.Framework.Util.CommonUtils.PantallaHuellaActiva(frm))
+
+                AbreDesdeMenu(Of Global.IxdeVio.frmIndicadorPersonal)(main, "opcPersRegistroHuella_Click")
+                Assert.True(BELDETOR.Framework.Util.CommonUtils.PantallaHuellaActiva(frm))
+                Assert.Contains("La captura de huella está activa en la pantalla ""Registro de Indicadores de Personal"". Ciérrela antes de continuar.", dialogos.Textos)
+            End Using
+        End Sub
+
         <Fact>
         Public Sub Autorizado_NoMasDeTres()
             Unidad()

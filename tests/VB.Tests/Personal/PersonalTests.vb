@@ -31,7 +31,7 @@ Namespace Personal
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            For Each tabla As String In {"tbl_personalbaja", "tbl_personalidiomas", "tbl_personaldatosacademicos", "tbl_indicadorpersonal", "tbl_personalingreso", "tbl_personalsala", "tbl_personal"}
+            For Each tabla As String In {"tbl_personalhuella", "tbl_personalbaja", "tbl_personalidiomas", "tbl_personaldatosacademicos", "tbl_indicadorpersonal", "tbl_personalingreso", "tbl_personalsala", "tbl_personal"}
                 Sql("delete from " & tabla & " where cCurp = @p0", curp)
             Next
             Sql("delete from bitacora where Descripcion = @p0", curp)
@@ -183,6 +183,44 @@ Namespace Personal
                 Pulsa(frm, "btnAceptarHuella")
                 Assert.Contains("Debera tener una imagen del dedo seleccionado. Gracias!", dialogos.Textos)
             End Using
+        End Sub
+
+        ''' <summary>
+        ''' Behind the licence step, as the fingerprint tests begin (what activate creates once the
+        ''' licences are obtained): Agregar, enabled with the person loaded, adds the captured print.
+        ''' </summary>
+        <Fact>
+        Public Sub RegistroHuella_AgregaLaHuellaDelPersonal()
+            Empleado(1)
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmAccionesPersonal = Abre(Of Global.IxdeVio.frmAccionesPersonal)(main, "opcPersRegistro_Click")
+                dialogos.Responde = Function(f)
+                                        If Not TypeOf f Is Global.IxdeVio.frmBuscaPersonalCurp Then Return False
+                                        Busca(Of TextBox)(frm, "txtCURP").Text = curp
+                                        f.Close()
+                                        Return True
+                                    End Function
+                Pulsa(frm, "btnBuscaFolio")
+                Busca(Of TabControl)(frm, "tcAcciones").SelectedIndex = 5
+                Assert.True(Busca(Of Button)(frm, "btnAgregarHuella").Enabled)
+                Pulsa(frm, "btnAgregarHuella")
+                BELDETOR.Biometria.Inscripcion.Data.NFExtractor = New Neurotec.Biometrics.NFExtractor()
+                BELDETOR.Biometria.Inscripcion.Data.NMatcher = New Neurotec.Biometrics.NMatcher()
+                BELDETOR.Biometria.Inscripcion.Data.Database = New BELDETOR.Biometria.Inscripcion.Database()
+                Dim imagen As New Drawing.Bitmap(64, 64)
+                For y As Integer = 0 To 63
+                    For x As Integer = 0 To 63
+                        Dim g As Integer = CInt(128 + 120 * Math.Sin(Math.Sqrt((x - 30) ^ 2 + (y - 12) ^ 2) / 4))
+                        imagen.SetPixel(x, y, Drawing.Color.FromArgb(g, g, g))
+                    Next
+                Next
+                CType(Campo(frm, "frmHuella").GetValue(frm), BELDETOR.Biometria.Inscripcion.Huella).RecognizeBitmap(imagen)
+                Busca(Of ComboBox)(frm, "cbHMano").SelectedIndex = 1
+                Busca(Of ComboBox)(frm, "cbHDedo").SelectedIndex = 2
+                Pulsa(frm, "btnAceptarHuella")
+                Assert.Contains("La huella digital se actualizó correctamente.", dialogos.Textos)
+            End Using
+            Assert.Equal(1L, CLng(Sql("select count(*) from tbl_personalhuella where cCurp = @p0 and iMano = 1 and iDedo = 2", curp)))
         End Sub
 
         <Fact>
