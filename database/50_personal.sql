@@ -128,10 +128,11 @@ returns void language sql as $$
   update tbl_personal set iCveEstatus = 0, dFechaBaja = ipe_hoy(), bEnviar = true where cCurp = p_ccurp;
 $$;
 
--- UPDATE_ACTIVAR_PERSONAL: the re-hire of a withdrawn person; the entry date is the new one.
+-- UPDATE_ACTIVAR_PERSONAL: the re-hire of a withdrawn person; the entry date is the new one. The
+-- old room goes: the room chosen is stored by INSERT_PERSONAL_SALA, which follows ("Sin sala": none).
 create or replace function usp_ipeupdatepersonalbaja(p_ccurp varchar)
 returns void language sql as $$
-  update tbl_personal set iCveEstatus = 1, dFechaBaja = null, dFechaAlta = ipe_hoy(), bEnviar = true where cCurp = p_ccurp;
+  update tbl_personal set iCveEstatus = 1, dFechaBaja = null, dFechaAlta = ipe_hoy(), cCveNumeroSala = null, bEnviar = true where cCurp = p_ccurp;
 $$;
 
 -- UPDATE_CURP_PERSONAL: the CURP changes everywhere the person appears; a CURP already held by
@@ -281,12 +282,13 @@ returns void language sql as $$
   values (to_char(localtimestamp, 'MM'), p_ifolio, to_char(localtimestamp, 'YYYY'), p_ccurp, ipe_hoy(), true);
 $$;
 
--- INSERT_PERSONAL_SALA: a room assignment from a date.
+-- INSERT_PERSONAL_SALA: a room assignment from a date; it is the person's room from then on.
 create or replace function usp_ipecreatepersonalsala(p_ccurp varchar, p_ccvenumerosala varchar, p_dfechainicio timestamp)
 returns void language sql as $$
   insert into tbl_personalsala (iConsecutivo, cCurp, cCveNumeroSala, dFechaInicio, dFechaFin, bEnviar)
   select coalesce(max(s.iConsecutivo), 0) + 1, p_ccurp, p_ccvenumerosala, p_dfechainicio, null, true
   from tbl_personalsala s where s.cCurp = p_ccurp;
+  update tbl_personal set cCveNumeroSala = p_ccvenumerosala where cCurp = p_ccurp;
 $$;
 
 -- UPDATE_PERSONAL_SALA: the open room assignment ends today.
@@ -595,13 +597,14 @@ language sql stable as $$
 $$;
 
 -- SEARCH_PERSONAL_REPORTE_INDPER: the attendance of the month by shift, category and room (one room
--- or all).
+-- or all), as the codes frmReportesPersonal reads: '1' attended, '2' absent, '0' none.
 create or replace function usp_ipereadpersrptasistencias(p_caniomes varchar, p_ccvenumerosala varchar default null)
 returns table (cCveTurno varchar, cDescTurno varchar, iCveCategoria smallint, cDescCategoria varchar, cCveNumeroSala varchar,
                cDescSala varchar, cCurp varchar, cNombreCompleto varchar, dDia timestamp, cTipoAsistencia varchar)
 language sql stable as $$
   select p.cCveTurno, t.Descripcion, p.iCveCategoria, cat.cDescCategoria, p.cCveNumeroSala, ns.Descripcion, p.cCurp,
-         ipe_nombre(p.cNombre, p.cApellidoPaterno, p.cApellidoMaterno), d.dDia, d.cTipoAsistencia
+         ipe_nombre(p.cNombre, p.cApellidoPaterno, p.cApellidoMaterno), d.dDia,
+         (case d.cTipoAsistencia when 'A' then '1' when 'F' then '2' else '0' end)::varchar
   from ipe_dias_mes(trim(p_caniomes)) d
   join tbl_personal p on p.cCurp = d.cCurp
   left join turno t on t.CveTurno = p.cCveTurno

@@ -21,9 +21,6 @@ Partial Public Class frmAccionesPersonal
     Private listIdiomas As New List(Of PersonalIdiomasExtendedDto)
 
     Private Sub frmAccionesPersonal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The hand and finger lists of the fingerprint tab, as frmAcciones has them.
-        cbHMano.Items.AddRange(New Object() {"-- Seleccione mano --", "Derecha", "Izquierda"})
-        cbHDedo.Items.AddRange(New Object() {"-- Seleccione dedo --", "Pulgar", "Indice", "Medio o mayor", "Anular", "Meñique"})
         CargaCatalogos()
         Estado = ""
         HabilitaCaptura(False)
@@ -125,6 +122,9 @@ Partial Public Class frmAccionesPersonal
         For Each caja As TextBox In New TextBox() {txtPCURP, txtPNombre, txtPApellidoPaterno, txtPApellidoMaterno, txtPNSS, txtPCalle, txtPNumeroExterior,
                                                    txtPNumeroInterior, txtPCodigoPostal, txtPColonia, txtPTelefono, txtPTelefonoCelular, txtPEmail, txtPObservaciones}
             caja.Text = ""
+        Next
+        For Each lista As ComboBox In New ComboBox() {cbPEstadoCivil, cbPEstadoContrato, cbPCategoria, cbPEntidadFederativa, cbPMunicipio, cbPSala, cbPTurno}
+            lista.SelectedIndex = -1
         Next
         txtCURP.Text = ""
         lblNombrePersonal.Text = ""
@@ -229,7 +229,7 @@ Partial Public Class frmAccionesPersonal
         sNombre.DataPropertyName = "sNombre"
         sApellidoPaterno.DataPropertyName = "sApellidoPaterno"
         sApellidoMaterno.DataPropertyName = "sApellidoMaterno"
-        Column18.DataPropertyName = "sDescCategoria"
+        Column18.DataPropertyName = "sNombreCompleto"
         sNSS.DataPropertyName = "sNss"
         sObservaciones.DataPropertyName = "sObservaciones"
         dgvPersonal.DataSource = cmd.GetResult()
@@ -323,6 +323,7 @@ Partial Public Class frmAccionesPersonal
     ''' <summary>The entries of the person not marked for deletion (iAccionRegistro 2).</summary>
     Private Sub MuestraDatosAcademicos()
         dgvDatosAcademicos.AutoGenerateColumns = False
+        Column12.DataPropertyName = "sPeriodo"
         dDesde.DataPropertyName = "dPeriodoDesde"
         dHasta.DataPropertyName = "dPeriodoHasta"
         sCarrera.DataPropertyName = "sCarrera"
@@ -446,6 +447,9 @@ Partial Public Class frmAccionesPersonal
 
     ''' <summary>The prints of the person (PersonalBuscarPersonalDetalleCmd).</summary>
     Private Sub MuestraHuellas(ByVal huellas As List(Of PersonalHuellaDigitalExtendedDto))
+        dgvHuella.AutoGenerateColumns = False
+        DataGridViewTextBoxColumn34.DataPropertyName = "sDescMano"
+        DataGridViewTextBoxColumn35.DataPropertyName = "sDescDedo"
         dgvHuella.DataSource = If(huellas, New List(Of PersonalHuellaDigitalExtendedDto))
     End Sub
 
@@ -579,6 +583,16 @@ Partial Public Class frmAccionesPersonal
     End Function
 
     Private Sub MuestraTabs()
+        dgvDatosComplementarios.AutoGenerateColumns = False
+        Column13.DataPropertyName = "sPeriodo"
+        DataGridViewTextBoxColumn8.DataPropertyName = "sCurso"
+        DataGridViewTextBoxColumn20.DataPropertyName = "sLugar"
+        dgvExperienciaProfesional.AutoGenerateColumns = False
+        Column14.DataPropertyName = "sPeriodo"
+        DataGridViewTextBoxColumn22.DataPropertyName = "sCompania"
+        dgvIdiomas.AutoGenerateColumns = False
+        DataGridViewTextBoxColumn16.DataPropertyName = "sDescIdioma"
+        DataGridViewTextBoxColumn17.DataPropertyName = "sCentroEstudios"
         dgvDatosComplementarios.DataSource = listDatosComplementarios.FindAll(Function(d) d.iAccionRegistro <> 2)
         dgvExperienciaProfesional.DataSource = listExperienciaProfesional.FindAll(Function(d) d.iAccionRegistro <> 2)
         dgvIdiomas.DataSource = listIdiomas.FindAll(Function(d) d.iAccionRegistro <> 2)

@@ -93,7 +93,7 @@ Public Class frmCapturaEvaluacion
             Dim i As Integer = dgvPreguntas.Rows.Add()
             dgvPreguntas.Rows(i).Cells(colArea.Index).Value = pregunta.sDsArea
             dgvPreguntas.Rows(i).Cells(colPregunta.Index).Value = pregunta.sDsPregunta
-            If Trim(pregunta.sCveRespuesta) <> "" Then dgvPreguntas.Rows(i).Cells(colRespuesta.Index).Value = Trim(pregunta.sCveRespuesta)
+            If Trim(pregunta.sCveRespuestaCve) <> "" Then dgvPreguntas.Rows(i).Cells(colRespuesta.Index).Value = Trim(pregunta.sCveRespuestaCve)
             dgvPreguntas.Rows(i).Cells(colObservacion.Index).Value = pregunta.sObservaciones
         Next
     End Sub

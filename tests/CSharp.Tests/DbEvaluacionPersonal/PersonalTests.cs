@@ -185,7 +185,7 @@ namespace CSharp.Tests.DbEvaluacionPersonal
 
             var reporte = new PersonalGeneraReporteIndPersCmd(new IndicadorPersonalExtendedDto { sMesConsulta = DateTime.Today.ToString("yyyyMM") });
             reporte.Execute();
-            Assert.Equal("A", reporte.GetReporteIndicadoresPersonal().Single(r => r.sCurp == curp && r.dDia == DateTime.Today).sTipoAsistencia);
+            Assert.Equal("1", reporte.GetReporteIndicadoresPersonal().Single(r => r.sCurp == curp && r.dDia == DateTime.Today).sTipoAsistencia);
 
             // A day in the calendar of non-working days takes no attendance.
             Bd.Sql("insert into dianolaborable (FechaProgramada, Descripcion) values (@p0, 'PRUEBA')", DateTime.Today.AddYears(-30));

@@ -92,6 +92,18 @@ Namespace Evaluacion
         End Sub
 
         <Fact>
+        Public Sub Captura_EvaluacionGuardada_MuestraSusRespuestas()
+            Capturada()
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmCapturaEvaluacion = Abre(Of Global.IxdeVio.frmCapturaEvaluacion)(main, "opcEvDCapturaEvaluacion_Click")
+                Busca(Of TextBox)(frm, "txtCurp").Text = curp
+                Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgvPreguntas")
+                Assert.Equal("ZS", grid.Rows(0).Cells("colRespuesta").Value)
+                Assert.Equal("ZN", grid.Rows(1).Cells("colRespuesta").Value)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub Captura_ConDosEvaluacionesDelDia_CapturaLaElegida()
             Sql("insert into tbl_evdtipoevaluacion values (2, 'Evaluación Intermedia') on conflict do nothing")
             Programa(Date.Today.AddDays(-2), Date.Today.AddDays(5), 0)

@@ -31,7 +31,7 @@ Namespace Personal
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            For Each tabla As String In {"tbl_personalhuella", "tbl_personalbaja", "tbl_personalidiomas", "tbl_personaldatosacademicos", "tbl_indicadorpersonal", "tbl_personalingreso", "tbl_personalsala", "tbl_personal"}
+            For Each tabla As String In {"tbl_personalhuella", "tbl_personaldatoscomplementarios", "tbl_personalexperienciaprof", "tbl_personalbaja", "tbl_personalidiomas", "tbl_personaldatosacademicos", "tbl_indicadorpersonal", "tbl_personalingreso", "tbl_personalsala", "tbl_personal"}
                 Sql("delete from " & tabla & " where cCurp = @p0", curp)
             Next
             Sql("delete from bitacora where Descripcion = @p0", curp)
@@ -110,6 +110,107 @@ Namespace Personal
             Assert.Equal("Z91", Sql("select cCveNumeroSala from tbl_personal where cCurp = @p0", curp))
             Assert.Equal(0L, CLng(Sql("select count(*) from tbl_personaldatosacademicos where cCurp = @p0 and coalesce(iEstatus, 1) = 1", curp)))
             Assert.Equal(60, CInt(Sql("select iPorcHablado from tbl_personalidiomas where cCurp = @p0", curp)))
+        End Sub
+
+        ''' <summary>frmAccionesPersonal as the menu opens it, with the person of curp loaded through the search.</summary>
+        Private Function Registro(ByVal main As Global.IxdeVio.frmMain, ByVal dialogos As Avisos) As Global.IxdeVio.frmAccionesPersonal
+            Dim frm As Global.IxdeVio.frmAccionesPersonal = Abre(Of Global.IxdeVio.frmAccionesPersonal)(main, "opcPersRegistro_Click")
+            dialogos.Responde = Function(f)
+                                    If Not TypeOf f Is Global.IxdeVio.frmBuscaPersonalCurp Then Return False
+                                    Busca(Of TextBox)(frm, "txtCURP").Text = curp
+                                    f.Close()
+                                    Return True
+                                End Function
+            Pulsa(frm, "btnBuscaFolio")
+            Return frm
+        End Function
+
+        <Fact>
+        Public Sub Registro_Consultar_ListaElNombreCompleto()
+            Empleado(1)
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmAccionesPersonal = Abre(Of Global.IxdeVio.frmAccionesPersonal)(main, "opcPersRegistro_Click")
+                Pulsa(frm, "btnConsultar")
+                Dim fila As DataGridViewRow = Busca(Of DataGridView)(frm, "dgvPersonal").Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("sCURP").Value) = curp)
+                Assert.Equal("EDUCADORA PRUEBA Z", fila.Cells("Column18").Value)
+            End Using
+        End Sub
+
+        ''' <summary>The CV grids show their designed columns, filled, and the periods as the DAO writes them.</summary>
+        <Fact>
+        Public Sub Registro_DatosDelCv_EnLasColumnasDisenadas()
+            Empleado(1)
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmAccionesPersonal = Registro(main, dialogos)
+                Pulsa(frm, "btnModificar")
+                Dim tabs As TabControl = Busca(Of TabControl)(frm, "tcAcciones")
+                tabs.SelectedIndex = 1
+                Pulsa(frm, "btnAgregarDatosAcademicos")
+                Busca(Of TextBox)(frm, "txtDACarrera").Text = "PUERICULTURA"
+                Busca(Of TextBox)(frm, "txtDAInstitucion").Text = "ESCUELA TECNICA"
+                Pulsa(frm, "btnAceptarDatosAcademicos")
+                tabs.SelectedIndex = 2
+                Pulsa(frm, "btnAgregarDatosComplementarios")
+                Busca(Of TextBox)(frm, "txtDCCurso").Text = "PRIMEROS AUXILIOS"
+                Busca(Of TextBox)(frm, "txtDCLugar").Text = "CRUZ ROJA"
+                Pulsa(frm, "btnAceptarDatosComplementarios")
+                tabs.SelectedIndex = 3
+                Pulsa(frm, "btnAgregarExperienciaProfesional")
+                Busca(Of TextBox)(frm, "txtEPCompania").Text = "GUARDERIA NORTE"
+                Busca(Of TextBox)(frm, "txtEPPuesto").Text = "ASISTENTE"
+                Pulsa(frm, "btnAceptarExperienciaProfesional")
+                tabs.SelectedIndex = 0
+                Pulsa(frm, "btnAceptar")
+
+                Dim periodo As String = Date.Today.ToString("dd/MM/yyyy") & " - " & Date.Today.ToString("dd/MM/yyyy")
+                Assert.Equal(periodo, Busca(Of DataGridView)(frm, "dgvDatosAcademicos").Rows(0).Cells("Column12").Value)
+                Dim complementarios As DataGridView = Busca(Of DataGridView)(frm, "dgvDatosComplementarios")
+                Assert.Equal(10, complementarios.Columns.Count)
+                Assert.Equal(periodo, complementarios.Rows(0).Cells("Column13").Value)
+                Assert.Equal("PRIMEROS AUXILIOS", complementarios.Rows(0).Cells("DataGridViewTextBoxColumn8").Value)
+                Assert.Equal("CRUZ ROJA", complementarios.Rows(0).Cells("DataGridViewTextBoxColumn20").Value)
+                Dim experiencia As DataGridView = Busca(Of DataGridView)(frm, "dgvExperienciaProfesional")
+                Assert.Equal(11, experiencia.Columns.Count)
+                Assert.Equal(periodo, experiencia.Rows(0).Cells("Column14").Value)
+                Assert.Equal("GUARDERIA NORTE", experiencia.Rows(0).Cells("DataGridViewTextBoxColumn22").Value)
+                Assert.Equal(10, Busca(Of DataGridView)(frm, "dgvIdiomas").Columns.Count)
+                Assert.Equal(8, Busca(Of DataGridView)(frm, "dgvHuella").Columns.Count)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Registro_ListasDeManoYDedo_SinRepetir()
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmAccionesPersonal = Abre(Of Global.IxdeVio.frmAccionesPersonal)(main, "opcPersRegistro_Click")
+                Assert.Equal(3, Busca(Of ComboBox)(frm, "cbHMano").Items.Count)
+                Assert.Equal(6, Busca(Of ComboBox)(frm, "cbHDedo").Items.Count)
+            End Using
+        End Sub
+
+        ''' <summary>Agregar after a person was shown: the new one does not take the shown one's state.</summary>
+        <Fact>
+        Public Sub Registro_Agregar_NoConservaLosCatalogosDelAnterior()
+            Empleado(1)
+            Sql("update tbl_personal set iCveEntidadFederativa = 9 where cCurp = @p0", curp)
+            Dim nueva As String = "T" & If(curp(1) = "Q"c, "R", "Q") & curp.Substring(2)
+            Try
+                Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm As Global.IxdeVio.frmAccionesPersonal = Registro(main, dialogos)
+                    Assert.Equal(CShort(9), Busca(Of ComboBox)(frm, "cbPEntidadFederativa").SelectedValue)
+                    Pulsa(frm, "btnAgregar")
+                    Busca(Of TextBox)(frm, "txtPCURP").Text = nueva
+                    Busca(Of TextBox)(frm, "txtPNombre").Text = "NUEVA"
+                    Busca(Of TextBox)(frm, "txtPApellidoPaterno").Text = "PRUEBA"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Contains("La información del personal se guardó correctamente.", dialogos.Textos)
+                End Using
+                ' Cleared (Mono's binding takes a cleared list back to its first entry, as a new form shows it).
+                Assert.NotEqual(CObj(CShort(9)), Sql("select iCveEntidadFederativa from tbl_personal where cCurp = @p0", nueva))
+            Finally
+                For Each tabla As String In {"tbl_personalingreso", "tbl_personalsala", "tbl_personal"}
+                    Sql("delete from " & tabla & " where cCurp = @p0", nueva)
+                Next
+            End Try
         End Sub
 
         <Fact>
@@ -264,6 +365,23 @@ Namespace Personal
             End Using
             Assert.Equal(1, CInt(Sql("select iCveEstatus from tbl_personal where cCurp = @p0", curp)))
             Assert.Equal(1L, CLng(Sql("select count(*) from tbl_personalingreso where cCurp = @p0", curp)))
+            Assert.Equal(DBNull.Value, Sql("select cCveNumeroSala from tbl_personal where cCurp = @p0", curp))
+        End Sub
+
+        <Fact>
+        Public Sub Reingreso_EnOtraSala_LaGuardaEnElPersonal()
+            Empleado(0)
+            Sql("insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima) " &
+                "values ('Z92', 'SALA PRUEBA Z2', 0, 'M', 71, 'M') on conflict do nothing")
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('Z92', 'Z999', '99', 10) on conflict do nothing")
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmActivarPersonal = Abre(Of Global.IxdeVio.frmActivarPersonal)(main, "opcPersReingreso_Click")
+                Busca(Of TextBox)(frm, "txtCURP").Text = curp
+                Busca(Of ComboBox)(frm, "cbSala").SelectedValue = "Z92"
+                Pulsa(frm, "btnAceptar")
+                Assert.Contains("El personal fue reingresado.", dialogos.Textos)
+            End Using
+            Assert.Equal("Z92", Sql("select cCveNumeroSala from tbl_personal where cCurp = @p0", curp))
         End Sub
 
         <Fact>
@@ -317,6 +435,27 @@ Namespace Personal
                 Assert.Contains("Los indicadores se registraron correctamente.", dialogos.Textos)
             End Using
             Assert.Equal("08:10:00", Sql("select cHora from tbl_indicadorpersonal where cCurp = @p0 and dFecha = @p1 and bEsManual", curp, DiaHabil()))
+        End Sub
+
+        ''' <summary>The month's attendance list (Calc): the day marked in block reads "I" and counts.</summary>
+        <Fact>
+        Public Sub ListaDeAsistencia_MuestraLasMarcasDelMes()
+            Empleado(1)
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Bloque(main, "08:10")
+                Dim frm As Global.IxdeVio.frmReportesPersonal = Abre(Of Global.IxdeVio.frmReportesPersonal)(main, "opcPersIndicadores_Click")
+                Busca(Of RadioButton)(frm, "rbReporteIndAsistencia").Checked = True
+                Busca(Of ComboBox)(frm, "cbSala").SelectedValue = "Z91"
+                Busca(Of DateTimePicker)(frm, "dtPeriodo").Value = DiaHabil()
+                Pulsa(frm, "btnAceptar")
+            End Using
+            Dim lineas As String() = File.ReadAllLines(Path.Combine(salida, "rptListaIndicadorPersonal.xls.txt"))
+            Dim fila As String = lineas.First(Function(l) l.EndsWith(vbTab & "EDUCADORA PRUEBA Z")).Split(CChar(vbTab))(0).Substring(1)
+            ' Day d is in column 8 + d (zero-based 7 + d): day 1 in I, day 19 in AA.
+            Dim columna As Integer = 7 + DiaHabil().Day
+            Dim letras As String = If(columna >= 26, "A" & ChrW(AscW("A"c) + columna - 26), ChrW(AscW("A"c) + columna).ToString())
+            Assert.Contains(letras & fila & vbTab & "I", lineas)
+            Assert.Contains("AN" & fila & vbTab & "1", lineas)
         End Sub
 
         <Fact>
