@@ -470,13 +470,13 @@ language sql stable as $$
   order by sa.CveNumeroSala;
 $$;
 
--- SEARCH_RECOGE_DATOS_REPORTE: the report header (unit, delegation, unit type, director, name,
+-- SEARCH_RECOGE_DATOS_REPORTE: the report header (unit name, delegation, unit type, director, name,
 -- document type 01).
 create or replace function usp_readrecogedatos(p_ccvenumerounidad varchar, p_ccvedelegacion varchar)
 returns table (Unidad varchar, Delegacion varchar, CveTipoUnidad varchar, Directora varchar, Guarderia varchar,
                CveTipoDocumento varchar)
 language sql stable as $$
-  select u.CveNumeroUnidad, coalesce(d.Descripcion, u.CveDelegacion), u.CveTipoUnidad, u.Directora, u.Nombre, '01'::varchar
+  select u.Nombre, coalesce(d.Descripcion, u.CveDelegacion), u.CveTipoUnidad, u.Directora, u.Nombre, '01'::varchar
   from unidad u left join delegacion d on d.CveDelegacion = u.CveDelegacion
   where (coalesce(p_ccvenumerounidad, '') = '' or u.CveNumeroUnidad = p_ccvenumerounidad)
     and (coalesce(p_ccvedelegacion, '') = '' or u.CveDelegacion = p_ccvedelegacion);

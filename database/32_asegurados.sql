@@ -182,15 +182,15 @@ returns table (CURP varchar, Nombre varchar, NSS varchar, Foto bytea) language s
   select a.CURP, ins_nombre_asegurado(a.NSS), a.NSS, a.Foto from asegurados a where a.CURP = p_ccurp;
 $$;
 
--- SEARCH_ASEGURADOS_REPORTE_MADRE_DRARONO: the DRARONO tutors (type beyond 1) with enrolled
--- children, with their employer.
+-- SEARCH_ASEGURADOS_REPORTE_MADRE_DRARONO: the DRARONO mothers (tutor type beyond 1, Genero M)
+-- with enrolled children, with their employer.
 create or replace function usp_readdatosreportemadresdrarono()
 returns table (ApellidoPaterno varchar, ApellidoMaterno varchar, Nombre varchar, Adscripcion varchar, NSS varchar,
                RegistroPatronal varchar, Matricula varchar)
 language sql stable as $$
   select a.ApellidoPaterno, a.ApellidoMaterno, a.Nombre, a.Adscripcion, a.NSS, e.RegistroPatronal, e.Matricula
   from asegurados a left join empresaasegurado e on e.NSS = a.NSS
-  where coalesce(a.iIdCatTipoTutor, 1) <> 1
+  where coalesce(a.iIdCatTipoTutor, 1) <> 1 and a.Genero = 'M'
     and exists (select 1 from ninos n where n.NSS = a.NSS and n.CveEstatus = 3)
   order by a.ApellidoPaterno, a.ApellidoMaterno, a.Nombre;
 $$;

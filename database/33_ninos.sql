@@ -126,8 +126,8 @@ returns integer language sql stable as $$
 $$;
 
 -- ===================== Child lists =====================
--- SEARCH_NINO_CURP_BY_ESTATUS (frmBuscaNinoCurp): by option 1 every child; 2 and 3 the enrolled
--- ones; 4 enrolled children with an evaluation to apply; 5 children with an evaluation programmed
+-- SEARCH_NINO_CURP_BY_ESTATUS (frmBuscaNinoCurp): by option 1 every child; 2 the enrolled ones;
+-- 3 (Bajas, evaluation report) the enrolled and the withdrawn ones; 4 enrolled children with an evaluation to apply; 5 children with an evaluation programmed
 -- in the month and year given and not applied; 6 enrolled children of the lactation rooms
 -- (room type L); filtered by names and CURP.
 create or replace function usp_readninobusca(p_copcion integer, p_capellidopaterno varchar default null,
@@ -137,7 +137,7 @@ returns table (CURPNino varchar, ApellidoPaterno varchar, ApellidoMaterno varcha
 language sql stable as $$
   select n.CURPNino, n.ApellidoPaterno, n.ApellidoMaterno, n.Nombre, vig_tipotutor(a.iIdCatTipoTutor)
   from ninos n left join asegurados a on a.NSS = n.NSS
-  where (coalesce(p_copcion, 1) = 1 or n.CveEstatus = 3 or p_copcion = 5)
+  where (coalesce(p_copcion, 1) = 1 or n.CveEstatus = 3 or (p_copcion = 3 and n.CveEstatus = 4) or p_copcion = 5)
     and (coalesce(p_copcion, 1) <> 4 or exists (select 1 from tbl_evdprogramacionninoexamen p
          where p.cCURPNino = n.CURPNino and coalesce(p.lAplicado, 0) = 0))
     and (coalesce(p_copcion, 1) <> 5 or exists (select 1 from tbl_evdprogramacionninoexamen p

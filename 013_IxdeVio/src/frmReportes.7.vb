@@ -102,7 +102,8 @@ Partial Public Class frmReportes
 
             ''' Valida resultados del reporte estadistico '''
 
-            listReporteEstadistico = cmdObtieneReporteEstadistico.GetReporteEstadistico
+            ' The room rows only (the result also holds the per-type and unit totals), as the Excel path.
+            listReporteEstadistico = cmdObtieneReporteEstadistico.GetReporteEstadistico.FindAll(Function(r) r.iClasificacionReporte = 1)
 
             Dim Totalsql As Integer = listReporteEstadistico.Count
 

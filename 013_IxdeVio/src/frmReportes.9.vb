@@ -150,9 +150,9 @@ Partial Public Class frmReportes
 
 
             If (iDiasLabReales > 0) Then
-                ' Divides the running total of actual attendance so far by this room's actual
-                ' days. With zero days the average is 0.
-                promedioasistencia = asistenciasrealesacum / iDiasLabReales
+                ' Divides this room's actual attendance by its actual days. With zero days the
+                ' average is 0.
+                promedioasistencia = ocDetallado(j).iAsistenciasReales / iDiasLabReales
             Else
                 promedioasistencia = 0
             End If
@@ -182,20 +182,19 @@ Partial Public Class frmReportes
                 utilcapinst = 0 ' Uitlizacion de cupo
             End If
 
-            ' Like the parent counts below, only the last room's value reaches the totals area.
-            r = ocDetallado(j).iHijosDRARONO
+            ' The DRARONO children, mothers and fathers and the accumulated attendances are
+            ' summed over the rooms.
+            r = r + ocDetallado(j).iHijosDRARONO
 
-            If IsDBNull(ocDetallado(j).iMadresDRARONO) Then
-                iMadresDRARONO = 0
-            Else
-                iMadresDRARONO = ocDetallado(j).iMadresDRARONO
+            If Not IsDBNull(ocDetallado(j).iMadresDRARONO) Then
+                iMadresDRARONO = iMadresDRARONO + ocDetallado(j).iMadresDRARONO
             End If
 
-            If IsDBNull(ocDetallado(j).iPadresDRARONO) Then
-                iPadresDRARONO = 0
-            Else
-                iPadresDRARONO = ocDetallado(j).iPadresDRARONO
+            If Not IsDBNull(ocDetallado(j).iPadresDRARONO) Then
+                iPadresDRARONO = iPadresDRARONO + ocDetallado(j).iPadresDRARONO
             End If
+            TotalAsisProgAcum = TotalAsisProgAcum + ocDetallado(j).iAsistenciasProgAcum
+            TotalAsisRealAcum = TotalAsisRealAcum + ocDetallado(j).iAsistenciasRealesAcum
 
             objWorkSheet.getCellByPosition(0, Place).String = Trim(ocDetallado(j).sCveNumeroSala)
             objWorkSheet.getCellByPosition(1, Place).String = Trim(ocDetallado(j).sDescripcionSala)
@@ -225,12 +224,10 @@ Partial Public Class frmReportes
         End While
 
 
-        ' Accumulated days and attendances are taken from the first room only.
+        ' The accumulated days are the first room's.
         diasprogacum = Trim(ocDetallado(0).iDiasLaboradosProgAcum)
 
         diasrealesacum = Trim(ocDetallado(0).iDiasLaboradosRealesAcum)
-        TotalAsisProgAcum = Trim(ocDetallado(0).iAsistenciasProgAcum)
-        TotalAsisRealAcum = Trim(ocDetallado(0).iAsistenciasRealesAcum)
 
         If sumcapinst > 0 Then
             ' Computed from the summed counts, not by averaging the room percentages.

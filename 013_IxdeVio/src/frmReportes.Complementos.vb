@@ -768,7 +768,7 @@ Partial Public Class frmReportes
 
 
             If (iDiasLabReales > 0) Then
-                promedioasistencia = asistenciasrealesacum / iDiasLabReales
+                promedioasistencia = ocDetallado(j).iAsistenciasReales / iDiasLabReales
             Else
                 promedioasistencia = 0
             End If
@@ -794,19 +794,17 @@ Partial Public Class frmReportes
                 utilcapinst = 0 ' Uitlizacion de cupo
             End If
 
-            r = ocDetallado(j).iHijosDRARONO
+            r = r + ocDetallado(j).iHijosDRARONO
 
-            If IsDBNull(ocDetallado(j).iMadresDRARONO) Then
-                iMadresDRARONO = 0
-            Else
-                iMadresDRARONO = ocDetallado(j).iMadresDRARONO
+            If Not IsDBNull(ocDetallado(j).iMadresDRARONO) Then
+                iMadresDRARONO = iMadresDRARONO + ocDetallado(j).iMadresDRARONO
             End If
 
-            If IsDBNull(ocDetallado(j).iPadresDRARONO) Then
-                iPadresDRARONO = 0
-            Else
-                iPadresDRARONO = ocDetallado(j).iPadresDRARONO
+            If Not IsDBNull(ocDetallado(j).iPadresDRARONO) Then
+                iPadresDRARONO = iPadresDRARONO + ocDetallado(j).iPadresDRARONO
             End If
+            TotalAsisProgAcum = TotalAsisProgAcum + ocDetallado(j).iAsistenciasProgAcum
+            TotalAsisRealAcum = TotalAsisRealAcum + ocDetallado(j).iAsistenciasRealesAcum
 
             objWorkSheet.Cells(Place + 1, 1) = Trim(ocDetallado(j).sCveNumeroSala)
             objWorkSheet.Cells(Place + 1, 2) = Trim(ocDetallado(j).sDescripcionSala)
@@ -838,8 +836,6 @@ Partial Public Class frmReportes
         diasprogacum = Trim(ocDetallado(0).iDiasLaboradosProgAcum)
 
         diasrealesacum = Trim(ocDetallado(0).iDiasLaboradosRealesAcum)
-        TotalAsisProgAcum = Trim(ocDetallado(0).iAsistenciasProgAcum)
-        TotalAsisRealAcum = Trim(ocDetallado(0).iAsistenciasRealesAcum)
 
         If sumcapinst > 0 Then
             TotalPobAtendTotal_Cap = ((sumnumninas + sumnumninos) / sumcapinst) * 100

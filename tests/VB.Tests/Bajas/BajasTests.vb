@@ -150,15 +150,21 @@ Namespace Bajas
             End Try
         End Sub
 
+        ''' <summary>
+        ''' A withdrawal already applied (the child in status 4, as the withdrawal of a past day leaves
+        ''' it) is found by Buscar, and its modification is refused.
+        ''' </summary>
         <Fact>
-        Public Sub Modificar_BajaPorCambioDeUnidadYaAplicada_NoSeModifica()
+        Public Sub Modificar_BajaPorCambioDeUnidadYaAplicada_SeEncuentraYNoSeModifica()
             Unidad()
             Dim dia As Date = DiaHabil()
-            Dim curp As String = Nino(dia.AddMonths(-2))
+            Dim curp As String = Nino(dia.AddMonths(-2), "APLICADA")
             BajaRegistrada(curp, dia)
+            Sql("update ninos set CveEstatus = 4 where CURPNino = @p0", curp)
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
+                    Assert.Equal("APLICADA PRUEBA Z", Busca(Of TextBox)(frm, "txtNombreNino").Text)
                     Pulsa(frm, "btnModificar")
                     Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia.AddDays(-1)
                     Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "07"

@@ -15,6 +15,11 @@ Namespace Reportes
 
         Private Const NSS As String = "99887766553"
         Private Const CURP As String = "PRUR200101HDFRRL07"
+        ''' <summary>Two more children and their tutors (a DRARONO father the second).</summary>
+        Private Const CURP2 As String = "PRRE200101HDFRRL01"
+        Private Const CURP3 As String = "PRRE200101MDFRRL02"
+        Private Const NSS2 As String = "99887766561"
+        Private Const NSS3 As String = "99887766562"
         Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "h24_reportes_" & Guid.NewGuid().ToString("N"))
 
         Public Sub New()
@@ -24,7 +29,7 @@ Namespace Reportes
             Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", carpeta)
             Borra()
             ' A tutor with no insurance of its own (tipo de tutor 2) and an enrolled child.
-            Ejecuta("insert into asegurados (NSS, Nombre, ApellidoPaterno, ApellidoMaterno, CURP, Adscripcion, iIdCatTipoTutor) values (@nss, 'EVA', 'PRUEBA', 'REPORTE', 'PURE900101MDFRLV02', 'OFICINA', 2)",
+            Ejecuta("insert into asegurados (NSS, Nombre, ApellidoPaterno, ApellidoMaterno, CURP, Adscripcion, iIdCatTipoTutor, Genero) values (@nss, 'EVA', 'PRUEBA', 'REPORTE', 'PURE900101MDFRLV02', 'OFICINA', 2, 'M')",
                     "insert into ninos (CURPNino, Nombre, ApellidoPaterno, ApellidoMaterno, FechaNacimiento, NSS, CveEstatus) values (@curp, 'JUAN', 'PRUEBA', 'REPORTE', '2020-01-01', @nss, 3)")
         End Sub
 
@@ -39,11 +44,11 @@ Namespace Reportes
         End Sub
 
         Private Shared Sub Borra()
-            Ejecuta("delete from ninos where CURPNino = @curp", "delete from asegurados where NSS = @nss")
+            Ejecuta("delete from ninos where CURPNino in (@curp, @curp2, @curp3)", "delete from asegurados where NSS in (@nss, @nss2, @nss3)")
         End Sub
 
         Private Shared Sub Ejecuta(ParamArray sqls As String())
-            AyudaMain.Ejecuta(sqls, "@nss", NSS, "@curp", CURP)
+            AyudaMain.Ejecuta(sqls, "@nss", NSS, "@curp", CURP, "@nss2", NSS2, "@curp2", CURP2, "@nss3", NSS3, "@curp3", CURP3)
         End Sub
 
         Private Function Salida(ByVal plantilla As String) As String
@@ -65,8 +70,16 @@ Namespace Reportes
             End Using
         End Sub
 
+        ''' <summary>The enrolled children of two more tutors: a mother and a DRARONO father.</summary>
+        Private Shared Sub OtrosNinos()
+            Ejecuta("insert into asegurados (NSS, Nombre, ApellidoPaterno, ApellidoMaterno, Genero, iIdCatTipoTutor) values (@nss2, 'ANA', 'PRUEBA', 'DOS', 'M', 1), (@nss3, 'LUIS', 'PRUEBA', 'TRES', 'H', 3)",
+                    "insert into ninos (CURPNino, Nombre, ApellidoPaterno, ApellidoMaterno, FechaNacimiento, FechaInscripcion, NSS, Genero, CveEstatus) values " &
+                    "(@curp2, 'PEDRO', 'PRUEBA', 'DOS', '2020-01-01', '2025-01-01', @nss2, 'H', 3), (@curp3, 'ROSA', 'PRUEBA', 'TRES', '2020-01-01', '2025-01-01', @nss3, 'M', 3)")
+        End Sub
+
         <Fact>
         Public Sub MadresDRARONO_EnOpenOfficeYEnWord()
+            OtrosNinos()
             Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
                 Dim reportes As Form = AbreReportes(frm)
                 Busca(Of RadioButton)(reportes, "rbMadresDRARONO").Checked = True
@@ -74,6 +87,7 @@ Namespace Reportes
                 Dim oo As String = Salida("rptMadresDRARONO.doc")
                 Assert.Contains("A2" & vbTab & NSS, oo)
                 Assert.Contains("B2" & vbTab & "PRUEBA REPORTE EVA", oo)
+                Assert.DoesNotContain(NSS3, oo)
 
                 File.Delete(Path.Combine(carpeta, "rptMadresDRARONO.doc.txt"))
                 Assert.True(CBool(Invoca(reportes, "ReporteMadresDRARONO")))
@@ -101,9 +115,9 @@ Namespace Reportes
             End Using
         End Sub
 
-        Private Shared ReadOnly limpiaSala As String() = {"delete from salasnino where CURPNino = @curp", "delete from asistencias where CURPNino = @curp",
-                                                         "delete from salas where CveNumeroSala = 'P924'", "delete from numerossala where CveNumeroSala = 'P924'",
-                                                         "delete from turno where CveTurno = 'P9'"}
+        Private Shared ReadOnly limpiaSala As String() = {"delete from salasnino where CURPNino in (@curp, @curp2, @curp3)", "delete from asistencias where CURPNino in (@curp, @curp2, @curp3)",
+                                                         "delete from salas where CveNumeroSala in ('P924', 'P925')", "delete from numerossala where CveNumeroSala in ('P924', 'P925')",
+                                                         "delete from turno where CveTurno = 'P9'", "delete from unidad where CveNumeroUnidad = '9924'"}
 
         ''' <summary>
         ''' The child in room P924 (shift P9) of unit 99-9924 this month, enrolled on the given date,
@@ -125,6 +139,62 @@ Namespace Reportes
 
         Private unidad As String = Nothing
         Private delegacion As String
+
+        ''' <summary>
+        ''' The unit 99-9924 (GUARDERIA PRUEBA, as its configuration leaves it) with the child in room
+        ''' P924 (capacity 10, one attendance today) and two more in room P925 (capacity 20): four
+        ''' attendances there over the first three days of the month.
+        ''' </summary>
+        Private Sub DosSalas()
+            NinoEnSala("'2025-01-01'")
+            OtrosNinos()
+            Ejecuta("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, Nombre, Capacidad) values ('9924', '99', 'G', 'GUARDERIA PRUEBA', 30)",
+                    "insert into numerossala (CveNumeroSala, Descripcion) values ('P925', 'SALA PRUEBA DOS')",
+                    "insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('P925', '9924', '99', 20)",
+                    "insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion) select c, to_char(now(), 'YYYYMM'), 'P9', 'P925', '9924', '99' from unnest(array[@curp2, @curp3]) c",
+                    "insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino, EsManual, Hora, CveTipoPersona) " &
+                    "select 1, date_trunc('month', now()) + d * interval '1 day', to_char(now(), 'YYYYMM'), c, 0, '08:00', 1 from (values (@curp2, 0), (@curp2, 1), (@curp2, 2), (@curp3, 0)) v(c, d)")
+        End Sub
+
+        ''' <summary>
+        ''' The month's statistics on the OpenOffice path: the two rooms (rows 19 and 20) and no totals
+        ''' rows among them, then their totals (row 22), under the unit's name.
+        ''' </summary>
+        <Fact>
+        Public Sub Estadistico_DosSalas_SumaCadaCifraUnaVez()
+            DosSalas()
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of RadioButton)(reportes, "rbEstadistico").Checked = True
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim oo As String = Salida("dnEstadisticoMensual.xls")
+                Assert.Contains("A20" & vbTab & "SALA PRUEBA DOS", oo)
+                Assert.DoesNotContain("A21" & vbTab, oo)
+                Assert.Contains("B22" & vbTab & "30" & vbLf, oo)
+                Assert.Contains("N22" & vbTab & "3" & vbLf, oo)
+                Assert.Contains("P22" & vbTab & "5" & vbLf, oo)
+                Assert.DoesNotContain("TOTAL", dialogos.Textos.Single())
+                Assert.Contains("9924 GUARDERIA PRUEBA", oo)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' The basic indicators on the OpenOffice path: room P925's average attendance is its own
+        ''' four over its three days (row 15), and the year's attendances are the unit's (row 26).
+        ''' </summary>
+        <Fact>
+        Public Sub Indicadores_PromedioDeLaSalaYAcumuladoDeLaUnidad()
+            DosSalas()
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of RadioButton)(reportes, "rbIndicadores").Checked = True
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim oo As String = Salida("rptIndicadoresBasicos_OO.xls")
+                Assert.Contains("G15" & vbTab & "1.333", oo)
+                Assert.Contains("L26" & vbTab & "5", oo)
+                Assert.Empty(dialogos.Textos)
+            End Using
+        End Sub
 
         ''' <summary>
         ''' The month's attendance list of a room and shift: the child's row, in Calc and in Excel
