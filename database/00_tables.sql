@@ -115,7 +115,7 @@ create table catindpeso (CveIndPeso smallint primary key, Descripcion varchar(50
 create table catindtalla (CveIndTalla smallint primary key, Descripcion varchar(50));
 -- WHO growth tables.
 create table catpesooms (
-  Medida real, Genero varchar(1), TipoTabla varchar(2),
+  Medida real, Genero varchar(1), TipoTabla varchar(10),
   EmaciacionSevera real, Emaciacion real, Normal real, Ideal real, NormalCPRS real, Sobrepeso real, Obesidad real
 );
 create table cattallaoms (
@@ -386,7 +386,7 @@ create table tbl_evdpregunta (
   primary key (cCveExamen, cCvePregunta)
 );
 create table tbl_evdrespuesta (
-  cCveRespuesta varchar(2) primary key, cDsRespuesta varchar(50), nValorRespuesta numeric(5,2), cColorRespuesta varchar(20)
+  cCveRespuesta varchar(3) primary key, cDsRespuesta varchar(50), nValorRespuesta numeric(5,2), cColorRespuesta varchar(20)
 );
 create table tbl_evdprogramacionninoexamen (
   iConsecutivo smallint, cCveExamen varchar(10), cCURPNino varchar(18), iCveTipoEvaluacion smallint,
@@ -398,7 +398,7 @@ create table tbl_evdprogramacionninoexamen (
 );
 create table tbl_evdrespuestaexamen (
   iConsecutivo smallint, cCveExamen varchar(10), cCURPNino varchar(18), cCvePregunta varchar(10), iCveTipoEvaluacion smallint,
-  cCveRespuesta varchar(2), cObservacion varchar(1000), lActivo boolean,
+  cCveRespuesta varchar(3), cObservacion varchar(1000), lActivo boolean,
   bEnviar boolean default true,
   primary key (iConsecutivo, cCveExamen, cCURPNino, cCvePregunta, iCveTipoEvaluacion)
 );

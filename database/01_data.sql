@@ -1,7 +1,6 @@
--- Catalogue rows a fresh unit needs and that no setup path of the code creates.
--- Only what the code names: the unit row, its rooms and shifts come from DBConfig's first
--- configuration (usp_UpdateUnidadStockAlimDetalle, usp_CreateTurno, usp_CreateSala); the rest of
--- the catalogues reach a unit from central (data-version commands) and are not invented here.
+-- Catalogue rows a fresh unit needs and that no setup path of the code creates (they come with the
+-- database DBConfig restores). The unit row, its rooms and shifts come from DBConfig's first
+-- configuration (usp_UpdateUnidadStockAlimDetalle, usp_CreateTurno, usp_CreateSala).
 
 -- First user: the program cannot be entered without a login (usp_ReadIdentidadGetByLogin).
 -- Login admin / password admin (frmAdminAcceso stores passwords as typed), profile ADMINISTRADOR.
@@ -47,3 +46,211 @@ insert into entidadfederativa (CveEntidadFederativa, Descripcion) values
 -- READ_PARAMETROS converts every date of the row, so the planning date is set too.
 insert into tbl_pca_parametros (iCveParametro, dPlaneacion, dPrimeraMinuta, iMinutasPorCiclo, iMinutasPorPeriodo, cDescripcion)
   values (1, '2018-01-01', '2018-01-01', 30, 5, 'CICLO DE MINUTAS');
+
+-- Status 0: a cancelled request (frmAcciones) or credential (frmAutorizadosParentesco).
+insert into estatus (CveEstatus, Descripcion) values (0, 'CANCELADA');
+
+-- ===================== Enrolment (frmAcciones, frmExamenMedico) =====================
+insert into estadocivil (CveEstadoCivil, Descripcion) values
+  ('1', 'SOLTERO(A)'), ('2', 'CASADO(A)'), ('3', 'UNION LIBRE'), ('4', 'DIVORCIADO(A)'), ('5', 'VIUDO(A)');
+-- 01 and 02 are the parents (frmAutorizadosParentesco); the others may only pick up the child.
+insert into parentesco (CveParentesco, Descripcion, AplicaAsegurado, AplicaAutorizado) values
+  ('01', 'PADRE', true, true), ('02', 'MADRE', true, true), ('03', 'TUTOR LEGAL', true, true),
+  ('04', 'ABUELO(A)', false, true), ('05', 'TIO(A)', false, true), ('06', 'HERMANO(A)', false, true);
+-- Municipalities (INEGI keys): every alcaldia of Ciudad de Mexico, some of the State of Mexico and
+-- the capital of each other state, so every state's combo has a municipality.
+insert into municipio (CveEntidadFederativa, CveMunicipio, Descripcion) values
+  (9, 2, 'AZCAPOTZALCO'), (9, 3, 'COYOACAN'), (9, 4, 'CUAJIMALPA DE MORELOS'), (9, 5, 'GUSTAVO A. MADERO'),
+  (9, 6, 'IZTACALCO'), (9, 7, 'IZTAPALAPA'), (9, 8, 'LA MAGDALENA CONTRERAS'), (9, 9, 'MILPA ALTA'),
+  (9, 10, 'ALVARO OBREGON'), (9, 11, 'TLAHUAC'), (9, 12, 'TLALPAN'), (9, 13, 'XOCHIMILCO'),
+  (9, 14, 'BENITO JUAREZ'), (9, 15, 'CUAUHTEMOC'), (9, 16, 'MIGUEL HIDALGO'), (9, 17, 'VENUSTIANO CARRANZA'),
+  (15, 33, 'ECATEPEC DE MORELOS'), (15, 57, 'NAUCALPAN DE JUAREZ'), (15, 58, 'NEZAHUALCOYOTL'),
+  (15, 104, 'TLALNEPANTLA DE BAZ'), (15, 106, 'TOLUCA'),
+  (1, 1, 'AGUASCALIENTES'), (2, 2, 'MEXICALI'), (3, 3, 'LA PAZ'), (4, 2, 'CAMPECHE'), (5, 30, 'SALTILLO'),
+  (6, 2, 'COLIMA'), (7, 101, 'TUXTLA GUTIERREZ'), (8, 19, 'CHIHUAHUA'), (10, 5, 'DURANGO'), (11, 15, 'GUANAJUATO'),
+  (12, 29, 'CHILPANCINGO DE LOS BRAVO'), (13, 48, 'PACHUCA DE SOTO'), (14, 39, 'GUADALAJARA'), (16, 53, 'MORELIA'),
+  (17, 7, 'CUERNAVACA'), (18, 17, 'TEPIC'), (19, 39, 'MONTERREY'), (20, 67, 'OAXACA DE JUAREZ'), (21, 114, 'PUEBLA'),
+  (22, 14, 'QUERETARO'), (23, 4, 'OTHON P. BLANCO'), (24, 28, 'SAN LUIS POTOSI'), (25, 6, 'CULIACAN'),
+  (26, 30, 'HERMOSILLO'), (27, 4, 'CENTRO'), (28, 41, 'VICTORIA'), (29, 33, 'TLAXCALA'), (30, 87, 'XALAPA'),
+  (31, 50, 'MERIDA'), (32, 56, 'ZACATECAS');
+-- Delegations (09 is the one central's seed names), each with its localities and medical units.
+insert into delegacion (CveDelegacion, Descripcion, DescripcionCorta) values
+  ('01', 'DELEGACION AGUASCALIENTES', 'AGUASCALIENTES'), ('09', 'DELEGACION CIUDAD DE MEXICO', 'CDMX'),
+  ('14', 'DELEGACION JALISCO', 'JALISCO'), ('15', 'DELEGACION ESTADO DE MEXICO', 'EDOMEX'),
+  ('19', 'DELEGACION NUEVO LEON', 'NUEVO LEON');
+insert into localidad (CveDelegacion, CveLocalidad, Descripcion) values
+  ('09', '01', 'CIUDAD CENTRO'), ('09', '02', 'CIUDAD NORTE'), ('09', '03', 'CIUDAD SUR'),
+  ('01', '01', 'AGUASCALIENTES'), ('14', '01', 'GUADALAJARA'), ('15', '01', 'TOLUCA'), ('19', '01', 'MONTERREY');
+insert into unidadmedica (CveDelegacion, CveUnidadMedica, Nombre) values
+  ('09', '001', 'UMF 1 CUAUHTEMOC'), ('09', '002', 'UMF 2 SANTA MARIA LA RIBERA'), ('09', '003', 'UMF 3 LA JOYA'),
+  ('01', '001', 'UMF 1 AGUASCALIENTES'), ('14', '001', 'UMF 1 GUADALAJARA'), ('15', '001', 'UMF 1 TOLUCA'),
+  ('19', '001', 'UMF 1 MONTERREY');
+-- Insurance modalities; 10 and 13 are the ones the commands test.
+insert into modalidadaseguramiento (CveModalidad, Descripcion) values
+  ('10', 'TRABAJADORES PERMANENTES Y EVENTUALES DE LA CIUDAD'),
+  ('13', 'TRABAJADORES PERMANENTES Y EVENTUALES DEL CAMPO'),
+  ('17', 'REVERSION DE CUOTAS POR SUBROGACION DE SERVICIOS'),
+  ('34', 'TRABAJADORES DOMESTICOS');
+-- Cancellation reasons (5: cancelled by the system, 6: the medical exam) and media (1: at the unit,
+-- 2: by the medical exam, 3: the system).
+insert into tbl_catmotivocancelacion (iIdMotivoCancelacion, cNombre, bActivo) values
+  (1, 'A PETICION DEL TUTOR', true), (2, 'NO SE PRESENTO A LA PLATICA', true), (3, 'DOCUMENTACION INCOMPLETA', true),
+  (4, 'CAMBIO DE DOMICILIO', true), (5, 'CANCELACION AUTOMATICA DEL SISTEMA', true), (6, 'NO APTO EN EXAMEN MEDICO', true);
+insert into tbl_catmediocancelacion (iIdMedioCancelacion, cNombre, bActivo) values
+  (1, 'EN LA UNIDAD', true), (2, 'EXAMEN MEDICO', true), (3, 'SISTEMA AUTOMATICO', true);
+-- Request priorities (Constants.EPrioridad).
+insert into tbl_catprioridadsolicitud (iId, cDescripcion, iPrioridad, bActivo) values
+  (1, 'UNIDAD CON CONVENIO', 1, true), (2, 'MISMO CENTRO DE TRABAJO', 2, true), (3, 'HERMANO EN LA GUARDERIA', 3, true),
+  (4, 'BAJA', 4, true), (5, 'BECARIOS CON SENTENCIA', 5, true);
+-- Tutor types (Constants.eTipoTutor: 1 insured person, 2 student).
+insert into tbl_cattipotutor (iIdCatTipoTutor, cDescripcion) values (1, 'ASEGURADO'), (2, 'BECARIO');
+-- Documents of the child's file (Discapacidad: asked only of a disability request).
+insert into grupodocumento (CveGrupoDocumento, Descripcion) values
+  ('01', 'DOCUMENTOS DEL MENOR'), ('02', 'DOCUMENTOS DEL TUTOR'), ('03', 'DOCUMENTOS DE DISCAPACIDAD');
+insert into documento (CveGrupoDocumento, CveDocumento, Descripcion, Discapacidad) values
+  ('01', '01', 'ACTA DE NACIMIENTO', false), ('01', '02', 'CURP DEL MENOR', false),
+  ('01', '03', 'CARTILLA NACIONAL DE VACUNACION', false), ('01', '04', 'FOTOGRAFIAS TAMAÑO INFANTIL', false),
+  ('02', '01', 'IDENTIFICACION OFICIAL', false), ('02', '02', 'COMPROBANTE DE DOMICILIO', false),
+  ('02', '03', 'CONSTANCIA DE HORARIO DE TRABAJO', false),
+  ('03', '01', 'CERTIFICADO MEDICO DE DISCAPACIDAD', true);
+insert into grupodiscapacidad (CveGrupoDiscapacidad, Descripcion) values
+  ('01', 'MOTRIZ'), ('02', 'SENSORIAL'), ('03', 'INTELECTUAL');
+insert into discapacidad (CveGrupoDiscapacidad, CveDiscapacidad, Descripcion) values
+  ('01', '01', 'DISMINUCION DE LA MOVILIDAD DE EXTREMIDADES'), ('01', '02', 'PARALISIS CEREBRAL LEVE'),
+  ('02', '01', 'AUDITIVA'), ('02', '02', 'VISUAL'), ('03', '01', 'SINDROME DE DOWN');
+-- Hands and fingers of the fingerprints, as frmAcciones' combos number them.
+insert into mano (CveMano, Descripcion) values (1, 'DERECHA'), (2, 'IZQUIERDA');
+insert into dedo (CveDedo, Descripcion) values (1, 'PULGAR'), (2, 'INDICE'), (3, 'MEDIO'), (4, 'ANULAR'), (5, 'MEÑIQUE');
+
+-- ===================== Vaccines and growth (Expediente) =====================
+-- Vaccine types: 3 the additional vaccines (frmVacunaAdicional).
+insert into tipovacuna (CveTipoVacuna, Descripcion) values (1, 'ESQUEMA BASICO'), (2, 'REFUERZO'), (3, 'ADICIONAL');
+insert into esquemavacunacion (CveEsquemaVacunacion, Descripcion, FechaInicio, Actual) values
+  (1, 'ESQUEMA NACIONAL DE VACUNACION', '2000-01-01', true);
+insert into vacuna (CveVacuna, Descripcion, Enfermedad, CveTipoVacuna, Icono) values
+  ('01', 'BCG', 'TUBERCULOSIS', 1, null),
+  ('02', 'HEPATITIS B', 'HEPATITIS B', 1, null),
+  ('03', 'HEXAVALENTE', 'DIFTERIA, TOSFERINA, TETANOS, POLIOMIELITIS, HAEMOPHILUS INFLUENZAE B Y HEPATITIS B', 1, null),
+  ('04', 'ROTAVIRUS', 'DIARREA POR ROTAVIRUS', 1, null),
+  ('05', 'NEUMOCOCICA CONJUGADA', 'INFECCIONES POR NEUMOCOCO', 1, null),
+  ('06', 'INFLUENZA', 'INFLUENZA', 1, null),
+  ('07', 'SRP', 'SARAMPION, RUBEOLA Y PAROTIDITIS', 1, null),
+  ('08', 'DPT', 'DIFTERIA, TOSFERINA Y TETANOS', 2, null);
+-- Doses: Meses is the age in months the dose is due.
+insert into dosis (CveVacuna, CveDosis, Meses, CveEsquemaVacunacion, Descripcion) values
+  ('01', '1', 0, 1, 'UNICA'),
+  ('02', '1', 0, 1, 'PRIMERA'), ('02', '2', 2, 1, 'SEGUNDA'), ('02', '3', 6, 1, 'TERCERA'),
+  ('03', '1', 2, 1, 'PRIMERA'), ('03', '2', 4, 1, 'SEGUNDA'), ('03', '3', 6, 1, 'TERCERA'), ('03', '4', 18, 1, 'CUARTA'),
+  ('04', '1', 2, 1, 'PRIMERA'), ('04', '2', 4, 1, 'SEGUNDA'), ('04', '3', 6, 1, 'TERCERA'),
+  ('05', '1', 2, 1, 'PRIMERA'), ('05', '2', 4, 1, 'SEGUNDA'), ('05', '3', 12, 1, 'REFUERZO'),
+  ('06', '1', 6, 1, 'PRIMERA'), ('06', '2', 7, 1, 'SEGUNDA'),
+  ('07', '1', 12, 1, 'PRIMERA'), ('07', '2', 18, 1, 'SEGUNDA'),
+  ('08', '1', 48, 1, 'REFUERZO');
+insert into tipoaplicaciondosis (CveTipoAplicacionDosis, Descripcion) values
+  (1, 'APLICADA EN LA UNIDAD'), (2, 'APLICADA EN OTRA INSTITUCION');
+-- Weight and height verdicts, as frmDictamenMed numbers its options (weight 1 obesity ... 7 severe
+-- wasting; height 1 tall ... 7 severely short).
+insert into catindpeso (CveIndPeso, Descripcion) values
+  (1, 'OBESIDAD'), (2, 'SOBREPESO'), (3, 'PESO NORMAL CON POSIBLE RIESGO DE SOBREPESO'), (4, 'PESO IDEAL'),
+  (5, 'PESO NORMAL'), (6, 'EMACIACION'), (7, 'EMACIACION SEVERA');
+insert into catindtalla (CveIndTalla, Descripcion) values
+  (1, 'TALLA ALTA'), (2, 'TALLA NORMAL (+2)'), (3, 'TALLA NORMAL (+1)'), (4, 'TALLA IDEAL'), (5, 'TALLA NORMAL (-1)'),
+  (6, 'TALLA BAJA'), (7, 'TALLA BAJA SEVERA');
+-- WHO tables (frmTablasOMS): Genero H / M; weight by length or stature (cm) and by age (Meses),
+-- height by age in months (UnidadTiempo M); the columns are -3 ... +3 standard deviations.
+insert into catpesooms (Medida, Genero, TipoTabla, EmaciacionSevera, Emaciacion, Normal, Ideal, NormalCPRS, Sobrepeso, Obesidad)
+select v.Medida, v.Genero, t.TipoTabla, v.a, v.b, v.c, v.d, v.e, v.f, v.g
+from (values
+  (50, 'H', 2.6, 2.8, 3.0, 3.3, 3.6, 4.0, 4.3), (60, 'H', 4.7, 5.1, 5.5, 6.0, 6.5, 7.1, 7.8),
+  (70, 'H', 6.8, 7.3, 7.9, 8.6, 9.3, 10.1, 11.0), (80, 'H', 8.6, 9.2, 9.9, 10.8, 11.7, 12.8, 13.9),
+  (90, 'H', 10.6, 11.3, 12.2, 13.2, 14.4, 15.7, 17.0), (100, 'H', 12.7, 13.6, 14.6, 15.9, 17.3, 18.9, 20.6),
+  (50, 'M', 2.6, 2.8, 3.1, 3.4, 3.7, 4.0, 4.5), (60, 'M', 4.5, 4.9, 5.4, 5.9, 6.4, 7.1, 7.8),
+  (70, 'M', 6.6, 7.1, 7.7, 8.4, 9.1, 10.0, 11.0), (80, 'M', 8.4, 9.0, 9.7, 10.6, 11.5, 12.6, 13.9),
+  (90, 'M', 10.4, 11.2, 12.1, 13.1, 14.3, 15.7, 17.2), (100, 'M', 12.6, 13.5, 14.6, 15.9, 17.3, 19.0, 20.9))
+  as v (Medida, Genero, a, b, c, d, e, f, g)
+cross join (values ('Longitud'), ('Estatura')) as t (TipoTabla);
+insert into catpesooms (Medida, Genero, TipoTabla, EmaciacionSevera, Emaciacion, Normal, Ideal, NormalCPRS, Sobrepeso, Obesidad) values
+  (0, 'H', 'Meses', 2.1, 2.5, 2.9, 3.3, 3.9, 4.4, 5.0), (6, 'H', 'Meses', 5.7, 6.4, 7.1, 7.9, 8.8, 9.8, 10.9),
+  (12, 'H', 'Meses', 6.9, 7.7, 8.6, 9.6, 10.8, 12.0, 13.3), (24, 'H', 'Meses', 8.6, 9.7, 10.8, 12.2, 13.6, 15.3, 17.1),
+  (36, 'H', 'Meses', 10.0, 11.3, 12.7, 14.3, 16.2, 18.3, 20.7), (48, 'H', 'Meses', 11.2, 12.7, 14.4, 16.3, 18.6, 21.2, 24.2),
+  (60, 'H', 'Meses', 12.4, 14.1, 16.0, 18.3, 21.0, 24.2, 27.9),
+  (0, 'M', 'Meses', 2.0, 2.4, 2.8, 3.2, 3.7, 4.2, 4.8), (6, 'M', 'Meses', 5.1, 5.7, 6.5, 7.3, 8.2, 9.3, 10.6),
+  (12, 'M', 'Meses', 6.3, 7.0, 7.9, 8.9, 10.1, 11.5, 13.1), (24, 'M', 'Meses', 8.1, 9.0, 10.2, 11.5, 13.0, 14.8, 17.0),
+  (36, 'M', 'Meses', 9.6, 10.8, 12.2, 13.9, 15.8, 18.1, 20.9), (48, 'M', 'Meses', 10.9, 12.3, 14.0, 16.1, 18.5, 21.5, 25.2),
+  (60, 'M', 'Meses', 12.1, 13.7, 15.8, 18.2, 21.2, 24.9, 29.5);
+insert into cattallaoms (Edad, Genero, UnidadTiempo, TallaBajaSevera, TallaBaja, Normal, Ideal, NormalI, NormalII, Alta) values
+  (0, 'H', 'M', 44.2, 46.1, 48.0, 49.9, 51.8, 53.7, 55.6), (6, 'H', 'M', 61.2, 63.3, 65.5, 67.6, 69.8, 71.9, 74.0),
+  (12, 'H', 'M', 68.6, 71.0, 73.4, 75.7, 78.1, 80.5, 82.9), (24, 'H', 'M', 78.0, 81.0, 84.1, 87.1, 90.2, 93.2, 96.3),
+  (36, 'H', 'M', 85.0, 88.7, 92.4, 96.1, 99.8, 103.5, 107.2), (48, 'H', 'M', 90.7, 94.9, 99.1, 103.3, 107.5, 111.7, 115.9),
+  (60, 'H', 'M', 96.1, 100.7, 105.3, 110.0, 114.6, 119.2, 123.9),
+  (0, 'M', 'M', 43.6, 45.4, 47.3, 49.1, 51.0, 52.9, 54.7), (6, 'M', 'M', 58.9, 61.2, 63.5, 65.7, 68.0, 70.3, 72.5),
+  (12, 'M', 'M', 66.3, 68.9, 71.4, 74.0, 76.6, 79.2, 81.7), (24, 'M', 'M', 76.7, 80.0, 83.2, 86.4, 89.6, 92.9, 96.1),
+  (36, 'M', 'M', 83.6, 87.4, 91.2, 95.1, 98.9, 102.7, 106.5), (48, 'M', 'M', 89.8, 94.1, 98.4, 102.7, 107.0, 111.3, 115.7),
+  (60, 'M', 'M', 95.2, 99.9, 104.7, 109.4, 114.2, 118.9, 123.7);
+
+-- ===================== Staff (Personal) =====================
+insert into tbl_catcategoria (iCveCategoria, cDescCategoria, iCveClasificacion, cDescClasificacion) values
+  (1, 'DIRECTORA', 1, 'DIRECTIVO'), (2, 'EDUCADORA', 2, 'PEDAGOGICO'), (3, 'ASISTENTE EDUCATIVA', 2, 'PEDAGOGICO'),
+  (4, 'ENFERMERA', 3, 'SALUD'), (5, 'NUTRICIONISTA', 3, 'SALUD'), (6, 'COCINERA', 4, 'ALIMENTACION'),
+  (7, 'AUXILIAR DE INTENDENCIA', 5, 'SERVICIOS GENERALES');
+insert into tbl_catestadocontrato (iCveEstadoContrato, cDescripcion) values
+  (1, 'BASE'), (2, 'EVENTUAL'), (3, 'HONORARIOS');
+insert into tbl_catidioma (iCveIdioma, cDescripcion) values (1, 'INGLES'), (2, 'FRANCES'), (3, 'NAHUATL'), (4, 'LENGUA DE SEÑAS MEXICANA');
+insert into tbl_cattipodocumentocv (iCveTipoDocumento, cDescripcion) values
+  (1, 'TITULO PROFESIONAL'), (2, 'CEDULA PROFESIONAL'), (3, 'CERTIFICADO DE ESTUDIOS'), (4, 'CONSTANCIA DE CURSO');
+-- Children per person of each category in each room type (numerossala.CveTipoSala: LAC lactantes,
+-- MAT maternales, PRE preescolar).
+insert into tbl_plantillateorica (iCveCategoria, cCveTipoSala, iNinosPorPersona) values
+  (2, 'LAC', 24), (3, 'LAC', 4), (2, 'MAT', 24), (3, 'MAT', 8), (2, 'PRE', 25), (3, 'PRE', 12);
+
+-- ===================== Development evaluation =====================
+-- Types: 1 initial, 2 intermediate, 3 final, 6 advanced (maturity).
+insert into tbl_evdtipoevaluacion (iCveTipoEvaluacion, cDsTipoEvaluacion) values
+  (1, 'Evaluación Inicial'), (2, 'Evaluación Intermedia'), (3, 'Evaluación Final'), (6, 'Evaluación Anticipada');
+insert into tbl_evdestatusexamen (cCveEstatus, cDsEstatus) values
+  ('01', 'Ausencia del niño'), ('02', 'Incapacidad médica'), ('03', 'Baja del niño');
+-- Answers 001, 002 and 003 are the S, A and N of the evaluation reports.
+insert into tbl_evdrespuesta (cCveRespuesta, cDsRespuesta, nValorRespuesta, cColorRespuesta) values
+  ('001', 'SI LO HACE', 2, 'VERDE'), ('002', 'A VECES', 1, 'AMARILLO'), ('003', 'NO LO HACE', 0, 'ROJO');
+insert into tbl_evdarea (cCveArea, cDsArea) values
+  ('01', 'PERSONAL SOCIAL'), ('02', 'LENGUAJE'), ('03', 'MOTRIZ GRUESA'), ('04', 'MOTRIZ FINA'),
+  ('05', 'DESARROLLO PERSONAL Y SOCIAL'), ('06', 'LENGUAJE Y COMUNICACION'), ('07', 'PENSAMIENTO MATEMATICO'),
+  ('08', 'EXPLORACION Y CONOCIMIENTO DEL MUNDO'), ('09', 'EXPRESION Y APRECIACION ARTISTICAS'),
+  ('10', 'DESARROLLO FISICO Y SALUD');
+-- One exam per room (ages in months); 013-018 are the preschool fields of frmImpEvaluacionPreescolares.
+insert into tbl_evdexamen (cCveExamen, cDsExamen, cCveNumeroSala, iMesInicial, iMesFinal) values
+  ('001', 'LACTANTES A', '101', 0, 6), ('002', 'LACTANTES B', '102', 7, 12), ('003', 'LACTANTES C', '103', 13, 18),
+  ('004', 'MATERNAL A', '104', 19, 24), ('005', 'MATERNAL B1', '105', 25, 30), ('006', 'MATERNAL B2', '106', 31, 36),
+  ('007', 'MATERNAL C1', '107', 37, 42), ('008', 'MATERNAL C2', '108', 43, 48), ('009', 'PREESCOLAR 1', '109', 49, 60),
+  ('010', 'PREESCOLAR 2', '110', 61, 71),
+  ('013', 'DESARROLLO PERSONAL Y SOCIAL', '111', 49, 71), ('014', 'LENGUAJE Y COMUNICACION', '111', 49, 71),
+  ('015', 'PENSAMIENTO MATEMATICO', '111', 49, 71), ('016', 'EXPLORACION Y CONOCIMIENTO DEL MUNDO', '111', 49, 71),
+  ('017', 'EXPRESION Y APRECIACION ARTISTICAS', '111', 49, 71), ('018', 'DESARROLLO FISICO Y SALUD', '111', 49, 71);
+insert into tbl_evdpregunta (cCveExamen, cCvePregunta, cCveArea, cDsPregunta) values
+  ('001', '001', '03', 'SOSTIENE LA CABEZA'), ('001', '002', '01', 'SONRIE CUANDO SE LE HABLA'), ('001', '003', '04', 'SIGUE OBJETOS CON LA MIRADA'),
+  ('002', '001', '03', 'SE SIENTA SIN APOYO'), ('002', '002', '02', 'BALBUCEA SILABAS'), ('002', '003', '04', 'TOMA OBJETOS CON PINZA'),
+  ('003', '001', '03', 'CAMINA SOLO'), ('003', '002', '02', 'DICE DOS PALABRAS'), ('003', '003', '01', 'IMITA GESTOS'),
+  ('004', '001', '03', 'SUBE ESCALONES CON AYUDA'), ('004', '002', '02', 'NOMBRA OBJETOS'), ('004', '003', '04', 'APILA TRES CUBOS'),
+  ('005', '001', '03', 'CORRE'), ('005', '002', '02', 'UNE DOS PALABRAS'), ('005', '003', '01', 'COME SOLO CON CUCHARA'),
+  ('006', '001', '03', 'SALTA CON LOS DOS PIES'), ('006', '002', '02', 'DICE SU NOMBRE'), ('006', '003', '04', 'HACE TRAZOS CIRCULARES'),
+  ('007', '001', '03', 'SE PARA EN UN PIE'), ('007', '002', '02', 'FORMA FRASES DE TRES PALABRAS'), ('007', '003', '01', 'JUEGA CON OTROS NIÑOS'),
+  ('008', '001', '04', 'COPIA UN CIRCULO'), ('008', '002', '02', 'RESPONDE PREGUNTAS SIMPLES'), ('008', '003', '01', 'SE VISTE CON AYUDA'),
+  ('009', '001', '04', 'RECORTA CON TIJERAS'), ('009', '002', '02', 'CUENTA UNA HISTORIA CORTA'), ('009', '003', '01', 'SIGUE REGLAS DE JUEGO'),
+  ('010', '001', '04', 'ESCRIBE SU NOMBRE'), ('010', '002', '02', 'DESCRIBE UNA IMAGEN'), ('010', '003', '03', 'BRINCA LA CUERDA'),
+  ('013', '001', '05', 'EXPRESA SUS EMOCIONES'), ('013', '002', '05', 'RESPETA TURNOS'),
+  ('014', '001', '06', 'NARRA SUCESOS'), ('014', '002', '06', 'RECONOCE SU NOMBRE ESCRITO'),
+  ('015', '001', '07', 'CUENTA HASTA DIEZ'), ('015', '002', '07', 'COMPARA TAMAÑOS'),
+  ('016', '001', '08', 'OBSERVA Y DESCRIBE SERES VIVOS'), ('016', '002', '08', 'CONOCE SU COMUNIDAD'),
+  ('017', '001', '09', 'CANTA Y BAILA'), ('017', '002', '09', 'DIBUJA LIBREMENTE'),
+  ('018', '001', '10', 'COORDINA MOVIMIENTOS AL CORRER'), ('018', '002', '10', 'PRACTICA HABITOS DE HIGIENE');
+
+-- ===================== Withdrawal survey (frmBajasEncuesta) =====================
+-- TipoRespuesta 1: a check box; an Excluyente answer clears the others of its category.
+insert into tbl_encbajacategoria (IdCategoria, Orden, Categoria) values
+  (1, 1, 'MOTIVOS DEL SERVICIO'), (2, 2, 'MOTIVOS PERSONALES');
+insert into tbl_encbajapregunta (IdPregunta, Orden, Pregunta, Excluyente, TipoRespuesta) values
+  (1, 1, 'INSATISFACCION CON LA ATENCION', false, 1), (2, 2, 'HORARIO DEL SERVICIO', false, 1),
+  (3, 3, 'NINGUNO DEL SERVICIO', true, 1),
+  (4, 1, 'CAMBIO DE DOMICILIO', false, 1), (5, 2, 'CAMBIO DE EMPLEO', false, 1), (6, 3, 'NINGUNO PERSONAL', true, 1);
+insert into tbl_encbajacategoriapregunta (IdCategoriaPregunta, IdCategoria, IdPregunta) values
+  (1, 1, 1), (2, 1, 2), (3, 1, 3), (4, 2, 4), (5, 2, 5), (6, 2, 6);

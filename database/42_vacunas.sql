@@ -2,7 +2,7 @@
 -- (dosis: Meses = age in months the dose is due), and each child's card (cartillavacunacion: one
 -- row per vaccine and dose; FechaProg due date, FechaAplic applied date).
 -- DAOs: CartillaVacunacionDao.2.cs, VacunaDao.2.cs, DosisDao.2.cs, EsquemaVacunacionDao.2.cs.
--- Vaccine, schedule and dose catalogues reach a unit from central; additional doses are created
+-- Vaccine, schedule and dose catalogues ship in 01_data.sql; additional doses are created
 -- by the unit (INSERT_DOSIS).
 
 -- ===================== Helpers =====================

@@ -3,7 +3,7 @@
 -- alarms, and the sync of these tables.
 -- DAOs: EvDEstatusExamenDao.2.cs, EvDProgramacionNinoExamenDao.2.cs, EvDRespuestaDao.2.cs,
 -- EvDRespuestaExamenDao.2.cs, EvDTipoEvaluacionDao.2.cs, EvDesarrollo/*.2.cs.
--- The catalogues (types, statuses, answers, exams, areas, questions) reach a unit from central.
+-- The catalogues (types, statuses, answers, exams, areas, questions) ship in 01_data.sql.
 -- An exam belongs to a room (tbl_evdexamen.cCveNumeroSala) and covers the ages iMesInicial to
 -- iMesFinal (months). A child in a room with an exam gets three evaluations of it: 1 initial (the
 -- month from the schedule date), 3 final (the last month before the child outgrows the exam's
