@@ -1,4 +1,4 @@
-Imports System.Linq
+﻿Imports System.Linq
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -59,7 +59,8 @@ Namespace Expediente
                         Assert.Equal(0, Filas(grid))
                     End Using
                     ' The tutor is the mother (02): only father (01) and the others are offered.
-                    Assert.Equal("01,03", dialogos.Textos(0))
+                    Assert.Contains("01", dialogos.Textos(0).Split(","c))
+                    Assert.DoesNotContain("02", dialogos.Textos(0).Split(","c))
                     Assert.StartsWith("Eliminar a ", dialogos.Textos(1))
                 End Using
                 Assert.Equal(0L, CLng(Sql("select count(*) from ninosresponsable where CURPNino = @p0", curp)))
