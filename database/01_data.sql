@@ -55,8 +55,8 @@ insert into estadocivil (CveEstadoCivil, Descripcion) values
   ('1', 'SOLTERO(A)'), ('2', 'CASADO(A)'), ('3', 'UNION LIBRE'), ('4', 'DIVORCIADO(A)'), ('5', 'VIUDO(A)');
 -- 01 and 02 are the parents (frmAutorizadosParentesco); the others may only pick up the child.
 insert into parentesco (CveParentesco, Descripcion, AplicaAsegurado, AplicaAutorizado) values
-  ('01', 'PADRE', true, true), ('02', 'MADRE', true, true), ('03', 'TUTOR LEGAL', true, true),
-  ('04', 'ABUELO(A)', false, true), ('05', 'TIO(A)', false, true), ('06', 'HERMANO(A)', false, true);
+  ('01', 'PADRE', true, true), ('02', 'MADRE', true, true), ('03', 'ABUELO(A)', false, true),
+  ('04', 'TIO(A)', false, true), ('05', 'HERMANO(A)', false, true), ('06', 'TUTOR LEGAL', true, true);
 -- Municipalities (INEGI keys): every alcaldia of Ciudad de Mexico, some of the State of Mexico and
 -- the capital of each other state, so every state's combo has a municipality.
 insert into municipio (CveEntidadFederativa, CveMunicipio, Descripcion) values

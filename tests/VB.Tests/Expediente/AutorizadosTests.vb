@@ -59,7 +59,7 @@ Namespace Expediente
                         Assert.Equal(0, Filas(grid))
                     End Using
                     ' The tutor is the mother (02): only father (01) and the others are offered.
-                    Assert.Equal("01,03", dialogos.Textos(0))
+                    Assert.Equal("01,03,04,05,06", dialogos.Textos(0))
                     Assert.StartsWith("Eliminar a ", dialogos.Textos(1))
                 End Using
                 Assert.Equal(0L, CLng(Sql("select count(*) from ninosresponsable where CURPNino = @p0", curp)))

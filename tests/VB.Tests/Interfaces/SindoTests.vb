@@ -15,8 +15,8 @@ Namespace Interfaces
             ConexionBd()
             Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad}
             Constants.gsCveDelegacion = "09" : Constants.gsCveNumeroUnidad = "0001"
-            ' NSS 23456789012: withdrawn at central (its seed) on 2026-10-31.
-            Dim nss As String = "23456789012"
+            ' NSS 23456789017: withdrawn at central (its seed) on 2026-10-31.
+            Dim nss As String = "23456789017"
             Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
             Dim limpia As String() = {"delete from unidad", "delete from solicitudes where Anio = 1996", "delete from rre_bitacoravigencia where cCURPNino in (select CURPNino from ninos where NSS = @nss)",
                                       "delete from salasnino where CURPNino in (select CURPNino from ninos where NSS = @nss)", "delete from ninos where NSS = @nss",

@@ -61,17 +61,10 @@ Namespace Solicitudes
             Texto(frm, "txtETelefono", "5555555556")
         End Sub
 
-        ''' <summary>The catalogues the form's combos load (a fresh unit gets them from central).</summary>
+        ''' <summary>The unit; the catalogues the form's combos load ship with the database (01_data.sql).</summary>
         Private Sub Catalogos()
             Unidad()
             unidadNueva = FilaUnidad()
-            Parentescos()
-            Sql("insert into estadocivil (CveEstadoCivil, Descripcion) select '1', 'SOLTERO' where not exists (select 1 from estadocivil)")
-            Sql("insert into delegacion (CveDelegacion, Descripcion, DescripcionCorta) select '99', 'DELEGACION PRUEBA', 'PRUEBA' where not exists (select 1 from delegacion where CveDelegacion = '99')")
-            Sql("insert into unidadmedica (CveDelegacion, CveUnidadMedica, Nombre) select '99', '001', 'UMF 1' where not exists (select 1 from unidadmedica where CveDelegacion = '99')")
-            Sql("insert into municipio (CveEntidadFederativa, CveMunicipio, Descripcion) select 1, 1, 'AGUASCALIENTES' where not exists (select 1 from municipio where CveEntidadFederativa = 1)")
-            Sql("insert into modalidadaseguramiento (CveModalidad, Descripcion) select '10', 'ORDINARIO' where not exists (select 1 from modalidadaseguramiento where CveModalidad = '10')")
-            Sql("insert into tbl_catmotivocancelacion (iIdMotivoCancelacion, cNombre, bActivo) select 1, 'A PETICION DEL TUTOR', true where not exists (select 1 from tbl_catmotivocancelacion)")
         End Sub
 
         Private Shared Function NssValido() As String
@@ -162,13 +155,9 @@ Namespace Solicitudes
             Dim nss As String = NssValido()
             Dim procesadas As New List(Of String)
             Dim total As String = ""
-            Dim modalidadNueva As Boolean = False
             Try
                 Sql("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA ORDINARIA 0001', 1, '01')")
                 unidadNueva = True
-                ' The second online request's employer (E1112223137) is of modality 13.
-                modalidadNueva = CLng(Sql("select count(*) from modalidadaseguramiento where CveModalidad = '13'")) = 0
-                If modalidadNueva Then Sql("insert into modalidadaseguramiento (CveModalidad, Descripcion) values ('13', 'PATRONES PERSONAS FISICAS')")
                 Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     avisos.Responde = Function(f As Form)
                                           If Not TypeOf f Is Global.IxdeVio.frmListaSolicitudesProcesadas Then Return False
@@ -196,7 +185,6 @@ Namespace Solicitudes
                 For Each curp As String In descargadas.Concat({curpNino})
                     BorraPendiente(curp, CStr(If(Sql("select NSS from ninos where CURPNino = @p0", curp), nss)))
                 Next
-                If modalidadNueva Then Sql("delete from modalidadaseguramiento where CveModalidad = '13'")
                 Constants.gsServerInscripcion = servidores(0)
                 Constants.gsServerBELDETORSync = servidores(1)
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
@@ -430,7 +418,7 @@ Namespace Solicitudes
                 Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolTramRegistro_Click")
                     Pulsa(frm, "btnAgregar")
-                    Texto(frm, "txtANSS", "12345678901")
+                    Texto(frm, "txtANSS", "12345678903")
                     Clic(frm, "btnNVigenciaDerecho")
                     Assert.True(avisos.Textos.Contains("El asegurado cuenta con vigencia de derechos."), String.Join(" | ", avisos.Textos))
                     Assert.Equal("2015-03-01", Busca(Of TextBox)(frm, "txtACertificacionDerecho").Text)
