@@ -78,6 +78,10 @@ insert into delegacion (CveDelegacion, Descripcion, DescripcionCorta) values
   ('01', 'DELEGACION AGUASCALIENTES', 'AGUASCALIENTES'), ('09', 'DELEGACION CIUDAD DE MEXICO', 'CDMX'),
   ('14', 'DELEGACION JALISCO', 'JALISCO'), ('15', 'DELEGACION ESTADO DE MEXICO', 'EDOMEX'),
   ('19', 'DELEGACION NUEVO LEON', 'NUEVO LEON');
+-- Sub-delegations (the unit's, from its first configuration, is printed on the rights certificate).
+insert into subdelegaciones (CveDelegacion, CveSubdelegacion, Descripcion, Calle, NumeroExterior, NumeroInterior, CodigoPostal, Colonia, Ciudad) values
+  ('09', '01', 'SUBDELEGACION CENTRO', 'AV. CUAUHTEMOC', '330', '', '06720', 'DOCTORES', 'CIUDAD DE MEXICO'),
+  ('09', '02', 'SUBDELEGACION NORTE', 'AV. INSTITUTO POLITECNICO NACIONAL', '1500', '', '07300', 'LINDAVISTA', 'CIUDAD DE MEXICO');
 insert into localidad (CveDelegacion, CveLocalidad, Descripcion) values
   ('09', '01', 'CIUDAD CENTRO'), ('09', '02', 'CIUDAD NORTE'), ('09', '03', 'CIUDAD SUR'),
   ('01', '01', 'AGUASCALIENTES'), ('14', '01', 'GUADALAJARA'), ('15', '01', 'TOLUCA'), ('19', '01', 'MONTERREY');
