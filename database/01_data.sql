@@ -55,8 +55,8 @@ insert into estadocivil (CveEstadoCivil, Descripcion) values
   ('1', 'SOLTERO(A)'), ('2', 'CASADO(A)'), ('3', 'UNION LIBRE'), ('4', 'DIVORCIADO(A)'), ('5', 'VIUDO(A)');
 -- 01 and 02 are the parents (frmAutorizadosParentesco); the others may only pick up the child.
 insert into parentesco (CveParentesco, Descripcion, AplicaAsegurado, AplicaAutorizado) values
-  ('01', 'PADRE', true, true), ('02', 'MADRE', true, true), ('03', 'TUTOR LEGAL', true, true),
-  ('04', 'ABUELO(A)', false, true), ('05', 'TIO(A)', false, true), ('06', 'HERMANO(A)', false, true);
+  ('01', 'PADRE', true, true), ('02', 'MADRE', true, true), ('03', 'ABUELO(A)', false, true),
+  ('04', 'TIO(A)', false, true), ('05', 'HERMANO(A)', false, true), ('06', 'TUTOR LEGAL', true, true);
 -- Municipalities (INEGI keys): every alcaldia of Ciudad de Mexico, some of the State of Mexico and
 -- the capital of each other state, so every state's combo has a municipality.
 insert into municipio (CveEntidadFederativa, CveMunicipio, Descripcion) values
@@ -78,6 +78,10 @@ insert into delegacion (CveDelegacion, Descripcion, DescripcionCorta) values
   ('01', 'DELEGACION AGUASCALIENTES', 'AGUASCALIENTES'), ('09', 'DELEGACION CIUDAD DE MEXICO', 'CDMX'),
   ('14', 'DELEGACION JALISCO', 'JALISCO'), ('15', 'DELEGACION ESTADO DE MEXICO', 'EDOMEX'),
   ('19', 'DELEGACION NUEVO LEON', 'NUEVO LEON');
+-- Sub-delegations (the unit's, from its first configuration, is printed on the rights certificate).
+insert into subdelegaciones (CveDelegacion, CveSubdelegacion, Descripcion, Calle, NumeroExterior, NumeroInterior, CodigoPostal, Colonia, Ciudad) values
+  ('09', '01', 'SUBDELEGACION CENTRO', 'AV. CUAUHTEMOC', '330', '', '06720', 'DOCTORES', 'CIUDAD DE MEXICO'),
+  ('09', '02', 'SUBDELEGACION NORTE', 'AV. INSTITUTO POLITECNICO NACIONAL', '1500', '', '07300', 'LINDAVISTA', 'CIUDAD DE MEXICO');
 insert into localidad (CveDelegacion, CveLocalidad, Descripcion) values
   ('09', '01', 'CIUDAD CENTRO'), ('09', '02', 'CIUDAD NORTE'), ('09', '03', 'CIUDAD SUR'),
   ('01', '01', 'AGUASCALIENTES'), ('14', '01', 'GUADALAJARA'), ('15', '01', 'TOLUCA'), ('19', '01', 'MONTERREY');
