@@ -5,15 +5,14 @@
 -- keep a column whose parameter comes null (the commands send DTOs started null with only the
 -- status, or without the birth date).
 
--- A date the code sends as text (DateTime converted by SqlClient in the thread's culture, or
--- formatted by the code): year first (yyyy-MM-dd, yyyy/MM/dd), else day and month told apart by
--- the one above 12; when both could be either, month first, as the stand-in's us_english reads it.
+-- A date the code sends as text (DateTime converted by SqlClient in the thread's culture, es-MX, or
+-- formatted by the code): year first (yyyy-MM-dd, yyyy/MM/dd), else day first (dd/MM/yyyy), as a
+-- unit's server in Spanish reads it.
 create or replace function ins_fecha_texto(p_texto varchar)
 returns date language sql immutable as $$
   select case when m is null then null
               when length(m[1]) = 4 then make_date(m[1]::integer, m[2]::integer, m[3]::integer)
-              when m[1]::integer > 12 then make_date(m[3]::integer, m[2]::integer, m[1]::integer)
-              else make_date(m[3]::integer, m[1]::integer, m[2]::integer) end
+              else make_date(m[3]::integer, m[2]::integer, m[1]::integer) end
   from (select regexp_match(trim(coalesce(p_texto, '')), '^([0-9]{1,4})[^0-9]([0-9]{1,2})[^0-9]([0-9]{1,4})') as m) x;
 $$;
 

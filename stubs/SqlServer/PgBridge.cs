@@ -48,7 +48,7 @@ namespace SqlServerStandIn
         NpgsqlTransaction tx;
         long txCounter;
         byte[] txId;
-        string dateOrder = "mdy";
+        string dateOrder = Program.DateOrder;
 
         public bool InTransaction => tx != null;
 
@@ -64,8 +64,9 @@ namespace SqlServerStandIn
             return db == "master" ? "postgres" : db;
         }
 
+        // The session's clock is this machine's time zone, as SQL Server's GETDATE() is its machine's.
         static string ConnString(string database) =>
-            new NpgsqlConnectionStringBuilder(Program.PgConnection) { Database = database }.ConnectionString;
+            new NpgsqlConnectionStringBuilder(Program.PgConnection) { Database = database, Timezone = TimeZoneInfo.Local.Id }.ConnectionString;
 
         static volatile int restores;
         int generation;
@@ -122,7 +123,7 @@ namespace SqlServerStandIn
         public void Reset(bool resetTransaction)
         {
             if (resetTransaction && tx != null) Rollback();
-            if (dateOrder != "mdy") { dateOrder = "mdy"; SetDateStyle(); }
+            if (dateOrder != Program.DateOrder) { dateOrder = Program.DateOrder; SetDateStyle(); }
         }
 
         public byte[] Begin(int isolation)

@@ -2,7 +2,8 @@
 // serves each System.Data.SqlClient connection over TDS 7.4, handing the work to PostgreSQL.
 // Settings (environment): SQLSTANDIN_PORT, SQLSTANDIN_PGCONN (Npgsql connection string without the
 // database, default Host=127.0.0.1;Port=5432;Username=postgres), SQLSTANDIN_DATABASE_DIR (the database/
-// folder that RESTORE DATABASE runs), SQLSTANDIN_LANGUAGE (what @@LANGUAGE answers, default us_english),
+// folder that RESTORE DATABASE runs), SQLSTANDIN_LANGUAGE (what @@LANGUAGE answers, default Español, a Mexican
+// unit's server, whose dates are day first; us_english gives month first),
 // SQLSTANDIN_TRACE=1 (log every request to stderr), SQLSTANDIN_SSRP_PORT (UDP port of the SQL Server Browser
 // answer that names this TCP port for every instance, e.g. localhost\BELDETOR; default 1434).
 using System;
@@ -17,7 +18,8 @@ namespace SqlServerStandIn
     {
         public const string ServerName = "SQLSTANDIN";
         public static string PgConnection = Env("SQLSTANDIN_PGCONN", "Host=127.0.0.1;Port=5432;Username=postgres");
-        public static string Language = Env("SQLSTANDIN_LANGUAGE", "us_english");
+        public static string Language = Env("SQLSTANDIN_LANGUAGE", "Español");
+        public static string DateOrder = Language == "us_english" ? "mdy" : "dmy";
         public static bool Trace = Env("SQLSTANDIN_TRACE", "") == "1";
 
         static string Env(string name, string fallback)

@@ -18,7 +18,8 @@ psql -X -h 127.0.0.1 -U postgres -d postgres -Atc "SELECT 1 FROM pg_database WHE
   || bash "$root/database/create.sh" >/dev/null
 
 dotnet build "$here/SqlServerStandIn.csproj" -c Release -nologo -v q >/dev/null
-nohup dotnet "$here/bin/Release/SqlServerStandIn.dll" "$port" >"${SQLSTANDIN_LOG:-/tmp/sqlstandin.log}" 2>&1 &
+# A unit's server keeps Mexico City time (its sessions' clock, see PgBridge).
+TZ=America/Mexico_City nohup dotnet "$here/bin/Release/SqlServerStandIn.dll" "$port" >"${SQLSTANDIN_LOG:-/tmp/sqlstandin.log}" 2>&1 &
 echo $! >/tmp/sqlstandin.pid
 for _ in $(seq 1 60); do
   if (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; then echo "SQL Server stand-in on 127.0.0.1,$port"; exit 0; fi

@@ -119,6 +119,39 @@ Namespace Bajas
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Age limit (reason 01) on a day after the 12th, with the date format the log-in loads from
+        ''' the server's language (frmMain.CargaVariables): the age check gets the date as text and reads
+        ''' it in that order, and the withdrawal keeps the day.
+        ''' </summary>
+        <Fact>
+        Public Sub Registro_PorLimiteDeEdadUnDiaDespuesDel12_GuardaEseDia()
+            Unidad()
+            Dim anteriores As String() = UnidadCentral()
+            Dim dia As Date = New Date(Date.Today.Year, Date.Today.Month, 15)
+            If dia > Date.Today Then dia = dia.AddMonths(-1)
+            Do While dia.DayOfWeek = DayOfWeek.Saturday Or dia.DayOfWeek = DayOfWeek.Sunday
+                dia = dia.AddDays(-1)
+            Loop
+            Dim curp As String = Nino(dia.AddMonths(-2), "LIMITE")
+            Sql("update ninos set FechaNacimiento = @p1 where CURPNino = @p0", curp, dia.AddYears(-7))
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    main.GetType().GetMethod("CargaVariables", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
+                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
+                    Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia
+                    Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "01"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Empty(dialogos.Textos)
+                End Using
+                Assert.Equal(dia, CDate(Sql("select FechaBaja from bajas where CURPNino = @p0 and CveMotivoBaja = '01'", curp)).Date)
+            Finally
+                Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
+                Sql("delete from unidad")
+                Borra(curp)
+            End Try
+        End Sub
+
         ''' <summary>A withdrawal already held for the child (reason 07) on the day given.</summary>
         Private Shared Sub BajaRegistrada(ByVal curp As String, ByVal dia As Date)
             Sql("insert into bajas (Consecutivo, CURPNino, FechaBaja, CveTipoBaja, CveMotivoBaja) values (1, @p0, @p1, '01', '07')", curp, dia)

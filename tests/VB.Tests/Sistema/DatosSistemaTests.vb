@@ -11,7 +11,7 @@ Namespace Sistema
     Public Class DatosSistemaTests
 
         <Fact>
-        Public Sub Guarderia_MuestraLaUnidad_YActualizaDesdeCentral()
+        Public Sub Guarderia_MuestraLaUnidad_YActualizaDesdeCentralConSuHorario()
             ConexionBd()
             Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
             AccesoTests.Ejecuta("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Directora, Capacidad, CveSubdelegacion) " &
@@ -26,7 +26,10 @@ Namespace Sistema
                     Pulsa(frm, "btnActualizar")
                     Assert.Contains("Los datos de la guardería se actualizaron", dialogos.Textos)
                     Assert.Equal("GUARDERIA ORDINARIA 0001", Busca(Of TextBox)(frm, "txtNombre").Text)
+                    ' The unit's hours as central keeps them (07:00 to 16:00), in the unit's zone.
+                    Assert.Equal("07:00 - 16:00", Busca(Of TextBox)(frm, "txtHorario").Text)
                 End Using
+                Assert.Equal("07:00:00 16:00:00", AccesoTests.Ejecuta("select HoraEntrada::time || ' ' || HoraSalida::time from unidad"))
             Finally
                 AccesoTests.Ejecuta("delete from unidad")
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
