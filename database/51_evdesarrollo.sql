@@ -137,7 +137,7 @@ $$;
 create or replace function evd_mes(p_texto varchar)
 returns date language sql stable as $$
   select case when trim(p_texto) ~ '^[0-9]{6}$' then to_date(trim(p_texto) || '01', 'YYYYMMDD')
-              else date_trunc('month', trim(p_texto)::timestamp)::date end;
+              else date_trunc('month', ins_fecha_texto(p_texto))::date end;
 $$;
 
 -- ===================== Catalogues =====================
@@ -206,12 +206,12 @@ returns void language sql as $$
 $$;
 
 -- CREATE_PROGRAMACION_NINO_EXAMEN: one evaluation scheduled again (after a delete); the dates come
--- as text.
+-- as text in the thread's culture (es-MX: dd/MM/yyyy and the time).
 create or replace function usp_createevdprogramacionninoexamenevaluacion(p_ccveexamen varchar, p_ccurpnino varchar,
   p_cprogramadodel varchar, p_cprogramadoal varchar, p_icvetipoevaluacion smallint)
 returns void language sql as $$
-  select evd_agenda(p_ccveexamen, p_ccurpnino, p_icvetipoevaluacion, nullif(trim(p_cprogramadodel), '')::timestamp,
-                    nullif(trim(p_cprogramadoal), '')::timestamp,
+  select evd_agenda(p_ccveexamen, p_ccurpnino, p_icvetipoevaluacion, ins_fecha_texto(p_cprogramadodel)::timestamp,
+                    ins_fecha_texto(p_cprogramadoal)::timestamp,
                     (select e.cCveNumeroSala from tbl_evdexamen e where e.cCveExamen = p_ccveexamen));
 $$;
 
