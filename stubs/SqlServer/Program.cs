@@ -5,7 +5,8 @@
 // folder that RESTORE DATABASE runs), SQLSTANDIN_LANGUAGE (what @@LANGUAGE answers, default Español, a Mexican
 // unit's server, whose dates are day first; us_english gives month first),
 // SQLSTANDIN_TRACE=1 (log every request to stderr), SQLSTANDIN_SSRP_PORT (UDP port of the SQL Server Browser
-// answer that names this TCP port for every instance, e.g. localhost\BELDETOR; default 1434).
+// answer that names this TCP port for every instance, e.g. localhost\BELDETOR; default 1434),
+// SQLSTANDIN_SQLPATH (the SQL Server folder of the service MSSQL$BELDETOR, see Service.cs).
 using System;
 using System.IO;
 using System.Net;
@@ -70,6 +71,7 @@ namespace SqlServerStandIn
             listener.Start();
             Console.WriteLine($"SQL Server stand-in listening on 127.0.0.1,{port} (PostgreSQL: {PgConnection})");
             new Thread(() => AnswerBrowser(int.Parse(Env("SQLSTANDIN_SSRP_PORT", "1434")), port)) { IsBackground = true }.Start();
+            new Thread(Service.Run) { IsBackground = true }.Start();
             int spid = 50;
             while (true)
             {

@@ -23,8 +23,12 @@ namespace CSharp.Tests.SetupBELDETOR
             ? @"C:\Program Files (x86)\DRARONO\BELDETOR .NET\Neurotechnology"
             : @"C:\Program Files\DRARONO\BELDETOR .NET\Neurotechnology";
 
+        // The SQL Server stand-in registers MSSQL$BELDETOR at its start; the tests leave it as found.
+        private readonly string servicioPrevio;
+
         public frmSetupBELDETORTests()
         {
+            servicioPrevio = File.Exists(servicio) ? File.ReadAllText(servicio) : null;
             Directory.CreateDirectory(carpeta);
             Environment.CurrentDirectory = carpeta;
         }
@@ -33,7 +37,8 @@ namespace CSharp.Tests.SetupBELDETOR
         {
             Environment.CurrentDirectory = anterior;
             Directory.Delete(carpeta, true);
-            if (File.Exists(servicio)) File.Delete(servicio);
+            if (servicioPrevio != null) File.WriteAllText(servicio, servicioPrevio);
+            else if (File.Exists(servicio)) File.Delete(servicio);
         }
 
         // Shows the form, answers the biometric question with "Si" and runs Aceptar; returns the backup folder.
@@ -85,6 +90,7 @@ namespace CSharp.Tests.SetupBELDETOR
         [Fact]
         public void Aceptar_SinServicioNiLicencias_LoDiceEnElGrid()
         {
+            if (File.Exists(servicio)) File.Delete(servicio);
             using (frmSetupBELDETOR form = new frmSetupBELDETOR())
             {
                 Aceptar(form);

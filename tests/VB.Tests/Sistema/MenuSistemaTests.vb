@@ -201,17 +201,14 @@ Namespace Sistema
         Private Const ClaveSql As String = "Software\Microsoft\Microsoft SQL Server\BELDETOR\Setup"
 
         ''' <summary>
-        ''' The SQL Server service running (service-manager stand-in) and its data folder, named by the
-        ''' SQLPath registry value, holding both files; C:\ made where the program resolves it (a folder
-        ''' named C: in the working folder). Returns the data folder.
+        ''' SQLPath of the instance's setup key set to the SQL Server stand-in's folder (SQLSTANDIN_SQLPATH,
+        ''' by default MSSQL.BELDETOR in the temporary folder), whose start registered the service
+        ''' MSSQL$BELDETOR; C:\ made where the program resolves it (a folder named C: in the working
+        ''' folder). Returns the data folder.
         ''' </summary>
         Private Shared Function PreparaServidor() As String
-            Directory.CreateDirectory(Path.GetDirectoryName(Servicio))
-            File.WriteAllText(Servicio, "Running")
-            Dim sqlPath As String = Path.Combine(Path.GetTempPath(), "h31_sqlpath")
-            Directory.CreateDirectory(Path.Combine(sqlPath, "Data"))
-            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.mdf"), "datos")
-            File.WriteAllText(Path.Combine(sqlPath, "Data", "bdsiag.ldf"), "bitacora")
+            Dim sqlPath As String = Environment.GetEnvironmentVariable("SQLSTANDIN_SQLPATH")
+            If String.IsNullOrEmpty(sqlPath) Then sqlPath = Path.Combine(Path.GetTempPath(), "MSSQL.BELDETOR")
             Using clave As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(ClaveSql)
                 clave.SetValue("SQLPath", sqlPath)
             End Using
@@ -219,9 +216,9 @@ Namespace Sistema
             Return Path.Combine(sqlPath, "Data")
         End Function
 
+        ''' <summary>The service running again, as the server's administrator leaves it.</summary>
         Private Shared Sub LimpiaServidor()
-            File.Delete(Servicio)
-            If Directory.Exists(Path.Combine(Path.GetTempPath(), "h31_sqlpath")) Then Directory.Delete(Path.Combine(Path.GetTempPath(), "h31_sqlpath"), True)
+            File.WriteAllText(Servicio, "Running")
             File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
             File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
             Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(ClaveSql, False)
@@ -229,20 +226,33 @@ Namespace Sistema
 
         ''' <summary>
         ''' Generar Respaldo: frmAviso's Aceptar runs frmBackUpBD (iAccion 2), which stops the SQL Server
-        ''' service and copies the data files named by the SQLPath registry value to C:\.
+        ''' service and copies the data files named by the SQLPath registry value to C:\. PostgreSQL
+        ''' recreates the database from the copied bdsiag.mdf (RESTORE DATABASE on the stand-in), with
+        ''' the unit and its child.
         ''' </summary>
         <Fact>
-        Public Sub Respaldo_DetieneElServicioYCopiaLosArchivosDeDatos()
+        Public Sub Respaldo_DetieneElServicio_YLaCopiaRecreaLaBaseDeDatos()
             PreparaServidor()
+            Unidad()
+            AccesoTests.Ejecuta("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad) values ('Z999', '99', 'G', '01', 'GUARDERIA RESPALDO', 10)")
+            Dim curp As String = Nino(Date.Today.AddMonths(-1), "RESPALDO")
             Try
                 Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
                     MenuPrincipalTests.Clic(frm, "opcSistGenerarRespaldo")
                 End Using
-                Assert.Equal("datos", File.ReadAllText(Path.GetFullPath("C:\bdsiag.mdf")))
-                Assert.Equal("bitacora", File.ReadAllText(Path.GetFullPath("C:\bdsiag.ldf")))
                 Assert.Equal("Stopped", File.ReadAllLines(Servicio)(0))
+                Assert.True(File.Exists(Path.GetFullPath("C:\bdsiag.ldf")))
+                AccesoTests.Ejecuta("RESTORE DATABASE BDSIAG_RESPALDO FROM DISK = @p0", Path.GetFullPath("C:\bdsiag.mdf"))
+                Using cn As New SqlClient.SqlConnection("Server=127.0.0.1," & Puerto() & ";Database=BDSIAG_RESPALDO;User ID=sa;Password=sa"),
+                      cmd As New SqlClient.SqlCommand("select u.Nombre || ' ' || n.Nombre from unidad u join salasnino s on s.CveNumeroUnidad = u.CveNumeroUnidad join ninos n on n.CURPNino = s.CURPNino where n.CURPNino = @p0", cn)
+                    cn.Open()
+                    cmd.Parameters.AddWithValue("@p0", curp)
+                    Assert.Equal("GUARDERIA RESPALDO RESPALDO", cmd.ExecuteScalar())
+                End Using
             Finally
                 LimpiaServidor()
+                AccesoTests.Ejecuta("delete from unidad")
+                Borra(curp)
             End Try
         End Sub
 
@@ -261,8 +271,8 @@ Namespace Sistema
                     MenuPrincipalTests.Clic(frm, "ToolStripMenuItem1")
                     Assert.Empty(respuestas.Textos)
                 End Using
-                Assert.Equal("datos", File.ReadAllText(Path.GetFullPath("C:\bdsiag.mdf")))
-                Assert.Equal("bitacora", File.ReadAllText(Path.GetFullPath("C:\bdsiag.ldf")))
+                Assert.Equal(File.ReadAllText(Path.Combine(datos, "bdsiag.mdf")), File.ReadAllText(Path.GetFullPath("C:\bdsiag.mdf")))
+                Assert.True(File.Exists(Path.GetFullPath("C:\bdsiag.ldf")))
                 Assert.False(File.Exists(Path.Combine(datos, "bdsiag.ldf")))
                 Assert.Equal("Running", File.ReadAllLines(Servicio)(0))
                 Assert.NotEqual(antes, AccesoTests.Ejecuta(consulta))
@@ -274,7 +284,7 @@ Namespace Sistema
         ''' <summary>Without SQL Server's setup key the maintenance says so and leaves the service stopped.</summary>
         <Fact>
         Public Sub Mantenimiento_SinRutaDeSqlServer_LoAvisa()
-            PreparaServidor()
+            Dim datos As String = PreparaServidor()
             Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(ClaveSql)
             Try
                 Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
@@ -282,7 +292,7 @@ Namespace Sistema
                     Assert.Contains("No se pudo realizar la reducción del LDF de la Base de Datos.", respuestas.Textos)
                 End Using
                 Assert.Equal("Stopped", File.ReadAllLines(Servicio)(0))
-                Assert.True(File.Exists(Path.Combine(Path.GetTempPath(), "h31_sqlpath", "Data", "bdsiag.ldf")))
+                Assert.True(File.Exists(Path.Combine(datos, "bdsiag.ldf")))
             Finally
                 LimpiaServidor()
             End Try
