@@ -88,12 +88,14 @@ Public Class frmBackUpBD
             sVariableEntorno = rClave.GetValue("SQLPath", 0)
             sVariableEntorno &= "\Data"
             rClave.Close()
-            If File.Exists("C:\bdsiag.ldf") Then
-                File.Delete("C:\bdsiag.ldf")
+            ' The copies' full path, as File.Copy resolves it: with MONO_IOMAP, File.Exists and
+            ' File.Delete look a drive-letter path up elsewhere.
+            If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) Then
+                File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
             End If
 
-            If File.Exists("C:\bdsiag.mdf") Then
-                File.Delete("C:\bdsiag.mdf")
+            If File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
+                File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
             End If
 
             File.Copy(sVariableEntorno & "\bdsiag.ldf", "C:\bdsiag.ldf")
@@ -130,12 +132,12 @@ Public Class frmBackUpBD
             sVariableEntorno &= "\Data"
             rClave.Close()
 
-            If File.Exists("C:\bdsiag.ldf") Then
-                File.Delete("C:\bdsiag.ldf")
+            If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) Then
+                File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
             End If
 
-            If File.Exists("C:\bdsiag.mdf") Then
-                File.Delete("C:\bdsiag.mdf")
+            If File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
+                File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
             End If
 
             ' Saves a copy of both files before the log is removed.

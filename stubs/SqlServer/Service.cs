@@ -44,7 +44,7 @@ namespace SqlServerStandIn
         {
             string data = Path.Combine(SqlPath, "Data");
             Directory.CreateDirectory(data);
-            var b = new NpgsqlConnectionStringBuilder(Program.PgConnection) { Database = "bdsiag" };
+            var b = new NpgsqlConnectionStringBuilder(Program.PgConnection) { Database = "bdsiag", Pooling = false };
             string lsn;
             using (var conn = new NpgsqlConnection(b.ConnectionString))
             {
