@@ -47,3 +47,55 @@ insert into entidadfederativa (CveEntidadFederativa, Descripcion) values
 -- READ_PARAMETROS converts every date of the row, so the planning date is set too.
 insert into tbl_pca_parametros (iCveParametro, dPlaneacion, dPrimeraMinuta, iMinutasPorCiclo, iMinutasPorPeriodo, cDescripcion)
   values (1, '2018-01-01', '2018-01-01', 30, 5, 'CICLO DE MINUTAS');
+
+-- Menu permissions: one per permission number an item of frmMain's menu carries in its Tag
+-- (MergeIndex = the Tag; AsignaPermisos enables the item when the profile is granted it), described
+-- by the item's place in the menu; the ADMINISTRADOR profile is granted all of them.
+insert into permisos (OIDPermiso, strDescripcion, MergeIndex) values
+  ('1', 'Solicitudes Pendientes > Registro', 1),
+  ('2', 'Solicitudes Pendientes > Listado Solicitudes Pendientes', 2),
+  ('3', 'Solicitudes en Trámite > Registro', 3),
+  ('4', 'Solicitudes en Trámite > Listado de Solicitudes en Trámite', 4),
+  ('5', 'Expediente > Registro', 5),
+  ('6', 'Expediente > Personas Autorizadas', 6),
+  ('7', 'Expediente > Credenciales', 7),
+  ('8', 'Expediente > Modificar CURP', 8),
+  ('9', 'Expediente > Modificar NSS', 9),
+  ('10', 'Expediente > Control de Inmunizaciones', 10),
+  ('11', 'Expediente > Control de Peso y Talla', 11),
+  ('12', 'Expediente > Consulta de Controles > Peso y Talla', 12),
+  ('13', 'Expediente > Consulta de Controles > Inmunizaciones', 13),
+  ('14', 'Expediente > Lista de Tutores', 14),
+  ('15', 'Expediente > Reportes', 15),
+  ('17', 'Control Población Niños > Registro de Asistencias > Registro Manual/Código de Barras', 17),
+  ('18', 'Control Población Niños > Registro de Asistencias > Registro por Bloque', 18),
+  ('19', 'Control Población Niños > Registro de Asistencias > Registro por Emergencia', 19),
+  ('20', 'Control Población Niños > Proyección de Salas > Proyección de Una Sala', 20),
+  ('21', 'Control Población Niños > Proyección de Salas > Proyección de Tres Salas', 21),
+  ('22', 'Control Población Niños > Registro de Justificaciones', 22),
+  ('23', 'Control Población Niños > Consultas de Entradas y Salidas', 23),
+  ('24', 'Control Población Niños > Reportes', 24),
+  ('25', 'Bajas > Registro', 25),
+  ('26', 'Bajas > Reportes', 26),
+  ('28', 'Interfaces > SINDO', 28),
+  ('29', 'Interfaces > Documentos Estadísticos', 29),
+  ('30', 'Sistema > Delegaciones', 30),
+  ('31', 'Sistema > Unidad Médica', 31),
+  ('32', 'Sistema > Tipo Bajas', 32),
+  ('33', 'Sistema > Parentescos', 33),
+  ('34', 'Sistema > Estados Civil', 34),
+  ('35', 'Sistema > Turnos', 35),
+  ('36', 'Sistema > Discapacidades', 36),
+  ('37', 'Sistema > Entidades Federativas', 37),
+  ('38', 'Sistema > Configuración > Días No Laborales', 38),
+  ('39', 'Sistema > Documentos', 39),
+  ('40', 'Configuración > Cambio de contraseña', 40),
+  ('41', 'Sistema > Consultar Bitácora', 41),
+  ('42', 'Sistema > Configuración > Acceso', 42),
+  ('43', 'Sistema > Buscar Actualización', 43),
+  ('44', 'Solicitudes Pendientes > Depurar Solicitudes', 44),
+  ('46', 'Sistema > PreFactura', 46),
+  ('47', 'Sistema > Configuración > Servicio Windows Sincronización', 47),
+  ('48', 'Placa', 48),
+  ('50', 'Configuración > Parámetros', 50);
+insert into privilegios (OIDPerfil, OIDGrupo, OIDPermiso) select '0001', '0000', OIDPermiso from permisos;

@@ -48,7 +48,8 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Shows each top-level menu whose index the profile is granted (Permisos.MergeIndex).
+    ''' Enables each menu item (drop-downs included) whose Tag is a permission number exactly when the
+    ''' profile is granted a permission of that MergeIndex; items tagged "0" or untagged stay as designed.
     ''' </summary>
     Public Function AsignaPermisos(ByVal sOIDPerfil As String) As Boolean
         Dim permisoDto As New PermisoExtendedDto
@@ -61,12 +62,19 @@ Partial Public Class frmMain
         End If
 
         Dim permisos As List(Of PermisoDto) = asignaPermisoCmd.GetGetAllPermisosByPerfil()
-        For indice As Integer = 0 To MenuMain1.Items.Count - 1
-            Dim menu As Integer = indice
-            MenuMain1.Items(indice).Visible = permisos.Exists(Function(p) p.siMergeIndex = menu)
-        Next
+        HabilitaPorPermiso(MenuMain1.Items, permisos)
         Return True
     End Function
+
+    Private Sub HabilitaPorPermiso(ByVal items As ToolStripItemCollection, ByVal permisos As List(Of PermisoDto))
+        For Each item As ToolStripItem In items
+            Dim indice As Integer
+            If Integer.TryParse(CStr(item.Tag), indice) AndAlso indice <> 0 Then
+                item.Enabled = permisos.Exists(Function(p) p.siMergeIndex = indice)
+            End If
+            If TypeOf item Is ToolStripMenuItem Then HabilitaPorPermiso(CType(item, ToolStripMenuItem).DropDownItems, permisos)
+        Next
+    End Sub
 
     ''' <summary>
     ''' Loads the unit's keys and names into Constants.

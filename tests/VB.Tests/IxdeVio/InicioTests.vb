@@ -7,8 +7,8 @@ Imports Xunit
 Namespace IxdeVio
 
     ''' <summary>
-    ''' IxdeVio's start: the log-in window against Identidad and the menus a profile's permissions
-    ''' show in frmMain, on the SQL Server stand-in and the database built from database/.
+    ''' IxdeVio's start: the log-in window against Identidad and the menu items a profile's permissions
+    ''' enable in frmMain, on the SQL Server stand-in and the database built from database/.
     ''' </summary>
     Public Class InicioTests
 
@@ -30,20 +30,30 @@ Namespace IxdeVio
         End Sub
 
         <Fact>
-        Public Sub Permisos_SoloSeVenLosMenusQueElPerfilTiene()
+        Public Sub Permisos_ElAdministradorTieneTodoElPrograma()
             ConexionBd()
-            ' A profile granted only the menu of index 2 (Expediente).
+            Using dialogos As New Dialogos(), login As New Global.IxdeVio.Main(), frm As New Global.IxdeVio.frmMain()
+                Busca(Of TextBox)(login, "txtUsuario").Text = "admin"
+                Busca(Of TextBox)(login, "txtContrasena").Text = "admin"
+                Assert.True(login.IniciaSesion())
+                Assert.True(frm.AsignaPermisos(login.Identidad.sOIDPerfil))
+                Assert.True(Opcion(frm, "opcExpRegistro").Enabled)
+                Assert.True(Opcion(frm, "mnuPlaca").Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub Permisos_SoloSeHabilitanLasOpcionesQueElPerfilTiene()
+            ConexionBd()
+            ' A profile granted only permission 5 (Expediente > Registro).
             Using cn As New SqlConnection("Server=127.0.0.1," & Puerto() & ";Database=BDSIAG;User ID=sa;Password=sa")
                 cn.Open()
                 For Each sql As String In {"delete from privilegios where OIDPerfil = @perfil",
                                            "delete from perfiles where OIDPerfil = @perfil",
-                                           "delete from permisos where OIDPermiso = @permiso",
                                            "insert into perfiles (OIDPerfil, strDescripcion, blnIsPermanente) values (@perfil, 'PRUEBA MENUS', 0)",
-                                           "insert into permisos (OIDPermiso, strDescripcion, MergeIndex) values (@permiso, 'PRUEBA EXPEDIENTE', 2)",
-                                           "insert into privilegios (OIDPerfil, OIDGrupo, OIDPermiso) values (@perfil, '0000', @permiso)"}
+                                           "insert into privilegios (OIDPerfil, OIDGrupo, OIDPermiso) values (@perfil, '0000', '5')"}
                     Using cmd As New SqlCommand(sql, cn)
                         cmd.Parameters.AddWithValue("@perfil", "PRUEBAMENUS")
-                        cmd.Parameters.AddWithValue("@permiso", "PRUEBAMENU2")
                         cmd.ExecuteNonQuery()
                     End Using
                 Next
@@ -51,12 +61,14 @@ Namespace IxdeVio
 
             Using frm As New Global.IxdeVio.frmMain()
                 Assert.True(frm.AsignaPermisos("PRUEBAMENUS"))
-                Dim menus As ToolStripItemCollection = Busca(Of MenuStrip)(frm, "MenuMain1").Items
-                For i As Integer = 0 To menus.Count - 1
-                    Assert.Equal(i = 2, menus(i).Available)
-                Next
+                Assert.True(Opcion(frm, "opcExpRegistro").Enabled)
+                Assert.False(Opcion(frm, "opcBajasRegistro").Enabled)
             End Using
         End Sub
+
+        Private Shared Function Opcion(ByVal frm As Global.IxdeVio.frmMain, ByVal nombre As String) As ToolStripItem
+            Return CType(frm.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), ToolStripItem)
+        End Function
 
     End Class
 
