@@ -53,7 +53,6 @@ Partial Public Class frmAcciones
 
             dt = ListToTable(Of SolicitudExtendedDto).ListToDatatable(lista)
 
-            dgvSSolicitudes.DataSource = dt
             ' Columns are bound by position, so reordering the grid's designer columns changes
             ' which field shows where.
             dgvSSolicitudes.Columns(0).DataPropertyName = "sFolio"
@@ -94,6 +93,7 @@ Partial Public Class frmAcciones
             End If
             dgvSSolicitudes.Columns(8).DataPropertyName = "dFechaEmision"
             dgvSSolicitudes.Columns(9).DataPropertyName = "sObservaciones"
+            dgvSSolicitudes.DataSource = dt
 
             dgvSSolicitudes.Refresh()
 
@@ -122,7 +122,6 @@ Partial Public Class frmAcciones
         Else
             lista = cmd.GetResultHuella
 
-            dgvHuella.DataSource = lista
             dgvHuella.Columns(0).DataPropertyName = "iAccionRegistro"
             dgvHuella.Columns(1).DataPropertyName = "cCURP"
             dgvHuella.Columns(2).DataPropertyName = "bHuella"
@@ -131,6 +130,7 @@ Partial Public Class frmAcciones
             dgvHuella.Columns(5).DataPropertyName = "iDedo"
             dgvHuella.Columns(6).DataPropertyName = "sDescMano"
             dgvHuella.Columns(7).DataPropertyName = "sDescDedo"
+            dgvHuella.DataSource = lista
             dgvHuella.Refresh()
 
             ' These lines only ever disable buttons. Re-enabling them when rows exist is left

@@ -75,10 +75,10 @@ Public Class frmAdminAcceso
             End If
         Else
             Dim oTable As DataTable = ListToTable(Of PerfilDto).ListToDatatable(sqlBuscaPerfil.GetResult())
-            dgvPerfiles.DataSource = oTable
             ' AutoGenerateColumns is off, so the designer column shows data only once its
             ' DataPropertyName is set.
             dgvPerfiles.Columns(0).DataPropertyName = "sDescripcion"
+            dgvPerfiles.DataSource = oTable
 
             dgvPerfiles.Refresh()
             ' Leaves Agregar and Modificar enabled and Eliminar disabled, the same state
@@ -182,9 +182,9 @@ Public Class frmAdminAcceso
 
             oTable = ListToTable(Of PrivilegioExtendedDto).ListToDatatable(lPrivilegios)
 
-            dgvPrivilegios.DataSource = oTable
             dgvPrivilegios.Columns(0).DataPropertyName = "sDescripcionPerfil"
             dgvPrivilegios.Columns(1).DataPropertyName = "sDescripcionPermiso"
+            dgvPrivilegios.DataSource = oTable
 
 
             dgvPrivilegios.Refresh()

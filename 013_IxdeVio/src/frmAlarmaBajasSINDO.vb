@@ -186,7 +186,6 @@ Public Class frmAlarmaBajasSINDO
 
             txtEntradas.Text = listAlarmaBajaSINDO.Count
             listDataGrid = ListToTable(Of AseguradoExtendedDto).ListToDatatable(listAlarmaBajaSINDO)
-            dgvAlarma.DataSource = listDataGrid
             ' The designer columns are bound by index, so their order must match these
             ' property names.
             dgvAlarma.Columns(0).DataPropertyName = "sNSS"
@@ -194,6 +193,7 @@ Public Class frmAlarmaBajasSINDO
             dgvAlarma.Columns(2).DataPropertyName = "dFechaBajaSINDO"
             dgvAlarma.Columns(3).DataPropertyName = "sUltimoDiaServicio"
             dgvAlarma.Columns(4).DataPropertyName = "iDiasRestantes"
+            dgvAlarma.DataSource = listDataGrid
 
             dgvAlarma.Refresh()
             dgvAlarma.AutoGenerateColumns = False

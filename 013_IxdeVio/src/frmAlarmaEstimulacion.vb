@@ -33,13 +33,13 @@ Public Class frmAlarmaEstimulacion
 
             txtTotal.Text = listEstimulacion.Count
             Dim dt As DataTable = ListToTable(Of CargaCapturaEvaluacionDto).ListToDatatable(listEstimulacion)
-            dgvAlarma.DataSource = dt
             dgvAlarma.Columns(0).DataPropertyName = "sCURPNino"
             dgvAlarma.Columns(1).DataPropertyName = "sNombre"
             dgvAlarma.Columns(2).DataPropertyName = "sExamenSala"
             dgvAlarma.Columns(3).DataPropertyName = "sDsArea"
             dgvAlarma.Columns(4).DataPropertyName = "fPorcentaje"
             dgvAlarma.Columns(5).DataPropertyName = "dFechaAplicacion"
+            dgvAlarma.DataSource = dt
             dgvAlarma.Refresh()
         End If
     End Sub

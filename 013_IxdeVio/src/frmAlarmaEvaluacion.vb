@@ -209,7 +209,6 @@ Public Class frmAlarmaEvaluacion
 
             Dim dt As DataTable = ListToTable(Of EvDProgramacionNinoExamenExtendedDto).ListToDatatable(listAlarmaEvaluacion)
 
-            dgvAlarma.DataSource = dt
             ' AutoGenerateColumns is False, so columns are bound by index 0 to 4, in the order the
             ' designer adds them. Reordering the designer's column list breaks this mapping. A
             ' user dragging columns changes only DisplayIndex, not these indices.
@@ -218,6 +217,7 @@ Public Class frmAlarmaEvaluacion
             dgvAlarma.Columns(2).DataPropertyName = "sExamenCompleto"
             dgvAlarma.Columns(3).DataPropertyName = "dProgarmadoDel"
             dgvAlarma.Columns(4).DataPropertyName = "dProgramadoAl"
+            dgvAlarma.DataSource = dt
 
             dgvAlarma.Refresh()
         End If

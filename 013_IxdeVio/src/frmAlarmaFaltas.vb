@@ -41,13 +41,13 @@ Public Class frmAlarmaFaltas
 
             txtSalidas.Text = listAlarmaSinSalidas.Count
             Dim dt As DataTable = ListToTable(Of AsistenciaExtendedDto).ListToDatatable(listAlarmaSinSalidas)
-            dgvAlarma.DataSource = dt
             ' Columns are mapped by position, so these indexes must follow the designer's column
             ' order; automatic column generation is off, so only these four fields appear.
             dgvAlarma.Columns(0).DataPropertyName = "sCURPNino"
             dgvAlarma.Columns(1).DataPropertyName = "sNombreNino"
             dgvAlarma.Columns(2).DataPropertyName = "sDescSala"
             dgvAlarma.Columns(3).DataPropertyName = "iNumFaltas"
+            dgvAlarma.DataSource = dt
             dgvAlarma.Refresh()
         End If
         

@@ -180,7 +180,6 @@ Public Class frmAlarmaInmunizaciones
             dgvAlarma.AutoGenerateColumns = False
 
             Dim dtResult As DataTable = ListToTable(Of BELDETOR.Dto.Expediente.CartillaVacunacionExtendedDto).ListToDatatable(listAlarmaVacunas)
-            dgvAlarma.DataSource = dtResult
 
             dgvAlarma.AutoGenerateColumns = False
 
@@ -191,6 +190,7 @@ Public Class frmAlarmaInmunizaciones
             dgvAlarma.Columns(1).DataPropertyName = "sNombreCompleto"
             dgvAlarma.Columns(2).DataPropertyName = "sDescDosis"
             dgvAlarma.Columns(3).DataPropertyName = "dFechaProg"
+            dgvAlarma.DataSource = dtResult
 
             dgvAlarma.Refresh()
 

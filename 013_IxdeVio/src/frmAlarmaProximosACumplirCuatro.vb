@@ -197,7 +197,6 @@ Public Class frmAlarmaProximosACumplirCuatro
             dgvAlarmaProximosACumplirCuatro.AutoGenerateColumns = False
 
             Dim dt As DataTable = ListToTable(Of SolicitudExtendedDto).ListToDatatable(listaNinosCandidatosAContinuidad)
-            dgvAlarmaProximosACumplirCuatro.DataSource = dt
 
             dgvAlarmaProximosACumplirCuatro.Columns(0).DataPropertyName = "sCURPNino"
             dgvAlarmaProximosACumplirCuatro.Columns(1).DataPropertyName = "sNombre"
@@ -206,6 +205,7 @@ Public Class frmAlarmaProximosACumplirCuatro
             dgvAlarmaProximosACumplirCuatro.Columns(4).DataPropertyName = "dFechaNacimiento"
             dgvAlarmaProximosACumplirCuatro.Columns(5).DataPropertyName = "sEdad"
             dgvAlarmaProximosACumplirCuatro.Columns(6).DataPropertyName = "iDiasHabilesParaCumplir4Anios"
+            dgvAlarmaProximosACumplirCuatro.DataSource = dt
             dgvAlarmaProximosACumplirCuatro.Refresh()
         End If
     End Sub

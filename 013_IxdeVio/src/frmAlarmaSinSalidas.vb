@@ -179,13 +179,13 @@ Partial Public Class frmAlarmaSinSalidas
             txtSalidas.Text = listAlarmaSinSalidas.Count
 
             Dim dt As DataTable = ListToTable(Of AsistenciaExtendedDto).ListToDatatable(listAlarmaSinSalidas)
-            dgvAlarma.DataSource = dt
             ' The grid does not generate columns, so these mappings follow the order of the grid's
             ' columns.
             dgvAlarma.Columns(0).DataPropertyName = "dFecha"
             dgvAlarma.Columns(1).DataPropertyName = "sCURPNino"
             dgvAlarma.Columns(2).DataPropertyName = "sNombreNino"
             dgvAlarma.Columns(3).DataPropertyName = "sDescSala"
+            dgvAlarma.DataSource = dt
             dgvAlarma.Refresh()
         End If
     End Sub

@@ -51,7 +51,6 @@ Public Class frmAlarmaSolicitudesTramite
             ' This is set before DataSource so the table's own columns are not added to the grid.
             dgvLista.AutoGenerateColumns = False
             Dim oList As DataTable = ListToTable(Of SolicitudExtendedDto).ListToDatatable(listSolicitudExtendedDto)
-            dgvLista.DataSource = oList
 
             dgvLista.AutoGenerateColumns = False
             ' Binding is by column index, so the designer's column order must match these nine
@@ -65,6 +64,7 @@ Public Class frmAlarmaSolicitudesTramite
             dgvLista.Columns(6).DataPropertyName = "dFechaVencimiento"
             dgvLista.Columns(7).DataPropertyName = "sTelefonoAsegurado"
             dgvLista.Columns(8).DataPropertyName = "sCorreoElectronicoAsegurado"
+            dgvLista.DataSource = oList
             dgvLista.Refresh()
         End If
     End Sub

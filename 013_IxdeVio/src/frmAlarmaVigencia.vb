@@ -153,13 +153,13 @@ Partial Public Class frmAlarmaVigencia
             txtEntradas.Text = CStr(listAlarmaVigencias.Count)
             Dim dt As DataTable = ListToTable(Of AseguradoDto).ListToDatatable(listAlarmaVigencias)
 
-            dgvAlarma.DataSource = dt
             ' Columns are bound by position because AutoGenerateColumns is off; this order must
             ' match the designer's column order.
             dgvAlarma.Columns(0).DataPropertyName = "sNSS"
             dgvAlarma.Columns(1).DataPropertyName = "sCURP"
             dgvAlarma.Columns(2).DataPropertyName = "sNombre"
             dgvAlarma.Columns(3).DataPropertyName = "dFechaUltimaVerificacion"
+            dgvAlarma.DataSource = dt
             dgvAlarma.Refresh()
         End If
 

@@ -255,7 +255,6 @@ Public Class frmBajaRegistro
         ' SeleccionaRegistro converts this table back by property name. Its columns must therefore
         ' keep the BajaExtendedDto property names.
         Dim Tabla As DataTable = ListToTable(Of BajaExtendedDto).ListToDatatable(_ListBajas)
-        dgBajas.DataSource = Tabla
 
         dgBajas.Columns(0).DataPropertyName = "dFechaInscripcion"
         dgBajas.Columns(1).DataPropertyName = "sDescripcionSala"
@@ -268,6 +267,7 @@ Public Class frmBajaRegistro
         dgBajas.Columns(8).DataPropertyName = "sObservaciones"
         dgBajas.Columns(9).DataPropertyName = "dFechaBajaSINDO"
         dgBajas.Columns(10).DataPropertyName = "iConsecutivo"
+        dgBajas.DataSource = Tabla
 
 
 

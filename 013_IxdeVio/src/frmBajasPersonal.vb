@@ -138,8 +138,6 @@ Partial Public Class frmBajasPersonal
             Me.dgvBajasPersonal.DataSource = Nothing
             Me.dgvBajasPersonal.Refresh()
 
-            Me.dgvBajasPersonal.DataSource = listBajasPersonal
-
             ' Columns are bound by position, so this order must match the column order in the
             ' designer.
             Me.dgvBajasPersonal.Columns.Item(0).DataPropertyName = "dFechaAlta"
@@ -148,6 +146,7 @@ Partial Public Class frmBajasPersonal
             Me.dgvBajasPersonal.Columns.Item(3).DataPropertyName = "sDescCategoria"
             Me.dgvBajasPersonal.Columns.Item(4).DataPropertyName = "sDescSala"
             Me.dgvBajasPersonal.Columns.Item(5).DataPropertyName = "sCURP"
+            Me.dgvBajasPersonal.DataSource = listBajasPersonal
             Me.dgvBajasPersonal.Refresh()
 
         End If

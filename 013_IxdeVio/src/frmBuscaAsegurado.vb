@@ -39,7 +39,6 @@ Public Class frmBuscaAsegurado
             'ASIGNA EL RESULTADO
             lstAsegurados = cmd.GetResultAseguardos
             Dim dtTemp As DataTable = ListToTable(Of BELDETOR.Dto.WebServices.AseguradoExtendedDto).ListToDatatable(lstAsegurados)
-            dgvAsegurados.DataSource = dtTemp
             ' These indexes follow the designer's AddRange order, and AutoGenerateColumns is off,
             ' so only these nine columns show. Adding or moving a designer column means
             ' renumbering here and in btnAceptar_Click.
@@ -52,6 +51,7 @@ Public Class frmBuscaAsegurado
             dgvAsegurados.Columns(6).DataPropertyName = "sCodigoPostal"
             dgvAsegurados.Columns(7).DataPropertyName = "sDescMunicipio"
             dgvAsegurados.Columns(8).DataPropertyName = "sDescEntidadFederativa"
+            dgvAsegurados.DataSource = dtTemp
             dgvAsegurados.Refresh()
         End If
     End Sub

@@ -34,7 +34,6 @@ Public Class frmBuscaFolioPendiente
         Else
             Solicitudes = cmd.GetResult
             Dim dt As DataTable = ListToTable(Of Dto.Inscripcion.SolicitudExtendedDto).ListToDatatable(Solicitudes)
-            dgvSolicitudPendiente.DataSource = dt
             ' AutoGenerateColumns is False, so the designer columns are bound here by index.
             ' Adding or reordering designer columns must keep indices 0-5 in this order. Users
             ' dragging columns changes only DisplayIndex.
@@ -44,6 +43,7 @@ Public Class frmBuscaFolioPendiente
             dgvSolicitudPendiente.Columns(3).DataPropertyName = "sApellidoPaterno"
             dgvSolicitudPendiente.Columns(4).DataPropertyName = "sApellidoMaterno"
             dgvSolicitudPendiente.Columns(5).DataPropertyName = "sNombre"
+            dgvSolicitudPendiente.DataSource = dt
             dgvSolicitudPendiente.Refresh()
         End If
     End Sub

@@ -42,11 +42,11 @@ Public Class frmBuscaNino
             End If
         Else
             ninoExtendedDtoList = cmd.GetResultNino()
-            dgvNinos.DataSource = ninoExtendedDtoList
             ' AutoGenerateColumns is False, so each column needs its DataPropertyName.
             ' btnAceptar_Click reads CURP from column 0 and the name from column 1.
             dgvNinos.Columns(0).DataPropertyName = "sCURPNino"
             dgvNinos.Columns(1).DataPropertyName = "sNombreCompleto"
+            dgvNinos.DataSource = ninoExtendedDtoList
             dgvNinos.Refresh()
         End If
     End Sub

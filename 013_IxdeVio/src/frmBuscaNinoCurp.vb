@@ -68,7 +68,6 @@ Public Class frmBuscaNinoCurp
             lstNinoExt = cmd.GetResultNino()
             Dim dt As New DataTable
             dt = ListToTable(Of NinoExtendedInscripcionDto).ListToDatatable(lstNinoExt)
-            Me.dgvBuscaNinoCurp.DataSource = dt
 
             ' Columns are bound by position, so the designer's column order must stay tipo tutor,
             ' CURP, paterno, materno, nombre. btnAceptar_Click reads cells 1 to 4 by the same
@@ -78,6 +77,7 @@ Public Class frmBuscaNinoCurp
             Me.dgvBuscaNinoCurp.Columns(2).DataPropertyName = "sApellidoPaterno"
             Me.dgvBuscaNinoCurp.Columns(3).DataPropertyName = "sApellidoMaterno"
             Me.dgvBuscaNinoCurp.Columns(4).DataPropertyName = "sNombre"
+            Me.dgvBuscaNinoCurp.DataSource = dt
 
             Me.dgvBuscaNinoCurp.Refresh()
         End If

@@ -28,7 +28,6 @@ Public Class frmBuscaPersona
             End If
         Else
             lstPersonas = cmdBuscar.GetResult()
-            dgvPersonas.DataSource = lstPersonas
 
             ' Bindings go by column position, so these must follow the designer's column order.
             dgvPersonas.Columns(0).DataPropertyName = "sOIDPersona"
@@ -37,6 +36,7 @@ Public Class frmBuscaPersona
             dgvPersonas.Columns(3).DataPropertyName = "sAp_mat"
             dgvPersonas.Columns(4).DataPropertyName = "sEMail"
             dgvPersonas.Columns(5).DataPropertyName = "dfechaAlta"
+            dgvPersonas.DataSource = lstPersonas
 
             dgvPersonas.Refresh()
         End If

@@ -45,7 +45,6 @@ Public Class frmBuscaPersonalBajaCurp
             listaResultadosPersonalBaja = cmdPersonal.GetResultPersonalBajaCurp()
 
             Dim dtResultadosPersonalBaja As DataTable = ListToTable(Of BELDETOR.Dto.Personal.PersonalExtendedDto).ListToDatatable(listaResultadosPersonalBaja)
-            dgvBuscaPersonalBajaCurp.DataSource = dtResultadosPersonalBaja
 
             ' Columns are mapped by position, so indexes 0–5 must follow the AddRange order in the
             ' designer. AutoGenerateColumns is False, so a column left unmapped shows empty cells.
@@ -55,6 +54,7 @@ Public Class frmBuscaPersonalBajaCurp
             dgvBuscaPersonalBajaCurp.Columns.Item(3).DataPropertyName = "sNombre"
             dgvBuscaPersonalBajaCurp.Columns.Item(4).DataPropertyName = "sDescCategoria"
             dgvBuscaPersonalBajaCurp.Columns.Item(5).DataPropertyName = "sDescSala"
+            dgvBuscaPersonalBajaCurp.DataSource = dtResultadosPersonalBaja
 
             dgvBuscaPersonalBajaCurp.Refresh()
         End If

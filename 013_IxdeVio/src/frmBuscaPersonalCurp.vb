@@ -35,7 +35,6 @@ Public Class frmBuscaPersonalCurp
 
             ' AutoGenerateColumns is off, so each designer column shows data only through the
             ' DataPropertyName set below. These names must match PersonalExtendedDto properties.
-            dgvBuscaPersonalCurp.DataSource = dtResult
             'cargando el grid
             dgvBuscaPersonalCurp.Columns(0).DataPropertyName = "sCurp"
             dgvBuscaPersonalCurp.Columns(1).DataPropertyName = "sApellidoPaterno"
@@ -43,6 +42,7 @@ Public Class frmBuscaPersonalCurp
             dgvBuscaPersonalCurp.Columns(3).DataPropertyName = "sNombre"
             dgvBuscaPersonalCurp.Columns(4).DataPropertyName = "sDescCategoria"
             dgvBuscaPersonalCurp.Columns(5).DataPropertyName = "sDescSala"
+            dgvBuscaPersonalCurp.DataSource = dtResult
             dgvBuscaPersonalCurp.Refresh()
         End If
     End Sub

@@ -77,8 +77,6 @@ Public Class frmControlVacunaMes
 
             dataTable = ListToTable(Of NinoExtendedDto).ListToDatatable(listaReporteVacunas)
 
-            dgvVacunas.DataSource = dataTable
-
             dgvVacunas.AutoGenerateColumns = False
 
             ' Bound by column index, so these four lines must follow the designer's column order.
@@ -87,6 +85,7 @@ Public Class frmControlVacunaMes
             dgvVacunas.Columns(1).DataPropertyName = "sDescSala"
             dgvVacunas.Columns(2).DataPropertyName = "sDescVacuna"
             dgvVacunas.Columns(3).DataPropertyName = "dFechaAplic"
+            dgvVacunas.DataSource = dataTable
             dgvVacunas.Refresh()
         End If
 

@@ -541,7 +541,6 @@ Public Class frmDetalleAutorizado
 
     lista = cmd.GetResultHuella
     dgvHuella.AutoGenerateColumns = False
-    dgvHuella.DataSource = lista
 
     ' Columns are bound by position, in the order the designer adds them. Other code reads column
     ' 2 as the template and columns 4 and 5 as hand and finger, so the designer order must stay in
@@ -554,6 +553,7 @@ Public Class frmDetalleAutorizado
     dgvHuella.Columns(5).DataPropertyName = "iDedo"
     dgvHuella.Columns(6).DataPropertyName = "sDescMano"
     dgvHuella.Columns(7).DataPropertyName = "sDescDedo"
+    dgvHuella.DataSource = lista
 
     dgvHuella.Refresh()
   End Sub

@@ -190,12 +190,12 @@ Partial Public Class frmDocEstadistico
             Dim envios As List(Of BitacoraEnviosDto) = cmd.GetResult()
 
             Dim dt As DataTable = ListToTable(Of BitacoraEnviosDto).ListToDatatable(envios)
-            dgEnvios.DataSource = dt
 
             dgEnvios.Columns(0).DataPropertyName = "sMesInfo"
             dgEnvios.Columns(1).DataPropertyName = "sTipoDocumento"
             dgEnvios.Columns(2).DataPropertyName = "dFecha_Envio"
             dgEnvios.Columns(3).DataPropertyName = "sFolio"
+            dgEnvios.DataSource = dt
             dgEnvios.Refresh()
 
             ' From day 29 on, the picker moves to day 1 of the current month, so stepping to a

@@ -121,12 +121,12 @@ Public Class frmEliminaEvaluacion
             Else
                 dgvEliminaEvaluacion.AutoGenerateColumns = False
                 Dim dt As DataTable = ListToTable(Of EvDProgramacionNinoExamenExtendedDto).ListToDatatable(lstEvDPNinoExtDto)
-                dgvEliminaEvaluacion.DataSource = dt
                 dgvEliminaEvaluacion.Columns(0).DataPropertyName = "sDsTipoEvaluacion"
                 dgvEliminaEvaluacion.Columns(1).DataPropertyName = "sDescripcionExamen"
                 dgvEliminaEvaluacion.Columns(2).DataPropertyName = "dProgarmadoDel"
                 dgvEliminaEvaluacion.Columns(3).DataPropertyName = "dProgramadoAl"
                 dgvEliminaEvaluacion.Columns(4).DataPropertyName = "dFechaAplicacion"
+                dgvEliminaEvaluacion.DataSource = dt
                 dgvEliminaEvaluacion.Refresh()
             End If
         End If

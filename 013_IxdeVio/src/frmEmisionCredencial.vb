@@ -109,11 +109,11 @@ Public Class frmEmisionCredencial
                     ' The designer turns AutoGenerateColumns off, so only the four columns mapped
                     ' below are shown from the table.
                     Dim TipoDatos As DataTable = ListToTable(Of CredencialExtendedDto).ListToDatatable(listCredenciales)
-                    dgvCredenciales.DataSource = TipoDatos
                     dgvCredenciales.Columns.Item(0).DataPropertyName = "sNombreAsegurado"
                     dgvCredenciales.Columns.Item(1).DataPropertyName = "sParentesco"
                     dgvCredenciales.Columns.Item(2).DataPropertyName = "sDescEstatus"
                     dgvCredenciales.Columns.Item(3).DataPropertyName = "sFolio"
+                    dgvCredenciales.DataSource = TipoDatos
 
                     dgvCredenciales.Refresh()
                     dgvCredenciales.ReadOnly = True

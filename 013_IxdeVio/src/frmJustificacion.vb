@@ -177,14 +177,13 @@ Public Class frmJustificacion
 
             Dim dtJustificaciones As DataTable = ListToTable(Of JustificacionExtendedDto).ListToDatatable(oJustificaciones)
 
-            dgvJustificaciones.DataSource = dtJustificaciones
-
             'Se cargan los objetos con información obtenida desde el command
             dgvJustificaciones.Columns(0).DataPropertyName = "sCURPNino"
             dgvJustificaciones.Columns(1).DataPropertyName = "sObservaciones"
             dgvJustificaciones.Columns(2).DataPropertyName = "sApellidoPaterno"
             dgvJustificaciones.Columns(3).DataPropertyName = "sApellidoMaterno"
             dgvJustificaciones.Columns(4).DataPropertyName = "sNombre"
+            dgvJustificaciones.DataSource = dtJustificaciones
 
             dgvJustificaciones.Refresh()
         End If

@@ -45,7 +45,6 @@ Public Class frmListaAsegurado
             dgvAsegurados.AutoGenerateColumns = False
             listAsegurados = oExpBuscarAseguradosCmd.GetResultAseguardos()
             Dim dt As System.Data.DataTable = ListToTable(Of BELDETOR.Dto.WebServices.AseguradoExtendedDto).ListToDatatable(listAsegurados)
-            dgvAsegurados.DataSource = dt
 
 
             ' Columns are bound by index, so this list must follow the designer's AddRange order.
@@ -59,6 +58,7 @@ Public Class frmListaAsegurado
             dgvAsegurados.Columns(6).DataPropertyName = "sCodigoPostal"
             dgvAsegurados.Columns(7).DataPropertyName = "sDescMunicipio"
             dgvAsegurados.Columns(8).DataPropertyName = "sDescEntidadFederativa"
+            dgvAsegurados.DataSource = dt
 
             dgvAsegurados.Refresh()
         End If

@@ -59,7 +59,6 @@ Public Class frmListaAutorizadosMenor
             ' Here the grid is bound to a DataTable. AgregarPersona and EliminaPersona bind the
             ' list itself.
             Dim dt As DataTable = ListToTable(Of PersonaAutorizadaExtendedDto).ListToDatatable(listPersonaAutorizadaExtendedDto)
-            dgAutorizados.DataSource = dt
 
             ' AutoGenerateColumns is False, so the five designer columns are bound by index in
             ' their designer order. Column 4 is hidden and holds the relationship code that the
@@ -69,6 +68,7 @@ Public Class frmListaAutorizadosMenor
             dgAutorizados.Columns(2).DataPropertyName = "sDomicilio"
             dgAutorizados.Columns(3).DataPropertyName = "sParentesco"
             dgAutorizados.Columns(4).DataPropertyName = "sCveParentesco"
+            dgAutorizados.DataSource = dt
             dgAutorizados.Refresh()
 
             ' This only disables the buttons when the list is empty. It never re-enables them.
@@ -146,13 +146,12 @@ Public Class frmListaAutorizadosMenor
                 Else
                     listPersonaAutorizadaExtendedDto = menorescmd.GetResult()
 
-                    dgAutorizados.DataSource = listPersonaAutorizadaExtendedDto
-
                     dgAutorizados.Columns(0).DataPropertyName = "sCvePersonaAutorizada"
                     dgAutorizados.Columns(1).DataPropertyName = "sNombre"
                     dgAutorizados.Columns(2).DataPropertyName = "sDomicilio"
                     dgAutorizados.Columns(3).DataPropertyName = "sParentesco"
                     dgAutorizados.Columns(4).DataPropertyName = "sCveParentesco"
+                    dgAutorizados.DataSource = listPersonaAutorizadaExtendedDto
                     dgAutorizados.Refresh()
 
                     If dgAutorizados.RowCount <= 0 Then
@@ -268,13 +267,13 @@ Public Class frmListaAutorizadosMenor
                                 End If
                             Else
                                 listPersonaAutorizadaExtendedDto = menorescmd.GetResult()
-                                dgAutorizados.DataSource = listPersonaAutorizadaExtendedDto
 
                                 dgAutorizados.Columns(0).DataPropertyName = "sCvePersonaAutorizada"
                                 dgAutorizados.Columns(1).DataPropertyName = "sNombre"
                                 dgAutorizados.Columns(2).DataPropertyName = "sDomicilio"
                                 dgAutorizados.Columns(3).DataPropertyName = "sParentesco"
                                 dgAutorizados.Columns(4).DataPropertyName = "sCveParentesco"
+                                dgAutorizados.DataSource = listPersonaAutorizadaExtendedDto
                                 dgAutorizados.Refresh()
 
                                 If dgAutorizados.RowCount <= 0 Then

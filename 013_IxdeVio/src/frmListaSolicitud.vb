@@ -48,7 +48,6 @@ Public Class frmListaSolicitud
             ' order. Letting users reorder columns changes only their display order, not these
             ' indexes.
             Dim dt As DataTable = BELDETOR.Framework.Util.ListToTable(Of SolicitudPendienteDto).ListToDatatable(listSolicitudPendiente)
-            dgvSolicitudes.DataSource = dt
 
             dgvSolicitudes.Columns(0).DataPropertyName = "sFolio"
             dgvSolicitudes.Columns(1).DataPropertyName = "sFolioIxdeVio"
@@ -63,6 +62,7 @@ Public Class frmListaSolicitud
             dgvSolicitudes.Columns(10).DataPropertyName = "dFechaSolInscripcion"
             dgvSolicitudes.Columns(11).DataPropertyName = "sSalaAtencion"
             dgvSolicitudes.Columns(12).DataPropertyName = "sCorreoElectronico"
+            dgvSolicitudes.DataSource = dt
 
             dgvSolicitudes.Refresh()
         End If

@@ -73,7 +73,6 @@ Public Class frmReportePesoTalla
         Else
             listResult = cmdResult.GetResult
             Dim dt As DataTable = ListToTable(Of NinoTallaPesoExtendedDto).ListToDatatable(listResult)
-            dgPesoTalla.DataSource = dt
             ' The columns are bound by index, so indexes 0 to 5 must keep the order given to
             ' Columns.AddRange in the designer.
             dgPesoTalla.Columns(0).DataPropertyName = NinoTallaPesoExtendedDto.Fields.sCURPNino.ToString
@@ -82,6 +81,7 @@ Public Class frmReportePesoTalla
             dgPesoTalla.Columns(3).DataPropertyName = NinoTallaPesoExtendedDto.Fields.sPeso.ToString
             dgPesoTalla.Columns(4).DataPropertyName = NinoTallaPesoExtendedDto.Fields.sTalla.ToString
             dgPesoTalla.Columns(5).DataPropertyName = NinoTallaPesoExtendedDto.Fields.dFechaMedicion.ToString
+            dgPesoTalla.DataSource = dt
             dgPesoTalla.Refresh()
             ' Index 5 is the measurement date column.
             CommonUtils.FormatDateGrid(dgPesoTalla, 5)

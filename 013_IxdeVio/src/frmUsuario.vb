@@ -33,12 +33,12 @@ Public Class frmUsuario
             End If
         Else
             lstUsuarios = cmdBuscar.GetResult()
-            dgvUsuarios.DataSource = lstUsuarios
             dgvUsuarios.Columns(0).DataPropertyName = "sLogin"
             dgvUsuarios.Columns(1).DataPropertyName = "sNombre"
             dgvUsuarios.Columns(2).DataPropertyName = "sApellidoPaterno"
             dgvUsuarios.Columns(3).DataPropertyName = "sApellidoMaterno"
             dgvUsuarios.Columns(4).DataPropertyName = "sDescripcion"
+            dgvUsuarios.DataSource = lstUsuarios
             dgvUsuarios.Refresh()
         End If
     End Sub

@@ -247,6 +247,25 @@ Namespace Solicitudes
             b.PerformClick()
         End Sub
 
+        ''' <summary>The grid filled once, on opening, shows the request's folio (the columns named before the source is set).</summary>
+        <Fact>
+        Public Sub Registro_AlAbrirListaLasPendientesConSuFolio()
+            Catalogos()
+            Dim curpNino As String = Curp("LISA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9304, curpNino, nss)
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
+                    Dim folios = Busca(Of DataGridView)(frm, "dgvSSolicitudes").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value))
+                    ' The unit's keys lead the folio shown; its year and number end it.
+                    Assert.Contains(folios, Function(f) f.EndsWith(folio.Substring(6)))
+                End Using
+            Finally
+                BorraPendiente(curpNino, nss)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub Tramitar_LaSolicitudPendientePasaAEnTramite()
             Catalogos()
