@@ -3,7 +3,7 @@
 -- Pca_CatPlatilloDao.2, Pca_CatRegimenAlimenticioDao.2, Pca_HorarioAlimentacionDAO.2,
 -- Pca_ParametroDao.2, Pca_PorcionIngredienteDao.2, Pca_MenuDao.2, Placa/CatFrutasDao,
 -- Placa/CatRegimenesDao, Placa/PlacaUtilDao.
--- The catalogues (regimens, meal times, dishes, ingredients, menus) reach a unit from central.
+-- The catalogues (regimens, meal times, dishes, ingredients, menus) ship in 01_data.sql.
 -- Meal-time keys (iCveHorarioAlimentacion) 1 to 72 are the Framework's EPca_HorarioAlimentacion:
 -- regimens 1 and 2 infants, 3 to 5 the meal plans, 6 and 7 transition, 8 and 9 normal.
 

@@ -43,7 +43,7 @@ namespace CSharp.Tests.DbPlaca
         /// Regimen 1 (infants, 0 to 5 months) with feed 1 (meal time 1) and regimen 3 (meal plan I, 12 to
         /// 17 months) with breakfast (meal time 13); a formula dish (9950) and a puree (9951) whose
         /// carrot (9911) has the substitutes 9970 (its group) and 9971 (another group); menus 1 to 40
-        /// serve them. Breakfast's second menu (out of the numbered cycle) is a fruit drink (9952),
+        /// serve them. Breakfast's menu 41 (out of the numbered cycle) is a fruit drink (9952),
         /// and apple (9980) goes into drinks.
         /// </summary>
         public static void Catalogos()
@@ -60,7 +60,7 @@ namespace CSharp.Tests.DbPlaca
             Sql("insert into tbl_pca_platilloingrediente values (9950, 9910, 15, 15), (9951, 9911, 30, 30), (9952, 9913, 200, 200)");
             Sql("insert into tbl_pca_menu select 99000 + n, n, 1, 1, 1, 9950 from generate_series(1, 40) n");
             Sql("insert into tbl_pca_menu select 99100 + n, n, 1, 3, 13, 9951 from generate_series(1, 40) n");
-            Sql("insert into tbl_pca_menu values (99201, null, 2, 3, 13, 9952)");
+            Sql("insert into tbl_pca_menu values (99201, null, 41, 3, 13, 9952)");
             Sql("insert into tbl_pca_catfrutas values (9980, 'MANZANA PRUEBA', 0.5, 0.25, 1, null, 1)");
         }
 

@@ -64,21 +64,20 @@ namespace CSharp.Tests.DbPlaca
         [Fact]
         public void Stock_EntradaValeYAlarma()
         {
-            Sql("insert into tbl_pca_cattipostock values (1, 'ALMACEN PRUEBA') on conflict do nothing");
-            Sql("insert into tbl_pca_catingrediente (iCveIngrediente, cDescripcion) values (9912, 'ARROZ PRUEBA')");
-            Sql("insert into tbl_pca_stockalimentos values (9912, 1, 9912, '50 G', '1 KG', 10, 'KG')");
+            // The shipped stock item 1: rice of Stock 1, 10 KG needed in presentations of 1 KG.
+            DbAcceso.ConexionBd.Asegura();
             try
             {
-                var entrada = new PlacaModificaStockIngredienteCmd(9912, 1, "KG", 4);
+                var entrada = new PlacaModificaStockIngredienteCmd(1, 1, "KG", 4);
                 Assert.Empty(entrada.Execute());
                 Assert.True(entrada.GetResult() > 0);
 
                 // A voucher for more than the existence is refused and changes nothing.
-                var excesivo = new PlacaInsertaValeAlmacenCmd(9912, 5, "COMIDA");
+                var excesivo = new PlacaInsertaValeAlmacenCmd(1, 5, "COMIDA");
                 excesivo.Execute();
                 Assert.Equal(-1, excesivo.GetResult());
 
-                var vale = new PlacaInsertaValeAlmacenCmd(9912, 3, "COMIDA DEL DIA");
+                var vale = new PlacaInsertaValeAlmacenCmd(1, 3, "COMIDA DEL DIA");
                 Assert.Empty(vale.Execute());
                 var lectura = new PlacaObtenerValeAlmacenCmd(vale.GetResult(), true);
                 lectura.Execute();
@@ -86,31 +85,28 @@ namespace CSharp.Tests.DbPlaca
                 Assert.StartsWith("V", linea.cFolio);
                 Assert.Equal("COMIDA DEL DIA", linea.cJustificacion);
 
-                var existencia = new PlacaObtenerStockPorIngredienteCmd(9912);
+                var existencia = new PlacaObtenerStockPorIngredienteCmd(1);
                 existencia.Execute();
                 Assert.Equal(1m, existencia.GetResult().dExistencia);
 
                 // 1 KG of the 10 needed: 9 presentations of 1 KG to buy.
                 var alarma = new PlacaObtenerAlarmaStockReporteCmd();
                 alarma.Execute();
-                Assert.Equal(9, alarma.GetResult().Single(s => s.dCantidadNecesaria == 10m).iPresentacionesRequeridas);
+                Assert.Equal(9, alarma.GetResult().Single(s => s.Pca_StockAlimentosDto.Pca_IngredienteDto.cDescripcion == "ARROZ").iPresentacionesRequeridas);
             }
             finally
             {
                 Sql("delete from tbl_pca_movimientosstock where iCveStockAlimentosDetalle in "
-                    + "(select iCveStockAlimentosDetalle from tbl_pca_stockalimentos_detalle where iCveStockAlimentos = 9912)");
-                Sql("delete from tbl_pca_stockalimentos_detalle where iCveStockAlimentos = 9912");
-                Sql("delete from tbl_pca_stockalimentos where iCveStockAlimentos = 9912");
-                Sql("delete from tbl_pca_catingrediente where iCveIngrediente = 9912");
-                Sql("delete from tbl_pca_cattipostock where cDescripcion = 'ALMACEN PRUEBA'");
+                    + "(select iCveStockAlimentosDetalle from tbl_pca_stockalimentos_detalle where iCveStockAlimentos = 1)");
+                Sql("delete from tbl_pca_stockalimentos_detalle where iCveStockAlimentos = 1");
             }
         }
 
         [Fact]
         public void Conteos_PorRegimenYDiaLaborable()
         {
-            // Week of Monday 2 June 2025; Wednesday is a non-working day.
-            Catalogos();
+            // Week of Monday 2 June 2025; Wednesday is a non-working day. The infant takes feed 1, the
+            // 14-month child transition I's breakfast (39).
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values "
                 + "('TPLACA1LACTANTE000', 'LACTANTE', '2025-03-01', 3), ('TPLACA2COMIDAS0000', 'MATERNAL', '2024-04-01', 3)");
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values "
@@ -129,15 +125,14 @@ namespace CSharp.Tests.DbPlaca
                 Func<int, int, int> raciones = (dia, horario) =>
                     dias.Single(d => d.dFechaConteo.Day == dia).Lista_Pca_Censo_Detalle.Single(c => c.iCveHorarioAlimentacion == horario).iAsistencias;
                 Assert.Equal(1, raciones(2, 1));
-                Assert.Equal(1, raciones(2, 13));
-                Assert.Equal(0, raciones(3, 13));
+                Assert.Equal(1, raciones(2, 39));
+                Assert.Equal(0, raciones(3, 39));
             }
             finally
             {
                 Sql("delete from dianolaborable where Descripcion = 'PRUEBA PLACA'");
                 Sql("delete from asistencias where CURPNino like 'TPLACA%'");
                 Sql("delete from ninos where CURPNino like 'TPLACA%'");
-                BorraCatalogos();
             }
         }
 
@@ -198,8 +193,8 @@ namespace CSharp.Tests.DbPlaca
             {
                 int minuta = Entero("select min(iCveMinutaDesarrollada) from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = " + Planea());
 
-                // Breakfast of the first planned menu swaps to the catalogue's second breakfast menu.
-                Assert.Empty(new PlacaIntercambiarTiempoAlimentacionCmd(minuta, 13, 2).Execute());
+                // Breakfast of the first planned menu swaps to the catalogue's breakfast menu 41.
+                Assert.Empty(new PlacaIntercambiarTiempoAlimentacionCmd(minuta, 13, 41).Execute());
                 var vista = new PlacaBuscarMenuModificadoCmd(new Pca_MinutaDesarrollada_DetalleDto
                 {
                     Pca_MinutaDesarrolladaDto = new Pca_MinutaDesarrolladaDto { iCveMinutaDesarrollada = minuta },
@@ -208,7 +203,7 @@ namespace CSharp.Tests.DbPlaca
                 Assert.Empty(vista.Execute());
                 Assert.Equal(9952, vista.GetResult().Single().iCveCatPlatillo);
                 // A menu the catalogue does not have is refused.
-                Assert.NotEmpty(new PlacaIntercambiarTiempoAlimentacionCmd(minuta, 13, 9).Execute());
+                Assert.NotEmpty(new PlacaIntercambiarTiempoAlimentacionCmd(minuta, 13, 99).Execute());
 
                 // The drink now served takes fruit.
                 var disponibles = new PlacaObtenerMenusPlatillosDesarrolladosConFrutasMinutaDesarrolladaCmd(minuta);

@@ -61,10 +61,9 @@ Namespace Placa
 
         <Fact>
         Public Sub ConcentradoRaciones_CalculaElCensoYGeneraLaPlaneacion()
-            ' Every meal time of the rations (1 to 72) in the catalogue, and a child's attendance in
-            ' the counting week (Monday 3 March 2025).
+            ' A child's attendance in the counting week (Monday 3 March 2025); the catalogue ships the
+            ' 72 meal times of the rations.
             Catalogos()
-            Sql("insert into tbl_pca_horarioalimentacion select n, 1, 9901, '09:00', 0, 0, 'HORARIO ' || n from generate_series(2, 72) n where n <> 13")
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH29PLACA000000001', 'LACTANTE', '2024-12-01', 3)")
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH29PLACA000000001')")
             Dim concentradoPrevio As Integer = UltimoConcentrado()
