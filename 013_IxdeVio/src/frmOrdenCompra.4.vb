@@ -332,7 +332,9 @@ Partial Public Class frmOrdenCompra
     ''' </summary>
     Private Sub btnBuscaProvvedor_Click(sender As Object, e As EventArgs) Handles btnBuscaProvvedor.Click
         Dim frmBusca As New frmBuscaProveedorRFC()
-        frmBusca.ShowDialog(Me)
+        ' ShowDialog(Me) from an MDI child makes frmMain the owner; the dialog writes to its owner.
+        frmBusca.Owner = Me
+        frmBusca.ShowDialog()
         lblEmpresaBuscada.Text = ""
         For Each fila As DataGridViewRow In dgvProveedores.Rows
             If fila.Cells(0).Value.ToString() = txtBuscadorRFC.Text Then

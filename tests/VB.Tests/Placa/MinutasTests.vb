@@ -109,6 +109,29 @@ Namespace Placa
         End Sub
 
         <Fact>
+        Public Sub OrdenCompra_BuscaProveedorYLoSelecciona()
+            Sql("insert into tbl_pca_catproveedor (cEmpresa, cRepresentante, cGiro, cRFC) values ('ABARROTES PRUEBA H8', 'JUAN PEREZ', 'ABARROTES', 'APH800101AB1')")
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    ' The search dialog: the supplier found by its company is accepted.
+                    avisos.Responde = Function(f As Form)
+                                          If Not TypeOf f Is Global.IxdeVio.frmBuscaProveedorRFC Then Return False
+                                          Busca(Of TextBox)(f, "txtBuscadorEmpresa").Text = "ABARROTES PRUEBA H8"
+                                          Pulsa(f, "btnAceptar")
+                                          Return True
+                                      End Function
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmOrdenCompra)(main, "opcPcaGenerarOrdenCompra_Click")
+                    Dim pestanas = Busca(Of TabControl)(frm, "tbcOrdenesCompra")
+                    pestanas.SelectedTab = pestanas.TabPages("TabPage")
+                    Pulsa(frm, "btnBuscaProvvedor")
+                    Assert.Equal("ABARROTES PRUEBA H8", Busca(Of Label)(frm, "lblEmpresaBuscada").Text)
+                End Using
+            Finally
+                Sql("delete from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H8'")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ReporteMinutaRDS_EscribeLosPlatillosEIngredientesDelRango()
             Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                 Dim frm = AbrePlaca(Of Global.IxdeVio.frmReporteMinutaRDS)(main, "opcPcaRptMinutasRDS_Click")
