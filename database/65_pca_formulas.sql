@@ -31,17 +31,18 @@ returns table (iCveCatPlatillo integer, iCveHorarioAlimentacion integer, asisten
 $$;
 
 -- ===================== Formulas =====================
--- SEARCH_CALCULAR_FORMULA_MOD_PROT_SEG: today's bottles of each formula of the type, with water and formula.
+-- SEARCH_CALCULAR_FORMULA_MOD_PROT_SEG: every dish the menus serve at the type's feeds (by key: the
+-- command prices the reserve with the second), with today's bottles, water and formula.
 create or replace function usp_pca_readcalcularformulamodprotseg(p_itipoformula integer)
 returns table (iCveCatPlatillo integer, sDescPlatillo varchar, iNumeroBiberones integer, nCantidadAgua numeric, nCantidadFormula numeric)
 language sql stable as $$
-  select s.iCveCatPlatillo, p.cDescripcion, sum(s.asistentes)::integer,
-         sum(s.asistentes) * pca_porcion(s.iCveCatPlatillo, true), sum(s.asistentes) * pca_porcion(s.iCveCatPlatillo, false)
-  from pca_servicios_hoy() s left join tbl_pca_catplatillo p on p.iCveCatPlatillo = s.iCveCatPlatillo
-  where s.iCveHorarioAlimentacion = any (pca_horarios_toma(p_itipoformula))
-  group by s.iCveCatPlatillo, p.cDescripcion
-  having sum(s.asistentes) > 0
-  order by p.cDescripcion;
+  select p.iCveCatPlatillo, p.cDescripcion, coalesce(sum(s.asistentes), 0)::integer,
+         coalesce(sum(s.asistentes), 0) * pca_porcion(p.iCveCatPlatillo, true), coalesce(sum(s.asistentes), 0) * pca_porcion(p.iCveCatPlatillo, false)
+  from tbl_pca_catplatillo p
+  left join pca_servicios_hoy() s on s.iCveCatPlatillo = p.iCveCatPlatillo and s.iCveHorarioAlimentacion = any (pca_horarios_toma(p_itipoformula))
+  where p.iCveCatPlatillo in (select m.iCveCatPlatillo from tbl_pca_menu m where m.iCveHorarioAlimentacion = any (pca_horarios_toma(p_itipoformula)))
+  group by p.iCveCatPlatillo, p.cDescripcion
+  order by p.iCveCatPlatillo;
 $$;
 
 create or replace function usp_pca_readformulamodprotseg(p_itipoformula integer)

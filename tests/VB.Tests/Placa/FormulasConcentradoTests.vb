@@ -34,6 +34,30 @@ Namespace Placa
         End Sub
 
         <Fact>
+        Public Sub FormulasLacteas_CalculaLasFormulasYRechazaAUnMenorFueraDeLactantes()
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH8FORMULA00000001', 'MATERNAL', @p0, 3)", Date.Today.AddMonths(-20))
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmFormulasLacteas)(main, "opcPcaCalcularFormulasLacteas_Click")
+                    ' The modified formula's bottles of the day: its dishes, the reserve and the total.
+                    Pulsa(frm, "btnCalcularFormula")
+                    Dim formulas = Busca(Of DataGridView)(frm, "dgvFormulas").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                    Assert.Equal({"FORMULA DE INICIO 120 ML", "FORMULA DE INICIO 150 ML", "Reserva 150 ml", "Total"}, formulas.Where(Function(t) t <> ""))
+
+                    ' A 20-month child takes no bottles: the command's message.
+                    Dim pestanas = Busca(Of TabControl)(frm, "tcFormulas")
+                    pestanas.SelectedTab = pestanas.TabPages("tpLecheMaterna")
+                    Busca(Of TextBox)(frm, "txtCurp").Text = "TH8FORMULA00000001"
+                    Pulsa(frm, "btnAgregar")
+                    Assert.Contains("no es candidato", avisos.Textos.Last())
+                End Using
+            Finally
+                Sql("delete from tbl_pca_formulamodprotseg")
+                Sql("delete from ninos where CURPNino = 'TH8FORMULA00000001'")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ConcentradoRaciones_ValidaElPeriodoYLasAsistencias()
             Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                 Dim frm = AbrePlaca(Of Global.IxdeVio.frmConcentradoRaciones)(main, "opcPcaConcentradoRacionesServ_Click")

@@ -137,8 +137,8 @@ namespace BELDETOR.Command.Placa.CalcularFormulasLacteas
 
         void CantidadIngredienteXPlatillo()
         {
-            // Uses the second row, so the portion lookup needs at least two formula rows. With
-            // fewer rows, indexing throws ArgumentOutOfRangeException.
+            // Uses the second row: the 150 ml dish of the type (usp_Pca_ReadCalcularFormulaModProtSeg
+            // lists every dish of the type's feeds, served today or not).
             Pca_PorcionIngrediente.iCveCatPlatillo = listPcaPresentacionFormula[1].iCveCatPlatillo;
             Pca_PorcionIngredienteDao pca_PorcionIngredienteDao = new Pca_PorcionIngredienteDao(sqlConnection, sqlTransaction);
             listPcaPorcionIngrediente = pca_PorcionIngredienteDao.SEARCH_CANTIDAD_INGREDIENTE_X_PLATILLO(Pca_PorcionIngrediente);
