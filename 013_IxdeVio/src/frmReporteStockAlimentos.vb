@@ -43,11 +43,25 @@ Public Class frmReporteStockAlimentos
         oSheet.Cells(2, 1) = IIf(rdbAlarma.Checked, "Alarma de Stock", "Reporte de Stock")
         oSheet.Cells(3, 1) = "Fecha de Impresión: " & Date.Now.ToString("dd/MM/yyyy")
         Dim titulos As String() = {"Stock", "Ingrediente", "Presentación", "Necesario", "Existencia", "Faltante", "Unidad"}
+        ' The alarm's reader fills the stock key, the ration per child, the rations and the presentations to buy.
+        If rdbAlarma.Checked Then titulos = {"Stock", "Ingrediente", "Ración por Niño", "Raciones", "Necesario", "Presentación", "Presentaciones Requeridas", "Unidad"}
         For c As Integer = 0 To titulos.Length - 1
             oSheet.Cells(5, c + 1) = titulos(c)
         Next
         Dim fila As Integer = 6
         For Each item As Pca_StockAlimentos_DetalleExtendedDto In lista
+            If rdbAlarma.Checked Then
+                oSheet.Cells(fila, 1) = "Stock " & item.Pca_StockAlimentosDto.Pca_CatTipoStock.iCveCatTipoStock
+                oSheet.Cells(fila, 2) = item.Pca_StockAlimentosDto.Pca_IngredienteDto.cDescripcion
+                oSheet.Cells(fila, 3) = item.Pca_StockAlimentosDto.cRacionNino
+                oSheet.Cells(fila, 4) = item.iNumeroRaciones
+                oSheet.Cells(fila, 5) = item.dCantidadNecesaria
+                oSheet.Cells(fila, 6) = item.cPresentacion
+                oSheet.Cells(fila, 7) = item.iPresentacionesRequeridas
+                oSheet.Cells(fila, 8) = item.cUnidadMedidaPresentacion
+                fila += 1
+                Continue For
+            End If
             If item.Pca_StockAlimentosDto IsNot Nothing Then
                 If item.Pca_StockAlimentosDto.Pca_CatTipoStock IsNot Nothing Then oSheet.Cells(fila, 1) = item.Pca_StockAlimentosDto.Pca_CatTipoStock.cDescripcion
                 If item.Pca_StockAlimentosDto.Pca_IngredienteDto IsNot Nothing Then oSheet.Cells(fila, 2) = item.Pca_StockAlimentosDto.Pca_IngredienteDto.cDescripcion

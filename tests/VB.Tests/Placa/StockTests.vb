@@ -144,6 +144,23 @@ Namespace Placa
         End Sub
 
         <Fact>
+        Public Sub ReporteStock_AlarmaEscribeRacionesYPresentacionesRequeridas()
+            ' 4 KG of the 10 needed: 6 presentations of 1 KG to buy.
+            Assert.Empty(New BELDETOR.Command.Placa.Stock.PlacaModificaStockIngredienteCmd(9812, 1, "KG", 4).Execute())
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmReporteStockAlimentos)(main, "opcPcaRptStock_Click")
+                Busca(Of RadioButton)(frm, "rdbAlarma").Checked = True
+                Pulsa(frm, "btnGenerar")
+                Dim lineas As String() = Reporte(salida, "rptStockAlimentos.xls").Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                Dim fila As String = lineas.First(Function(l) l.EndsWith(vbTab & "FRIJOL PRUEBA")).Split(vbTab)(0).Substring(1)
+                Assert.Contains("A" & fila & vbTab & "Stock 1", lineas)
+                Assert.Contains("C" & fila & vbTab & "50 G", lineas)
+                Assert.Contains("F" & fila & vbTab & "1 KG", lineas)
+                Assert.Contains("G" & fila & vbTab & "6", lineas)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub PreFactura_PideUnPorcentajeValidoYMuestraElFolioDelMes()
             BELDETOR.Framework.Util.Constants.gsCveDelegacion = "99"
             BELDETOR.Framework.Util.Constants.gsCveNumeroUnidad = "Z999"
