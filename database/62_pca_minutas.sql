@@ -34,7 +34,7 @@ returns void language sql as $$
 $$;
 
 -- INSERT_MINUTAS_DESARROLLADAS: the ten menus of a block (numbers from the initial one), one a
--- weekday from the initial date, each with its detail for the attendees counted per meal time
+-- working day of the calendar (dnl_dia_laborable) from the initial date, each with its detail for the attendees counted per meal time
 -- (parameter k is meal time k; a meal time not sent is not served). Returns the numbers created.
 create or replace function usp_pca_generarminutasdesarrolladas(p_icveconcentradoraciones integer,
   p_inumerominuta_minutainicial integer, p_dfechaaplicacion_minutainicial timestamp,
@@ -78,7 +78,7 @@ declare
 begin
   for k in 0..9 loop
     numero := p_inumerominuta_minutainicial + k;
-    while extract(isodow from fecha) > 5 loop fecha := fecha + 1; end loop;
+    while not dnl_dia_laborable(fecha) loop fecha := fecha + 1; end loop;
     insert into tbl_pca_minutadesarrollada (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, iNumeroMinuta,
       iCveConcentradoRaciones, dFechaElaboracion, dFechaAplicacion, bFrutaAsignada, iEstatusSustitucion, iEstatusIntercambio)
     select u.CveNumeroUnidad, u.CveDelegacion, u.CveEsquema, u.CveLocalidad, numero, p_icveconcentradoraciones,

@@ -86,8 +86,9 @@ Partial Public Class frmConcentradoRaciones
         Dim censo As Pca_CensoExtendedDto = _conteosConcentradoCenso.Last()
         If CensoEditado Then censo.Lista_Pca_Censo_Detalle = ObtenerListaCensoDetalleAutomatico()
         censo.bEditado = CensoEditado
-        ' The planning's concentrate: created now, by the automatic planning.
-        censo.Pca_ConcentradoRacionesDto = New Pca_ConcentradoRacionesDto() With {.dFechaCreacion = Date.Now, .bAutomatico = True}
+        ' The planning's concentrate: created now, by the automatic planning, for the counting period.
+        censo.Pca_ConcentradoRacionesDto = New Pca_ConcentradoRacionesDto() With {.dFechaCreacion = Date.Now, .bAutomatico = True,
+            .dFechaInicio = dtpFechaInicio.Value.Date, .dFechaFin = dtpFechaFin.Value.Date}
 
         Dim cmdSemana As New PlacaObtenerNumeroSemanaCicloActualCmd(Date.Today)
         dc = cmdSemana.Execute()

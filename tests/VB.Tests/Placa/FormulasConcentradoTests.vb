@@ -86,8 +86,10 @@ Namespace Placa
         <Fact>
         Public Sub ConcentradoRaciones_CalculaElCensoYGeneraLaPlaneacion()
             ' A child's attendance in the counting week (Monday 3 March 2025); the catalogue ships the
-            ' 72 meal times of the rations.
+            ' 72 meal times of the rations. The calendar holds the Wednesday of the planned menus.
             Catalogos()
+            Dim feriado As Date = LunesPlaneado().AddDays(2)
+            Sql("insert into dianolaborable values (@p0, 'PRUEBA H8') on conflict do nothing", feriado)
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH29PLACA000000001', 'LACTANTE', '2024-12-01', 3)")
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH29PLACA000000001')")
             Dim concentradoPrevio As Integer = UltimoConcentrado()
@@ -107,8 +109,16 @@ Namespace Placa
                     Assert.Contains("correctamente", avisos.Textos.Last())
                     Assert.True(UltimoConcentrado() > concentradoPrevio)
                     Assert.False(Busca(Of Button)(frm, "btnGenerarPlaneacionAtomatica").Enabled)
+                    ' The planned concentrate counts the pickers' period; its ten menus skip the holiday.
+                    Dim planeado As String = "from tbl_pca_concentradoraciones where bPlaneado and iCveConcentradoRaciones > " & concentradoPrevio
+                    Assert.Equal(New Date(2025, 3, 3), CDate(Sql("select dFechaInicio " & planeado)))
+                    Assert.Equal(New Date(2025, 3, 9), CDate(Sql("select dFechaFin " & planeado)))
+                    Dim fechas As String = "from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = (select iCveConcentradoRaciones " & planeado & ")"
+                    Assert.Equal(10L, CLng(Sql("select count(*) " & fechas)))
+                    Assert.Equal(0L, CLng(Sql("select count(*) " & fechas & " and dFechaAplicacion::date = @p0", feriado)))
                 End Using
             Finally
+                Sql("delete from dianolaborable where Descripcion = 'PRUEBA H8'")
                 Sql("update tbl_pca_parametros set dPrimeraMinuta = @p0 where iCveParametro = 1", primeraMinuta)
                 BorraPlaneacion(concentradoPrevio)
                 Sql("delete from asistencias where CURPNino = 'TH29PLACA000000001'")
