@@ -130,8 +130,9 @@ insert into tbl_pca_platilloingrediente (iCveCatPlatillo, iCveIngrediente, dCant
   (14, 5, 30, 30), (14, 7, 10, 10), (14, 14, 3, 3), (14, 6, 0.3, 0), (15, 9, 60, 60), (15, 8, 40, 40), (15, 7, 30, 30),
   (15, 14, 3, 3), (15, 6, 0.3, 0), (16, 11, 30, 30), (16, 12, 30, 30), (16, 6, 0.3, 0), (17, 13, 30, 30), (17, 19, 150, 150),
   (18, 18, 60, 60), (19, 20, 60, 60), (19, 19, 20, 20), (19, 6, 0.3, 0), (20, 20, 50, 50), (20, 10, 30, 30), (20, 14, 3, 3);
--- The six-week cycle (tbl_pca_parametros: 30 menus, five a week): menu n serves at each meal time one
--- dish by the meal and the regimen, the main dishes alternating over the menus. Key n * 100 + meal time.
+-- The menu cycle: menus 1 to 40, the blocks of ten PlacaGenerarPlaneacionCmd plans from menus 1, 11,
+-- 21 and 31 (two weeks each). Menu n serves at each meal time one dish by the meal and the regimen,
+-- the main dishes alternating over the menus. Key n * 100 + meal time.
 insert into tbl_pca_menu (iCveMenu, iNumeroMinuta, iConsecutivo, iCveCatRegimenAlimenticio, iCveHorarioAlimentacion, iCveCatPlatillo)
 select n * 100 + h.iCveHorarioAlimentacion, n, n, h.iCveCatRegimenAlimenticio, h.iCveHorarioAlimentacion,
        case when h.iCveCatTiempoAlimentacion <= 5 then
@@ -145,7 +146,7 @@ select n * 100 + h.iCveHorarioAlimentacion, n, n, h.iCveCatRegimenAlimenticio, h
             when h.iCveCatTiempoAlimentacion = 10 and h.iCveCatRegimenAlimenticio <= 5 then 9
             when h.iCveCatTiempoAlimentacion in (10, 13) then 17
             else 18 end
-from generate_series(1, 30) n cross join tbl_pca_horarioalimentacion h;
+from generate_series(1, 40) n cross join tbl_pca_horarioalimentacion h;
 -- Fruits: proportion per child for water and for dishes, correction factor; assignment 1 water, 2 dish, 3 both.
 insert into tbl_pca_catfrutas (iCveCatFrutas, cDescripcion, dProporcionParaAgua, dProporcionParaPlatillo, dFactorCorreccion,
   iCveCatUnidadMedida, iCveAsignacionAguaPlatillo) values
