@@ -47,8 +47,7 @@ Partial Public Class frmReporteMinutaRDS
                 ' Excel keeps only the upper-left value of a merge, so the header text in B stays.
                 _hojaExcel.Range(_hojaExcel.Cells(FilaExcel, "B"), _hojaExcel.Cells(FilaExcel, "O")).MergeCells = True
 
-                ' Starting at the first page's row means this first advance always jumps to the
-                ' second page's start row.
+                ' Each advance moves to the next entry's row: the next row of the menu's pages.
                 FilaExcel = GetNextRowIndex(FilaExcel, paginas)
 
                 ' Filters by dish only, not by hour. The same ingredient with another substitute

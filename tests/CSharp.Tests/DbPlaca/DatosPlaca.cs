@@ -48,6 +48,9 @@ namespace CSharp.Tests.DbPlaca
         /// </summary>
         public static void Catalogos()
         {
+            // The calendar's holidays near today are parked (BorraCatalogos puts them back), so the
+            // planned menus fall Monday to Friday whatever the date the tests run.
+            Sql("update dianolaborable set FechaProgramada = FechaProgramada + interval '1000 years' where FechaProgramada between current_date - 28 and current_date + 56");
             Sql("insert into tbl_pca_catregimenalimenticio values (1, 'LACTANTES I', '0 A 5 MESES', 0, 0, 5, 31), "
                 + "(3, 'COMIDAS I', '12 A 17 MESES', 12, 0, 17, 31) on conflict do nothing");
             Sql("insert into tbl_pca_cattiempoalimentacion values (9901, 'TOMA PRUEBA'), (9902, 'DESAYUNO PRUEBA') on conflict do nothing");
@@ -66,6 +69,7 @@ namespace CSharp.Tests.DbPlaca
 
         public static void BorraCatalogos()
         {
+            Sql("update dianolaborable set FechaProgramada = FechaProgramada - interval '1000 years' where FechaProgramada >= '3000-01-01'");
             Sql("delete from tbl_pca_catfrutas where iCveCatFrutas = 9980");
             Sql("delete from tbl_pca_menu where iCveMenu between 99000 and 99299");
             Sql("delete from tbl_pca_platilloingrediente where iCveCatPlatillo in (9950, 9951, 9952)");

@@ -5,11 +5,15 @@ Imports BELDETOR.Command.Placa.ConcentradoDeRaciones
 ''' The food-planning catalogue the PlaCA form tests plan with (as the database tests' DatosPlaca):
 ''' regimen 1 (feed, meal time 1, formula dish 9950) and regimen 3 (breakfast, meal time 13, puree
 ''' 9951 whose carrot 9911 has the substitute 9970), menus 1 to 40, the fruit 9980; and a planning of
-''' week 1 of the cycle: menus 11 to 20 from the Monday two weeks ahead, for 4 feeds and 6 breakfasts.
+''' week 1 of the cycle: menus 11 to 20 from the Monday two weeks ahead, for 4 feeds and 6 breakfasts
+''' (and 5 children at each meal of regimen normal I).
 ''' </summary>
 Friend Module DatosPlaca
 
     Public Sub Catalogos()
+        ' The calendar's holidays near today are parked (BorraCatalogos puts them back), so the
+        ' planned menus fall Monday to Friday whatever the date the tests run.
+        Sql("update dianolaborable set FechaProgramada = FechaProgramada + interval '1000 years' where FechaProgramada between current_date - 28 and current_date + 56")
         Sql("insert into tbl_pca_catregimenalimenticio values (1, 'LACTANTES I', '0 A 5 MESES', 0, 0, 5, 31), " &
             "(3, 'COMIDAS I', '12 A 17 MESES', 12, 0, 17, 31) on conflict do nothing")
         Sql("insert into tbl_pca_cattiempoalimentacion values (9901, 'TOMA PRUEBA'), (9902, 'DESAYUNO PRUEBA') on conflict do nothing")
@@ -27,6 +31,7 @@ Friend Module DatosPlaca
     End Sub
 
     Public Sub BorraCatalogos()
+        Sql("update dianolaborable set FechaProgramada = FechaProgramada - interval '1000 years' where FechaProgramada >= '3000-01-01'")
         Sql("delete from tbl_pca_catfrutas where iCveCatFrutas = 9980")
         Sql("delete from tbl_pca_menu where iCveMenu between 99000 and 99299")
         Sql("delete from tbl_pca_platilloingrediente where iCveCatPlatillo in (9950, 9951, 9952)")
@@ -49,6 +54,8 @@ Friend Module DatosPlaca
         censo.Lista_Pca_Censo_Detalle = New List(Of Pca_Censo_DetalleDto) From {
             New Pca_Censo_DetalleDto() With {.iCveHorarioAlimentacion = 1, .iAsistencias = 4},
             New Pca_Censo_DetalleDto() With {.iCveHorarioAlimentacion = 13, .iAsistencias = 6}}
+        ' And the shipped catalogue's seven meal times of regimen normal I (59 to 65), 5 children each.
+        censo.Lista_Pca_Censo_Detalle.AddRange(Enumerable.Range(59, 7).Select(Function(h) New Pca_Censo_DetalleDto() With {.iCveHorarioAlimentacion = h, .iAsistencias = 5}))
         Dim planeacion As New PlacaGenerarPlaneacionCmd(1, censo)
         Xunit.Assert.Empty(planeacion.Execute())
         Return Integer.Parse(planeacion.GetResult())

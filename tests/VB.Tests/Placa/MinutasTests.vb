@@ -151,6 +151,11 @@ Namespace Placa
                 Assert.DoesNotContain("Minuta 11", texto)
                 Assert.Contains("PAPILLA PRUEBA", texto)
                 Assert.Contains("ZANAHORIA PRUEBA", texto)
+                ' Menu 12's normal I meals run past the first page of the template (rows 5 to 45) onto
+                ' the second (from row 61).
+                Assert.Contains("FRIJOLES DE LA OLLA CON TORTILLA", texto)
+                Assert.Contains("B61" & vbTab, texto)
+                Assert.DoesNotContain("B46" & vbTab, texto)
             End Using
         End Sub
 
