@@ -34,8 +34,9 @@ returns void language sql as $$
 $$;
 
 -- INSERT_MINUTAS_DESARROLLADAS: the ten menus of a block (numbers from the initial one), one a
--- working day of the calendar (dnl_dia_laborable) from the initial date, each with its detail for the attendees counted per meal time
--- (parameter k is meal time k; a meal time not sent is not served). Returns the numbers created.
+-- weekday from the initial date, each with its detail for the attendees counted per meal time
+-- (parameter k is meal time k; a meal time not sent is not served); the calendar's non-working
+-- days (dnl_dia_laborable) get none. Returns the numbers created.
 create or replace function usp_pca_generarminutasdesarrolladas(p_icveconcentradoraciones integer,
   p_inumerominuta_minutainicial integer, p_dfechaaplicacion_minutainicial timestamp,
   p_icanasistlact1_tom1 integer default null, p_icanasistlact1_tom2 integer default null, p_icanasistlact1_hid1 integer default null, p_icanasistlact1_tom3 integer default null,
@@ -78,7 +79,9 @@ declare
 begin
   for k in 0..9 loop
     numero := p_inumerominuta_minutainicial + k;
-    while not dnl_dia_laborable(fecha) loop fecha := fecha + 1; end loop;
+    while extract(isodow from fecha) > 5 loop fecha := fecha + 1; end loop;
+    -- A non-working day of the calendar gets no menu: its number is skipped, the block keeps its weeks.
+    if not dnl_dia_laborable(fecha) then fecha := fecha + 1; continue; end if;
     insert into tbl_pca_minutadesarrollada (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, iNumeroMinuta,
       iCveConcentradoRaciones, dFechaElaboracion, dFechaAplicacion, bFrutaAsignada, iEstatusSustitucion, iEstatusIntercambio)
     select u.CveNumeroUnidad, u.CveDelegacion, u.CveEsquema, u.CveLocalidad, numero, p_icveconcentradoraciones,

@@ -109,12 +109,12 @@ Namespace Placa
                     Assert.Contains("correctamente", avisos.Textos.Last())
                     Assert.True(UltimoConcentrado() > concentradoPrevio)
                     Assert.False(Busca(Of Button)(frm, "btnGenerarPlaneacionAtomatica").Enabled)
-                    ' The planned concentrate counts the pickers' period; its ten menus skip the holiday.
+                    ' The planned concentrate counts the pickers' period; the holiday gets no menu.
                     Dim planeado As String = "from tbl_pca_concentradoraciones where bPlaneado and iCveConcentradoRaciones > " & concentradoPrevio
                     Assert.Equal(New Date(2025, 3, 3), CDate(Sql("select dFechaInicio " & planeado)))
                     Assert.Equal(New Date(2025, 3, 9), CDate(Sql("select dFechaFin " & planeado)))
                     Dim fechas As String = "from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = (select iCveConcentradoRaciones " & planeado & ")"
-                    Assert.Equal(10L, CLng(Sql("select count(*) " & fechas)))
+                    Assert.Equal(9L, CLng(Sql("select count(*) " & fechas)))
                     Assert.Equal(0L, CLng(Sql("select count(*) " & fechas & " and dFechaAplicacion::date = @p0", feriado)))
                 End Using
             Finally
