@@ -67,6 +67,8 @@ Public Class frmReportConcentadoCenso
             MsgBox("El concentrado no tiene censo.", MsgBoxStyle.Information, "Reporte Concentrado y Censo")
             Exit Sub
         End If
+        ' The census counts the concentrate's period: it is dated by the period's start.
+        If Not IsDBNull(dgvConcentrados.CurrentRow.Cells(1).Value) Then cmd.GetResult().dFechaConteo = CDate(dgvConcentrados.CurrentRow.Cells(1).Value)
         Reporte("Censo del concentrado " & iCve, New List(Of Pca_CensoExtendedDto) From {cmd.GetResult()})
     End Sub
 

@@ -116,6 +116,16 @@ Namespace Placa
                     Dim fechas As String = "from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = (select iCveConcentradoRaciones " & planeado & ")"
                     Assert.Equal(9L, CLng(Sql("select count(*) " & fechas)))
                     Assert.Equal(0L, CLng(Sql("select count(*) " & fechas & " and dFechaAplicacion::date = @p0", feriado)))
+
+                    ' Its census report is dated by the period.
+                    Dim salida As String = Path.Combine(Path.GetTempPath(), "h8_censo_" & Guid.NewGuid().ToString("N"))
+                    Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", salida)
+                    Dim reporte = AbrePlaca(Of Global.IxdeVio.frmReportConcentadoCenso)(main, "opcPcaRptConcentradoYCenso_Click")
+                    Dim concentrados = Busca(Of DataGridView)(reporte, "dgvConcentrados")
+                    concentrados.CurrentCell = concentrados.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(0).Value) = UltimoConcentrado()).Cells(0)
+                    Pulsa(reporte, "btnCenso")
+                    Assert.Contains("A5" & vbTab & "03/03/2025", Global.VB.Tests.AyudaPlaca.Reporte(salida, "rptConcentradoCenso.xls"))
+                    Directory.Delete(salida, True)
                 End Using
             Finally
                 Sql("delete from dianolaborable where Descripcion = 'PRUEBA H8'")
