@@ -195,8 +195,8 @@ $$;
 
 -- ===================== Sala: projection =====================
 -- SEARCH_PROYECCION_SALA (projection of one or three rooms): the enrolled children of the unit
--- (of the shift, when one is given) with their current room and the room their age fits at the
--- projection date.
+-- (of the shift, when one is given) with the room their age fits at the projection date, then
+-- the current room they come from (Sig, the "Sala Viene" column).
 create or replace function usp_readproyeccion(p_ccvedelegacion varchar, p_ccvenumerounidad varchar,
                                               p_ccveturno varchar, p_dfechaproyeccion timestamp)
 returns table (CURPNino varchar, NombreMenor varchar, FechaNacimiento timestamp, CveEstatus smallint,
@@ -215,13 +215,13 @@ language sql stable as $$
                                   p_ccvedelegacion, p_ccvenumerounidad), u.CveNumeroSala) as sig
     from ninos n join ult u on u.CURPNino = n.CURPNino
     where n.CveEstatus = 3 and (coalesce(trim(p_ccveturno), '') = '' or u.CveTurno = p_ccveturno))
-  select p.CURPNino, p.nombre, p.FechaNacimiento, p.CveEstatus, p.CveNumeroSala, a.Descripcion, p.sig,
-         b.Descripcion, p.CveTurno, t.Descripcion
+  select p.CURPNino, p.nombre, p.FechaNacimiento, p.CveEstatus, p.sig, b.Descripcion, p.CveNumeroSala,
+         a.Descripcion, p.CveTurno, t.Descripcion
   from p
   left join numerossala a on a.CveNumeroSala = p.CveNumeroSala
   left join numerossala b on b.CveNumeroSala = p.sig
   left join turno t on t.CveTurno = p.CveTurno
-  order by p.CveNumeroSala, p.nombre;
+  order by p.sig, p.nombre;
 $$;
 
 -- ===================== Sala: staff plan =====================

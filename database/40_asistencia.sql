@@ -146,11 +146,12 @@ language sql stable as $$
 $$;
 
 -- SEARCH_ENTRADAS / SEARCH_SALIDAS: the entries (odd numbers) or exits (even numbers) of the day,
--- by room and shift, with who passed the door and how it was taken.
+-- by room and shift, with the time as HHmm (the command puts in the colon), who passed the door
+-- and how it was taken.
 create or replace function asi_movimientos(p_sala varchar, p_turno varchar, p_fecha timestamp, p_par integer)
 returns table (CURPNino varchar, NombreNino varchar, Hora varchar, NombrePersonaAut varchar, Asistencia varchar)
 language sql stable as $$
-  select a.CURPNino, sala_nombre_nino(a.CURPNino), a.Hora,
+  select a.CURPNino, sala_nombre_nino(a.CURPNino), left(replace(a.Hora, ':', ''), 4)::varchar,
          asi_persona(a.CURPNino, a.Fecha, a.MesIngreso, a.Consecutivo),
          (case when a.EsManual = 1 then 'MANUAL' else 'AUTOMATICA' end)::varchar
   from asistencias a

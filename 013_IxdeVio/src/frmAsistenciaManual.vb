@@ -79,13 +79,14 @@ Public Class frmAsistenciaManual
         Dim credencial As CredencialExtendedDto = validaCmd.GetResultCredencial
         lblNombreNino.Text = credencial.sNombreNino
         lblSala.Text = Trim(credencial.sDescSala) & " " & Trim(credencial.sDescTurno)
-        lblResponsable.Text = credencial.sNombreAsegurado
+        lblResponsable.Text = If(credencial.iCveTipoPersona = 2, credencial.sNombreResponsable, credencial.sNombreAsegurado)
 
         ' Weekend: with fewer than three movements in the unit today the user confirms the movement.
         If (ahora.DayOfWeek = DayOfWeek.Saturday Or ahora.DayOfWeek = DayOfWeek.Sunday) And credencial.iTotalES < 3 Then
             Constants.gnMsgConfirmaAsistencia = 0
-            Dim confirma As New frmMsgConfirmaAsistencia
-            confirma.ShowDialog()
+            Using confirma As New frmMsgConfirmaAsistencia
+                confirma.ShowDialog()
+            End Using
             If Constants.gnMsgConfirmaAsistencia <> 1 Then Return
         End If
 
@@ -121,9 +122,10 @@ Public Class frmAsistenciaManual
     ''' <summary>The child and who brings or takes it, chosen from the lists; Registrar follows.</summary>
     Private Sub BuscarMenor()
         txtCveCredencial.Clear()
-        Dim frm As New frmBuscaMenor
-        frm.Owner = Me
-        frm.ShowDialog()
+        Using frm As New frmBuscaMenor
+            frm.Owner = Me
+            frm.ShowDialog()
+        End Using
         If txtCveCredencial.Text <> "" Then Registrar()
     End Sub
 

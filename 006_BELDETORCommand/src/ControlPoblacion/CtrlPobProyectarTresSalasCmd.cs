@@ -135,9 +135,9 @@ namespace BELDETOR.Command.ControlPoblacion
         
 
         /// <summary>
-        /// Classifies each row by comparing its current room (sCveNumeroSala) and next room
-        /// (sCveNumeroSalaSig) with the requested room R. Current R with next not R counts as
-        /// ingresan, both R counts as continúan, and next R with current not R counts as egresan.
+        /// Classifies each row by comparing its projected room (sCveNumeroSala) and current room
+        /// (sCveNumeroSalaSig) with the requested room R. Projected R with current not R counts as
+        /// ingresan, both R counts as continúan, and current R with projected not R counts as egresan.
         /// For example, with R = "02": ("02","03") ingresa, ("02","02") continúa, ("01","02")
         /// egresa, ("01","03") counts nowhere. A row matches at most one of the three conditions.
         /// </summary>
@@ -174,7 +174,7 @@ namespace BELDETOR.Command.ControlPoblacion
             proyeccionSalSolicitadaDto.iIngresan = iIngresan++;
             proyeccionSalSolicitadaDto.iContinuan = iContinuan++;
             proyeccionSalSolicitadaDto.iEgresan = iEgresan++;
-            // This list holds every row whose current room is R, so iTotal always equals iIngresan
+            // This list holds every row whose projected room is R, so iTotal always equals iIngresan
             // + iContinuan.
             proyeccionSalSolicitadaDto.iTotal = listResultSalaNinoSolicitadaDto.Count;
 

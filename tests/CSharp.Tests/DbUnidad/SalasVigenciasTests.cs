@@ -127,15 +127,17 @@ namespace CSharp.Tests.DbUnidad
         {
             CtrlPobProyectarUnaSalaCmd cmd;
             ProyeccionSalaDto lactantes = Proyecta("T91", out cmd);
-            Assert.Equal(2, lactantes.iTotal);
+            Assert.Equal(1, lactantes.iTotal);
             Assert.Equal(1, lactantes.iContinuan);
-            Assert.Equal(1, lactantes.iIngresan);
-            Assert.Equal(0, lactantes.iEgresan);
+            Assert.Equal(0, lactantes.iIngresan);
+            Assert.Equal(1, lactantes.iEgresan);
+            Assert.Equal("PRUSALA0000000000B", cmd.GetResultSalaNinoEgresados().Single().sCURPNino);
 
             ProyeccionSalaDto maternales = Proyecta("T92", out cmd);
-            Assert.Equal(1, maternales.iTotal);
-            Assert.Equal(1, maternales.iEgresan);
-            Assert.Equal("PRUSALA0000000000B", cmd.GetResultSalaNinoEgresados().Single().sCURPNino);
+            Assert.Equal(2, maternales.iTotal);
+            Assert.Equal(1, maternales.iContinuan);
+            Assert.Equal(1, maternales.iIngresan);
+            Assert.Equal(0, maternales.iEgresan);
         }
 
         [Fact]

@@ -43,6 +43,23 @@ Namespace ControlPoblacion
         End Sub
 
         <Fact>
+        Public Sub Manual_CredencialDeAutorizado_NombraALaPersonaAutorizada()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Credencial(curp)
+            Autorizado(curp)
+            Try
+                Using dialogos As New Avisos() With {.Confirma = True}, main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAsistenciaManual = AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaManual_Click")
+                    Assert.StartsWith("Entrada", Registra(frm, curp & "2"))
+                    Assert.Equal("ABUELA PRUEBA Z", Busca(Of Label)(frm, "lblResponsable").Text)
+                End Using
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub Manual_CodigoIncompletoOCredencialInexistente_NoRegistra()
             Unidad()
             Dim curp As String = Nino(Date.Today.AddMonths(-2))
@@ -79,18 +96,20 @@ Namespace ControlPoblacion
         End Sub
 
         <Fact>
-        Public Sub Emergencia_ElNinoSeEligeSinCredencial_YSeRegistraSuEntrada()
+        Public Sub Emergencia_ElNinoSeEligeSinCredencial_ElDialogoSeDesecha_YSeRegistraSuEntrada()
             Unidad()
             Dim curp As String = Nino(Date.Today.AddMonths(-2), "EMERGENCIA")
             Credencial(curp)
             Try
                 Using dialogos As New Avisos() With {.Confirma = True}, main As New Global.IxdeVio.frmMain()
                     Dim enviado As Boolean = False
+                    Dim dispuestoAntesDeRegistrar As Boolean = False
                     ' frmBuscaMenor: the child and its holder chosen, once, after the tick.
                     dialogos.Responde = Function(f As Form)
                                             If Not TypeOf f Is Global.IxdeVio.frmBuscaMenor Then Return False
                                             If enviado Then Return True
                                             enviado = True
+                                            AddHandler f.Disposed, Sub() dispuestoAntesDeRegistrar = (Busca(Of Label)(Application.OpenForms.OfType(Of Global.IxdeVio.frmAsistenciaManual)().Last(), "lblMovimiento").Text = "")
                                             f.BeginInvoke(New MethodInvoker(Sub()
                                                                                 Busca(Of ComboBox)(f, "cbNinos").SelectedValue = curp
                                                                                 Pulsa(f, "btnAceptar")
@@ -101,6 +120,7 @@ Namespace ControlPoblacion
                     Application.DoEvents()
                     Assert.True(enviado)
                     Assert.StartsWith("Entrada", Busca(Of Label)(frm, "lblMovimiento").Text)
+                    Assert.True(dispuestoAntesDeRegistrar)
                 End Using
                 Assert.Equal(1L, CLng(Sql("select count(*) from asistencias where CURPNino = @p0 and Fecha::date = current_date", curp)))
             Finally

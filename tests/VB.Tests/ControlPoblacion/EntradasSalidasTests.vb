@@ -8,7 +8,7 @@ Namespace ControlPoblacion
     Public Class EntradasSalidasTests
 
         <Fact>
-        Public Sub EntradasSalidas_CuentaLosQuePermanecen()
+        Public Sub EntradasSalidas_MuestraLasHorasYCuentaLosQuePermanecen()
             Unidad()
             Dim dia As Date = DiaHabil()
             Dim sale As String = Nino(dia.AddMonths(-1))
@@ -28,6 +28,8 @@ Namespace ControlPoblacion
                     Assert.Equal("2", Busca(Of TextBox)(frm, "txtEntraron").Text)
                     Assert.Equal("1", Busca(Of TextBox)(frm, "txtSalieron").Text)
                     Assert.Equal("1", Busca(Of TextBox)(frm, "txtPermanecen").Text)
+                    Assert.Equal("08:00", CType(Busca(Of DataGridView)(frm, "dgvEntradas").Rows(0).DataBoundItem, DataRowView)("sHora"))
+                    Assert.Equal("14:00", CType(Busca(Of DataGridView)(frm, "dgvSalidas").Rows(0).DataBoundItem, DataRowView)("sHora"))
                 End Using
             Finally
                 Borra(sale)
