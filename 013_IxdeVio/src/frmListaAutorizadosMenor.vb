@@ -59,16 +59,17 @@ Public Class frmListaAutorizadosMenor
             ' Here the grid is bound to a DataTable. AgregarPersona and EliminaPersona bind the
             ' list itself.
             Dim dt As DataTable = ListToTable(Of PersonaAutorizadaExtendedDto).ListToDatatable(listPersonaAutorizadaExtendedDto)
-            dgAutorizados.DataSource = dt
 
             ' AutoGenerateColumns is False, so the five designer columns are bound by index in
-            ' their designer order. Column 4 is hidden and holds the relationship code that the
-            ' add and modify loops read.
+            ' their designer order, before the data source (Mono binds a column only when the
+            ' source is set). Column 4 is hidden and holds the relationship code that the add and
+            ' modify loops read.
             dgAutorizados.Columns(0).DataPropertyName = "sCvePersonaAutorizada"
             dgAutorizados.Columns(1).DataPropertyName = "sNombre"
             dgAutorizados.Columns(2).DataPropertyName = "sDomicilio"
             dgAutorizados.Columns(3).DataPropertyName = "sParentesco"
             dgAutorizados.Columns(4).DataPropertyName = "sCveParentesco"
+            dgAutorizados.DataSource = dt
             dgAutorizados.Refresh()
 
             ' This only disables the buttons when the list is empty. It never re-enables them.
@@ -199,10 +200,10 @@ Public Class frmListaAutorizadosMenor
                 End Select
             Next
             frmP.sParentescoNinoSeleccionado = sParentescoNinoSeleccionado
-            ' These two dialog controls are disabled when modifying. The dialog gets the key from
-            ' column 0 of the current row.
+            ' The person cannot be changed when modifying; the dialog gets the key from column 0 of
+            ' the current row, and its button opens that person's detail.
             frmP.cbAutorizados.Enabled = False
-            frmP.btnBuscaFolio.Enabled = False
+            frmP.btnBuscaFolio.Text = "Detalle"
 
             frmP.ShowDialog()
 

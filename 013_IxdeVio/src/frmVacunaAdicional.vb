@@ -55,6 +55,12 @@ Public Class frmVacunaAdicional
             lblNombreNino.Text = sNombreNino
 
             CargarVacunaPorTipoCBox()
+            ' With no additional vaccine in the catalogue there is nothing to register.
+            If cbVacuna.SelectedValue Is Nothing Then
+                MsgBox("No hay vacunas adicionales en el catálogo.", MsgBoxStyle.Information, "Registro de dosis de vacunas adicionales")
+                Me.Close()
+                Return
+            End If
             ' Called directly so the dose label and nuevaDosis are set for the first listed
             ' vaccine before the user changes the selection.
             cbVacuna_SelectedIndexChanged(sender, e)

@@ -6,8 +6,9 @@ Namespace Expediente
 
     ''' <summary>
     ''' A child's authorised persons (frmListaAutorizadosMenor, opened by the child's record, and
-    ''' frmAutorizadosParentesco): added with a credential still to be issued, removed, at most three;
-    ''' a new person registered from the menu (frmDetalleAutorizado).
+    ''' frmAutorizadosParentesco): added with a credential still to be issued, removed, at most three,
+    ''' a linked person's detail reopened when modifying; a new person registered from the menu
+    ''' (frmDetalleAutorizado).
     ''' </summary>
     Public Class AutorizadosTests
 
@@ -64,6 +65,55 @@ Namespace Expediente
                     Assert.StartsWith("Eliminar a ", dialogos.Textos(1))
                 End Using
                 Assert.Equal(0L, CLng(Sql("select count(*) from ninosresponsable where CURPNino = @p0", curp)))
+            Finally
+                Borra(curp)
+                Sql("delete from personasautorizadas where CvePersonaAutorizada = @p0", cve)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Autorizado_AlModificar_SuDetalleSeReabreConNombreYFoto()
+            Unidad()
+            Parentescos()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Dim cve As String = "ZB" & curp.Substring(2, 10)
+            Dim foto As New IO.MemoryStream()
+            Using bmp As New System.Drawing.Bitmap(100, 110)
+                bmp.Save(foto, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
+            Sql("insert into personasautorizadas (CvePersonaAutorizada, Nombre, ApellidoPaterno, ApellidoMaterno, Foto) values (@p0, 'ABUELO', 'PRUEBA', 'Z', @p1)", cve, foto.ToArray())
+            Sql("insert into ninosresponsable (CURPNino, CvePersonaAutorizada, CveParentesco) values (@p0, @p1, '03')", curp, cve)
+            Dim atendidas As New HashSet(Of Form)
+            Dim nombre As String = Nothing
+            Dim tamano As System.Drawing.Size
+            Dim elegido As String = Nothing
+            Try
+                Using dialogos As New Avisos()
+                    ' frmAutorizadosParentesco: its button opens the detail; once that is read and
+                    ' closed, the dialog is left.
+                    dialogos.Responde = Function(f As Form)
+                                            If TypeOf f Is Global.IxdeVio.frmDetalleAutorizado AndAlso atendidas.Add(f) Then
+                                                nombre = Busca(Of Control)(f, "txtNombre").Text
+                                                tamano = Busca(Of PictureBox)(f, "picAutorizado").Image.Size
+                                                f.BeginInvoke(New Action(Sub() Pulsa(f, "btnCancelar")))
+                                            ElseIf TypeOf f Is Global.IxdeVio.frmAutorizadosParentesco AndAlso atendidas.Add(f) Then
+                                                f.BeginInvoke(New Action(Sub() Pulsa(f, "btnBuscaFolio")))
+                                            ElseIf TypeOf f Is Global.IxdeVio.frmAutorizadosParentesco AndAlso nombre IsNot Nothing AndAlso elegido Is Nothing AndAlso Not atendidas.OfType(Of Global.IxdeVio.frmDetalleAutorizado)().Single().Visible Then
+                                                elegido = CStr(Busca(Of ComboBox)(f, "cbAutorizados").SelectedValue)
+                                                f.BeginInvoke(New Action(Sub() Pulsa(f, "btnSalir")))
+                                            End If
+                                            Return TypeOf f Is Global.IxdeVio.frmDetalleAutorizado OrElse TypeOf f Is Global.IxdeVio.frmAutorizadosParentesco
+                                        End Function
+                    Using frm As Global.IxdeVio.frmListaAutorizadosMenor = Lista(curp)
+                        Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgAutorizados")
+                        grid.CurrentCell = grid(1, 0)
+                        Pulsa(frm, "btnModificar")
+                    End Using
+                    Assert.Empty(dialogos.Textos)
+                End Using
+                Assert.Equal("ABUELO", nombre)
+                Assert.Equal(New System.Drawing.Size(100, 110), tamano)
+                Assert.Equal(cve, elegido)
             Finally
                 Borra(curp)
                 Sql("delete from personasautorizadas where CvePersonaAutorizada = @p0", cve)

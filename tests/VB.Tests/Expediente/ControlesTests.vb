@@ -169,6 +169,23 @@ Namespace Expediente
         End Sub
 
         <Fact>
+        Public Sub Cartilla_DosisAdicional_SinVacunasAdicionalesEnElCatalogo_SeNiega()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-4), "VACUNADO")
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    dialogos.Responde = Responde(Of Global.IxdeVio.frmVacunaAdicional)(curp, Sub(f) Pulsa(f, "btnSalir"))
+                    Dim frm As Global.IxdeVio.frmVacunacion = AbreDesdeMenu(Of Global.IxdeVio.frmVacunacion)(main, "opcExpConsultaVacunas_Click")
+                    Pulsa(frm, "btnBuscar")
+                    Pulsa(frm, "btnVacunaAdicional")
+                    Assert.Equal({"No hay vacunas adicionales en el catálogo."}, dialogos.Textos)
+                End Using
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub PesoYTalla_DictamenMedico_SeGuarda_YPideElPeso()
             Unidad()
             Dim curp As String = Nino(Date.Today.AddMonths(-4), "MEDIDO")
