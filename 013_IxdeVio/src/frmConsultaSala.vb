@@ -134,7 +134,6 @@ Public Class frmConsultaSala
             Dim dtProyeccionSala As DataTable
             dtProyeccionSala = ListToTable(Of SalaNinoExtendedDto).ListToDatatable(listproyeccionSala)
 
-            dgvNiniosProyectados.DataSource = dtProyeccionSala
             dgvNiniosProyectados.Columns(0).DataPropertyName = "sCURPNino"
             dgvNiniosProyectados.Columns(1).DataPropertyName = "sNombreMenor"
             dgvNiniosProyectados.Columns(2).DataPropertyName = "dFechaNacimiento"
@@ -142,6 +141,7 @@ Public Class frmConsultaSala
             ' The "Sala Viene" column is bound to sDescSalaSig.
             dgvNiniosProyectados.Columns(4).DataPropertyName = "sDescSalaSig"
             dgvNiniosProyectados.Columns(5).DataPropertyName = "sDescripcionTurno"
+            dgvNiniosProyectados.DataSource = dtProyeccionSala
             dgvNiniosProyectados.Refresh()
 
             dtProyeccionSala = Nothing
@@ -149,13 +149,13 @@ Public Class frmConsultaSala
             ' The variable is reused, but the first grid keeps the table it was given.
             dtProyeccionSala = ListToTable(Of SalaNinoExtendedDto).ListToDatatable(listegresados)
 
-            dgvNinosEgresados.DataSource = dtProyeccionSala
             dgvNinosEgresados.Columns(0).DataPropertyName = "sCURPNino"
             dgvNinosEgresados.Columns(1).DataPropertyName = "sNombreMenor"
             dgvNinosEgresados.Columns(2).DataPropertyName = "dFechaNacimiento"
             dgvNinosEgresados.Columns(3).DataPropertyName = "sDescripcion"
             dgvNinosEgresados.Columns(4).DataPropertyName = "sDescSalaSig"
             dgvNinosEgresados.Columns(5).DataPropertyName = "sDescripcionTurno"
+            dgvNinosEgresados.DataSource = dtProyeccionSala
             dgvNinosEgresados.Refresh()
 
         End If

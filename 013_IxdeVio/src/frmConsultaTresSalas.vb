@@ -177,30 +177,30 @@ Public Class frmConsultaTresSalas
                 ' The grids have AutoGenerateColumns off, so columns 0 to 4 are bound by position.
                 ' This mapping must follow the column order set in the designer.
                 Dim lDtAnt As DataTable = ListToTable(Of SalaNinoExtendedDto).ListToDatatable(lListAnterior)
-                dgvSalaAnterior.DataSource = lDtAnt
                 dgvSalaAnterior.Columns(0).DataPropertyName = "sCURPNino"
                 dgvSalaAnterior.Columns(1).DataPropertyName = "sNombreMenor"
                 dgvSalaAnterior.Columns(2).DataPropertyName = "dFechaNacimiento"
                 dgvSalaAnterior.Columns(3).DataPropertyName = "sDescripcion"
                 dgvSalaAnterior.Columns(4).DataPropertyName = "sDescSalaSig"
+                dgvSalaAnterior.DataSource = lDtAnt
                 dgvSalaAnterior.Refresh()
 
                 Dim lDtSol As DataTable = ListToTable(Of SalaNinoExtendedDto).ListToDatatable(lListSolicitada)
-                dgvSalaSolicitada.DataSource = lDtSol
                 dgvSalaSolicitada.Columns(0).DataPropertyName = "sCURPNino"
                 dgvSalaSolicitada.Columns(1).DataPropertyName = "sNombreMenor"
                 dgvSalaSolicitada.Columns(2).DataPropertyName = "dFechaNacimiento"
                 dgvSalaSolicitada.Columns(3).DataPropertyName = "sDescripcion"
                 dgvSalaSolicitada.Columns(4).DataPropertyName = "sDescSalaSig"
+                dgvSalaSolicitada.DataSource = lDtSol
                 dgvSalaSolicitada.Refresh()
 
                 Dim lDtSig As DataTable = ListToTable(Of SalaNinoExtendedDto).ListToDatatable(lListSiguiente)
-                dgvSalaSiguiente.DataSource = lDtSig
                 dgvSalaSiguiente.Columns(0).DataPropertyName = "sCURPNino"
                 dgvSalaSiguiente.Columns(1).DataPropertyName = "sNombreMenor"
                 dgvSalaSiguiente.Columns(2).DataPropertyName = "dFechaNacimiento"
                 dgvSalaSiguiente.Columns(3).DataPropertyName = "sDescripcion"
                 dgvSalaSiguiente.Columns(4).DataPropertyName = "sDescSalaSig"
+                dgvSalaSiguiente.DataSource = lDtSig
                 dgvSalaSiguiente.Refresh()
             End If
         Else

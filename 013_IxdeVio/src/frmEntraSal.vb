@@ -126,26 +126,27 @@ Public Class frmEntraSal
             'ENTRADAS
             dt = ListToTable(Of AsistenciaExtendedDto).ListToDatatable(lstEntrasDto)
             'llenado de Entradas
-            dgvEntradas.DataSource = dt
             ' The grid columns come from the designer with AutoGenerateColumns off. These names
             ' must match the DataTable columns built from the AsistenciaExtendedDto properties,
-            ' and the indexes follow the designer's column order.
+            ' and the indexes follow the designer's column order. They are named before the data
+            ' source is set, as Mono binds a column only then.
             dgvEntradas.Columns(0).DataPropertyName = "sCURPNino"
             dgvEntradas.Columns(1).DataPropertyName = "sNombreNino"
             dgvEntradas.Columns(2).DataPropertyName = "sHora"
             dgvEntradas.Columns(3).DataPropertyName = "sNombrePersonaAut"
             dgvEntradas.Columns(4).DataPropertyName = "sAsistencia"
+            dgvEntradas.DataSource = dt
             dgvEntradas.Refresh()
 
             'SALIDAS
             dt = ListToTable(Of AsistenciaExtendedDto).ListToDatatable(lstSalidasDto)
             'llenado de Salidas
-            dgvSalidas.DataSource = dt
             dgvSalidas.Columns(0).DataPropertyName = "sCURPNino"
             dgvSalidas.Columns(1).DataPropertyName = "sNombreNino"
             dgvSalidas.Columns(2).DataPropertyName = "sHora"
             dgvSalidas.Columns(3).DataPropertyName = "sNombrePersonaAut"
             dgvSalidas.Columns(4).DataPropertyName = "sAsistencia"
+            dgvSalidas.DataSource = dt
             dgvSalidas.Refresh()
 
             'datos

@@ -28,8 +28,8 @@ Namespace ControlPoblacion
                     Assert.Equal("2", Busca(Of TextBox)(frm, "txtEntraron").Text)
                     Assert.Equal("1", Busca(Of TextBox)(frm, "txtSalieron").Text)
                     Assert.Equal("1", Busca(Of TextBox)(frm, "txtPermanecen").Text)
-                    Assert.Equal("08:00", CType(Busca(Of DataGridView)(frm, "dgvEntradas").Rows(0).DataBoundItem, DataRowView)("sHora"))
-                    Assert.Equal("14:00", CType(Busca(Of DataGridView)(frm, "dgvSalidas").Rows(0).DataBoundItem, DataRowView)("sHora"))
+                    Assert.Equal("08:00", Busca(Of DataGridView)(frm, "dgvEntradas").Rows(0).Cells("sHora").Value)
+                    Assert.Equal("14:00", Busca(Of DataGridView)(frm, "dgvSalidas").Rows(0).Cells("sHora1").Value)
                 End Using
             Finally
                 Borra(sale)
