@@ -128,7 +128,8 @@ Public Class frmEntraSal
             'llenado de Entradas
             ' The grid columns come from the designer with AutoGenerateColumns off. These names
             ' must match the DataTable columns built from the AsistenciaExtendedDto properties,
-            ' and the indexes follow the designer's column order.
+            ' and the indexes follow the designer's column order. They are named before the data
+            ' source is set, as Mono binds a column only then.
             dgvEntradas.Columns(0).DataPropertyName = "sCURPNino"
             dgvEntradas.Columns(1).DataPropertyName = "sNombreNino"
             dgvEntradas.Columns(2).DataPropertyName = "sHora"
