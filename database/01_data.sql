@@ -139,7 +139,10 @@ insert into vacuna (CveVacuna, Descripcion, Enfermedad, CveTipoVacuna, Icono) va
   ('05', 'NEUMOCOCICA CONJUGADA', 'INFECCIONES POR NEUMOCOCO', 1, null),
   ('06', 'INFLUENZA', 'INFLUENZA', 1, null),
   ('07', 'SRP', 'SARAMPION, RUBEOLA Y PAROTIDITIS', 1, null),
-  ('08', 'DPT', 'DIFTERIA, TOSFERINA Y TETANOS', 2, null);
+  ('08', 'DPT', 'DIFTERIA, TOSFERINA Y TETANOS', 2, null),
+  -- Type 3, the additional doses of the campaigns (frmVacunaAdicional numbers 16 and 17 itself).
+  ('16', 'SABIN', 'POLIOMIELITIS', 3, null),
+  ('17', 'SR', 'SARAMPION Y RUBEOLA', 3, null);
 -- Doses: Meses is the age in months the dose is due.
 insert into dosis (CveVacuna, CveDosis, Meses, CveEsquemaVacunacion, Descripcion) values
   ('01', '1', 0, 1, 'UNICA'),
