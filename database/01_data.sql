@@ -47,3 +47,25 @@ insert into entidadfederativa (CveEntidadFederativa, Descripcion) values
 -- READ_PARAMETROS converts every date of the row, so the planning date is set too.
 insert into tbl_pca_parametros (iCveParametro, dPlaneacion, dPrimeraMinuta, iMinutasPorCiclo, iMinutasPorPeriodo, cDescripcion)
   values (1, '2018-01-01', '2018-01-01', 30, 5, 'CICLO DE MINUTAS');
+
+-- Rooms: the room catalogue (numerossala). Room keys are three digits: 101 to 111 the ordinary
+-- rooms by age (109 to 111 preschool, Constants.salasPreescolaresYEspeciales and
+-- frmImpEvaluacionPreescolares), 112 to 115 the special rooms (régimen 02, frmCambioSalaArea);
+-- frmReportes and frmDocEstadistico list the same keys. The first room starts at 43 days
+-- (CtrlPobConsultaSalasComboCmd); the other limits are in months, one room after the other.
+insert into numerossala (CveNumeroSala, Descripcion, DescripcionCorta, CveTipoSala, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima, CveRegimen) values
+  ('101', 'LACTANTES A', 'LACT A', 'LAC', 43, 'D', 6, 'M', '01'),
+  ('102', 'LACTANTES B', 'LACT B', 'LAC', 7, 'M', 12, 'M', '01'),
+  ('103', 'LACTANTES C', 'LACT C', 'LAC', 13, 'M', 18, 'M', '01'),
+  ('104', 'MATERNAL A', 'MAT A', 'MAT', 19, 'M', 24, 'M', '01'),
+  ('105', 'MATERNAL B1', 'MAT B1', 'MAT', 25, 'M', 30, 'M', '01'),
+  ('106', 'MATERNAL B2', 'MAT B2', 'MAT', 31, 'M', 36, 'M', '01'),
+  ('107', 'MATERNAL C1', 'MAT C1', 'MAT', 37, 'M', 42, 'M', '01'),
+  ('108', 'MATERNAL C2', 'MAT C2', 'MAT', 43, 'M', 47, 'M', '01'),
+  ('109', 'PREESCOLAR 1', 'PREESC 1', 'PRE', 48, 'M', 59, 'M', '01'),
+  ('110', 'PREESCOLAR 2', 'PREESC 2', 'PRE', 60, 'M', 71, 'M', '01'),
+  ('111', 'PREESCOLAR 3', 'PREESC 3', 'PRE', 72, 'M', 83, 'M', '01'),
+  ('112', 'ESPECIAL LACTANTES', 'ESP LACT', 'ESP', 43, 'D', 18, 'M', '02'),
+  ('113', 'ESPECIAL MATERNALES', 'ESP MAT', 'ESP', 19, 'M', 47, 'M', '02'),
+  ('114', 'ESPECIAL PREESCOLAR', 'ESP PREESC', 'ESP', 48, 'M', 83, 'M', '02'),
+  ('115', 'ESPECIAL MIXTA', 'ESP MIXTA', 'ESP', 43, 'D', 83, 'M', '02');

@@ -115,6 +115,7 @@ $$;
 
 -- VALIDAR_EDAD_INSCRIPCION: 1 when the child fits the room's ages on the enrolment date and
 -- still fits it seven working days later (else it enrols once it reaches the next room).
+-- The DAO sends the room key as a number; room keys are three digits (101 ...), so its text is the key.
 create or replace function usp_readvalidaedadinscripcion(p_dfechanacimiento timestamp, p_dfechainscripcion timestamp,
   p_icvenumerosala integer)
 returns integer language sql stable as $$

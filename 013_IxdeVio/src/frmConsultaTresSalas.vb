@@ -117,9 +117,9 @@ Public Class frmConsultaTresSalas
             lSalaNinoDto.sCveNumeroUnidad = Constants.gsCveNumeroUnidad
             lSalaNinoDto.sCveTurno = cbTurnos.SelectedValue
             lSalaNinoDto.dFechaRegistro = dtFecha.Value
-            ' Adjacent rooms are taken as the selected key minus and plus one, so room keys must
-            ' be numeric and consecutive. For example, key 3 queries rooms 2 and 4. Whether those
-            ' rooms exist is reported back by the command.
+            ' Adjacent rooms are the selected key minus and plus one: room keys are three digits
+            ' (101 to 115), so key 103 queries rooms 102 and 104. Whether those rooms exist is
+            ' reported back by the command.
             lSalaNinoDto.sCveNumeroSalaAnt = cbSalas.SelectedValue - 1
             lSalaNinoDto.sCveNumeroSala = cbSalas.SelectedValue
             lSalaNinoDto.sCveNumeroSalaSig = cbSalas.SelectedValue + 1
