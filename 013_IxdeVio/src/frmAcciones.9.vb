@@ -119,8 +119,8 @@ Partial Public Class frmAcciones
         frmExamMed.SolicitudDto.sCURPNino = txtNCURP.Text
         frmExamMed.SolicitudDto.iRedictaminacion = 0
         frmExamMed.SolicitudDto.dFechaTramite = CDate(dtnFechaTramite.Value)
-        ' These cancellation values are sent with every request built here, whatever the dialog
-        ' later does with them.
+        ' These cancellation values are for a child found not fit: the exam form cancels the
+        ' request with them, and clears them for a fit child.
         frmExamMed.SolicitudDto.dFechaCancelacion = Date.Now
         frmExamMed.SolicitudDto.iIdMotivoCancelacion = 6
         frmExamMed.SolicitudDto.iIdMedioCancelacion = 2

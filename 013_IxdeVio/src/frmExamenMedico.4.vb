@@ -224,13 +224,14 @@ Partial Public Class frmExamenMedico
     End Sub
 
     ''' <summary>
-    ''' Advances the request status and then clears its no-requisite exam date. After that it
-    ''' follows the same central, room and mail sequence as CancelaSolicitud.
+    ''' Saves the request with the status SolicitudDto holds and then clears its no-requisite exam
+    ''' date; the room keeps its places (no room to the command). After that it follows the same
+    ''' central, room and mail sequence as CancelaSolicitud.
     ''' </summary>
     Private Sub CambiaEstatusSolicutud()
 
 
-        Dim CambiaEstatusSolicutudCmd As New BELDETOR.Command.Inscripcion.InscripcionCambiarEstatusSolicitudCmd(SolicitudDto, NinoDto, BitacoraDto, AseguradoDto, SalaExtendedDto)
+        Dim CambiaEstatusSolicutudCmd As New BELDETOR.Command.Inscripcion.InscripcionCambiarEstatusSolicitudCmd(SolicitudDto, NinoDto, BitacoraDto, AseguradoDto, Nothing)
         dc = CambiaEstatusSolicutudCmd.Execute()
         If (dc.Count > 0) Then
             If (ErrorHandler.HasFatalErrors(dc)) Then

@@ -89,14 +89,15 @@ Partial Public Class frmExamenMedico
 
     ''' <summary>
     ''' Saves the exam. For a request in process (EstadoFormularioAcciones 2) the saved exam then
-    ''' decides the request: a child without permanent health conditions (apto) goes on to the next
-    ''' status (CambiaEstatusSolicutud), one with them has the request cancelled (CancelaSolicitud).
-    ''' The doctor's name and medical unit are required.
+    ''' decides the request: a child without permanent health conditions (apto) keeps it in process,
+    ''' ready for Inscribir (CambiaEstatusSolicutud, without the cancellation values frmAcciones
+    ''' sends along); one with them has the request cancelled and the room's place returned
+    ''' (CancelaSolicitud). The doctor's name and medical unit are required.
     ''' </summary>
     Private Sub btnAcepatar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAcepatar.Click
         lblRequerido_NombreMedico.Visible = (txtNombreMedico.Text.Trim = "")
         lblRequerido_MedicoUnidadMedica.Visible = (cboMedicoUnidadMedica.SelectedValue Is Nothing)
-        If lblRequerido_NombreMedico.Visible Or lblRequerido_MedicoUnidadMedica.Visible Then
+        If txtNombreMedico.Text.Trim = "" Or cboMedicoUnidadMedica.SelectedValue Is Nothing Then
             MsgBox("Favor de capturar los campos obligatorios marcados con *.", MsgBoxStyle.Information, Me.Text)
             Exit Sub
         End If
@@ -105,6 +106,11 @@ Partial Public Class frmExamenMedico
         RegistraExamenMedico()
         If dc.Count = 0 And EstadoFormularioAcciones = "2" Then
             If _apto Then
+                SolicitudDto.iCveEstatus = 2
+                SolicitudDto.dFechaCancelacion = Nothing
+                SolicitudDto.iIdMotivoCancelacion = Nothing
+                SolicitudDto.iIdMedioCancelacion = Nothing
+                SolicitudDto.iCveEstatusAlCancelar = Nothing
                 CambiaEstatusSolicutud()
             Else
                 CancelaSolicitud()
