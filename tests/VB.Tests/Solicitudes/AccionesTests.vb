@@ -396,29 +396,182 @@ Namespace Solicitudes
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Solicitudes en Trámite › Registro, Modificar › Examen médico as the user opens it (the
+        ''' question on the tutor's format answered Sí); llena works on the exam form once shown, which
+        ''' is closed if it still stands after.
+        ''' </summary>
+        Private Shared Sub Examen(ByVal avisos As Avisos, ByVal main As Global.IxdeVio.frmMain, ByVal folio As String, ByVal llena As Action(Of Form))
+            Dim atendido As Boolean = False
+            Dim hecho As Boolean = False
+            avisos.Responde = Function(f As Form)
+                                  If Si(avisos, f) Then Return True
+                                  If Not TypeOf f Is Global.IxdeVio.frmExamenMedico Then Return False
+                                  If Not atendido Then
+                                      atendido = True
+                                      f.BeginInvoke(New Action(Sub()
+                                                                   Try
+                                                                       llena(f)
+                                                                   Finally
+                                                                       hecho = True
+                                                                   End Try
+                                                               End Sub))
+                                  End If
+                                  Return Not hecho
+                              End Function
+            Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolTramRegistro_Click")
+            Texto(frm, "txtFolio", folio)
+            Clic(frm, "btnModificar")
+            Clic(frm, "btnNExamenMedico")
+            Assert.True(atendido, String.Join(" | ", avisos.Textos))
+            avisos.Responde = Nothing
+        End Sub
+
+        ''' <summary>The exam's fields as a doctor fills them, then Aceptar; the child fit unless permanente.</summary>
+        Private Shared Sub LlenaExamen(ByVal f As Form, ByVal permanente As Boolean)
+            Texto(f, "txtMadreEdad", "30")
+            Texto(f, "txtPesoPerinatal", "3.2")
+            Busca(Of RadioButton)(f, "rbPadecimientoNoControladoSi").Checked = True
+            Busca(Of RadioButton)(f, If(permanente, "rbCondicionesPermanentesSi", "rbCondicionesPermanentesNo")).Checked = True
+            Texto(f, "txtNombreMedico", "MEDICO PRUEBA")
+            Busca(Of Button)(f, "btnAcepatar").PerformClick()
+        End Sub
+
+        ''' <summary>
+        ''' A child found fit keeps its request in process (2) without cancellation data and its room
+        ''' keeps its places; Inscribir then enrols it (3) in the catalogue's room of its age (104,
+        ''' the room key as the enrolment age check reads it).
+        ''' </summary>
         <Fact>
-        Public Sub ExamenMedico_MuestraAlNinoYPideLosDatosDelMedico()
+        Public Sub ExamenMedico_NinoApto_QuedaEnTramiteYSeInscribe()
+            Catalogos()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            Dim curpNino As String = Curp("EXAP")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9307, curpNino, nss, 2)
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Examen(avisos, main, folio, Sub(f) LlenaExamen(f, False))
+                    Assert.Equal(1, CInt(Sql("select count(*) from examenmedico where CURPNino = @p0", curpNino)))
+                    Assert.Equal(2, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
+                    Assert.IsType(Of DBNull)(Sql("select iIdMotivoCancelacion from solicitudes where CURPNino = @p0", curpNino))
+                    Assert.Equal(5, CInt(Sql("select DispAutorizada from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")))
+
+                    Dim frm As Global.IxdeVio.frmAcciones = main.MdiChildren.OfType(Of Global.IxdeVio.frmAcciones)().Last()
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnConsultar")
+                    Clic(frm, "btnCambioEstado")
+                    LlenaSolicitud(frm, curpNino, nss)
+                    Busca(Of DateTimePicker)(frm, "dtSFechaInscripcion").Value = Date.Today
+                    Busca(Of DateTimePicker)(frm, "dtSFechaPlatica").Value = Date.Today.AddDays(-7)
+                    Busca(Of ComboBox)(frm, "cbNSalaActual").SelectedValue = "104"
+                    Busca(Of ComboBox)(frm, "cbNTurno").SelectedValue = "01"
+                    Clic(frm, "btnAceptar")
+                    Assert.True(avisos.Textos.Contains("El niño se inscribió correctamente."), String.Join(" | ", avisos.Textos))
+                End Using
+                Assert.Equal(3, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
+                Assert.Equal("104", CStr(Sql("select CveNumeroSala from salasnino where CURPNino = @p0", curpNino)))
+            Finally
+                Sql("delete from examenmedico where CURPNino = @p0", curpNino)
+                Borra(curpNino)
+                BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
+        ''' <summary>A child with permanent conditions (not fit) has the request cancelled (0) and the room's place returned.</summary>
+        <Fact>
+        Public Sub ExamenMedico_NinoNoApto_CancelaLaSolicitudYDevuelveElLugar()
+            Catalogos()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            Dim curpNino As String = Curp("EXNA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9308, curpNino, nss, 2)
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Examen(avisos, main, folio, Sub(f) LlenaExamen(f, True))
+                End Using
+                Assert.Equal(0, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
+                Assert.Equal(6, CInt(Sql("select iIdMotivoCancelacion from solicitudes where CURPNino = @p0", curpNino)))
+                Assert.Equal(6, CInt(Sql("select DispAutorizada from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")))
+            Finally
+                Sql("delete from examenmedico where CURPNino = @p0", curpNino)
+                BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
+        ''' <summary>Aceptar on the first tab, the doctor's fields on another one left empty: the form asks for them and saves nothing.</summary>
+        <Fact>
+        Public Sub ExamenMedico_SinDatosDelMedico_PideLosCamposObligatorios()
             Catalogos()
             Dim curpNino As String = Curp("EXAA")
             Dim nss As String = NssValido()
-            Pendiente(9303, curpNino, nss)
+            Dim folio As String = Pendiente(9303, curpNino, nss, 2)
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
+            Dim nombre As String = ""
             Try
-                Using avisos As New Avisos(), frm As New Global.IxdeVio.frmExamenMedico()
-                    Texto(frm, "txtCURPNino", curpNino)
-                    frm.EstadoFormularioAcciones = "2"
-                    frm.Show()
-                    Assert.Equal("NINO PENDIENTE Z", Busca(Of TextBox)(frm, "txtNombreMenor").Text)
-                    Assert.Equal(nss, Busca(Of TextBox)(frm, "txtNSSAsegurado").Text)
-
-                    Clic(frm, "btnAcepatar")
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Examen(avisos, main, folio, Sub(f)
+                                                    nombre = Busca(Of TextBox)(f, "txtNombreMenor").Text
+                                                    Busca(Of TabControl)(f, "TabControl1").SelectedIndex = 0
+                                                    Busca(Of Button)(f, "btnAcepatar").PerformClick()
+                                                    f.Close()
+                                                End Sub)
                     Assert.Contains("Favor de capturar los campos obligatorios marcados con *.", avisos.Textos)
-                    Assert.True(Busca(Of Label)(frm, "lblRequerido_NombreMedico").Visible)
                 End Using
+                Assert.Equal("NINO PENDIENTE Z", nombre)
                 Assert.Equal(0, CInt(Sql("select count(*) from examenmedico where CURPNino = @p0", curpNino)))
             Finally
                 BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
             End Try
         End Sub
+
+        ''' <summary>
+        ''' The exam's tabs and group boxes carry captions (not their designer names), and every field
+        ''' outside a captioned group box has a captioned label on its left.
+        ''' </summary>
+        <Fact>
+        Public Sub ExamenMedico_CadaCampoTieneSuTitulo()
+            Catalogos()
+            Dim curpNino As String = Curp("EXAT")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9309, curpNino, nss, 2)
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
+            Dim faltan As New List(Of String)
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Examen(avisos, main, folio, Sub(f)
+                                                    faltan.AddRange(SinTitulo(f))
+                                                    f.Close()
+                                                End Sub)
+                End Using
+                Assert.Empty(faltan)
+            Finally
+                BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
+            End Try
+        End Sub
+
+        ''' <summary>The tabs and group boxes without a caption of their own, and the fields without one.</summary>
+        Private Shared Function SinTitulo(ByVal c As Control) As List(Of String)
+            Dim lista As New List(Of String)
+            For Each h As Control In c.Controls
+                If TypeOf h Is TabPage OrElse TypeOf h Is GroupBox Then
+                    If h.Text.Trim = "" OrElse h.Text = h.Name Then lista.Add(h.Name)
+                ElseIf TypeOf h Is TextBox OrElse TypeOf h Is ComboBox OrElse TypeOf h Is DateTimePicker Then
+                    If Not (TypeOf c Is GroupBox AndAlso c.Text.Trim <> "") AndAlso
+                       Not c.Controls.OfType(Of Label)().Any(Function(l) l.Text.Trim <> "" AndAlso l.Right <= h.Left AndAlso Math.Abs(l.Top - h.Top) <= 4) Then lista.Add(h.Name)
+                End If
+                lista.AddRange(SinTitulo(h))
+            Next
+            Return lista
+        End Function
 
         <Fact>
         Public Sub VigenciaDeDerechos_ConsultaACentralPorNss()

@@ -151,6 +151,43 @@ Namespace Solicitudes
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Solicitudes Pendientes › Depurar Solicitudes: the pending requests issued before the unit's
+        ''' current cycle began (a year before its end of cycle) are deleted with their child and their
+        ''' insured person still registered; a newer pending one and an older one in process stay.
+        ''' </summary>
+        <Fact>
+        Public Sub DepurarSolicitudes_BorraLasPendientesAnterioresAlCiclo()
+            ConexionBd()
+            Dim unidadNueva As Boolean = FilaUnidad()
+            Dim finCiclo As Object = Sql("select FechaFinCiclo from unidad")
+            Sql("update unidad set FechaFinCiclo = @p0", Date.Today.AddMonths(6))
+            Sql("delete from solicitudes where Anio = 1997")
+            Sql("insert into asegurados (NSS, Nombre, ApellidoPaterno, CveEstatus) values ('99700000001', 'TUTORA', 'VENCIDA', 1)")
+            Sql("insert into empresaasegurado (NSS, RegistroPatronal) values ('99700000001', '15412345108')")
+            Sql("insert into ninos (CURPNino, Nombre, ApellidoPaterno, NSS, CveEstatus) values ('VENC970101HDFXXX01', 'NINO', 'VENCIDO', '99700000001', 1)")
+            Sql("insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, FechaEmision) values " &
+                "(1997, 9111, 'VENC970101HDFXXX01', 1, @p0), (1997, 9112, 'NUEV970101HDFXXX02', 1, @p1), (1997, 9113, 'TRAM970101HDFXXX03', 2, @p0)",
+                Date.Today.AddYears(-2), Date.Today.AddMonths(-1))
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    avisos.Responde = Function(f As Form) Si(avisos, f)
+                    main.Show()
+                    MenuDeMain(main, "opcSolPenDepurarSolicitudes_Click")
+                    Assert.True(avisos.Textos.Contains("Las solicitudes pendientes se depuraron correctamente."), String.Join(" | ", avisos.Textos))
+                End Using
+                Assert.Equal({9112, 9113}, CStr(Sql("select string_agg(Folio::text, ',' order by Folio) from solicitudes where Anio = 1997")).Split(","c).Select(Function(f) CInt(f)).ToArray())
+                Assert.Equal(0, CInt(Sql("select count(*) from ninos where CURPNino = 'VENC970101HDFXXX01'")))
+                Assert.Equal(0, CInt(Sql("select count(*) from asegurados where NSS = '99700000001'")))
+            Finally
+                Sql("delete from solicitudes where Anio = 1997")
+                Sql("delete from ninos where CURPNino = 'VENC970101HDFXXX01'")
+                Sql("delete from empresaasegurado where NSS = '99700000001'")
+                Sql("delete from asegurados where NSS = '99700000001'")
+                If unidadNueva Then Sql("delete from unidad") Else Sql("update unidad set FechaFinCiclo = @p0", finCiclo)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
