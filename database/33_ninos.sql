@@ -5,15 +5,14 @@
 -- keep a column whose parameter comes null (the commands send DTOs started null with only the
 -- status, or without the birth date).
 
--- A date the code sends as text (DateTime converted by SqlClient in the thread's culture, or
--- formatted by the code): year first (yyyy-MM-dd, yyyy/MM/dd), else day and month told apart by
--- the one above 12; when both could be either, month first, as the stand-in's us_english reads it.
+-- A date the code sends as text (DateTime converted by SqlClient in the thread's culture, es-MX, or
+-- formatted by the code): year first (yyyy-MM-dd, yyyy/MM/dd), else day first (dd/MM/yyyy), as a
+-- unit's server in Spanish reads it.
 create or replace function ins_fecha_texto(p_texto varchar)
 returns date language sql immutable as $$
   select case when m is null then null
               when length(m[1]) = 4 then make_date(m[1]::integer, m[2]::integer, m[3]::integer)
-              when m[1]::integer > 12 then make_date(m[3]::integer, m[2]::integer, m[1]::integer)
-              else make_date(m[3]::integer, m[1]::integer, m[2]::integer) end
+              else make_date(m[3]::integer, m[2]::integer, m[1]::integer) end
   from (select regexp_match(trim(coalesce(p_texto, '')), '^([0-9]{1,4})[^0-9]([0-9]{1,2})[^0-9]([0-9]{1,4})') as m) x;
 $$;
 
@@ -127,8 +126,8 @@ returns integer language sql stable as $$
 $$;
 
 -- ===================== Child lists =====================
--- SEARCH_NINO_CURP_BY_ESTATUS (frmBuscaNinoCurp): by option 1 every child; 2 and 3 the enrolled
--- ones; 4 enrolled children with an evaluation to apply; 5 children with an evaluation programmed
+-- SEARCH_NINO_CURP_BY_ESTATUS (frmBuscaNinoCurp): by option 1 every child; 2 the enrolled ones;
+-- 3 (Bajas, evaluation report) the enrolled and the withdrawn ones; 4 enrolled children with an evaluation to apply; 5 children with an evaluation programmed
 -- in the month and year given and not applied; 6 enrolled children of the lactation rooms
 -- (room type L); filtered by names and CURP.
 create or replace function usp_readninobusca(p_copcion integer, p_capellidopaterno varchar default null,
@@ -138,7 +137,7 @@ returns table (CURPNino varchar, ApellidoPaterno varchar, ApellidoMaterno varcha
 language sql stable as $$
   select n.CURPNino, n.ApellidoPaterno, n.ApellidoMaterno, n.Nombre, vig_tipotutor(a.iIdCatTipoTutor)
   from ninos n left join asegurados a on a.NSS = n.NSS
-  where (coalesce(p_copcion, 1) = 1 or n.CveEstatus = 3 or p_copcion = 5)
+  where (coalesce(p_copcion, 1) = 1 or n.CveEstatus = 3 or (p_copcion = 3 and n.CveEstatus = 4) or p_copcion = 5)
     and (coalesce(p_copcion, 1) <> 4 or exists (select 1 from tbl_evdprogramacionninoexamen p
          where p.cCURPNino = n.CURPNino and coalesce(p.lAplicado, 0) = 0))
     and (coalesce(p_copcion, 1) <> 5 or exists (select 1 from tbl_evdprogramacionninoexamen p

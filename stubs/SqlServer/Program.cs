@@ -2,9 +2,11 @@
 // serves each System.Data.SqlClient connection over TDS 7.4, handing the work to PostgreSQL.
 // Settings (environment): SQLSTANDIN_PORT, SQLSTANDIN_PGCONN (Npgsql connection string without the
 // database, default Host=127.0.0.1;Port=5432;Username=postgres), SQLSTANDIN_DATABASE_DIR (the database/
-// folder that RESTORE DATABASE runs), SQLSTANDIN_LANGUAGE (what @@LANGUAGE answers, default us_english),
+// folder that RESTORE DATABASE runs), SQLSTANDIN_LANGUAGE (what @@LANGUAGE answers, default Español, a Mexican
+// unit's server, whose dates are day first; us_english gives month first),
 // SQLSTANDIN_TRACE=1 (log every request to stderr), SQLSTANDIN_SSRP_PORT (UDP port of the SQL Server Browser
-// answer that names this TCP port for every instance, e.g. localhost\BELDETOR; default 1434).
+// answer that names this TCP port for every instance, e.g. localhost\BELDETOR; default 1434),
+// SQLSTANDIN_SQLPATH (the SQL Server folder of the service MSSQL$BELDETOR, see Service.cs).
 using System;
 using System.IO;
 using System.Net;
@@ -17,7 +19,8 @@ namespace SqlServerStandIn
     {
         public const string ServerName = "SQLSTANDIN";
         public static string PgConnection = Env("SQLSTANDIN_PGCONN", "Host=127.0.0.1;Port=5432;Username=postgres");
-        public static string Language = Env("SQLSTANDIN_LANGUAGE", "us_english");
+        public static string Language = Env("SQLSTANDIN_LANGUAGE", "Español");
+        public static string DateOrder = Language == "us_english" ? "mdy" : "dmy";
         public static bool Trace = Env("SQLSTANDIN_TRACE", "") == "1";
 
         static string Env(string name, string fallback)
@@ -68,6 +71,7 @@ namespace SqlServerStandIn
             listener.Start();
             Console.WriteLine($"SQL Server stand-in listening on 127.0.0.1,{port} (PostgreSQL: {PgConnection})");
             new Thread(() => AnswerBrowser(int.Parse(Env("SQLSTANDIN_SSRP_PORT", "1434")), port)) { IsBackground = true }.Start();
+            new Thread(Service.Run) { IsBackground = true }.Start();
             int spid = 50;
             while (true)
             {

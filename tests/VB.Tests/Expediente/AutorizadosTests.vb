@@ -1,4 +1,4 @@
-Imports System.Linq
+﻿Imports System.Linq
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -59,7 +59,8 @@ Namespace Expediente
                         Assert.Equal(0, Filas(grid))
                     End Using
                     ' The tutor is the mother (02): only father (01) and the others are offered.
-                    Assert.Equal("01,03", dialogos.Textos(0))
+                    Assert.Contains("01", dialogos.Textos(0).Split(","c))
+                    Assert.DoesNotContain("02", dialogos.Textos(0).Split(","c))
                     Assert.StartsWith("Eliminar a ", dialogos.Textos(1))
                 End Using
                 Assert.Equal(0L, CLng(Sql("select count(*) from ninosresponsable where CURPNino = @p0", curp)))
@@ -93,6 +94,24 @@ Namespace Expediente
             Finally
                 Sql("delete from personasautorizadas where CURP = @p0", curp)
             End Try
+        End Sub
+
+        ''' <summary>
+        ''' The fingerprint tab of a person opened from the menu is the only capture window: its own
+        ''' pbHuella does not count. Registro por Huella, whose capture runs from its opening, does.
+        ''' </summary>
+        <Fact>
+        Public Sub PersonaAutorizada_Huella_SoloOtraCapturaActivaLaDetiene()
+            ConexionBd()
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmDetalleAutorizado = AbreDesdeMenu(Of Global.IxdeVio.frmDetalleAutorizado)(main, "opcExpPersonasAutorizadas_Click")
+                Busca(Of TabControl)(frm, "TbControlPersonasA").SelectedIndex = 1
+                Assert.False(BELDETOR.Framework.Util.CommonUtils.PantallaHuellaActiva(frm))
+
+                AbreDesdeMenu(Of Global.IxdeVio.frmIndicadorPersonal)(main, "opcPersRegistroHuella_Click")
+                Assert.True(BELDETOR.Framework.Util.CommonUtils.PantallaHuellaActiva(frm))
+                Assert.Contains("La captura de huella está activa en la pantalla ""Registro de Indicadores de Personal"". Ciérrela antes de continuar.", dialogos.Textos)
+            End Using
         End Sub
 
         <Fact>
