@@ -328,7 +328,7 @@ Partial Public Class frmAcciones
             ' several, the flag is cleared but the fields are left as they were.
             If ExamenMedicoExtendedList.Count = 1 Then
 
-                If CType(ExamenMedicoExtendedList.Item(0), ExamenMedicoDto).dFechaProximaRevaloracion = Nothing Or CType(ExamenMedicoExtendedList.Item(0), ExamenMedicoDto).dFechaProximaRevaloracion Is Nothing Then
+                If CType(ExamenMedicoExtendedList.Item(0), ExamenMedicoDto).dFechaProximaRevaloracion.GetValueOrDefault() = Nothing Then
                     dtpFechaRevaloracion.Value = DateTime.Now
                     txtDiasRevaloracion.Text = 0
                     bTieneRevaloracion = False

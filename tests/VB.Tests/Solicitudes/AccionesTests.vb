@@ -209,7 +209,7 @@ Namespace Solicitudes
         ''' <summary>A pending request (status 1, or the status given) of this year with its child and tutor; its folio as the form takes it.</summary>
         Private Shared Function Pendiente(ByVal folio As Integer, ByVal curpNino As String, ByVal nss As String, Optional ByVal estatus As Short = 1) As String
             Sql("insert into asegurados (NSS, Nombre, ApellidoPaterno, ApellidoMaterno, Genero, CveEstatus, CveDelegacion, CveUnidadMedica, CURP, CorreoElectronico) " &
-                "values (@p0, 'TUTORA', 'PENDIENTE', 'Z', 'M', 1, '99', '001', @p1, 'tutora@prueba.mx')", nss, Curp("TUPE"))
+                "values (@p0, 'TUTORA', 'PENDIENTE', 'Z', 'M', 1, '09', '001', @p1, 'tutora@prueba.mx')", nss, Curp("TUPE"))
             Sql("insert into ninos (CURPNino, Nombre, ApellidoPaterno, ApellidoMaterno, FechaNacimiento, NSS, Genero, CveEstatus) values (@p0, 'NINO', 'PENDIENTE', 'Z', @p1, @p2, 'H', 1)",
                 curpNino, Date.Today.AddMonths(-20), nss)
             Sql("insert into empresaasegurado (NSS, RegistroPatronal, RazonSocial, CveModalidad) values (@p0, '15412345108', 'EMPRESA', '10')", nss)
@@ -476,6 +476,7 @@ Namespace Solicitudes
                     Busca(Of ComboBox)(frm, "cbNTurno").SelectedValue = "01"
                     Clic(frm, "btnAceptar")
                     Assert.True(avisos.Textos.Contains("El niño se inscribió correctamente."), String.Join(" | ", avisos.Textos))
+                    Assert.DoesNotContain(avisos.Textos, Function(t) t.StartsWith("Ocurrió un error"))
                 End Using
                 Assert.Equal(3, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
                 Assert.Equal("104", CStr(Sql("select CveNumeroSala from salasnino where CURPNino = @p0", curpNino)))
