@@ -24,7 +24,8 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Depurar Solicitudes: the pending requests (status 1) issued before the unit's current cycle
     ''' began (a year before its end of cycle, FechaFinCiclo) have expired; each is deleted with its
-    ''' child, and its insured person while still registered only (InscripcionDepurarSolicitudPendienteCmd).
+    ''' child, and its insured person while still registered only
+    ''' (InscripcionDepurarSolicitudPendienteCmd).
     ''' </summary>
     Private Sub opcSolPenDepurarSolicitudes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcSolPenDepurarSolicitudes.Click
         Dim unidadCmd As New BELDETOR.Command.DataSync.DataSyncBuscarDatosUnidadCmd(New BELDETOR.Dto.UnidadDto)
