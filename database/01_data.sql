@@ -438,3 +438,26 @@ insert into dianolaborable (FechaProgramada, Descripcion) values
   ('2026-12-25', 'NAVIDAD'), ('2027-01-01', 'AÑO NUEVO'), ('2027-02-01', 'DIA DE LA CONSTITUCION'),
   ('2027-03-15', 'NATALICIO DE BENITO JUAREZ'), ('2027-05-01', 'DIA DEL TRABAJO'), ('2027-09-16', 'DIA DE LA INDEPENDENCIA'),
   ('2027-11-15', 'DIA DE LA REVOLUCION'), ('2027-12-25', 'NAVIDAD');
+
+-- Rooms: the room catalogue (numerossala). Room keys are three digits: 101 to 111 the ordinary
+-- rooms by age (109 to 111 preschool, Constants.salasPreescolaresYEspeciales and
+-- frmImpEvaluacionPreescolares), 112 to 115 the special rooms (régimen 02, frmCambioSalaArea);
+-- frmReportes and frmDocEstadistico list the same keys. The first room starts at 43 days
+-- (CtrlPobConsultaSalasComboCmd); the other limits are in months, one room after the other, as
+-- the evaluation exams of each room (tbl_evdexamen above) take them.
+insert into numerossala (CveNumeroSala, Descripcion, DescripcionCorta, CveTipoSala, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima, CveRegimen) values
+  ('101', 'LACTANTES A', 'LACT A', 'LAC', 43, 'D', 6, 'M', '01'),
+  ('102', 'LACTANTES B', 'LACT B', 'LAC', 7, 'M', 12, 'M', '01'),
+  ('103', 'LACTANTES C', 'LACT C', 'LAC', 13, 'M', 18, 'M', '01'),
+  ('104', 'MATERNAL A', 'MAT A', 'MAT', 19, 'M', 24, 'M', '01'),
+  ('105', 'MATERNAL B1', 'MAT B1', 'MAT', 25, 'M', 30, 'M', '01'),
+  ('106', 'MATERNAL B2', 'MAT B2', 'MAT', 31, 'M', 36, 'M', '01'),
+  ('107', 'MATERNAL C1', 'MAT C1', 'MAT', 37, 'M', 42, 'M', '01'),
+  ('108', 'MATERNAL C2', 'MAT C2', 'MAT', 43, 'M', 48, 'M', '01'),
+  ('109', 'PREESCOLAR 1', 'PREESC 1', 'PRE', 49, 'M', 60, 'M', '01'),
+  ('110', 'PREESCOLAR 2', 'PREESC 2', 'PRE', 61, 'M', 71, 'M', '01'),
+  ('111', 'PREESCOLAR 3', 'PREESC 3', 'PRE', 72, 'M', 83, 'M', '01'),
+  ('112', 'ESPECIAL LACTANTES', 'ESP LACT', 'ESP', 43, 'D', 18, 'M', '02'),
+  ('113', 'ESPECIAL MATERNALES', 'ESP MAT', 'ESP', 19, 'M', 48, 'M', '02'),
+  ('114', 'ESPECIAL PREESCOLAR', 'ESP PREESC', 'ESP', 49, 'M', 83, 'M', '02'),
+  ('115', 'ESPECIAL MIXTA', 'ESP MIXTA', 'ESP', 43, 'D', 83, 'M', '02');
