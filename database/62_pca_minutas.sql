@@ -36,7 +36,8 @@ $$;
 -- INSERT_MINUTAS_DESARROLLADAS: the ten menus of a block (numbers from the initial one), one a
 -- weekday from the initial date, each with its detail for the attendees counted per meal time
 -- (parameter k is meal time k; a meal time not sent is not served); the calendar's non-working
--- days (dnl_dia_laborable) get none. Returns the numbers created.
+-- days (dnl_dia_laborable) get none: their menu is served on the block's next working day, or the
+-- one before when none follows, so the block keeps every number. Returns the numbers created.
 create or replace function usp_pca_generarminutasdesarrolladas(p_icveconcentradoraciones integer,
   p_inumerominuta_minutainicial integer, p_dfechaaplicacion_minutainicial timestamp,
   p_icanasistlact1_tom1 integer default null, p_icanasistlact1_tom2 integer default null, p_icanasistlact1_hid1 integer default null, p_icanasistlact1_tom3 integer default null,
@@ -72,6 +73,9 @@ declare
     p_icanasistnorm1_com, p_icanasistnorm1_colves, p_icanasistnorm1_colref1, p_icanasistnorm1_mer, p_icanasistnorm1_colref2, p_icanasistnorm2_des,
     p_icanasistnorm2_colmat, p_icanasistnorm2_com, p_icanasistnorm2_colves, p_icanasistnorm2_colref1, p_icanasistnorm2_mer, p_icanasistnorm2_colref2];
   fecha date := p_dfechaaplicacion_minutainicial::date;
+  fin date := (select max(g)::date from (select g from generate_series(p_dfechaaplicacion_minutainicial::date,
+    p_dfechaaplicacion_minutainicial::date + 13, interval '1 day') g where extract(isodow from g) < 6 limit 10) s);
+  dia date;
   numero integer;
   cve integer;
   m record;
@@ -80,12 +84,13 @@ begin
   for k in 0..9 loop
     numero := p_inumerominuta_minutainicial + k;
     while extract(isodow from fecha) > 5 loop fecha := fecha + 1; end loop;
-    -- A non-working day of the calendar gets no menu: its number is skipped, the block keeps its weeks.
-    if not dnl_dia_laborable(fecha) then fecha := fecha + 1; continue; end if;
+    -- A non-working day's menu moves to the block's next working day (the one before when none follows).
+    dia := coalesce((select min(g)::date from generate_series(fecha, fin, interval '1 day') g where dnl_dia_laborable(g::date)),
+      (select max(g)::date from generate_series(p_dfechaaplicacion_minutainicial::date, fecha, interval '1 day') g where dnl_dia_laborable(g::date)));
     insert into tbl_pca_minutadesarrollada (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, iNumeroMinuta,
       iCveConcentradoRaciones, dFechaElaboracion, dFechaAplicacion, bFrutaAsignada, iEstatusSustitucion, iEstatusIntercambio)
     select u.CveNumeroUnidad, u.CveDelegacion, u.CveEsquema, u.CveLocalidad, numero, p_icveconcentradoraciones,
-           localtimestamp, fecha, false, 0, 0
+           localtimestamp, dia, false, 0, 0
     from (select 1) one left join pca_unidad() u on true
     returning iCveMinutaDesarrollada into cve;
     for m in select mn.iCveMenu, mn.iCveHorarioAlimentacion from tbl_pca_menu mn where mn.iNumeroMinuta = numero loop

@@ -86,9 +86,9 @@ Namespace Placa
         <Fact>
         Public Sub ConcentradoRaciones_CalculaElCensoYGeneraLaPlaneacion()
             ' A child's attendance in the counting week (Monday 3 March 2025); the catalogue ships the
-            ' 72 meal times of the rations. The calendar holds the Wednesday of the planned menus.
+            ' 72 meal times of the rations. The calendar holds the last day of the planned menus.
             Catalogos()
-            Dim feriado As Date = LunesPlaneado().AddDays(2)
+            Dim feriado As Date = LunesPlaneado().AddDays(11)
             Sql("insert into dianolaborable values (@p0, 'PRUEBA H8') on conflict do nothing", feriado)
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH29PLACA000000001', 'LACTANTE', '2024-12-01', 3)")
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH29PLACA000000001')")
@@ -109,12 +109,12 @@ Namespace Placa
                     Assert.Contains("correctamente", avisos.Textos.Last())
                     Assert.True(UltimoConcentrado() > concentradoPrevio)
                     Assert.False(Busca(Of Button)(frm, "btnGenerarPlaneacionAtomatica").Enabled)
-                    ' The planned concentrate counts the pickers' period; the holiday gets no menu.
+                    ' The planned concentrate counts the pickers' period; the holiday's menu moves, none is lost.
                     Dim planeado As String = "from tbl_pca_concentradoraciones where bPlaneado and iCveConcentradoRaciones > " & concentradoPrevio
                     Assert.Equal(New Date(2025, 3, 3), CDate(Sql("select dFechaInicio " & planeado)))
                     Assert.Equal(New Date(2025, 3, 9), CDate(Sql("select dFechaFin " & planeado)))
                     Dim fechas As String = "from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = (select iCveConcentradoRaciones " & planeado & ")"
-                    Assert.Equal(9L, CLng(Sql("select count(*) " & fechas)))
+                    Assert.Equal(10L, CLng(Sql("select count(*) " & fechas)))
                     Assert.Equal(0L, CLng(Sql("select count(*) " & fechas & " and dFechaAplicacion::date = @p0", feriado)))
 
                     ' Its census report is dated by the period.

@@ -158,18 +158,19 @@ namespace BELDETOR.Command.Placa.ConcentradoDeRaciones
                 {
                     DateTime inicioDeSemancicloDesarrollado = new DateTime();
                     DateTime inicioDeSemancicloCalculado = new DateTime();
-                    // Start of the cycle the last menu belongs to. Example: menu 20 applied on day
-                    // X gives X-25 as the start.
+                    // Start of the cycle the last menu belongs to, from the week it is applied in (a
+                    // holiday may move it off its Friday). Example: menu 20 applied in the week of
+                    // Monday X gives X-21 as the start.
                     switch (ultimaMinuta.iNumeroMinuta)
                     {
                         case 10:
-                            inicioDeSemancicloDesarrollado = ultimaMinuta.dFechaAplicacion.Value.AddDays(-11);
+                            inicioDeSemancicloDesarrollado = CommonUtils.GetDateFirstDayWeek(ultimaMinuta.dFechaAplicacion.Value).AddDays(-7);
                             break;
                         case 20:
-                            inicioDeSemancicloDesarrollado = ultimaMinuta.dFechaAplicacion.Value.AddDays(-25);
+                            inicioDeSemancicloDesarrollado = CommonUtils.GetDateFirstDayWeek(ultimaMinuta.dFechaAplicacion.Value).AddDays(-21);
                             break;
                         case 30:
-                            inicioDeSemancicloDesarrollado = ultimaMinuta.dFechaAplicacion.Value.AddDays(-39);
+                            inicioDeSemancicloDesarrollado = CommonUtils.GetDateFirstDayWeek(ultimaMinuta.dFechaAplicacion.Value).AddDays(-35);
                             break;
                     }
 
