@@ -82,7 +82,7 @@ Partial Public Class frmReporteMinutaRDS
                         If item.iCveCatIngredienteSustitucion > 0 Then
                             ' Substituted rows match on the substitution key instead of the
                             ' ingredient. Suggested dishes are listed but never get quantities.
-                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveCatIngredienteSustitucion = item.iCveCatIngredienteSustitucion).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
+                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveCatIngredienteSustitucion.Equals(item.iCveCatIngredienteSustitucion)).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
                         Else
                             Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveIngrediente = item.iCveIngrediente).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
                         End If

@@ -156,6 +156,13 @@ Namespace Placa
                 Assert.Contains("FRIJOLES DE LA OLLA CON TORTILLA", texto)
                 Assert.Contains("B61" & vbTab, texto)
                 Assert.DoesNotContain("B46" & vbTab, texto)
+
+                ' The substituted menu names the oats of normal I's oatmeal with their substitute, beside the unsubstituted milk.
+                Dim doce As Integer = Minuta(LunesPlaneado().AddDays(1))
+                Assert.Empty(New BELDETOR.Command.Placa.SustituirIngredientes.PlacaSustituirIngredientesCmd(1, doce, doce, 8, 59, 12, 16, 2).Execute())
+                Busca(Of RadioButton)(frm, "rdbMinutaSustituida").Checked = True
+                Pulsa(frm, "btnVerMinuta")
+                Assert.Contains("AVENA - PAN INTEGRAL", Reporte(salida, "rptMinutaRDS.xls"))
             End Using
         End Sub
 
