@@ -391,6 +391,7 @@ Partial Public Class frmAccionesPersonal
         d.sCurp = txtPCURP.Text.Trim.ToUpper
         d.dPeriodoDesde = dtDAPeriodoDesde.Value.Date
         d.dPeriodoHasta = dtDAPeriodoHasta.Value.Date
+        d.sPeriodo = String.Format("{0:dd/MM/yyyy} - {1:dd/MM/yyyy}", d.dPeriodoDesde, d.dPeriodoHasta)
         d.sCarrera = txtDACarrera.Text.Trim
         d.sInstitucion = txtDAInstitucion.Text.Trim
         If IsNumeric(cbDADocumento.SelectedValue) Then d.siCveTipoDocumento = CShort(cbDADocumento.SelectedValue)
@@ -656,6 +657,7 @@ Partial Public Class frmAccionesPersonal
         d.sCurp = txtPCURP.Text.Trim.ToUpper
         d.dPeriodoDesde = dtDCPeriodoDesde.Value.Date
         d.dPeriodoHasta = dtDCPeriodoHasta.Value.Date
+        d.sPeriodo = String.Format("{0:dd/MM/yyyy} - {1:dd/MM/yyyy}", d.dPeriodoDesde, d.dPeriodoHasta)
         d.sCurso = txtDCCurso.Text.Trim
         d.sLugar = txtDCLugar.Text.Trim
         If txtDCHoras.Text.Trim <> "" Then d.siHoras = CShort(txtDCHoras.Text)
@@ -713,6 +715,7 @@ Partial Public Class frmAccionesPersonal
         d.sCurp = txtPCURP.Text.Trim.ToUpper
         d.dPeriodoDesde = dtEPPeriodoDesde.Value.Date
         d.dPeriodoHasta = dtEPPeriodoHasta.Value.Date
+        d.sPeriodo = String.Format("{0:dd/MM/yyyy} - {1:dd/MM/yyyy}", d.dPeriodoDesde, d.dPeriodoHasta)
         d.sCompania = txtEPCompania.Text.Trim
         d.sPuesto = txtEPPuesto.Text.Trim
         d.sFunciones = txtEPFunciones.Text.Trim

@@ -159,10 +159,14 @@ Namespace Personal
                 Busca(Of TextBox)(frm, "txtEPCompania").Text = "GUARDERIA NORTE"
                 Busca(Of TextBox)(frm, "txtEPPuesto").Text = "ASISTENTE"
                 Pulsa(frm, "btnAceptarExperienciaProfesional")
+                ' The entries just added show their period before they are saved, too.
+                Dim periodo As String = Date.Today.ToString("dd/MM/yyyy") & " - " & Date.Today.ToString("dd/MM/yyyy")
+                Assert.Equal(periodo, Busca(Of DataGridView)(frm, "dgvDatosAcademicos").Rows(0).Cells("Column12").Value)
+                Assert.Equal(periodo, Busca(Of DataGridView)(frm, "dgvDatosComplementarios").Rows(0).Cells("Column13").Value)
+                Assert.Equal(periodo, Busca(Of DataGridView)(frm, "dgvExperienciaProfesional").Rows(0).Cells("Column14").Value)
                 tabs.SelectedIndex = 0
                 Pulsa(frm, "btnAceptar")
 
-                Dim periodo As String = Date.Today.ToString("dd/MM/yyyy") & " - " & Date.Today.ToString("dd/MM/yyyy")
                 Assert.Equal(periodo, Busca(Of DataGridView)(frm, "dgvDatosAcademicos").Rows(0).Cells("Column12").Value)
                 Dim complementarios As DataGridView = Busca(Of DataGridView)(frm, "dgvDatosComplementarios")
                 Assert.Equal(10, complementarios.Columns.Count)
