@@ -191,10 +191,12 @@ returns void language sql as $$
   values (p_iconsecutivo, p_ccurpnino, p_dfechabaja, null, p_ccvetipobaja, p_ccvemotivobaja, p_cobservaciones, true);
 $$;
 
+-- A definitive withdrawal (01) keeps no return date, as usp_createbaja writes it.
 create or replace function usp_updatebaja(p_iconsecutivo integer, p_dfechareingreso timestamp, p_dfechabaja timestamp,
   p_cobservaciones varchar, p_ccurpnino varchar, p_ccvetipobaja varchar, p_ccvemotivobaja varchar)
 returns void language sql as $$
-  update bajas set FechaReingreso = p_dfechareingreso, FechaBaja = p_dfechabaja, Observaciones = p_cobservaciones,
+  update bajas set FechaReingreso = case when p_ccvetipobaja = '01' then null else p_dfechareingreso end,
+                   FechaBaja = p_dfechabaja, Observaciones = p_cobservaciones,
                    CveTipoBaja = p_ccvetipobaja, CveMotivoBaja = p_ccvemotivobaja, bEnviar = true
   where Consecutivo = p_iconsecutivo and CURPNino = p_ccurpnino;
 $$;

@@ -178,6 +178,8 @@ Namespace Bajas
                 End Using
                 Assert.Equal(dia, CDate(Sql("select FechaBaja from bajas where CURPNino = @p0", curp)).Date)
                 Assert.Equal("04", Sql("select CveMotivoBaja from bajas where CURPNino = @p0", curp))
+                ' A definitive withdrawal gets no return date, so the month's reports count the child as withdrawn.
+                Assert.IsType(Of DBNull)(Sql("select FechaReingreso from bajas where CURPNino = @p0", curp))
             Finally
                 Borra(curp)
             End Try
