@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports System.Linq
 Imports System.Windows.Forms
 Imports Xunit
@@ -172,6 +172,8 @@ Namespace Expediente
         Public Sub Cartilla_DosisAdicional_SinVacunasAdicionalesEnElCatalogo_SeNiega()
             Unidad()
             Dim curp As String = Nino(Date.Today.AddMonths(-4), "VACUNADO")
+            ' The shipped additional vaccines (type 3) are set aside for the test.
+            Sql("update vacuna set CveTipoVacuna = -3 where CveTipoVacuna = 3")
             Try
                 Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     dialogos.Responde = Responde(Of Global.IxdeVio.frmVacunaAdicional)(curp, Sub(f) Pulsa(f, "btnSalir"))
@@ -181,6 +183,7 @@ Namespace Expediente
                     Assert.Equal({"No hay vacunas adicionales en el catálogo."}, dialogos.Textos)
                 End Using
             Finally
+                Sql("update vacuna set CveTipoVacuna = 3 where CveTipoVacuna = -3")
                 Borra(curp)
             End Try
         End Sub
