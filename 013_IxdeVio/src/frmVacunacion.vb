@@ -33,9 +33,10 @@ Public Class frmVacunacion
     End Sub
 
     Private Sub btnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscar.Click
-        Dim frmBusca As New frmBuscaNinoCurp
-        frmBusca.Owner = Me
-        frmBusca.ShowDialog()
+        Using frmBusca As New frmBuscaNinoCurp
+            frmBusca.Owner = Me
+            frmBusca.ShowDialog()
+        End Using
         If txtCurp.Text.Trim <> "" Then CargarCartilla()
     End Sub
 
