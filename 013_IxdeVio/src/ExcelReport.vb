@@ -47,8 +47,7 @@ Partial Public Class frmReporteMinutaRDS
                 ' Excel keeps only the upper-left value of a merge, so the header text in B stays.
                 _hojaExcel.Range(_hojaExcel.Cells(FilaExcel, "B"), _hojaExcel.Cells(FilaExcel, "O")).MergeCells = True
 
-                ' Starting at the first page's row means this first advance always jumps to the
-                ' second page's start row.
+                ' Each advance moves to the next entry's row: the next row of the menu's pages.
                 FilaExcel = GetNextRowIndex(FilaExcel, paginas)
 
                 ' Filters by dish only, not by hour. The same ingredient with another substitute
@@ -83,7 +82,7 @@ Partial Public Class frmReporteMinutaRDS
                         If item.iCveCatIngredienteSustitucion > 0 Then
                             ' Substituted rows match on the substitution key instead of the
                             ' ingredient. Suggested dishes are listed but never get quantities.
-                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveCatIngredienteSustitucion = item.iCveCatIngredienteSustitucion).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
+                            Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveCatIngredienteSustitucion.Equals(item.iCveCatIngredienteSustitucion)).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
                         Else
                             Totales = detalleMinuta.Where(Function(x) x.cHoraProgramada = Platillo.cHoraProgramada And x.iCveCatPlatillo = Platillo.iCveCatPlatillo And x.Pca_CatPlatilloDto.bPlatilloSugerido = 0 And x.iCveIngrediente = item.iCveIngrediente).Select(Function(ing) New With {Key .dTotalIngrediente = ing.dTotalIngrediente, Key .iCveCatRegimenAlimenticio = ing.iCveCatRegimenAlimenticio}).ToList()
                         End If

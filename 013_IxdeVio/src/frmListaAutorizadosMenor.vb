@@ -61,8 +61,9 @@ Public Class frmListaAutorizadosMenor
             Dim dt As DataTable = ListToTable(Of PersonaAutorizadaExtendedDto).ListToDatatable(listPersonaAutorizadaExtendedDto)
 
             ' AutoGenerateColumns is False, so the five designer columns are bound by index in
-            ' their designer order. Column 4 is hidden and holds the relationship code that the
-            ' add and modify loops read.
+            ' their designer order, before the data source (Mono binds a column only when the
+            ' source is set). Column 4 is hidden and holds the relationship code that the add and
+            ' modify loops read.
             dgAutorizados.Columns(0).DataPropertyName = "sCvePersonaAutorizada"
             dgAutorizados.Columns(1).DataPropertyName = "sNombre"
             dgAutorizados.Columns(2).DataPropertyName = "sDomicilio"
@@ -198,10 +199,10 @@ Public Class frmListaAutorizadosMenor
                 End Select
             Next
             frmP.sParentescoNinoSeleccionado = sParentescoNinoSeleccionado
-            ' These two dialog controls are disabled when modifying. The dialog gets the key from
-            ' column 0 of the current row.
+            ' The person cannot be changed when modifying; the dialog gets the key from column 0 of
+            ' the current row, and its button opens that person's detail.
             frmP.cbAutorizados.Enabled = False
-            frmP.btnBuscaFolio.Enabled = False
+            frmP.btnBuscaFolio.Text = "Detalle"
 
             frmP.ShowDialog()
 

@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports System.Linq
 Imports System.Windows.Forms
 Imports Xunit
@@ -164,6 +164,26 @@ Namespace Expediente
                 Sql("delete from cartillavacunacion where CURPNino = @p0", curp)
                 Sql("delete from dosis where CveVacuna = '96' and CveEsquemaVacunacion = 99")
                 Sql("delete from vacuna where CveVacuna = '96'")
+                Borra(curp)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub Cartilla_DosisAdicional_SinVacunasAdicionalesEnElCatalogo_SeNiega()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-4), "VACUNADO")
+            ' The shipped additional vaccines (type 3) are set aside for the test.
+            Sql("update vacuna set CveTipoVacuna = -3 where CveTipoVacuna = 3")
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    dialogos.Responde = Responde(Of Global.IxdeVio.frmVacunaAdicional)(curp, Sub(f) Pulsa(f, "btnSalir"))
+                    Dim frm As Global.IxdeVio.frmVacunacion = AbreDesdeMenu(Of Global.IxdeVio.frmVacunacion)(main, "opcExpConsultaVacunas_Click")
+                    Pulsa(frm, "btnBuscar")
+                    Pulsa(frm, "btnVacunaAdicional")
+                    Assert.Equal({"No hay vacunas adicionales en el catálogo."}, dialogos.Textos)
+                End Using
+            Finally
+                Sql("update vacuna set CveTipoVacuna = 3 where CveTipoVacuna = -3")
                 Borra(curp)
             End Try
         End Sub

@@ -34,6 +34,30 @@ Namespace Placa
         End Sub
 
         <Fact>
+        Public Sub FormulasLacteas_CalculaLasFormulasYRechazaAUnMenorFueraDeLactantes()
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH8FORMULA00000001', 'MATERNAL', @p0, 3)", Date.Today.AddMonths(-20))
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmFormulasLacteas)(main, "opcPcaCalcularFormulasLacteas_Click")
+                    ' The modified formula's bottles of the day: its dishes, the reserve and the total.
+                    Pulsa(frm, "btnCalcularFormula")
+                    Dim formulas = Busca(Of DataGridView)(frm, "dgvFormulas").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                    Assert.Equal({"FORMULA DE INICIO 120 ML", "FORMULA DE INICIO 150 ML", "Reserva 150 ml", "Total"}, formulas.Where(Function(t) t <> ""))
+
+                    ' A 20-month child takes no bottles: the command's message.
+                    Dim pestanas = Busca(Of TabControl)(frm, "tcFormulas")
+                    pestanas.SelectedTab = pestanas.TabPages("tpLecheMaterna")
+                    Busca(Of TextBox)(frm, "txtCurp").Text = "TH8FORMULA00000001"
+                    Pulsa(frm, "btnAgregar")
+                    Assert.Contains("no es candidato", avisos.Textos.Last())
+                End Using
+            Finally
+                Sql("delete from tbl_pca_formulamodprotseg")
+                Sql("delete from ninos where CURPNino = 'TH8FORMULA00000001'")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ConcentradoRaciones_ValidaElPeriodoYLasAsistencias()
             Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                 Dim frm = AbrePlaca(Of Global.IxdeVio.frmConcentradoRaciones)(main, "opcPcaConcentradoRacionesServ_Click")
@@ -61,10 +85,11 @@ Namespace Placa
 
         <Fact>
         Public Sub ConcentradoRaciones_CalculaElCensoYGeneraLaPlaneacion()
-            ' Every meal time of the rations (1 to 72) in the catalogue, and a child's attendance in
-            ' the counting week (Monday 3 March 2025).
+            ' A child's attendance in the counting week (Monday 3 March 2025); the catalogue ships the
+            ' 72 meal times of the rations. The calendar holds the last day of the planned menus.
             Catalogos()
-            Sql("insert into tbl_pca_horarioalimentacion select n, 1, 9901, '09:00', 0, 0, 'HORARIO ' || n from generate_series(2, 72) n where n <> 13")
+            Dim feriado As Date = LunesPlaneado().AddDays(11)
+            Sql("insert into dianolaborable values (@p0, 'PRUEBA H8') on conflict do nothing", feriado)
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH29PLACA000000001', 'LACTANTE', '2024-12-01', 3)")
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH29PLACA000000001')")
             Dim concentradoPrevio As Integer = UltimoConcentrado()
@@ -84,8 +109,26 @@ Namespace Placa
                     Assert.Contains("correctamente", avisos.Textos.Last())
                     Assert.True(UltimoConcentrado() > concentradoPrevio)
                     Assert.False(Busca(Of Button)(frm, "btnGenerarPlaneacionAtomatica").Enabled)
+                    ' The planned concentrate counts the pickers' period; the holiday's menu moves, none is lost.
+                    Dim planeado As String = "from tbl_pca_concentradoraciones where bPlaneado and iCveConcentradoRaciones > " & concentradoPrevio
+                    Assert.Equal(New Date(2025, 3, 3), CDate(Sql("select dFechaInicio " & planeado)))
+                    Assert.Equal(New Date(2025, 3, 9), CDate(Sql("select dFechaFin " & planeado)))
+                    Dim fechas As String = "from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = (select iCveConcentradoRaciones " & planeado & ")"
+                    Assert.Equal(10L, CLng(Sql("select count(*) " & fechas)))
+                    Assert.Equal(0L, CLng(Sql("select count(*) " & fechas & " and dFechaAplicacion::date = @p0", feriado)))
+
+                    ' Its census report is dated by the period.
+                    Dim salida As String = Path.Combine(Path.GetTempPath(), "h8_censo_" & Guid.NewGuid().ToString("N"))
+                    Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", salida)
+                    Dim reporte = AbrePlaca(Of Global.IxdeVio.frmReportConcentadoCenso)(main, "opcPcaRptConcentradoYCenso_Click")
+                    Dim concentrados = Busca(Of DataGridView)(reporte, "dgvConcentrados")
+                    concentrados.CurrentCell = concentrados.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(0).Value) = UltimoConcentrado()).Cells(0)
+                    Pulsa(reporte, "btnCenso")
+                    Assert.Contains("A5" & vbTab & "03/03/2025", Global.VB.Tests.AyudaPlaca.Reporte(salida, "rptConcentradoCenso.xls"))
+                    Directory.Delete(salida, True)
                 End Using
             Finally
+                Sql("delete from dianolaborable where Descripcion = 'PRUEBA H8'")
                 Sql("update tbl_pca_parametros set dPrimeraMinuta = @p0 where iCveParametro = 1", primeraMinuta)
                 BorraPlaneacion(concentradoPrevio)
                 Sql("delete from asistencias where CURPNino = 'TH29PLACA000000001'")
