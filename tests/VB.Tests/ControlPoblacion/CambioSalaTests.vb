@@ -41,6 +41,7 @@ Namespace ControlPoblacion
             Finally
                 Sql("delete from bitacoraenvios where Folio = 'FZ25'")
                 Sql("delete from salas where CveNumeroSala = 'Z92'")
+                Sql("delete from numerossala where CveNumeroSala = 'Z92'")
             End Try
         End Sub
 

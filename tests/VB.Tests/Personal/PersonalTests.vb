@@ -378,14 +378,20 @@ Namespace Personal
             Sql("insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima) " &
                 "values ('Z92', 'SALA PRUEBA Z2', 0, 'M', 71, 'M') on conflict do nothing")
             Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('Z92', 'Z999', '99', 10) on conflict do nothing")
-            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
-                Dim frm As Global.IxdeVio.frmActivarPersonal = Abre(Of Global.IxdeVio.frmActivarPersonal)(main, "opcPersReingreso_Click")
-                Busca(Of TextBox)(frm, "txtCURP").Text = curp
-                Busca(Of ComboBox)(frm, "cbSala").SelectedValue = "Z92"
-                Pulsa(frm, "btnAceptar")
-                Assert.Contains("El personal fue reingresado.", dialogos.Textos)
-            End Using
-            Assert.Equal("Z92", Sql("select cCveNumeroSala from tbl_personal where cCurp = @p0", curp))
+            Try
+                Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm As Global.IxdeVio.frmActivarPersonal = Abre(Of Global.IxdeVio.frmActivarPersonal)(main, "opcPersReingreso_Click")
+                    Busca(Of TextBox)(frm, "txtCURP").Text = curp
+                    Busca(Of ComboBox)(frm, "cbSala").SelectedValue = "Z92"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Contains("El personal fue reingresado.", dialogos.Textos)
+                End Using
+                Assert.Equal("Z92", Sql("select cCveNumeroSala from tbl_personal where cCurp = @p0", curp))
+            Finally
+                ' Room Z92 is also Cambio de Sala / Área's integration room (CveRegimen 02).
+                Sql("delete from salas where CveNumeroSala = 'Z92'")
+                Sql("delete from numerossala where CveNumeroSala = 'Z92'")
+            End Try
         End Sub
 
         <Fact>
