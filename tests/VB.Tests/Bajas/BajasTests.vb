@@ -57,7 +57,7 @@ Namespace Bajas
             Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
             Constants.gsCveDelegacion = "09" : Constants.gsCveNumeroUnidad = "0001" : Constants.gsCveLocalidad = "01" : Constants.gsCveEsquema = "G"
             Sql("delete from unidad")
-            Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA ORDINARIA 0001', 60, '01')")
+            Sql("insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0001', '09', 'G', '01', 'GUARDERIA ORDINARIA 0001', 240, '01')")
             NuevoProxy()
             Return anteriores
         End Function

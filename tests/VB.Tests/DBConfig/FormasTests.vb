@@ -136,7 +136,7 @@ Public Class ConfiguraDBConfigTests
             Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=BDSIAG;User ID=sa;Password=sa;Pooling=false")
                 cn.Open()
                 Assert.Equal("Configuracion inicial", New SqlCommand("SELECT Descripcion FROM version WHERE Actual = 1", cn).ExecuteScalar())
-                Assert.Equal(3, Convert.ToInt32(New SqlCommand("SELECT COUNT(*) FROM salas WHERE CveNumeroUnidad = '0001'", cn).ExecuteScalar()))
+                Assert.Equal(12, Convert.ToInt32(New SqlCommand("SELECT COUNT(*) FROM salas WHERE CveNumeroUnidad = '0001'", cn).ExecuteScalar()))
             End Using
         Finally
             ' The tests that follow expect BDSIAG without a unit row (they add their own).
