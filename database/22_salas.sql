@@ -89,7 +89,8 @@ language sql stable as $$
   select s.CveNumeroSala, s.CveNumeroUnidad, s.CveDelegacion, s.Capacidad, n.Descripcion
   from salas s left join numerossala n on n.CveNumeroSala = s.CveNumeroSala
   where s.CveNumeroUnidad = p_ccvenumerounidad and s.CveDelegacion = p_ccvedelegacion
-    and s.CveNumeroSala = '111' and coalesce(s.Capacidad, 0) > 0;
+    and n.CveTipoSala = 'PRE' and coalesce(s.Capacidad, 0) > 0
+  order by s.CveNumeroSala;
 $$;
 
 -- SEARCH_SALA_MENOR (EvD combos): the rooms of the unit that have a capacity.
