@@ -385,10 +385,10 @@ Public Class frmCambioSalaArea
         resGuardar = GuardarInformacionSalasNinoIntegraciones(salas)
 
         If resGuardar = True Then
-            lblMensaje.Text = "El proceso se efectuó satisfactoriamente."
             ' Rerunning the query refreshes the grid and the closed-month state after a successful
-            ' save.
+            ' save; it clears the message, so the message follows it.
             btnConsultar_Click(sender, e)
+            lblMensaje.Text = "El proceso se efectuó satisfactoriamente."
         End If
 
     End Sub
