@@ -38,7 +38,7 @@ Namespace AldeVanTests
                 Assert.False(CBool(Ejecuta("select bEnviar from justificaciones")))
                 Assert.True(CBool(Ejecuta("select Ejecutado and Parametros is not null from dataversionunidad")))
             Finally
-                Ejecuta("delete from unidad; delete from justificaciones; delete from dataversionunidad; delete from controlhistorico; " &
+                Ejecuta("delete from unidad; delete from salas where CveNumeroUnidad = '0001'; delete from justificaciones; delete from dataversionunidad; delete from controlhistorico; " &
                         "delete from turno where CveTurno = '02'; delete from version where OIDVersion = 'CAT2026'; delete from dataversionserver")
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
             End Try

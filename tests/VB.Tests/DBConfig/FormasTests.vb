@@ -139,10 +139,11 @@ Public Class ConfiguraDBConfigTests
                 Assert.Equal(12, Convert.ToInt32(New SqlCommand("SELECT COUNT(*) FROM salas WHERE CveNumeroUnidad = '0001'", cn).ExecuteScalar()))
             End Using
         Finally
-            ' The tests that follow expect BDSIAG without a unit row (they add their own).
+            ' The tests that follow expect BDSIAG without a unit row and its rooms (they add their own).
             Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=BDSIAG;User ID=sa;Password=sa;Pooling=false")
                 cn.Open()
                 Call New SqlCommand("DELETE FROM unidad", cn).ExecuteNonQuery()
+                Call New SqlCommand("DELETE FROM salas WHERE CveNumeroUnidad = '0001'", cn).ExecuteNonQuery()
             End Using
         End Try
     End Sub

@@ -31,7 +31,7 @@ Namespace Sistema
                 End Using
                 Assert.Equal("07:00:00 16:00:00", AccesoTests.Ejecuta("select HoraEntrada::time || ' ' || HoraSalida::time from unidad"))
             Finally
-                AccesoTests.Ejecuta("delete from unidad")
+                AccesoTests.Ejecuta("delete from unidad; delete from salas where CveNumeroUnidad = '0001'")
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
             End Try
         End Sub

@@ -126,7 +126,7 @@ Namespace Sistema
                 End Using
             Finally
                 BELDETOR.Framework.Util.Constants.gsServerBELDETORSync = anterior
-                AccesoTests.Ejecuta("delete from unidad")
+                AccesoTests.Ejecuta("delete from unidad; delete from salas where CveNumeroUnidad = '0001'")
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
             End Try
         End Sub
