@@ -27,7 +27,7 @@ Namespace ControlPoblacion
         Public Sub CambioSalaArea_MesCerrado_NoPermiteGuardar()
             Unidad()
             Sql("insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima, CveRegimen) " &
-                "values ('Z92', 'INTEGRACION Z', 0, 'M', 71, 'M', '02') on conflict (CveNumeroSala) do update set CveRegimen = '02'")
+                "values ('Z92', 'INTEGRACION Z', 0, 'M', 71, 'M', '02') on conflict do nothing")
             Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('Z92', 'Z999', '99', 10) on conflict do nothing")
             ' This month closed: its report sent (folio FZ25, removed after).
             Sql("insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values (now(), @p0, 'RE', 'FZ25', 1)", Date.Today.ToString("yyyyMM"))
