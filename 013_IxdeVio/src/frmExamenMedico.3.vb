@@ -38,9 +38,8 @@ Partial Public Class frmExamenMedico
                 _vExamen.sOtrosAntecedentes = IIf(txtOtrosAntecedentesFamiliares.Text = "", Nothing, txtOtrosAntecedentesFamiliares.Text)
             End If
 
-            ' Text is assigned straight to these properties. If iEdadMadre or nPesoPerinatal is a
-            ' numeric type, empty or non-numeric text fails the implicit conversion, and the error
-            ' surfaces through the Catch.
+            ' Text is assigned straight to these properties; Aceptar lets only numbers through for
+            ' the numeric iEdadMadre and nPesoPerinatal.
             _vExamen.iEdadMadre = Me.txtMadreEdad.Text
             _vExamen.sG = Me.txtGestas.Text
             _vExamen.sP = Me.txtPartos.Text

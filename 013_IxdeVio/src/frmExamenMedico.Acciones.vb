@@ -92,12 +92,14 @@ Partial Public Class frmExamenMedico
     ''' decides the request: a child without permanent health conditions (apto) keeps it in process,
     ''' ready for Inscribir (CambiaEstatusSolicutud, without the cancellation values frmAcciones
     ''' sends along); one with them has the request cancelled and the room's place returned
-    ''' (CancelaSolicitud). The doctor's name and medical unit are required.
+    ''' (CancelaSolicitud). The doctor's name and medical unit are required, and the mother's age
+    ''' and the perinatal weight must be numbers.
     ''' </summary>
     Private Sub btnAcepatar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAcepatar.Click
         lblRequerido_NombreMedico.Visible = (txtNombreMedico.Text.Trim = "")
         lblRequerido_MedicoUnidadMedica.Visible = (cboMedicoUnidadMedica.SelectedValue Is Nothing)
-        If txtNombreMedico.Text.Trim = "" Or cboMedicoUnidadMedica.SelectedValue Is Nothing Then
+        lblRequerido_PesoPerinatal.Visible = Not IsNumeric(txtPesoPerinatal.Text)
+        If txtNombreMedico.Text.Trim = "" Or cboMedicoUnidadMedica.SelectedValue Is Nothing Or Not IsNumeric(txtMadreEdad.Text) Or Not IsNumeric(txtPesoPerinatal.Text) Then
             MsgBox("Favor de capturar los campos obligatorios marcados con *.", MsgBoxStyle.Information, Me.Text)
             Exit Sub
         End If

@@ -540,6 +540,40 @@ Namespace Solicitudes
             End Try
         End Sub
 
+        ''' <summary>Aceptar with Edad de la madre, then Peso perinatal, left empty asks for the required fields and saves nothing; filled, the exam is saved.</summary>
+        <Fact>
+        Public Sub ExamenMedico_SinEdadDeLaMadreOPesoPerinatal_PideLosCamposObligatorios()
+            Catalogos()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            Dim curpNino As String = Curp("EXAE")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9310, curpNino, nss, 2)
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
+            Dim guardados As Integer = -1
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Examen(avisos, main, folio, Sub(f)
+                                                    Texto(f, "txtNombreMedico", "MEDICO PRUEBA")
+                                                    Texto(f, "txtPesoPerinatal", "3.2")
+                                                    Busca(Of Button)(f, "btnAcepatar").PerformClick()
+                                                    Texto(f, "txtMadreEdad", "30")
+                                                    Texto(f, "txtPesoPerinatal", "")
+                                                    Busca(Of Button)(f, "btnAcepatar").PerformClick()
+                                                    guardados = CInt(Sql("select count(*) from examenmedico where CURPNino = @p0", curpNino))
+                                                    LlenaExamen(f, False)
+                                                End Sub)
+                    Assert.Equal(2, avisos.Textos.Where(Function(t) t = "Favor de capturar los campos obligatorios marcados con *.").Count())
+                End Using
+                Assert.Equal(0, guardados)
+                Assert.Equal(1, CInt(Sql("select count(*) from examenmedico where CURPNino = @p0", curpNino)))
+            Finally
+                Sql("delete from examenmedico where CURPNino = @p0", curpNino)
+                BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
         ''' <summary>
         ''' The exam's tabs and group boxes carry captions (not their designer names), and every field
         ''' outside a captioned group box has a captioned label on its left.
