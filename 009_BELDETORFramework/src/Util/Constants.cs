@@ -61,7 +61,11 @@ namespace BELDETOR.Framework.Util
 
         #region Fixed values
         public const string CADENA_VACIA = "";
-        public const string sRegistroPatronalDRARONO = "";
+        /// <summary>
+        /// The registro patronal of a Becario DRARONO tutor, in the form frmAcciones checks (NRP
+        /// with its check digit, modality 10) and names as the DRARONO's own (ObtenerRegPatronalDRARONO).
+        /// </summary>
+        public const string sRegistroPatronalDRARONO = "01051129102";
 
         /// <summary>
         /// The preschool room ("111") and the special rooms ("112" to "115"), which get no

@@ -99,6 +99,31 @@ Namespace Solicitudes
             End Try
         End Sub
 
+        ''' <summary>A tutor who is a Becario DRARONO (matrícula given): the registro patronal the form fixes passes its check and the request is saved with it.</summary>
+        <Fact>
+        Public Sub Registro_TutorBecarioDRARONO_SeGuardaConElRegistroPatronalDRARONO()
+            Catalogos()
+            Dim curpNino As String = Curp("SOLB")
+            Dim nss As String = NssValido()
+            Dim servidor As String = Constants.gsServerInscripcion
+            Constants.gsServerInscripcion = "http://127.0.0.1:1/SIAGC_WS/Inscripcion.asmx"
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
+                    Pulsa(frm, "btnAgregar")
+                    LlenaSolicitud(frm, curpNino, nss)
+                    Busca(Of RadioButton)(frm, "rbTipoTutorBecarioDRARONO").Checked = True
+                    Texto(frm, "txtEMatricula", "A0001234")
+                    Pulsa(frm, "btnAceptar")
+                    Assert.True(avisos.Textos.Contains("La solicitud se registró correctamente."), String.Join(" | ", avisos.Textos))
+                End Using
+                Assert.Equal(Constants.sRegistroPatronalDRARONO, CStr(Sql("select RegistroPatronal from empresaasegurado where NSS = @p0", nss)))
+            Finally
+                Constants.gsServerInscripcion = servidor
+                BorraPendiente(curpNino, nss)
+            End Try
+        End Sub
+
         ''' <summary>
         ''' A central stand-in of the test's own (its store fresh from the seed) on a free port; the
         ''' process.
