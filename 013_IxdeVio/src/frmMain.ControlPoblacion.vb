@@ -7,14 +7,14 @@ Partial Public Class frmMain
 
     Private Sub opcCtrlPobAsistenciaManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcCtrlPobAsistenciaManual.Click
         Dim frmToLoad As New frmAsistenciaManual
-        frmToLoad.snombrePersona = nombre
+        frmToLoad.snombrePersona = BELDETOR.Framework.Util.Constants.NombreCompleto
         frmToLoad.MdiParent = Me
         frmToLoad.Show()
     End Sub
 
     Private Sub opcCtrlPobAsistenciaEmergencia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcCtrlPobAsistenciaEmergencia.Click
         Dim frmToLoad As New frmAsistenciaManual
-        frmToLoad.snombrePersona = nombre
+        frmToLoad.snombrePersona = BELDETOR.Framework.Util.Constants.NombreCompleto
         frmToLoad.bEmergencia = True
         frmToLoad.Text = "Registro por Emergencia"
         frmToLoad.MdiParent = Me

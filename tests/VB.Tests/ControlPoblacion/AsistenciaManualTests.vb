@@ -128,6 +128,40 @@ Namespace ControlPoblacion
             End Try
         End Sub
 
+        ''' <summary>The bitácora rows of an entry by credential and of an exit by emergency name the user of the session, as log-in leaves it.</summary>
+        <Fact>
+        Public Sub ManualYEmergencia_LaBitacoraNombraAlUsuarioDeLaSesion()
+            Unidad()
+            Dim curp As String = Nino(Date.Today.AddMonths(-2))
+            Credencial(curp)
+            Dim usuario As String = BELDETOR.Framework.Util.Constants.NombreCompleto
+            BELDETOR.Framework.Util.Constants.NombreCompleto = "USUARIO " & curp
+            Try
+                Using dialogos As New Avisos() With {.Confirma = True}, main As New Global.IxdeVio.frmMain()
+                    Assert.StartsWith("Entrada", Registra(AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaManual_Click"), curp & "1"))
+                    Dim enviado As Boolean = False
+                    dialogos.Responde = Function(f As Form)
+                                            If Not TypeOf f Is Global.IxdeVio.frmBuscaMenor Then Return False
+                                            If enviado Then Return True
+                                            enviado = True
+                                            f.BeginInvoke(New MethodInvoker(Sub()
+                                                                                Busca(Of ComboBox)(f, "cbNinos").SelectedValue = curp
+                                                                                Pulsa(f, "btnAceptar")
+                                                                            End Sub))
+                                            Return True
+                                        End Function
+                    Dim frm As Global.IxdeVio.frmAsistenciaManual = AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaEmergencia_Click")
+                    Application.DoEvents()
+                    Assert.StartsWith("Salida", Busca(Of Label)(frm, "lblMovimiento").Text)
+                End Using
+                Assert.Equal(2L, CLng(Sql("select count(*) from bitacora where NombreUsuario = @p0 and Descripcion = @p1", "USUARIO " & curp, curp)))
+            Finally
+                BELDETOR.Framework.Util.Constants.NombreCompleto = usuario
+                Sql("delete from bitacora where Descripcion = @p0", curp)
+                Borra(curp)
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
