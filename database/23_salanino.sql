@@ -19,9 +19,11 @@ returns void language sql as $$
   where CURPNino = p_ccurpnino and MesIngreso = p_cmesingreso;
 $$;
 
+-- The child's records of the months after p_cmesingreso (a withdrawal's month, yyyyMM): the child
+-- stays in its withdrawal month's room.
 create or replace function usp_deletesalaninocurp(p_ccurpnino varchar, p_cmesingreso varchar)
 returns void language sql as $$
-  delete from salasnino where CURPNino = p_ccurpnino and MesIngreso = p_cmesingreso;
+  delete from salasnino where CURPNino = p_ccurpnino and MesIngreso > p_cmesingreso;
 $$;
 
 -- ===================== Records of a child =====================

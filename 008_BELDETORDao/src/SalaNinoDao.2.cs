@@ -712,7 +712,7 @@ namespace BELDETOR.Dao
         }
 
         /// <summary>
-        /// Removes the child's room record for the given entry month. It returns true whenever no
+        /// Removes the child's room records of the entry months after the given one. It returns true whenever no
         /// SqlException occurs, even if no row matched.
         /// </summary>
         public bool DELETE_SALA_NINO(SalaNinoDto dto)

@@ -249,7 +249,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         AseguradoDao aseguradoBajaDao = new AseguradoDao(sqlConnection, sqlTransaction);
                         EmpresaAseguradoDao empresaAseguradoDao = new EmpresaAseguradoDao(sqlConnection, sqlTransaction);
                         SalaNinoDto ninoSala = new SalaNinoDto();
-                        // The room row removed is the one for the month of the latest recorded
+                        // The room rows removed are those after the month of the latest recorded
                         // withdrawal, which can differ from this request's date.
                         baja = bajasDao.GET_MAX_FECHA_BAJA(bajasDto);
                         ninoSala.sCURPNino = bajasDto.sCURPNino;
