@@ -37,7 +37,7 @@ create or replace function usp_readdataversionu(p_cversion varchar)
 returns table (Version varchar, Fecha timestamp, Comando text)
 language sql stable as $$
   select d.Version::varchar, d.Fecha, d.Comando from dataversion d
-   where d.Version::text = trim(p_cversion) order by d.IdDataVersion;
+   where d.Version = trim(p_cversion)::numeric order by d.IdDataVersion;
 $$;
 
 -- ===================== Unit changes waiting for central (DataVersionUnidad) =====================

@@ -66,6 +66,26 @@ Namespace IxdeVio
             End Using
         End Sub
 
+        ''' <summary>
+        ''' The log-in's database-version check records the program's version (as frmMain writes it,
+        ''' major.minor) once, and finds it at the next log-in.
+        ''' </summary>
+        <Fact>
+        Public Sub VersionBD_SeRegistraUnaVezYSeEncuentraAlEntrarDeNuevo()
+            ConexionBd()
+            Sql("delete from dataversion")
+            Try
+                Using frm As New Global.IxdeVio.frmMain()
+                    Dim verifica As MethodInfo = frm.GetType().GetMethod("VerificaVersionBD", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Assert.True(CBool(verifica.Invoke(frm, Nothing)))
+                    Assert.True(CBool(verifica.Invoke(frm, Nothing)))
+                End Using
+                Assert.Equal(1L, CLng(Sql("select count(*) from dataversion")))
+            Finally
+                Sql("delete from dataversion")
+            End Try
+        End Sub
+
         Private Shared Function Opcion(ByVal frm As Global.IxdeVio.frmMain, ByVal nombre As String) As ToolStripItem
             Return CType(frm.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), ToolStripItem)
         End Function
