@@ -118,13 +118,21 @@ Partial Public Class frmAccionesPersonal
         btnAgregarHuella.Enabled = (sCurpSel <> "")
     End Sub
 
+    ''' <summary>Shows valor, a stored value, in a bound list, blank where it is empty or not listed: under Mono the first -1
+    ''' takes the list's position back to its first entry and selects it, and only a second -1 leaves it blank.</summary>
+    Private Shared Sub SeleccionaValor(ByVal lista As ComboBox, ByVal valor As Object)
+        lista.SelectedIndex = -1
+        lista.SelectedIndex = -1
+        If valor IsNot Nothing Then lista.SelectedValue = valor
+    End Sub
+
     Private Sub Limpia()
         For Each caja As TextBox In New TextBox() {txtPCURP, txtPNombre, txtPApellidoPaterno, txtPApellidoMaterno, txtPNSS, txtPCalle, txtPNumeroExterior,
                                                    txtPNumeroInterior, txtPCodigoPostal, txtPColonia, txtPTelefono, txtPTelefonoCelular, txtPEmail, txtPObservaciones}
             caja.Text = ""
         Next
         For Each lista As ComboBox In New ComboBox() {cbPEstadoCivil, cbPEstadoContrato, cbPCategoria, cbPEntidadFederativa, cbPMunicipio, cbPSala, cbPTurno}
-            lista.SelectedIndex = -1
+            SeleccionaValor(lista, Nothing)
         Next
         txtCURP.Text = ""
         lblNombrePersonal.Text = ""
@@ -166,13 +174,13 @@ Partial Public Class frmAccionesPersonal
         txtPTelefonoCelular.Text = Trim(p.sTelefonoCelular)
         txtPEmail.Text = Trim(p.sCorreoElectronico)
         txtPObservaciones.Text = Trim(p.sObservaciones)
-        If p.sCveEstadoCivil IsNot Nothing Then cbPEstadoCivil.SelectedValue = p.sCveEstadoCivil
-        If p.siCveEstadoContrato.HasValue Then cbPEstadoContrato.SelectedValue = p.siCveEstadoContrato.Value
-        If p.siCveCategoria.HasValue Then cbPCategoria.SelectedValue = p.siCveCategoria.Value
-        If p.siCveEntidadFederativa.HasValue Then cbPEntidadFederativa.SelectedValue = p.siCveEntidadFederativa.Value
-        If p.siCveMunicipio.HasValue Then cbPMunicipio.SelectedValue = p.siCveMunicipio.Value
-        If p.sCveNumeroSala IsNot Nothing Then cbPSala.SelectedValue = Trim(p.sCveNumeroSala)
-        If p.sCveTurno IsNot Nothing Then cbPTurno.SelectedValue = Trim(p.sCveTurno)
+        SeleccionaValor(cbPEstadoCivil, p.sCveEstadoCivil)
+        SeleccionaValor(cbPEstadoContrato, p.siCveEstadoContrato)
+        SeleccionaValor(cbPCategoria, p.siCveCategoria)
+        SeleccionaValor(cbPEntidadFederativa, p.siCveEntidadFederativa)
+        SeleccionaValor(cbPMunicipio, p.siCveMunicipio)
+        SeleccionaValor(cbPSala, Trim(p.sCveNumeroSala))
+        SeleccionaValor(cbPTurno, Trim(p.sCveTurno))
 
         listDatosAcademicos = If(cmd.GetResultDatosAcademicos(), New List(Of PersonalDatosAcademicosExtendedDto))
         listDatosComplementarios = If(cmd.GetResultDatosComplementarios(), New List(Of PersonalDatosComplementariosExtendedDto))
@@ -344,7 +352,7 @@ Partial Public Class frmAccionesPersonal
         If d.dPeriodoHasta.HasValue Then dtDAPeriodoHasta.Value = d.dPeriodoHasta.Value
         txtDACarrera.Text = Trim(d.sCarrera)
         txtDAInstitucion.Text = Trim(d.sInstitucion)
-        If d.siCveTipoDocumento.HasValue Then cbDADocumento.SelectedValue = CShort(d.siCveTipoDocumento.Value)
+        SeleccionaValor(cbDADocumento, d.siCveTipoDocumento)
     End Sub
 
     Private Sub btnAgregarDatosAcademicos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgregarDatosAcademicos.Click
@@ -620,7 +628,7 @@ Partial Public Class frmAccionesPersonal
         txtDCCurso.Text = Trim(d.sCurso)
         txtDCLugar.Text = Trim(d.sLugar)
         txtDCHoras.Text = If(d.siHoras.HasValue, d.siHoras.Value.ToString, "")
-        If d.siCveTipoDocumento.HasValue Then cbDCDocumento.SelectedValue = d.siCveTipoDocumento.Value
+        SeleccionaValor(cbDCDocumento, d.siCveTipoDocumento)
     End Sub
 
     Private Sub btnAgregarDatosComplementarios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgregarDatosComplementarios.Click
@@ -735,7 +743,7 @@ Partial Public Class frmAccionesPersonal
     Private Sub dgvIdiomas_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvIdiomas.Click, dgvIdiomas.DoubleClick
         Dim d As PersonalIdiomasExtendedDto = Seleccionado(Of PersonalIdiomasExtendedDto)(dgvIdiomas)
         If d Is Nothing Then Return
-        If d.siCveIdioma.HasValue Then cbIIdioma.SelectedValue = d.siCveIdioma.Value
+        SeleccionaValor(cbIIdioma, d.siCveIdioma)
         txtICentroEstudios.Text = Trim(d.sCentroEstudios)
         txtIPHabla.Text = CStr(d.siHablado)
         txtIPLectura.Text = CStr(d.siLectura)

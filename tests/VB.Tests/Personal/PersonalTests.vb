@@ -191,7 +191,7 @@ Namespace Personal
             End Using
         End Sub
 
-        ''' <summary>Agregar after a person was shown: the new one does not take the shown one's state.</summary>
+        ''' <summary>Agregar after a person was shown: the lists are blank, and the new one is saved with no state.</summary>
         <Fact>
         Public Sub Registro_Agregar_NoConservaLosCatalogosDelAnterior()
             Empleado(1)
@@ -202,18 +202,57 @@ Namespace Personal
                     Dim frm As Global.IxdeVio.frmAccionesPersonal = Registro(main, dialogos)
                     Assert.Equal(CShort(9), Busca(Of ComboBox)(frm, "cbPEntidadFederativa").SelectedValue)
                     Pulsa(frm, "btnAgregar")
+                    For Each lista As String In {"cbPEstadoCivil", "cbPEstadoContrato", "cbPCategoria", "cbPEntidadFederativa", "cbPMunicipio", "cbPSala", "cbPTurno"}
+                        Assert.Equal(lista & " -1", lista & " " & Busca(Of ComboBox)(frm, lista).SelectedIndex)
+                    Next
                     Busca(Of TextBox)(frm, "txtPCURP").Text = nueva
                     Busca(Of TextBox)(frm, "txtPNombre").Text = "NUEVA"
                     Busca(Of TextBox)(frm, "txtPApellidoPaterno").Text = "PRUEBA"
                     Pulsa(frm, "btnAceptar")
                     Assert.Contains("La información del personal se guardó correctamente.", dialogos.Textos)
                 End Using
-                ' Cleared (Mono's binding takes a cleared list back to its first entry, as a new form shows it).
-                Assert.NotEqual(CObj(CShort(9)), Sql("select iCveEntidadFederativa from tbl_personal where cCurp = @p0", nueva))
+                ' No state nor municipality: PersonalDto's keys start at 0 where nothing is chosen.
+                Assert.Equal("0|0", Sql("select iCveEntidadFederativa || '|' || iCveMunicipio from tbl_personal where cCurp = @p0", nueva))
             Finally
                 For Each tabla As String In {"tbl_personalingreso", "tbl_personalsala", "tbl_personal"}
                     Sql("delete from " & tabla & " where cCurp = @p0", nueva)
                 Next
+            End Try
+        End Sub
+
+        ''' <summary>A person stored with no room, opened after one in room Z91 (second in the list, after Z90): no room is shown, and Modificar keeps none.</summary>
+        <Fact>
+        Public Sub Registro_PersonalSinSala_NoTomaLaSalaDelAnterior()
+            Empleado(1)
+            Dim otra As String = "T" & If(curp(1) = "Q"c, "R", "Q") & curp.Substring(2)
+            Sql("insert into numerossala (CveNumeroSala, Descripcion) values ('Z90', 'SALA PRUEBA Y') on conflict do nothing")
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('Z90', 'Z999', '99', 10) on conflict do nothing")
+            Sql("insert into tbl_personal (cCurp, cNombre, cApellidoPaterno, iCveEstatus, dFechaAlta) values (@p0, 'SIN', 'SALA', 1, @p1)", otra, Date.Today)
+            Try
+                Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm As Global.IxdeVio.frmAccionesPersonal = Registro(main, dialogos)
+                    Assert.Equal("Z91", Busca(Of ComboBox)(frm, "cbPSala").SelectedValue)
+                    dialogos.Responde = Function(f)
+                                            If Not TypeOf f Is Global.IxdeVio.frmBuscaPersonalCurp Then Return False
+                                            Busca(Of TextBox)(frm, "txtCURP").Text = otra
+                                            f.Close()
+                                            Return True
+                                        End Function
+                    Pulsa(frm, "btnBuscaFolio")
+                    Assert.Equal(-1, Busca(Of ComboBox)(frm, "cbPSala").SelectedIndex)
+                    Pulsa(frm, "btnModificar")
+                    Busca(Of TextBox)(frm, "txtPTelefono").Text = "5557"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Contains("La información del personal se guardó correctamente.", dialogos.Textos)
+                End Using
+                Assert.Equal("", Sql("select coalesce(cCveNumeroSala, '') from tbl_personal where cCurp = @p0 and cTelefono = '5557'", otra))
+                Assert.Equal(0L, CLng(Sql("select count(*) from tbl_personalsala where cCurp = @p0", otra)))
+            Finally
+                For Each tabla As String In {"tbl_personalsala", "tbl_personal"}
+                    Sql("delete from " & tabla & " where cCurp = @p0", otra)
+                Next
+                Sql("delete from salas where CveNumeroSala = 'Z90'")
+                Sql("delete from numerossala where CveNumeroSala = 'Z90'")
             End Try
         End Sub
 
