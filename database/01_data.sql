@@ -320,18 +320,20 @@ select setval(pg_get_serial_sequence('oidfactory', 'oid'), 100);
 -- ===================== PlaCA catalogues =====================
 -- The food-planning catalogues a unit plans, buys and reports with (plainest working form).
 -- Regimens 1 and 2 are the infants (bottle feeds), 3 to 5 the complementary feeding, 6 and 7
--- transition, 8 and 9 normal (Framework's EPca_CatRegimenAlimenticio); ages in months and days.
+-- transition, 8 and 9 normal (Framework's EPca_CatRegimenAlimenticio); ages in months and days,
+-- the bands of frmAdministrarCenso's captions.
 insert into tbl_pca_catregimenalimenticio (iCveCatRegimenAlimenticio, cDescripcion, cEdad, iMesInicial, iDiaInicial, iMesFinal, iDiaFinal) values
   (1, 'LACTANTES I', '0 A 3 MESES', 0, 0, 3, 31), (2, 'LACTANTES II', '4 A 5 MESES', 4, 0, 5, 31),
-  (3, 'COMPLEMENTARIA I', '6 MESES', 6, 0, 6, 31), (4, 'COMPLEMENTARIA II', '7 A 9 MESES', 7, 0, 9, 31),
-  (5, 'COMPLEMENTARIA III', '10 A 11 MESES', 10, 0, 11, 31), (6, 'TRANSICION I', '12 A 18 MESES', 12, 0, 18, 31),
-  (7, 'TRANSICION II', '19 A 23 MESES', 19, 0, 23, 31), (8, 'NORMAL I', '2 A 3 AÑOS', 24, 0, 47, 31),
-  (9, 'NORMAL II', '4 A 6 AÑOS', 48, 0, 83, 31);
+  (3, 'COMPLEMENTARIA I', '6 MESES', 6, 0, 6, 31), (4, 'COMPLEMENTARIA II', '7 MESES', 7, 0, 7, 31),
+  (5, 'COMPLEMENTARIA III', '8 A 9 MESES', 8, 0, 9, 31), (6, 'TRANSICION I', '10 MESES', 10, 0, 10, 31),
+  (7, 'TRANSICION II', '11 MESES', 11, 0, 11, 31), (8, 'NORMAL I', '12 A 35 MESES', 12, 0, 35, 31),
+  (9, 'NORMAL II', '36 A 72 MESES', 36, 0, 72, 31);
 insert into tbl_pca_cattiempoalimentacion (iCveCatTiempoAlimentacion, cDescripcion) values
   (1, 'TOMA I'), (2, 'TOMA II'), (3, 'TOMA III'), (4, 'TOMA IV'), (5, 'TOMA V'), (6, 'HIDRATACION I'), (7, 'HIDRATACION II'),
   (8, 'DESAYUNO'), (9, 'COMIDA'), (10, 'MERIENDA'), (11, 'COLACION MATUTINA'), (12, 'COLACION VESPERTINA'),
   (13, 'COLACION REFRIGERADA I'), (14, 'COLACION REFRIGERADA II');
--- The 72 meal times of the census (EPca_HorarioAlimentacion): regimen, meal, hour and calorie range.
+-- The 72 meal times of the census (EPca_HorarioAlimentacion): regimen, meal, hour and calorie range,
+-- keyed as Pca_CensoDao reads them (the transition regimens' HIDRATACION I are 64 and 65).
 insert into tbl_pca_horarioalimentacion (iCveHorarioAlimentacion, iCveCatRegimenAlimenticio, iCveCatTiempoAlimentacion,
   cHoraProgramada, iKilocaloriasMinimo, iKilocaloriasMaximo, cDescripcion) values
   (1, 1, 1, '07:30', 0, 0, 'LACTANTES I TOMA I'), (2, 1, 2, '09:30', 0, 0, 'LACTANTES I TOMA II'), (3, 1, 6, '10:30', 0, 0, 'LACTANTES I HIDRATACION I'),
@@ -347,15 +349,15 @@ insert into tbl_pca_horarioalimentacion (iCveHorarioAlimentacion, iCveCatRegimen
   (31, 5, 1, '10:00', 0, 0, 'COMPLEMENTARIA III TOMA I'), (32, 5, 6, '11:00', 0, 0, 'COMPLEMENTARIA III HIDRATACION I'), (33, 5, 9, '12:00', 350, 450, 'COMPLEMENTARIA III COMIDA'),
   (34, 5, 2, '13:30', 0, 0, 'COMPLEMENTARIA III TOMA II'), (35, 5, 7, '14:30', 0, 0, 'COMPLEMENTARIA III HIDRATACION II'), (36, 5, 10, '15:30', 200, 300, 'COMPLEMENTARIA III MERIENDA'),
   (37, 5, 3, '16:30', 0, 0, 'COMPLEMENTARIA III TOMA III'), (38, 5, 4, '17:30', 0, 0, 'COMPLEMENTARIA III TOMA IV'), (39, 6, 8, '08:00', 250, 350, 'TRANSICION I DESAYUNO'),
-  (40, 6, 1, '10:00', 0, 0, 'TRANSICION I TOMA I'), (41, 6, 6, '11:00', 0, 0, 'TRANSICION I HIDRATACION I'), (42, 6, 9, '12:30', 350, 450, 'TRANSICION I COMIDA'),
-  (43, 6, 2, '14:00', 0, 0, 'TRANSICION I TOMA II'), (44, 6, 7, '15:00', 0, 0, 'TRANSICION I HIDRATACION II'), (45, 6, 13, '15:30', 100, 150, 'TRANSICION I COLACION REFRIGERADA I'),
-  (46, 6, 10, '16:30', 200, 300, 'TRANSICION I MERIENDA'), (47, 6, 3, '17:30', 0, 0, 'TRANSICION I TOMA III'), (48, 6, 14, '18:30', 100, 150, 'TRANSICION I COLACION REFRIGERADA II'),
-  (49, 7, 8, '08:00', 250, 350, 'TRANSICION II DESAYUNO'), (50, 7, 1, '10:00', 0, 0, 'TRANSICION II TOMA I'), (51, 7, 6, '11:00', 0, 0, 'TRANSICION II HIDRATACION I'),
-  (52, 7, 9, '12:30', 350, 450, 'TRANSICION II COMIDA'), (53, 7, 2, '14:00', 0, 0, 'TRANSICION II TOMA II'), (54, 7, 7, '15:00', 0, 0, 'TRANSICION II HIDRATACION II'),
-  (55, 7, 13, '15:30', 100, 150, 'TRANSICION II COLACION REFRIGERADA I'), (56, 7, 10, '16:30', 200, 300, 'TRANSICION II MERIENDA'), (57, 7, 3, '17:30', 0, 0, 'TRANSICION II TOMA III'),
-  (58, 7, 14, '18:30', 100, 150, 'TRANSICION II COLACION REFRIGERADA II'), (59, 8, 8, '08:30', 250, 350, 'NORMAL I DESAYUNO'), (60, 8, 11, '10:30', 100, 150, 'NORMAL I COLACION MATUTINA'),
-  (61, 8, 9, '13:00', 350, 450, 'NORMAL I COMIDA'), (62, 8, 12, '15:00', 100, 150, 'NORMAL I COLACION VESPERTINA'), (63, 8, 13, '15:30', 100, 150, 'NORMAL I COLACION REFRIGERADA I'),
-  (64, 8, 10, '17:00', 200, 300, 'NORMAL I MERIENDA'), (65, 8, 14, '18:30', 100, 150, 'NORMAL I COLACION REFRIGERADA II'), (66, 9, 8, '08:30', 250, 350, 'NORMAL II DESAYUNO'),
+  (40, 6, 1, '10:00', 0, 0, 'TRANSICION I TOMA I'), (64, 6, 6, '11:00', 0, 0, 'TRANSICION I HIDRATACION I'), (41, 6, 9, '12:30', 350, 450, 'TRANSICION I COMIDA'),
+  (42, 6, 2, '14:00', 0, 0, 'TRANSICION I TOMA II'), (43, 6, 7, '15:00', 0, 0, 'TRANSICION I HIDRATACION II'), (44, 6, 13, '15:30', 100, 150, 'TRANSICION I COLACION REFRIGERADA I'),
+  (45, 6, 10, '16:30', 200, 300, 'TRANSICION I MERIENDA'), (46, 6, 3, '17:30', 0, 0, 'TRANSICION I TOMA III'), (47, 6, 14, '18:30', 100, 150, 'TRANSICION I COLACION REFRIGERADA II'),
+  (48, 7, 8, '08:00', 250, 350, 'TRANSICION II DESAYUNO'), (49, 7, 1, '10:00', 0, 0, 'TRANSICION II TOMA I'), (65, 7, 6, '11:00', 0, 0, 'TRANSICION II HIDRATACION I'),
+  (50, 7, 9, '12:30', 350, 450, 'TRANSICION II COMIDA'), (51, 7, 2, '14:00', 0, 0, 'TRANSICION II TOMA II'), (52, 7, 7, '15:00', 0, 0, 'TRANSICION II HIDRATACION II'),
+  (53, 7, 13, '15:30', 100, 150, 'TRANSICION II COLACION REFRIGERADA I'), (54, 7, 10, '16:30', 200, 300, 'TRANSICION II MERIENDA'), (55, 7, 3, '17:30', 0, 0, 'TRANSICION II TOMA III'),
+  (56, 7, 14, '18:30', 100, 150, 'TRANSICION II COLACION REFRIGERADA II'), (57, 8, 8, '08:30', 250, 350, 'NORMAL I DESAYUNO'), (58, 8, 11, '10:30', 100, 150, 'NORMAL I COLACION MATUTINA'),
+  (59, 8, 9, '13:00', 350, 450, 'NORMAL I COMIDA'), (60, 8, 12, '15:00', 100, 150, 'NORMAL I COLACION VESPERTINA'), (61, 8, 13, '15:30', 100, 150, 'NORMAL I COLACION REFRIGERADA I'),
+  (62, 8, 10, '17:00', 200, 300, 'NORMAL I MERIENDA'), (63, 8, 14, '18:30', 100, 150, 'NORMAL I COLACION REFRIGERADA II'), (66, 9, 8, '08:30', 250, 350, 'NORMAL II DESAYUNO'),
   (67, 9, 11, '10:30', 100, 150, 'NORMAL II COLACION MATUTINA'), (68, 9, 9, '13:00', 350, 450, 'NORMAL II COMIDA'), (69, 9, 12, '15:00', 100, 150, 'NORMAL II COLACION VESPERTINA'),
   (70, 9, 13, '15:30', 100, 150, 'NORMAL II COLACION REFRIGERADA I'), (71, 9, 10, '17:00', 200, 300, 'NORMAL II MERIENDA'), (72, 9, 14, '18:30', 100, 150, 'NORMAL II COLACION REFRIGERADA II');
 insert into tbl_pca_catunidadmedida (iCveCatUnidadMedida, cDescripcion, cAbreviatura) values

@@ -112,7 +112,8 @@ returns table (bEditado boolean, iCveHorarioAlimentacion integer, iAsistencias i
 $$;
 
 -- ===================== Counts =====================
--- The counts of a period, one row per working day, one column per meal time (1 to 72).
+-- The counts of a period, one row per working day, one column per meal time (1 to 72, in Pca_CensoDao's
+-- order: the transition regimens' Hid_I columns are 64 and 65).
 create or replace function pca_conteos_dia(p_inicio timestamp, p_fin timestamp)
 returns table (FechaConteo timestamp, Rac_Lact_I_Tom_I integer,
                Rac_Lact_I_Tom_II integer,
@@ -228,6 +229,7 @@ language sql stable as $$
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 38), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 39), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 40), 0)::integer,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 64), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 41), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 42), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 43), 0)::integer,
@@ -237,6 +239,7 @@ language sql stable as $$
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 47), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 48), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 49), 0)::integer,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 65), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 50), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 51), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 52), 0)::integer,
@@ -251,8 +254,6 @@ language sql stable as $$
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 61), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 62), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 63), 0)::integer,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 64), 0)::integer,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 65), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 66), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 67), 0)::integer,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion = 68), 0)::integer,
@@ -436,25 +437,25 @@ language sql stable as $$
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (36)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (39)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (40)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (41)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (42)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (43)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (46)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (45)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (44)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (47)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (48)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (49)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (50)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (52)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (51)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (54)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (53)), 0)::numeric,
          coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (56)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (55)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (58)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (59, 66)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (60, 67)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (61, 68)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (62, 69)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (64, 71)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (63, 70)), 0)::numeric,
-         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (65, 72)), 0)::numeric
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (57, 66)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (58, 67)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (59, 68)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (60, 69)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (62, 71)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (61, 70)), 0)::numeric,
+         coalesce(sum(c.raciones) filter (where c.iCveHorarioAlimentacion in (63, 72)), 0)::numeric
   from pca_conteo_raciones(p_dfechini, p_dfechfin) c
   group by c.fecha order by c.fecha;
 $$;

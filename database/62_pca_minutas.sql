@@ -35,7 +35,7 @@ $$;
 
 -- INSERT_MINUTAS_DESARROLLADAS: the ten menus of a block (numbers from the initial one), one a
 -- weekday from the initial date, each with its detail for the attendees counted per meal time
--- (parameter k is meal time k; a meal time not sent is not served); the calendar's non-working
+-- (asist[k] holds meal time k's parameter; a meal time not sent is not served); the calendar's non-working
 -- days (dnl_dia_laborable) get none: their menu is served on the block's next working day, or the
 -- one before when none follows, so the block keeps every number. Returns the numbers created.
 create or replace function usp_pca_generarminutasdesarrolladas(p_icveconcentradoraciones integer,
@@ -66,11 +66,11 @@ declare
     p_icanasistcomp1_tom3, p_icanasistcomp1_tom4, p_icanasistcomp2_des, p_icanasistcomp2_tom1, p_icanasistcomp2_hid1, p_icanasistcomp2_com,
     p_icanasistcomp2_tom2, p_icanasistcomp2_hid2, p_icanasistcomp2_mer, p_icanasistcomp2_tom3, p_icanasistcomp2_tom4, p_icanasistcomp3_des,
     p_icanasistcomp3_tom1, p_icanasistcomp3_hid1, p_icanasistcomp3_com, p_icanasistcomp3_tom2, p_icanasistcomp3_hid2, p_icanasistcomp3_mer,
-    p_icanasistcomp3_tom3, p_icanasistcomp3_tom4, p_icanasisttran1_des, p_icanasisttran1_tom1, p_icanasisttran1_hid1, p_icanasisttran1_com,
-    p_icanasisttran1_tom2, p_icanasisttran1_hid2, p_icanasisttran1_colref1, p_icanasisttran1_mer, p_icanasisttran1_tom3, p_icanasisttran1_colref2,
-    p_icanasisttran2_des, p_icanasisttran2_tom1, p_icanasisttran2_hid1, p_icanasisttran2_com, p_icanasisttran2_tom2, p_icanasisttran2_hid2,
-    p_icanasisttran2_colref1, p_icanasisttran2_mer, p_icanasisttran2_tom3, p_icanasisttran2_colref2, p_icanasistnorm1_des, p_icanasistnorm1_colmat,
-    p_icanasistnorm1_com, p_icanasistnorm1_colves, p_icanasistnorm1_colref1, p_icanasistnorm1_mer, p_icanasistnorm1_colref2, p_icanasistnorm2_des,
+    p_icanasistcomp3_tom3, p_icanasistcomp3_tom4, p_icanasisttran1_des, p_icanasisttran1_tom1, p_icanasisttran1_com, p_icanasisttran1_tom2,
+    p_icanasisttran1_hid2, p_icanasisttran1_colref1, p_icanasisttran1_mer, p_icanasisttran1_tom3, p_icanasisttran1_colref2, p_icanasisttran2_des,
+    p_icanasisttran2_tom1, p_icanasisttran2_com, p_icanasisttran2_tom2, p_icanasisttran2_hid2, p_icanasisttran2_colref1, p_icanasisttran2_mer,
+    p_icanasisttran2_tom3, p_icanasisttran2_colref2, p_icanasistnorm1_des, p_icanasistnorm1_colmat, p_icanasistnorm1_com, p_icanasistnorm1_colves,
+    p_icanasistnorm1_colref1, p_icanasistnorm1_mer, p_icanasistnorm1_colref2, p_icanasisttran1_hid1, p_icanasisttran2_hid1, p_icanasistnorm2_des,
     p_icanasistnorm2_colmat, p_icanasistnorm2_com, p_icanasistnorm2_colves, p_icanasistnorm2_colref1, p_icanasistnorm2_mer, p_icanasistnorm2_colref2];
   fecha date := p_dfechaaplicacion_minutainicial::date;
   fin date := (select max(g)::date from (select g from generate_series(p_dfechaaplicacion_minutainicial::date,

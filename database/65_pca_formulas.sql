@@ -11,7 +11,7 @@ returns integer[] language sql immutable as $$
   select case p_itipoformula
     when 1 then array[1, 2, 4, 5, 6]
     when 3 then array[7, 8, 10, 11, 12]
-    else array[14, 17, 19, 20, 22, 25, 28, 29, 31, 34, 37, 38, 40, 43, 47, 50, 53, 57] end;
+    else array[14, 17, 19, 20, 22, 25, 28, 29, 31, 34, 37, 38, 40, 42, 46, 49, 51, 55] end;
 $$;
 
 -- Quantity of water (ingredient 4) and of the rest in one serving of a dish.
@@ -88,7 +88,7 @@ language sql stable as $$
          case when pca_porcion(s.iCveCatPlatillo, true) > 0 then pca_porcion(s.iCveCatPlatillo, true)
               else pca_porcion(s.iCveCatPlatillo, false) end
   from pca_servicios_hoy() s left join tbl_pca_catplatillo p on p.iCveCatPlatillo = s.iCveCatPlatillo
-  where s.iCveHorarioAlimentacion in (3, 9, 15, 18, 23, 26, 32, 35, 41, 44, 51, 54)
+  where s.iCveHorarioAlimentacion in (3, 9, 15, 18, 23, 26, 32, 35, 43, 52, 64, 65)
   group by s.iCveCatPlatillo, p.cDescripcion
   having sum(s.asistentes) > 0
   order by p.cDescripcion;

@@ -106,9 +106,9 @@ namespace CSharp.Tests.DbPlaca
         public void Conteos_PorRegimenYDiaLaborable()
         {
             // Week of Monday 2 June 2025; Wednesday is a non-working day. The infant takes feed 1, the
-            // 14-month child transition I's breakfast (39).
+            // 10-month child transition I's breakfast (39).
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values "
-                + "('TPLACA1LACTANTE000', 'LACTANTE', '2025-03-01', 3), ('TPLACA2COMIDAS0000', 'MATERNAL', '2024-04-01', 3)");
+                + "('TPLACA1LACTANTE000', 'LACTANTE', '2025-03-01', 3), ('TPLACA2COMIDAS0000', 'MATERNAL', '2024-08-01', 3)");
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values "
                 + "(1, '2025-06-02', '202506', 'TPLACA1LACTANTE000'), (1, '2025-06-02', '202506', 'TPLACA2COMIDAS0000'), "
                 + "(2, '2025-06-02', '202506', 'TPLACA2COMIDAS0000'), (1, '2025-06-04', '202506', 'TPLACA2COMIDAS0000')");
@@ -131,6 +131,29 @@ namespace CSharp.Tests.DbPlaca
             finally
             {
                 Sql("delete from dianolaborable where Descripcion = 'PRUEBA PLACA'");
+                Sql("delete from asistencias where CURPNino like 'TPLACA%'");
+                Sql("delete from ninos where CURPNino like 'TPLACA%'");
+            }
+        }
+
+        [Fact]
+        public void Conteos_CuentanAlMenorEnLosTiemposDeSuRegimen()
+        {
+            // A normal I child (30 months) present on Monday 2 June 2025: the census gives him a ration
+            // at the catalogue's seven meal times of normal I (regimen 8), at none of another regimen.
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TPLACA3NORMAL00000', 'MATERNAL B1', '2022-12-01', 3)");
+            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-06-02', '202506', 'TPLACA3NORMAL00000')");
+            try
+            {
+                var cmd = new PlacaCalcularConcentradoCensoCmd(new DateTime(2025, 6, 2), new DateTime(2025, 6, 2));
+                Assert.Empty(cmd.Execute());
+                var raciones = cmd.GetResultConteosConcentradoCenso().Single(d => d.dFechaConteo.Year == 2025)
+                    .Lista_Pca_Censo_Detalle.Where(c => c.iAsistencias > 0).ToList();
+                Assert.Equal(7, raciones.Count);
+                Assert.All(raciones, c => Assert.Equal(8, Entero("select iCveCatRegimenAlimenticio from tbl_pca_horarioalimentacion where iCveHorarioAlimentacion = " + c.iCveHorarioAlimentacion)));
+            }
+            finally
+            {
                 Sql("delete from asistencias where CURPNino like 'TPLACA%'");
                 Sql("delete from ninos where CURPNino like 'TPLACA%'");
             }

@@ -54,8 +54,8 @@ Friend Module DatosPlaca
         censo.Lista_Pca_Censo_Detalle = New List(Of Pca_Censo_DetalleDto) From {
             New Pca_Censo_DetalleDto() With {.iCveHorarioAlimentacion = 1, .iAsistencias = 4},
             New Pca_Censo_DetalleDto() With {.iCveHorarioAlimentacion = 13, .iAsistencias = 6}}
-        ' And the shipped catalogue's seven meal times of regimen normal I (59 to 65), 5 children each.
-        censo.Lista_Pca_Censo_Detalle.AddRange(Enumerable.Range(59, 7).Select(Function(h) New Pca_Censo_DetalleDto() With {.iCveHorarioAlimentacion = h, .iAsistencias = 5}))
+        ' And the shipped catalogue's seven meal times of regimen normal I (57 to 63), 5 children each.
+        censo.Lista_Pca_Censo_Detalle.AddRange(Enumerable.Range(57, 7).Select(Function(h) New Pca_Censo_DetalleDto() With {.iCveHorarioAlimentacion = h, .iAsistencias = 5}))
         Dim planeacion As New PlacaGenerarPlaneacionCmd(1, censo)
         Xunit.Assert.Empty(planeacion.Execute())
         Return Integer.Parse(planeacion.GetResult())

@@ -159,7 +159,7 @@ Namespace Placa
 
                 ' The substituted menu names the oats of normal I's oatmeal with their substitute, beside the unsubstituted milk.
                 Dim doce As Integer = Minuta(LunesPlaneado().AddDays(1))
-                Assert.Empty(New BELDETOR.Command.Placa.SustituirIngredientes.PlacaSustituirIngredientesCmd(1, doce, doce, 8, 59, 12, 16, 2).Execute())
+                Assert.Empty(New BELDETOR.Command.Placa.SustituirIngredientes.PlacaSustituirIngredientesCmd(1, doce, doce, 8, 57, 12, 16, 2).Execute())
                 Busca(Of RadioButton)(frm, "rdbMinutaSustituida").Checked = True
                 Pulsa(frm, "btnVerMinuta")
                 Assert.Contains("AVENA - PAN INTEGRAL", Reporte(salida, "rptMinutaRDS.xls"))
