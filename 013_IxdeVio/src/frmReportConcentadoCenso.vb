@@ -86,7 +86,8 @@ Public Class frmReportConcentadoCenso
         Next
         Dim fila As Integer = 5
         For Each censo As Pca_CensoExtendedDto In censos
-            oSheet.Cells(fila, 1) = censo.dFechaConteo.ToString("dd/MM/yyyy")
+            ' A week's average row (the counts' second result set) carries no date, only its week (1 on).
+            oSheet.Cells(fila, 1) = If(censo.dFechaConteo = Date.MinValue AndAlso censo.iNumeroSemana > 0, "Promedio semana " & censo.iNumeroSemana, censo.dFechaConteo.ToString("dd/MM/yyyy"))
             oSheet.Cells(fila, 2) = censo.sDiaSemana
             If censo.Lista_Pca_Censo_Detalle IsNot Nothing Then
                 For Each d As Pca_Censo_DetalleDto In censo.Lista_Pca_Censo_Detalle

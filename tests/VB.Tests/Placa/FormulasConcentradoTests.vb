@@ -84,6 +84,31 @@ Namespace Placa
         End Sub
 
         <Fact>
+        Public Sub ReporteConcentradoCenso_ImprimeElPromedioDeLaSemanaComoTal()
+            ' A child present on Monday 3 March 2025: the period's report ends with the week's average.
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH54CENSO000000001', 'MATERNAL', '2022-12-01', 3)")
+            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH54CENSO000000001')")
+            Dim salida As String = Path.Combine(Path.GetTempPath(), "h54_censo_" & Guid.NewGuid().ToString("N"))
+            Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", salida)
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmReportConcentadoCenso)(main, "opcPcaRptConcentradoYCenso_Click")
+                    Busca(Of DateTimePicker)(frm, "dtpFechaInicio").Value = New Date(2025, 3, 3)
+                    Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2025, 3, 7)
+                    Pulsa(frm, "btnConcentrado")
+                    Dim texto As String = Global.VB.Tests.AyudaPlaca.Reporte(salida, "rptConcentradoCenso.xls")
+                    Assert.Contains("A5" & vbTab & "03/03/2025", texto)
+                    Assert.Contains(vbTab & "Promedio semana ", texto)
+                    Assert.DoesNotContain("01/01/0001", texto)
+                End Using
+            Finally
+                If Directory.Exists(salida) Then Directory.Delete(salida, True)
+                Sql("delete from asistencias where CURPNino = 'TH54CENSO000000001'")
+                Sql("delete from ninos where CURPNino = 'TH54CENSO000000001'")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ConcentradoRaciones_CalculaElCensoYGeneraLaPlaneacion()
             ' A child's attendance in the counting week (Monday 3 March 2025); the catalogue ships the
             ' 72 meal times of the rations. The calendar holds the last day of the planned menus.
