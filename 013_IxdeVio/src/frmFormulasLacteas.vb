@@ -87,7 +87,9 @@ Public Class frmFormulasLacteas
 
     Private Sub btnBuscarNino_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBuscarNino.Click
         Dim frm As New frmBuscaNinoCurp()
-        frm.ShowDialog(Me)
+        ' ShowDialog(Me) from an MDI child makes frmMain the owner; the dialog writes to its owner.
+        frm.Owner = Me
+        frm.ShowDialog()
     End Sub
 
     Private Sub btnAgregar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAgregar.Click

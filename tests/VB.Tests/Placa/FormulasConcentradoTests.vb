@@ -58,6 +58,31 @@ Namespace Placa
         End Sub
 
         <Fact>
+        Public Sub FormulasLacteas_BuscarLlenaLaCurpDelLactanteElegido()
+            Sql("insert into ninos (CURPNino, ApellidoPaterno, Nombre, FechaNacimiento, CveEstatus) values ('TH6LACTANTE0000001', 'BUSCADO', 'LACTANTE', @p0, 3)", Date.Today.AddMonths(-3))
+            Sql("insert into salasnino (CURPNino, MesIngreso, CveNumeroSala) values ('TH6LACTANTE0000001', '202001', '101')")
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    ' The search dialog: the infant found by its CURP is accepted.
+                    avisos.Responde = Function(f As Form)
+                                          If Not TypeOf f Is Global.IxdeVio.frmBuscaNinoCurp Then Return False
+                                          Busca(Of TextBox)(f, "txtCurp").Text = "TH6LACTANTE0000001"
+                                          Pulsa(f, "btnAceptar")
+                                          Return True
+                                      End Function
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmFormulasLacteas)(main, "opcPcaCalcularFormulasLacteas_Click")
+                    Dim pestanas = Busca(Of TabControl)(frm, "tcFormulas")
+                    pestanas.SelectedTab = pestanas.TabPages("tpLecheMaterna")
+                    Pulsa(frm, "btnBuscarNino")
+                    Assert.Equal("TH6LACTANTE0000001", Busca(Of TextBox)(frm, "txtCurp").Text)
+                End Using
+            Finally
+                Sql("delete from salasnino where CURPNino = 'TH6LACTANTE0000001'")
+                Sql("delete from ninos where CURPNino = 'TH6LACTANTE0000001'")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ConcentradoRaciones_ValidaElPeriodoYLasAsistencias()
             Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                 Dim frm = AbrePlaca(Of Global.IxdeVio.frmConcentradoRaciones)(main, "opcPcaConcentradoRacionesServ_Click")
