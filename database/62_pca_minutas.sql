@@ -270,10 +270,11 @@ language sql stable as $$
 $$;
 
 -- ===================== Fruit =====================
--- The dishes of a developed menu that take fruit: drinks (dish type 1) and dishes (type 2).
+-- The water and dish availability of a developed menu: per meal time, the types of its dishes that take
+-- fruit, drinks (1) and dishes (2), as the water/dish key (CveCatPlatillo) that an assignment takes.
 create or replace function usp_pca_readdisponibilidadaguaplatillobyminutards(p_icveminutadesarrollada bigint)
-returns table (CveCatPlatillo integer, CveHorarioAlimentacion integer, TipoPlatillo integer) language sql stable as $$
-  select distinct d.iCveCatPlatillo, d.iCveHorarioAlimentacion, p.iTipoPlatillo
+returns table (CveCatPlatillo integer, CveHorarioAlimentacion integer) language sql stable as $$
+  select distinct p.iTipoPlatillo, d.iCveHorarioAlimentacion
   from tbl_pca_minutadesarrollada_detalle d join tbl_pca_catplatillo p on p.iCveCatPlatillo = d.iCveCatPlatillo
   where d.iCveMinutaDesarrollada = p_icveminutadesarrollada and p.iTipoPlatillo in (1, 2)
   order by 2, 1;

@@ -9,6 +9,8 @@ Public Class frmAdminMinDesarrolladas
         ' With Option Compare Text, lowercase keys also match.
         If (Constants.gsCveEsquema = "M" Or Constants.gsCveEsquema = "G") Then
             Me.tcAdminMinDesarrolladas.TabPages.Remove(Me.tpIntercambiarTiemposAlimentacion)
+            ' Under Mono the page that takes the removed selected page's place stays hidden.
+            Me.tcAdminMinDesarrolladas.SelectedTab.Show()
         End If
 
         ' Builds the first visible tab's sub-form and width, which a change event would not do at

@@ -234,12 +234,14 @@ Partial Public Class frmOrdenCompra
 
     ''' <summary>
     ''' DataRow columns hold DBNull rather than Nothing for a missing value. A cleared supplier is
-    ''' converted before the change is applied.
+    ''' converted before the change is applied, and a chosen supplier's name (what Mono commits) to its key.
     ''' </summary>
     Private Sub tabla_ColumnChanging(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
         If e.Column.ColumnName = "ProveedorColumn" Then
             If e.ProposedValue Is Nothing Then
                 e.ProposedValue = DBNull.Value
+            ElseIf TypeOf e.ProposedValue Is String Then
+                e.ProposedValue = CType(dgvDetalleOrdenCompra.EditingControl, ComboBox).SelectedValue
             End If
         End If
     End Sub

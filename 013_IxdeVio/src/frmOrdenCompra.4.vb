@@ -121,7 +121,8 @@ Partial Public Class frmOrdenCompra
         For Each columna As DataGridViewColumn In dgvDetalleOrdenCompra.Columns
             tabla.Columns.Add(columna.DataPropertyName)
         Next
-        tabla.Columns("ProveedorColumn").DataType = GetType(Integer)
+        ' Object, not Integer: Mono commits the combo's shown name, which tabla_ColumnChanging maps to its key.
+        tabla.Columns("ProveedorColumn").DataType = GetType(Object)
         AddHandler tabla.ColumnChanging, AddressOf tabla_ColumnChanging
 
         Dim total As Decimal = 0

@@ -46,14 +46,14 @@ Public Class frmSeleccionFrutas
     Private Sub dgvMinutas_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgvMinutas.SelectionChanged
         dgvAsignaciones.Rows.Clear()
         If dgvMinutas.CurrentRow Is Nothing Then Exit Sub
-        Dim iCveMinuta As Integer = CInt(dgvMinutas.CurrentRow.Cells(0).Value)
-        Dim cmd As New PlacaObtenerMenusPlatillosDesarrolladosConFrutasMinutaDesarrolladaCmd(iCveMinuta)
+        Dim cmd As New BELDETOR.Command.Placa.MinutaDesarrollada.PlacaObtenerMinutaRdsDisponibilidadAguaPlatilloCmd(New tbl_Pca_MinutaDesarrollada_DetalleExtendedDto() With {.iCveMinutaDesarrollada = CLng(dgvMinutas.CurrentRow.Cells(0).Value)})
         dc = cmd.Execute()
-        If Not Revisar("- Obtener Platillos de la Minuta") Then Exit Sub
-        If cmd.GetResult() Is Nothing Then Exit Sub
-        For Each horario As Integer In cmd.GetResult().Select(Function(p) p.iCveHorarioAlimentacion).Distinct().OrderBy(Function(h) h)
-            dgvAsignaciones.Rows.Add(horario, 1, "Agua", Nothing)
-            dgvAsignaciones.Rows.Add(horario, 2, "Platillo", Nothing)
+        If Not Revisar("- Obtener Disponibilidad de Agua y Platillo") Then Exit Sub
+        ' One row per water (1) or dish (2) the meal time serves, offering the fruits for that type or both (3).
+        For Each d As tbl_Pca_MinutaDesarrollada_DetalleExtendedDto In cmd.GetResultOperation()
+            Dim tipo As Integer = d.iCveCatPlatillo.Value
+            Dim fila As DataGridViewRow = dgvAsignaciones.Rows(dgvAsignaciones.Rows.Add(d.iCveHorarioAlimentacion, tipo, If(tipo = 1, "Agua", "Platillo"), Nothing))
+            CType(fila.Cells(3), DataGridViewComboBoxCell).DataSource = CType(colFruta.DataSource, List(Of Pca_CatFrutasDto)).Where(Function(f) f.iCveAsignacionAguaPlatillo = tipo OrElse f.iCveAsignacionAguaPlatillo = 3).ToList()
         Next
     End Sub
 
@@ -65,7 +65,10 @@ Public Class frmSeleccionFrutas
         Dim asignaciones As New List(Of Tuple(Of Integer, Integer, Integer))
         For Each fila As DataGridViewRow In dgvAsignaciones.Rows
             If fila.Cells(3).Value IsNot Nothing AndAlso Not IsDBNull(fila.Cells(3).Value) Then
-                asignaciones.Add(Tuple.Create(CInt(fila.Cells(1).Value), CInt(fila.Cells(0).Value), CInt(fila.Cells(3).Value)))
+                Dim fruta As Object = fila.Cells(3).Value
+                ' Mono keeps the chosen fruit's name as the cell's value (Windows its key): the name is mapped to its key.
+                If TypeOf fruta Is String Then fruta = CType(colFruta.DataSource, List(Of Pca_CatFrutasDto)).First(Function(f) f.cDescripcion = CStr(fruta)).iCveCatFrutas
+                asignaciones.Add(Tuple.Create(CInt(fila.Cells(1).Value), CInt(fila.Cells(0).Value), CInt(fruta)))
             End If
         Next
         If asignaciones.Count = 0 Then

@@ -205,10 +205,10 @@ namespace CSharp.Tests.DbPlaca
                 // A menu the catalogue does not have is refused.
                 Assert.NotEmpty(new PlacaIntercambiarTiempoAlimentacionCmd(minuta, 13, 99).Execute());
 
-                // The drink now served takes fruit.
+                // The drink now served takes water fruit (water/dish key 1).
                 var disponibles = new PlacaObtenerMenusPlatillosDesarrolladosConFrutasMinutaDesarrolladaCmd(minuta);
                 disponibles.Execute();
-                Assert.Equal(9952, disponibles.GetResult().Single().Pca_PlatilloDesarrolladoDto.iCveCatPlatillo);
+                Assert.Equal(1, disponibles.GetResult().Single().Pca_PlatilloDesarrolladoDto.iCveCatPlatillo);
                 var asignacion = new PlacaAsignarFrutasAguaPlatilloCmd(minuta, new List<Tuple<int, int, int>> { Tuple.Create(1, 13, 9980) });
                 Assert.Empty(asignacion.Execute());
                 var frutas = new PlacaObtenerFrutasAsignadasMinutaDesarrolladaCmd(minuta);

@@ -4,7 +4,7 @@ Imports BELDETOR.Command.Placa.ConcentradoDeRaciones
 ''' <summary>
 ''' The food-planning catalogue the PlaCA form tests plan with (as the database tests' DatosPlaca):
 ''' regimen 1 (feed, meal time 1, formula dish 9950) and regimen 3 (breakfast, meal time 13, puree
-''' 9951 whose carrot 9911 has the substitute 9970), menus 1 to 40, the fruit 9980; and a planning of
+''' 9951 whose carrot 9911 has the substitute 9970), menus 1 to 40, the fruit 9980 for water and dishes; and a planning of
 ''' week 1 of the cycle: menus 11 to 20 from the Monday two weeks ahead, for 4 feeds and 6 breakfasts
 ''' (and 5 children at each meal of regimen normal I).
 ''' </summary>
@@ -27,7 +27,7 @@ Friend Module DatosPlaca
         Sql("insert into tbl_pca_menu select 99000 + n, n, 1, 1, 1, 9950 from generate_series(1, 40) n")
         Sql("insert into tbl_pca_menu select 99100 + n, n, 1, 3, 13, 9951 from generate_series(1, 40) n")
         Sql("insert into tbl_pca_menu values (99201, null, 2, 3, 13, 9952)")
-        Sql("insert into tbl_pca_catfrutas values (9980, 'MANZANA PRUEBA', 0.5, 0.25, 1, null, 1)")
+        Sql("insert into tbl_pca_catfrutas values (9980, 'MANZANA PRUEBA', 0.5, 0.25, 1, null, 3)")
     End Sub
 
     Public Sub BorraCatalogos()

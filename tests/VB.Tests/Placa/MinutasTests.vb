@@ -27,6 +27,7 @@ Namespace Placa
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            BELDETOR.Framework.Util.Constants.gsCveEsquema = "O"
             BorraPlaneacion(concentradoPrevio)
             BorraCatalogos()
             Directory.Delete(salida, True)
@@ -54,7 +55,8 @@ Namespace Placa
                 Assert.Equal(40, Busca(Of TableLayoutPanel)(intercambio, "tlpMenus").Controls.Count)
                 Assert.True(Busca(Of DataGridView)(intercambio, "dgvMinutasDesarrolladas").Rows.Count > 0)
 
-                ' Fruit: none chosen is refused; apple in the breakfast water is saved.
+                ' Fruit: none chosen is refused; the breakfast serves a dish and no water: one dish row, which
+                ' offers apple (water and dish) and not the catalogue's orange (water only); apple is saved.
                 pestanas.SelectedTab = pestanas.TabPages("tpAsignarFrutasAguaPlatillo")
                 Dim frutas = CType(pestanas.SelectedTab.Controls(0), Global.IxdeVio.frmSeleccionFrutas)
                 Dim minutas = Busca(Of DataGridView)(frutas, "dgvMinutas")
@@ -62,9 +64,18 @@ Namespace Placa
                 Pulsa(frutas, "btnGuardar")
                 Assert.Contains("al menos una fruta", avisos.Textos.Last())
                 Dim asignaciones = Busca(Of DataGridView)(frutas, "dgvAsignaciones")
-                asignaciones.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(0).Value) = 13 AndAlso CInt(r.Cells(1).Value) = 1).Cells(3).Value = 9980
+                Dim desayuno = asignaciones.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CInt(r.Cells(0).Value) = 13)
+                Assert.Equal(2, CInt(desayuno.Cells(1).Value))
+                asignaciones.CurrentCell = desayuno.Cells(3)
+                asignaciones.BeginEdit(True)
+                Dim combo = CType(asignaciones.EditingControl, ComboBox)
+                Assert.Equal(-1, combo.FindStringExact("NARANJA"))
+                combo.SelectedIndex = combo.FindStringExact("MANZANA PRUEBA")
+                asignaciones.NotifyCurrentCellDirty(True)
+                asignaciones.EndEdit()
                 Pulsa(frutas, "btnGuardar")
                 Assert.Contains("correctamente", avisos.Textos.Last())
+                Assert.NotEqual(0L, CLng(Sql("select count(*) from tbl_pca_controlfrutasminutadesarrollada where iCveCatFrutas = 9980")))
                 Assert.True(CBool(Sql("select bFrutaAsignada from tbl_pca_minutadesarrollada where iCveMinutaDesarrollada = @p0", primera)))
 
                 ' Substitution of the puree's carrot by a substitute of its group.
@@ -81,6 +92,62 @@ Namespace Placa
                 Assert.Contains("correctamente", avisos.Textos.Last())
                 Assert.Equal("CALABAZA PRUEBA", CStr(Fila(ingredientes, 0, 9911).Cells(2).Value))
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub AdministrarMinutas_SinIntercambioMuestraLaPrimeraPestana()
+            ' A scheme without the meal-time swap (M) removes its tab: fruit, now first, is shown with its sub-form.
+            BELDETOR.Framework.Util.Constants.gsCveEsquema = "M"
+            Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm = AbrePlaca(Of Global.IxdeVio.frmAdminMinDesarrolladas)(main, "opcPcaAdminMinDesarrolladas_Click")
+                Dim pestana = Busca(Of TabControl)(frm, "tcAdminMinDesarrolladas").SelectedTab
+                Assert.Equal("tpAsignarFrutasAguaPlatillo", pestana.Name)
+                Assert.True(pestana.Visible)
+                Assert.True(pestana.Controls(0).Visible)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub OrdenCompra_GuardaElProveedorElegidoEnElDetalle()
+            Dim lunes As Date = LunesPlaneado()
+            Assert.Empty(New BELDETOR.Command.Placa.OrdenCompra.PlacaGenerarOrdenesCompraCmd(1, lunes, lunes.AddDays(1), Nothing, Nothing, Nothing).Execute())
+            Sql("insert into tbl_pca_catproveedor (cEmpresa, cRepresentante, cGiro, cRFC) values ('ABARROTES PRUEBA H6', 'JUAN PEREZ', 'ABARROTES', 'APH600101AB1')")
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmOrdenCompra)(main, "opcPcaGenerarOrdenCompra_Click")
+                    Busca(Of DateTimePicker)(frm, "dtpFechaInicioOC").Value = lunes.AddDays(-7)
+                    Busca(Of DateTimePicker)(frm, "dtpFechaFinOC").Value = lunes.AddDays(7)
+                    Busca(Of TabControl)(frm, "tbcOrdenesCompra").SelectedIndex = 1
+                    Dim clic = GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    Dim ordenes = Busca(Of DataGridView)(frm, "dgvOrdenesCompra")
+                    ordenes.CurrentCell = ordenes.Rows(0).Cells(0)
+                    clic.Invoke(ordenes, {New DataGridViewCellEventArgs(0, 0)})
+                    ' The first food group with lines in the order.
+                    Dim grupos = Busca(Of DataGridView)(frm, "dgvGruposAlimenticios")
+                    Dim detalle = Busca(Of DataGridView)(frm, "dgvDetalleOrdenCompra")
+                    For Each grupo As DataGridViewRow In grupos.Rows
+                        grupos.CurrentCell = grupo.Cells(0)
+                        clic.Invoke(grupos, {New DataGridViewCellEventArgs(0, grupo.Index)})
+                        If detalle.Rows.Count > 0 Then Exit For
+                    Next
+                    Pulsa(frm, "btnIniciarEdicionCantidades")
+
+                    ' The supplier is picked in the line's combo as a user picks it, and saved.
+                    detalle.CurrentCell = detalle.Rows(0).Cells("ProveedorColumn")
+                    detalle.BeginEdit(True)
+                    Dim combo = CType(detalle.EditingControl, ComboBox)
+                    combo.SelectedIndex = combo.FindStringExact("ABARROTES PRUEBA H6")
+                    detalle.NotifyCurrentCellDirty(True)
+                    detalle.EndEdit()
+                    Dim linea As Long = CLng(detalle.Rows(0).Cells(0).Value)
+                    Pulsa(frm, "btnGuardarDatos")
+                    Assert.Contains("correctamente", avisos.Textos.Last())
+                    Assert.Equal(Convert.ToString(Sql("select iCveCatProveedor from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H6'")),
+                                 Convert.ToString(Sql("select iCveCatProveedor from tbl_pca_ordencompra_detalle where iCveOrdenCompra_Detalle = @p0", linea)))
+                End Using
+            Finally
+                Sql("delete from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H6'")
+            End Try
         End Sub
 
         <Fact>
