@@ -133,18 +133,19 @@ returns void language sql as $$
   update tbl_pca_ordencompra set bOrdenCerrada = true, bEnviar = true where iCveOrdenCompra = p_icveordencompra;
 $$;
 
--- The name, food group and unit of an order line (ingredient, substitute or fruit).
+-- The name, food group and unit of an order line (ingredient, substitute or fruit: the catalogue's
+-- FRUTAS group, 5).
 create or replace function pca_linea_orden(p_ing integer, p_sus integer, p_fruta integer)
 returns table (nombre varchar, grupo smallint, nombregrupo varchar, cba varchar, unidad varchar)
 language sql stable as $$
-  select coalesce(s.cDescripcion, i.cDescripcion, f.cDescripcion), i.iCveCatGrupoAlimenticio, g.cDescripcion, i.cClaveCBA,
+  select coalesce(s.cDescripcion, i.cDescripcion, f.cDescripcion), g.iCveCatGrupoAlimenticio, g.cDescripcion, i.cClaveCBA,
          um.cAbreviatura
   from (select 1) one
   left join tbl_pca_catingredientesustitucion s on s.iCveCatIngredienteSustitucion = p_sus
   left join tbl_pca_catfrutas f on f.iCveCatFrutas = p_fruta
   left join tbl_pca_catingrediente i on i.iCveIngrediente = coalesce(p_ing,
        (select min(x.iCveIngrediente) from tbl_pca_catingrediente x where x.iCveCatGrupoSustitucion = s.iCveCatGrupoSustitucion))
-  left join tbl_pca_catgrupoalimenticio g on g.iCveCatGrupoAlimenticio = i.iCveCatGrupoAlimenticio
+  left join tbl_pca_catgrupoalimenticio g on g.iCveCatGrupoAlimenticio = coalesce(i.iCveCatGrupoAlimenticio, case when f.iCveCatFrutas is not null then 5 end)
   left join tbl_pca_catunidadmedida um on um.iCveCatUnidadMedida = coalesce(i.iCveCatUnidadMedida, f.iCveCatUnidadMedida);
 $$;
 

@@ -208,6 +208,30 @@ namespace CSharp.Tests.DbPlaca
             }
         }
         [Fact]
+        public void OrdenDeCompra_LaFrutaAsignadaVaEnElGrupoFrutas()
+        {
+            Catalogos();
+            int concentradoPrevio = Entero("select coalesce(max(iCveConcentradoRaciones), 0) from tbl_pca_concentradoraciones");
+            try
+            {
+                int minuta = Entero("select min(iCveMinutaDesarrollada) from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = " + Planea());
+                Assert.Empty(new PlacaAsignarFrutasAguaPlatilloCmd(minuta, new List<Tuple<int, int, int>> { Tuple.Create(2, 13, 9980) }).Execute());
+                DateTime lunes = CommonUtils.GetDateFirstDayWeek(DateTime.Now).AddDays(14);
+                Assert.Empty(new PlacaGenerarOrdenesCompraCmd(3, lunes, null, null, null, null).Execute());
+
+                // The order screen lists the fruit's line under the food group FRUTAS (5).
+                var frutas = new PlacaObtenerOrdenCompraDetalleEdicionCmd(Entero("select iCveOrdenCompra from tbl_pca_minutadesarrollada where iCveMinutaDesarrollada = " + minuta), 5);
+                Assert.Empty(frutas.Execute());
+                Assert.Contains("MANZANA PRUEBA", frutas.GetResult().Select(d => d.Pca_IngredienteDto.cDescripcion));
+            }
+            finally
+            {
+                BorraPlaneacion(concentradoPrevio);
+                BorraCatalogos();
+            }
+        }
+
+        [Fact]
         public void Intercambio_Y_FrutasDeLaMinuta()
         {
             Catalogos();
