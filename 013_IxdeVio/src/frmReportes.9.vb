@@ -140,7 +140,8 @@ Partial Public Class frmReportes
             SumaPobNinosUni = ocDetallado(j).iPoblacionNinas + ocDetallado(j).iPoblacionNinos
 
 
-            ' These are overwritten on each pass, so the row 42 cells get the last room's days.
+            ' Overwritten on each pass: the programmed days are the unit's, and the real days
+            ' are this room's, for its average below.
             iDiasLabProg = ocDetallado(j).iDiasLaboradosProg
 
             iDiasLabReales = ocDetallado(j).iDiasLaboradosReales
@@ -224,10 +225,12 @@ Partial Public Class frmReportes
         End While
 
 
-        ' The accumulated days are the first room's.
+        ' The programmed days are the first room's; the real days, of the month and accumulated,
+        ' are those of the rooms that worked the most.
         diasprogacum = Trim(ocDetallado(0).iDiasLaboradosProgAcum)
 
-        diasrealesacum = Trim(ocDetallado(0).iDiasLaboradosRealesAcum)
+        diasrealesacum = ocDetallado.Max(Function(d) d.iDiasLaboradosRealesAcum)
+        iDiasLabReales = ocDetallado.Max(Function(d) d.iDiasLaboradosReales)
 
         If sumcapinst > 0 Then
             ' Computed from the summed counts, not by averaging the room percentages.

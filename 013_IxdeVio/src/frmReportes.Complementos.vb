@@ -835,7 +835,8 @@ Partial Public Class frmReportes
 
         diasprogacum = Trim(ocDetallado(0).iDiasLaboradosProgAcum)
 
-        diasrealesacum = Trim(ocDetallado(0).iDiasLaboradosRealesAcum)
+        diasrealesacum = ocDetallado.Max(Function(d) d.iDiasLaboradosRealesAcum)
+        iDiasLabReales = ocDetallado.Max(Function(d) d.iDiasLaboradosReales)
 
         If sumcapinst > 0 Then
             TotalPobAtendTotal_Cap = ((sumnumninas + sumnumninos) / sumcapinst) * 100

@@ -69,18 +69,18 @@ Namespace Interfaces
         End Sub
 
         ''' <summary>
-        ''' Unit 0002 as central knows it (its seed) and as log-in leaves it in Constants, with one room,
-        ''' a child enrolled in it who came one day of February 2006, and that month closed.
+        ''' Unit 0002 as central knows it (its seed) and as log-in leaves it in Constants, with the eleven
+        ''' rooms by age (101 to 111) and the special room 115, a child enrolled in 115 who came one day of
+        ''' February 2006, and that month closed.
         ''' </summary>
         Private Shared Sub DatosEnvio(ByVal curp As String)
             Constants.gsCveDelegacion = "09" : Constants.gsCveNumeroUnidad = "0002" : Constants.gsCveLocalidad = "01" : Constants.gsCveEsquema = "G"
             Ejecuta({"delete from unidad", "delete from bitacoracierre where MesCierre = '200602'", "delete from bitacoraenvios where MesInfo = '200602'",
                      "insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre, Capacidad, CveSubdelegacion) values ('0002', '09', 'G', '01', 'GUARDERIA ORDINARIA 0002', 10, '01')",
-                     "insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima) values ('Z33', 'SALA ENVIO', 0, 'M', 71, 'M') on conflict do nothing",
-                     "insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) values ('Z33', '0002', '09', 10) on conflict do nothing",
+                     "insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) select CveNumeroSala, '0002', '09', 10 from numerossala where CveNumeroSala between '101' and '115' and CveNumeroSala not in ('112', '113', '114') on conflict do nothing",
                      "insert into turno (CveTurno, Descripcion) select '01', 'MATUTINO' where not exists (select 1 from turno where CveTurno = '01')",
                      "insert into ninos (CURPNino, Nombre, ApellidoPaterno, ApellidoMaterno, FechaNacimiento, FechaInscripcion, Genero, CveEstatus) values (@curp, 'ENVIO', 'PRUEBA', 'Z', '2004-01-05', '2006-01-02', 'H', 3)",
-                     "insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion, FechaRegistro) values (@curp, '200601', '01', 'Z33', '0002', '09', '2006-01-02')",
+                     "insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion, FechaRegistro) values (@curp, '200601', '01', '115', '0002', '09', '2006-01-02')",
                      "insert into asistencias (CURPNino, MesIngreso, Fecha, Hora, Consecutivo, CveTipoPersona, EsManual) values (@curp, '200601', '2006-02-06', '08:00', 1, 1, 0)",
                      "insert into bitacoracierre (MesCierre, Estatus) values ('200602', true)"}, "@curp", curp)
         End Sub
@@ -88,7 +88,7 @@ Namespace Interfaces
         Private Shared Sub BorraEnvio(ByVal curp As String)
             Borra(curp)
             Ejecuta({"delete from unidad", "delete from bitacoracierre where MesCierre = '200602'", "delete from bitacoraenvios where MesInfo = '200602'",
-                     "delete from salas where CveNumeroSala = 'Z33'", "delete from numerossala where CveNumeroSala = 'Z33'",
+                     "delete from salas where CveNumeroUnidad = '0002'",
                      "delete from bitacora where Tipo in ('EnviaReporteEstadistico', 'EnviaListaAsistencia')"})
         End Sub
 
@@ -125,6 +125,10 @@ Namespace Interfaces
                 Dim folio As String = CStr(Sql("select Folio from bitacoraenvios where MesInfo = '200602' and TipoDocumento = '02' and EstatusEnvio = 1"))
                 Assert.StartsWith("090002" & Date.Today.ToString("yyyyMMdd"), folio)
                 Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & folio, File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
+                ' The statistics' receipt: every room of the unit (rows 19 to 30) and central's receipt under them.
+                Dim recibo As String = File.ReadAllText(Path.Combine(carpeta, "dnEstadisticoMensual.xls.txt"))
+                Assert.Contains("A30" & vbTab & "ESPECIAL MIXTA", recibo)
+                Assert.Contains("C36" & vbTab & CStr(Sql("select Folio from bitacoraenvios where MesInfo = '200602' and TipoDocumento = '01' and EstatusEnvio = 1")), recibo)
             Finally
                 Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
                 BorraEnvio(curp)

@@ -117,7 +117,7 @@ Namespace Reportes
 
         Private Shared ReadOnly limpiaSala As String() = {"delete from salasnino where CURPNino in (@curp, @curp2, @curp3)", "delete from asistencias where CURPNino in (@curp, @curp2, @curp3)",
                                                          "delete from salas where CveNumeroSala in ('P924', 'P925')", "delete from numerossala where CveNumeroSala in ('P924', 'P925')",
-                                                         "delete from turno where CveTurno = 'P9'", "delete from unidad where CveNumeroUnidad = '9924'"}
+                                                         "delete from turno where CveTurno = 'P9'", "delete from unidad where CveNumeroUnidad = '9924'", "delete from salas where CveNumeroUnidad = '9924'"}
 
         ''' <summary>
         ''' The child in room P924 (shift P9) of unit 99-9924 this month, enrolled on the given date,
@@ -175,6 +175,58 @@ Namespace Reportes
                 Assert.Contains("P22" & vbTab & "5" & vbLf, oo)
                 Assert.DoesNotContain("TOTAL", dialogos.Textos.Single())
                 Assert.Contains("9924 GUARDERIA PRUEBA", oo)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' The unit 99-9924 with the eleven rooms by age (101 to 111) and the special rooms 114 and 115:
+        ''' the child in room 103 and another in room 114, both present every working day of the month.
+        ''' </summary>
+        Private Sub SalasConEspeciales()
+            NinoEnSala("'2025-01-01'")
+            OtrosNinos()
+            Ejecuta("delete from asistencias where CURPNino = @curp", "update salasnino set CveNumeroSala = '103' where CURPNino = @curp",
+                    "insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, Nombre, Capacidad) values ('9924', '99', 'G', 'GUARDERIA PRUEBA', 130)",
+                    "delete from salas where CveNumeroUnidad = '9924'",
+                    "insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) select CveNumeroSala, '9924', '99', 10 from numerossala where CveNumeroSala between '101' and '115' and CveNumeroSala not in ('112', '113')",
+                    "insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion) values (@curp2, to_char(now(), 'YYYYMM'), 'P9', '114', '9924', '99')",
+                    "insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino, EsManual, Hora, CveTipoPersona) " &
+                    "select 1, d, to_char(now(), 'YYYYMM'), c, 0, '08:00', 1 from generate_series(date_trunc('month', now()), date_trunc('month', now()) + interval '1 month - 1 day', interval '1 day') d, " &
+                    "unnest(array[@curp, @curp2]) c where rpt_dias_laborados(d::date, d::date) = 1")
+        End Sub
+
+        ''' <summary>
+        ''' A unit with its eleven rooms by age and special rooms: the statistics take every room (rows 19
+        ''' to 31), each room's daily average once in its own column (Q; 103 on row 21, the special 114
+        ''' on row 30), then the totals (row 33) and the date; the basic indicators, in Calc and in
+        ''' Excel, count the days the unit worked (J36 the month, J37 the year).
+        ''' </summary>
+        <Fact>
+        Public Sub Estadistico_SalaEspecial_TodasLasSalasYDiasLaborados()
+            SalasConEspeciales()
+            Dim dias As String = CStr(Sql("select rpt_dias_laborados(date_trunc('month', now())::date, (date_trunc('month', now()) + interval '1 month - 1 day')::date)"))
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Form = AbreReportes(frm)
+                Busca(Of RadioButton)(reportes, "rbEstadistico").Checked = True
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim oo As String = Salida("dnEstadisticoMensual.xls")
+                Assert.Contains("A31" & vbTab & "ESPECIAL MIXTA", oo)
+                Assert.Contains("Q21" & vbTab & "1" & vbLf, oo)
+                Assert.Contains("R21" & vbTab & "0" & vbLf, oo)
+                Assert.Contains("Q30" & vbTab & "1" & vbLf, oo)
+                Assert.Contains("Q33" & vbTab & "2" & vbLf, oo)
+                Assert.Contains("D36" & vbTab, oo)
+                Assert.Contains("Datos correctos.", dialogos.Textos.Single())
+
+                Busca(Of RadioButton)(reportes, "rbIndicadores").Checked = True
+                Busca(Of Button)(reportes, "btnImprimir").PerformClick()
+                Dim indicadores As String = Salida("rptIndicadoresBasicos_OO.xls")
+                Assert.Contains("J36" & vbTab & dias & vbLf, indicadores)
+                Assert.Contains("J37" & vbTab & dias & vbLf, indicadores)
+                File.Delete(Path.Combine(carpeta, "rptIndicadoresBasicos_OO.xls.txt"))
+                Invoca(reportes, "ReporteIndicadores")
+                Assert.Contains("J36" & vbTab & dias & vbLf, Salida("rptIndicadoresBasicos_OO.xls"))
+                Assert.Single(dialogos.Textos)
             End Using
         End Sub
 

@@ -48,15 +48,15 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
         //Delegados
         public delegate int[] PDA(long MLA, long MLB, long MLC,long MMA,long MMB1,long MMB2,long MMC1,long MMC2,long MPA,long MPB,long MPC, long DL);
         /// <summary>
-        /// Receives the eleven attendance counts and the report list by reference. Returning false
-        /// makes the statistical step fail.
+        /// Receives the attendance counts (one per room, in list order) and the report list by
+        /// reference. Returning false makes the statistical step fail.
         /// </summary>
         public delegate bool CrearArchivo(ref int[] parametros, ref List<ReporteEstadisticoDto> listReporteEstadistico);
         public delegate void Mensaje(string mensaje, bool tipoMensaje, Microsoft.VisualBasic.MsgBoxStyle opcion, ref int respuesta);
 
         public event Mensaje MandaMensaje;
         /// <summary>
-        /// Must return at least one value per room, in room order.
+        /// Must return one value per attendance slot passed, in slot order.
         /// </summary>
         public event PDA CalcularPDA;
         public event CrearArchivo CreaArchivo;
@@ -447,24 +447,39 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
                 else
                 {
                     //Se calcula el pda.
-                    int[] PDAs = new int[11];
-                    // Eleven slots, one per count argument of the PDA delegate. Room j's
-                    // attendance goes into slot j.
-                    int[] itemPDA = new int[11];
                     int count = listReporteEstadistico.Count;
+                    // One slot per room, in list order: room j's attendance and average.
+                    int[] PDAs = new int[count];
+                    int[] itemPDA = new int[count];
+                    // The ordinary rooms fill the eleven slots of one PDA call and the special rooms
+                    // four slots of another, each in list order; a room of neither kind gets 0.
+                    List<string> salasRegulares = new List<string>() { "101", "102", "103", "104", "105", "106", "107", "108", "109", "110", "111" };
+                    List<string> salasEspeciales = new List<string>() { "112", "113", "114", "115" };
+                    int[] asistenciasRegulares = new int[11];
+                    int[] asistenciasEspeciales = new int[4];
+                    int r = 0, e = 0;
 
                     int j = 0;
 
                     while (j < count)
                     {
                         itemPDA[j] = listReporteEstadistico[j].iAsistencias;
+                        if (salasRegulares.Contains(listReporteEstadistico[j].sCveNumeroSala))
+                            asistenciasRegulares[r++] = itemPDA[j];
+                        if (salasEspeciales.Contains(listReporteEstadistico[j].sCveNumeroSala))
+                            asistenciasEspeciales[e++] = itemPDA[j];
                         j++;
                     }
-                    // Exactly eleven attendance counts are passed, taken from itemPDA in list
-                    // order, and slots beyond the number of rooms stay 0. The days worked come
-                    // from the first room only. The returned array is read with the same index as
-                    // listReporteEstadistico, so its order must match the room order.
-                    PDAs = CalcularPDA(itemPDA[0], itemPDA[1], itemPDA[2], itemPDA[3], itemPDA[4], itemPDA[5], itemPDA[6], itemPDA[7], itemPDA[8], itemPDA[9], itemPDA[10], listReporteEstadistico[0].iDiasLaborados);
+                    // The days worked come from the first room only.
+                    int[] PDAsRegulares = CalcularPDA(asistenciasRegulares[0], asistenciasRegulares[1], asistenciasRegulares[2], asistenciasRegulares[3], asistenciasRegulares[4], asistenciasRegulares[5], asistenciasRegulares[6], asistenciasRegulares[7], asistenciasRegulares[8], asistenciasRegulares[9], asistenciasRegulares[10], listReporteEstadistico[0].iDiasLaborados);
+                    int[] PDAsEspeciales = CalcularPDA(asistenciasEspeciales[0], asistenciasEspeciales[1], asistenciasEspeciales[2], asistenciasEspeciales[3], 0, 0, 0, 0, 0, 0, 0, listReporteEstadistico[0].iDiasLaborados);
+                    for (j = 0, r = 0, e = 0; j < count; j++)
+                    {
+                        if (salasRegulares.Contains(listReporteEstadistico[j].sCveNumeroSala))
+                            PDAs[j] = PDAsRegulares[r++];
+                        if (salasEspeciales.Contains(listReporteEstadistico[j].sCveNumeroSala))
+                            PDAs[j] = PDAsEspeciales[e++];
+                    }
 
                     //Se crea el archivo y se envia la información
                     if (CreaArchivo(ref itemPDA, ref listReporteEstadistico))
