@@ -73,12 +73,12 @@ Partial Public Class frmDocEstadistico
 
             ' Regular rooms fill asiste_reg in list order. The order of this list is what links
             ' each entry to its room in the second pass.
-            If salasRegulares.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sDescripcionSala)) Then
+            If salasRegulares.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sCveNumeroSala)) Then
                 asiste_reg(sala_reg) = Val(reporteEstadistico.iAsistencias)
                 sala_reg += 1
             End If
 
-            If salasEspeciales.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sDescripcionSala)) Then
+            If salasEspeciales.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sCveNumeroSala)) Then
                 asiste_esp(sala_esp) = Val(reporteEstadistico.iAsistencias)
                 sala_esp += 1
             End If
@@ -157,7 +157,7 @@ Partial Public Class frmDocEstadistico
             ' A room in neither set shows 0 in column Q.
             Dim rellena As Integer = 0
 
-            If salasRegulares.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sDescripcionSala)) Then
+            If salasRegulares.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sCveNumeroSala)) Then
 
                 rellena = ArrProm_diario(sala_reg)
                 sala_reg = sala_reg + 1
@@ -166,7 +166,7 @@ Partial Public Class frmDocEstadistico
 
             ' Checked after the regular match, so a room in both sets ends up showing its special
             ' average.
-            If salasEspeciales.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sDescripcionSala)) Then
+            If salasEspeciales.Any(Function(f) f = ReporteEstadisticoDto.ConstruyeTipoNivelEstadistico(reporteEstadistico.sCveNumeroSala)) Then
 
                 rellena = promedio_laborables(sala_esp)
                 sala_esp = sala_esp + 1

@@ -506,11 +506,11 @@ namespace BELDETOR.Dto.ControlPoblacion
 
         /// <summary>
         /// The room's level as the statistics sheets classify it (regular or special rooms): the
-        /// room text of the report row without surrounding blanks.
+        /// room key of the report row without surrounding blanks.
         /// </summary>
-        public static string ConstruyeTipoNivelEstadistico(string sDescripcionSala)
+        public static string ConstruyeTipoNivelEstadistico(string sCveNumeroSala)
         {
-            return (sDescripcionSala ?? "").Trim();
+            return (sCveNumeroSala ?? "").Trim();
         }
 
         /// <summary>

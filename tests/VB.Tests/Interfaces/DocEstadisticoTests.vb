@@ -137,6 +137,37 @@ Namespace Interfaces
             End Try
         End Sub
 
+        ''' <summary>
+        ''' The statistics' receipt on the Excel path (taken where OpenOffice is not installed), with a
+        ''' continuity request so the general sheet is filled: the child of room 115, present every
+        ''' working day of February 2006, averages one a day on its row (29, after the eleven rooms by
+        ''' age) and in the total (row 31 once the unused rows are removed).
+        ''' </summary>
+        <Fact>
+        Public Sub EstadisticoExcel_PromedioDiarioDeLaSala()
+            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
+            Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
+            DatosEnvio(curp)
+            Ejecuta({"insert into asistencias (CURPNino, MesIngreso, Fecha, Hora, Consecutivo, CveTipoPersona, EsManual) select @curp, '200601', d, '08:00', 1, 1, 0 " &
+                     "from generate_series('2006-02-01'::date, '2006-02-28'::date, interval '1 day') d where rpt_dias_laborados(d::date, d::date) = 1 and d <> '2006-02-06'",
+                     "insert into solicitudes (Anio, Folio, CURPNino, CveEstatus, bContinuidad) values (2006, 9900115, @curp, 3, true)"}, "@curp", curp)
+            Try
+                Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
+                    Busca(Of DateTimePicker)(doc, "dtMes").Value = New Date(2006, 2, 1)
+                    doc.GetType().GetMethod("ReporteEstadistico", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc, New Object() {"EST-H1", ""})
+                    Dim general As String = File.ReadAllText(Path.Combine(carpeta, "dnEstadisticoMensual.xls.txt")).Split({"sheet" & vbTab}, StringSplitOptions.None)(2)
+                    Assert.Contains("A29" & vbTab & "ESPECIAL MIXTA", general)
+                    Assert.Contains("Q29" & vbTab & "1" & vbLf, general)
+                    Assert.Contains("Q31" & vbTab & "1" & vbLf, general)
+                End Using
+            Finally
+                Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
+                Ejecuta({"delete from solicitudes where CURPNino = @curp"}, "@curp", curp)
+                BorraEnvio(curp)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub GenerarListasAsistencias_GuardaLasListasDelMesCerrado()
             Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
