@@ -51,11 +51,6 @@ Partial Public Class frmDocEstadistico
         Dim depende As Integer
         Dim iRow As Integer
         Dim vIndex As Short
-        ' The ordinary rooms fill slots 0 to 10 and the special rooms slots 0 to 3, in list order.
-        Dim vector_asistencias(10) As Integer
-        Dim vector_asistenciasEspeciales(3) As Integer
-        Dim j As Integer
-        Dim k As Integer
         ' Starts as False, so every early exit (command errors or an empty result) reports failure
         ' to the caller.
         ReporteEstadistico_OO = False
@@ -165,15 +160,7 @@ Partial Public Class frmDocEstadistico
                 FactorNinosSala = FactorNinosSala + Val(lReporteEstadistico.Item(vIndex).fFactorNinoPorSala)
                 oSheet.getCellByPosition(15, iRow).String = Trim(lReporteEstadistico.Item(vIndex).iAsistencias)
                 Asistencias = Asistencias + Val(lReporteEstadistico.Item(vIndex).iAsistencias)
-                ' Each kind of room has its own slots; the average is written in the second pass.
-                If salasRegulares.Any(Function(s) s = lReporteEstadistico.Item(vIndex).sCveNumeroSala) Then
-                    vector_asistencias(j) = Val(lReporteEstadistico.Item(vIndex).iAsistencias)
-                    j = j + 1
-                End If
-                If salasEspeciales.Any(Function(s) s = lReporteEstadistico.Item(vIndex).sCveNumeroSala) Then
-                    vector_asistenciasEspeciales(k) = Val(lReporteEstadistico.Item(vIndex).iAsistencias)
-                    k = k + 1
-                End If
+                ' The room's daily average is written in the second pass.
                 oSheet.getCellByPosition(17, iRow).String = Trim(lReporteEstadistico.Item(vIndex).iFaltasJustificadas)
                 FaltJustificadas = FaltJustificadas + Val(lReporteEstadistico.Item(vIndex).iFaltasJustificadas)
                 oSheet.getCellByPosition(18, iRow).String = Trim(lReporteEstadistico.Item(vIndex).iFaltasInjustificadas)
@@ -199,13 +186,7 @@ Partial Public Class frmDocEstadistico
                 vIndex = vIndex + 1
                 iRow = iRow + 1
             End While
-            Dim PromedioDiarioAsistencias(11) As Integer
-            ' All eleven slots are always passed, and rooms that are not present stay 0. Working
-            ' days come from the first record only.
-            PromedioDiarioAsistencias = Main.Promedio_Diario_de_Asistencia(vector_asistencias(0), vector_asistencias(1), vector_asistencias(2), vector_asistencias(3), vector_asistencias(4), vector_asistencias(5), vector_asistencias(6), vector_asistencias(7), vector_asistencias(8), vector_asistencias(9), vector_asistencias(10), lReporteEstadistico.Item(0).iDiasLaborados)
-            Dim PromedioDiarioEspeciales(3) As Integer
-            ' Only four special slots exist, so the remaining arguments are padded with zeros.
-            PromedioDiarioEspeciales = Main.Promedio_Diario_de_Asistencia(vector_asistenciasEspeciales(0), vector_asistenciasEspeciales(1), vector_asistenciasEspeciales(2), vector_asistenciasEspeciales(3), 0, 0, 0, 0, 0, 0, 0, lReporteEstadistico.Item(0).iDiasLaborados)
+            Dim PromedioDiarioAsistencias() As Integer = Main.PromediosPorSala(lReporteEstadistico, salasRegulares, salasEspeciales)
 
             ' The second pass rewinds to row 18 so each computed average lands on the same row as
             ' its room.
@@ -215,22 +196,11 @@ Partial Public Class frmDocEstadistico
             vIndex = 0
 
             Registro = lReporteEstadistico.Count
-            j = 0
-            k = 0
 
-            ' Each room's average goes in its column (16); a room of neither kind gets 0.
+            ' Each room's average goes in its column (16).
             While (vIndex < Registro)
-                Dim valorSala As Integer = 0
-                If salasRegulares.Any(Function(s) s = lReporteEstadistico.Item(vIndex).sCveNumeroSala) Then
-                    valorSala = PromedioDiarioAsistencias(j)
-                    j = j + 1
-                End If
-                If salasEspeciales.Any(Function(s) s = lReporteEstadistico.Item(vIndex).sCveNumeroSala) Then
-                    valorSala = PromedioDiarioEspeciales(k)
-                    k = k + 1
-                End If
-                oSheet.getCellByPosition(16, iRow).String = Trim(valorSala)
-                P_DiarioAsistencias = P_DiarioAsistencias + Val(valorSala)
+                oSheet.getCellByPosition(16, iRow).String = Trim(PromedioDiarioAsistencias(vIndex))
+                P_DiarioAsistencias = P_DiarioAsistencias + Val(PromedioDiarioAsistencias(vIndex))
                 vIndex = vIndex + 1
                 iRow = iRow + 1
             End While

@@ -34,14 +34,6 @@ Partial Public Class frmReportes
         Dim iEscolarizadosTotal As Integer
         Dim iCapacidadT As Integer
 
-        ' The ordinary rooms (salasRegulares) fill slots 0 to 10 and the special rooms
-        ' (salasEspeciales) slots 0 to 3, in list order. Unused slots stay 0 and are still passed
-        ' to the averaging calls.
-        Dim iAsistencias(10) As Integer
-        Dim iAsistenciasEspeciales(3) As Integer
-        Dim j As Integer
-        Dim k As Integer
-
         Dim dvInscripciones As New DataView
 
         ReporteEstadistico_OO = False
@@ -285,16 +277,7 @@ Partial Public Class frmReportes
 
                 oSheet.getCellByPosition(15, ord).String = Trim(listReporteEstadistico.Item(CType(columnaSala, Integer)).iAsistencias)
                 iAsistenciasT = iAsistenciasT + Val(listReporteEstadistico.Item(CType(columnaSala, Integer)).iAsistencias)
-                ' Stored by the room's slot among its kind so the daily-average calls below can
-                ' take one value per room; the average itself is written in the second pass.
-                If salasRegulares.Any(Function(s) s = listReporteEstadistico.Item(CType(columnaSala, Integer)).sCveNumeroSala) Then
-                    iAsistencias(j) = Val(listReporteEstadistico.Item(CType(columnaSala, Integer)).iAsistencias)
-                    j = j + 1
-                End If
-                If salasEspeciales.Any(Function(s) s = listReporteEstadistico.Item(CType(columnaSala, Integer)).sCveNumeroSala) Then
-                    iAsistenciasEspeciales(k) = Val(listReporteEstadistico.Item(CType(columnaSala, Integer)).iAsistencias)
-                    k = k + 1
-                End If
+                ' The room's daily average is written in the second pass.
 
                 oSheet.getCellByPosition(17, ord).String = Trim(listReporteEstadistico.Item(CType(columnaSala, Integer)).iFaltasJustificadas)
                 iFaltasJustificadasT = iFaltasJustificadasT + Val(listReporteEstadistico.Item(CType(columnaSala, Integer)).iFaltasJustificadas)
@@ -328,34 +311,17 @@ Partial Public Class frmReportes
             End While
 
             'proceso que calcula el promedio diario de asistencias
-            Dim promedio(11) As Integer
-            ' Takes exactly eleven attendance values plus one days-worked figure. The days worked
-            ' come from the first room's record. The result is read back by the room's slot.
-            promedio = My.Forms.Main.Promedio_Diario_de_Asistencia(iAsistencias(0), iAsistencias(1), iAsistencias(2), iAsistencias(3), iAsistencias(4), iAsistencias(5), iAsistencias(6), iAsistencias(7), iAsistencias(8), iAsistencias(9), iAsistencias(10), listReporteEstadistico.Item(0).iDiasLaborados)
-            Dim promedioEspeciales(3) As Integer
-            ' Only four special slots exist, so the remaining arguments are padded with zeros.
-            promedioEspeciales = My.Forms.Main.Promedio_Diario_de_Asistencia(iAsistenciasEspeciales(0), iAsistenciasEspeciales(1), iAsistenciasEspeciales(2), iAsistenciasEspeciales(3), 0, 0, 0, 0, 0, 0, 0, listReporteEstadistico.Item(0).iDiasLaborados)
+            Dim promedio() As Integer = My.Forms.Main.PromediosPorSala(listReporteEstadistico, salasRegulares, salasEspeciales)
             ord = 18
             totalSalas = 0
             columnaSala = 0
             totalSalas = listReporteEstadistico.Count
 
-            j = 0
-            k = 0
             ' Second pass over the same rows, starting again at row 18, writing each room's
-            ' computed daily average in its column (16); a room of neither kind gets 0.
+            ' computed daily average in its column (16).
             While columnaSala < totalSalas
-                Dim valorSala As Integer = 0
-                If salasRegulares.Any(Function(s) s = listReporteEstadistico.Item(CType(columnaSala, Integer)).sCveNumeroSala) Then
-                    valorSala = promedio(j)
-                    j = j + 1
-                End If
-                If salasEspeciales.Any(Function(s) s = listReporteEstadistico.Item(CType(columnaSala, Integer)).sCveNumeroSala) Then
-                    valorSala = promedioEspeciales(k)
-                    k = k + 1
-                End If
-                oSheet.getCellByPosition(16, ord).String = Trim(valorSala)
-                iPromedioDiarioT = iPromedioDiarioT + Val(valorSala)
+                oSheet.getCellByPosition(16, ord).String = Trim(promedio(columnaSala))
+                iPromedioDiarioT = iPromedioDiarioT + Val(promedio(columnaSala))
                 columnaSala = columnaSala + 1S
                 ord = ord + 1 ' la siguiente sala es el siguiente renglón en la hoja
             End While

@@ -115,15 +115,20 @@ Namespace Personal
         ''' <summary>frmAccionesPersonal as the menu opens it, with the person of curp loaded through the search.</summary>
         Private Function Registro(ByVal main As Global.IxdeVio.frmMain, ByVal dialogos As Avisos) As Global.IxdeVio.frmAccionesPersonal
             Dim frm As Global.IxdeVio.frmAccionesPersonal = Abre(Of Global.IxdeVio.frmAccionesPersonal)(main, "opcPersRegistro_Click")
+            Consulta(frm, dialogos, curp)
+            Return frm
+        End Function
+
+        ''' <summary>Loads the person of curpBuscada into frm through its search.</summary>
+        Private Shared Sub Consulta(ByVal frm As Global.IxdeVio.frmAccionesPersonal, ByVal dialogos As Avisos, ByVal curpBuscada As String)
             dialogos.Responde = Function(f)
                                     If Not TypeOf f Is Global.IxdeVio.frmBuscaPersonalCurp Then Return False
-                                    Busca(Of TextBox)(frm, "txtCURP").Text = curp
+                                    Busca(Of TextBox)(frm, "txtCURP").Text = curpBuscada
                                     f.Close()
                                     Return True
                                 End Function
             Pulsa(frm, "btnBuscaFolio")
-            Return frm
-        End Function
+        End Sub
 
         <Fact>
         Public Sub Registro_Consultar_ListaElNombreCompleto()
@@ -232,13 +237,7 @@ Namespace Personal
                 Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     Dim frm As Global.IxdeVio.frmAccionesPersonal = Registro(main, dialogos)
                     Assert.Equal("Z91", Busca(Of ComboBox)(frm, "cbPSala").SelectedValue)
-                    dialogos.Responde = Function(f)
-                                            If Not TypeOf f Is Global.IxdeVio.frmBuscaPersonalCurp Then Return False
-                                            Busca(Of TextBox)(frm, "txtCURP").Text = otra
-                                            f.Close()
-                                            Return True
-                                        End Function
-                    Pulsa(frm, "btnBuscaFolio")
+                    Consulta(frm, dialogos, otra)
                     Assert.Equal(-1, Busca(Of ComboBox)(frm, "cbPSala").SelectedIndex)
                     Pulsa(frm, "btnModificar")
                     Busca(Of TextBox)(frm, "txtPTelefono").Text = "5557"
