@@ -284,6 +284,16 @@ Partial Public Class frmOrdenCompra
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono shows the supplier cell's stored key; the supplier with that key is shown by its name, as on Windows.
+    ''' </summary>
+    Private Sub gdvDetalleOrdenCompra_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgvDetalleOrdenCompra.CellFormatting
+        If e.ColumnIndex = ProveedorColumn.Index AndAlso TypeOf e.Value Is Integer Then
+            Dim proveedor As Pca_CatProveedorDto = CType(ProveedorColumn.DataSource, List(Of Pca_CatProveedorDto)).FirstOrDefault(Function(p) p.iCveCatProveedor = e.Value)
+            If proveedor IsNot Nothing Then e.Value = proveedor.cEmpresa
+        End If
+    End Sub
+
     Private Sub gdvDetalleOrdenCompra_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDetalleOrdenCompra.CellEndEdit
         ' Column 11 is the quantity received, 12 the unit cost and 13 the line total. Total =
         ' received × unit cost, for example 12.5 × 8.40 = 105.00.

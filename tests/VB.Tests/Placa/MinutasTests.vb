@@ -144,6 +144,8 @@ Namespace Placa
                     Assert.Contains("correctamente", avisos.Textos.Last())
                     Assert.Equal(Convert.ToString(Sql("select iCveCatProveedor from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H6'")),
                                  Convert.ToString(Sql("select iCveCatProveedor from tbl_pca_ordencompra_detalle where iCveOrdenCompra_Detalle = @p0", linea)))
+                    ' Reloaded from the database, the line shows the name of the supplier whose key it stores.
+                    Assert.Equal("ABARROTES PRUEBA H6", detalle.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CLng(r.Cells(0).Value) = linea).Cells("ProveedorColumn").FormattedValue)
                 End Using
             Finally
                 Sql("delete from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H6'")
