@@ -292,8 +292,8 @@ language sql stable as $$
   order by 2, 1;
 $$;
 
--- One assignment: the fruit goes into the dishes of that type served at the meal time; each detail
--- row gets the fruit's proportion for drinks (type 1) or dishes, by its correction factor.
+-- One assignment: the fruit goes into the dishes of that type served at the meal time; the first
+-- detail row of each dish gets the fruit's proportion for drinks (type 1) or dishes, by its correction factor.
 create or replace function pca_asignar_fruta(p_icveminutadesarrollada integer, p_itipoplatillo integer,
                                              p_icvehorarioalimentacion integer, p_icvecatfruta integer)
 returns void language sql as $$
@@ -303,7 +303,7 @@ returns void language sql as $$
     and p.iTipoPlatillo = p_itipoplatillo;
   insert into tbl_pca_controlfrutasminutadesarrollada (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad,
     iCveMinutaDesarrollada_Detalle, iCveCatFrutas, dProporcion)
-  select u.CveNumeroUnidad, u.CveDelegacion, u.CveEsquema, u.CveLocalidad, d.iCveMinutaDesarrollada_Detalle, f.iCveCatFrutas,
+  select distinct on (d.iCveCatPlatillo) u.CveNumeroUnidad, u.CveDelegacion, u.CveEsquema, u.CveLocalidad, d.iCveMinutaDesarrollada_Detalle, f.iCveCatFrutas,
          coalesce(case when p_itipoplatillo = 1 then f.dProporcionParaAgua else f.dProporcionParaPlatillo end, 0)
            * coalesce(f.dFactorCorreccion, 1) * coalesce(d.iAsistentes, 0)
   from tbl_pca_minutadesarrollada_detalle d
@@ -311,7 +311,8 @@ returns void language sql as $$
   join tbl_pca_catfrutas f on f.iCveCatFrutas = p_icvecatfruta
   left join pca_unidad() u on true
   where d.iCveMinutaDesarrollada = p_icveminutadesarrollada and d.iCveHorarioAlimentacion = p_icvehorarioalimentacion
-    and p.iTipoPlatillo = p_itipoplatillo;
+    and p.iTipoPlatillo = p_itipoplatillo
+  order by d.iCveCatPlatillo, d.iCveMinutaDesarrollada_Detalle;
 $$;
 
 -- INSERT_CONTROL_FRUTAS_MINUTA_DESARROLLADA: one assignment (type of dish, meal time, fruit).

@@ -43,8 +43,8 @@ namespace CSharp.Tests.DbPlaca
         /// Regimen 1 (infants, 0 to 5 months) with feed 1 (meal time 1) and regimen 3 (meal plan I, 12 to
         /// 17 months) with breakfast (meal time 13); a formula dish (9950) and a puree (9951) whose
         /// carrot (9911) has the substitutes 9970 (its group) and 9971 (another group); menus 1 to 40
-        /// serve them. Breakfast's menu 41 (out of the numbered cycle) is a fruit drink (9952),
-        /// and apple (9980) goes into drinks.
+        /// serve them. Breakfast's menu 41 (out of the numbered cycle) is a fruit drink (9952) of
+        /// water and sugar, and apple (9980) goes into drinks.
         /// </summary>
         public static void Catalogos()
         {
@@ -57,10 +57,10 @@ namespace CSharp.Tests.DbPlaca
             Sql("insert into tbl_pca_horarioalimentacion values (1, 1, 9901, '08:00', 0, 0, 'TOMA 1'), "
                 + "(13, 3, 9902, '08:30', 200, 300, 'DESAYUNO') on conflict do nothing");
             Sql("insert into tbl_pca_catingrediente (iCveIngrediente, cDescripcion, iCveCatGrupoSustitucion) values "
-                + "(9910, 'LECHE PRUEBA', null), (9911, 'ZANAHORIA PRUEBA', 9990), (9913, 'AGUA PRUEBA', null)");
+                + "(9910, 'LECHE PRUEBA', null), (9911, 'ZANAHORIA PRUEBA', 9990), (9913, 'AGUA PRUEBA', null), (9914, 'AZUCAR PRUEBA', null)");
             Sql("insert into tbl_pca_catingredientesustitucion values (9970, 9990, 'CALABAZA PRUEBA'), (9971, 9991, 'PAN PRUEBA')");
             Sql("insert into tbl_pca_catplatillo values (9950, 'FORMULA PRUEBA', null, 80), (9951, 'PAPILLA PRUEBA', 2, 150), (9952, 'AGUA DE FRUTA PRUEBA', 1, 40)");
-            Sql("insert into tbl_pca_platilloingrediente values (9950, 9910, 15, 15), (9951, 9911, 30, 30), (9952, 9913, 200, 200)");
+            Sql("insert into tbl_pca_platilloingrediente values (9950, 9910, 15, 15), (9951, 9911, 30, 30), (9952, 9913, 200, 200), (9952, 9914, 5, 5)");
             Sql("insert into tbl_pca_menu select 99000 + n, n, 1, 1, 1, 9950 from generate_series(1, 40) n");
             Sql("insert into tbl_pca_menu select 99100 + n, n, 1, 3, 13, 9951 from generate_series(1, 40) n");
             Sql("insert into tbl_pca_menu values (99201, null, 41, 3, 13, 9952)");
@@ -75,7 +75,7 @@ namespace CSharp.Tests.DbPlaca
             Sql("delete from tbl_pca_platilloingrediente where iCveCatPlatillo in (9950, 9951, 9952)");
             Sql("delete from tbl_pca_catplatillo where iCveCatPlatillo in (9950, 9951, 9952)");
             Sql("delete from tbl_pca_catingredientesustitucion where iCveCatIngredienteSustitucion in (9970, 9971)");
-            Sql("delete from tbl_pca_catingrediente where iCveIngrediente in (9910, 9911, 9913)");
+            Sql("delete from tbl_pca_catingrediente where iCveIngrediente in (9910, 9911, 9913, 9914)");
             Sql("delete from tbl_pca_horarioalimentacion where iCveCatTiempoAlimentacion in (9901, 9902)");
             Sql("delete from tbl_pca_cattiempoalimentacion where iCveCatTiempoAlimentacion in (9901, 9902)");
             Sql("delete from tbl_pca_catregimenalimenticio where cEdad in ('0 A 5 MESES', '12 A 17 MESES')");

@@ -208,21 +208,24 @@ namespace CSharp.Tests.DbPlaca
             }
         }
         [Fact]
-        public void OrdenDeCompra_LaFrutaAsignadaVaEnElGrupoFrutas()
+        public void OrdenDeCompra_LaFrutaAsignadaVaUnaVezEnElGrupoFrutas()
         {
             Catalogos();
             int concentradoPrevio = Entero("select coalesce(max(iCveConcentradoRaciones), 0) from tbl_pca_concentradoraciones");
             try
             {
                 int minuta = Entero("select min(iCveMinutaDesarrollada) from tbl_pca_minutadesarrollada where iCveConcentradoRaciones = " + Planea());
-                Assert.Empty(new PlacaAsignarFrutasAguaPlatilloCmd(minuta, new List<Tuple<int, int, int>> { Tuple.Create(2, 13, 9980) }).Execute());
+                // Breakfast serves the fruit drink of menu 41 (two ingredient rows), and apple goes into it.
+                Assert.Empty(new PlacaIntercambiarTiempoAlimentacionCmd(minuta, 13, 41).Execute());
+                Assert.Empty(new PlacaAsignarFrutasAguaPlatilloCmd(minuta, new List<Tuple<int, int, int>> { Tuple.Create(1, 13, 9980) }).Execute());
                 DateTime lunes = CommonUtils.GetDateFirstDayWeek(DateTime.Now).AddDays(14);
                 Assert.Empty(new PlacaGenerarOrdenesCompraCmd(3, lunes, null, null, null, null).Execute());
 
-                // The order screen lists the fruit's line under the food group FRUTAS (5).
+                // The order screen lists the fruit's line under the food group FRUTAS (5), once for
+                // the drink: 6 children by 0.5 of apple.
                 var frutas = new PlacaObtenerOrdenCompraDetalleEdicionCmd(Entero("select iCveOrdenCompra from tbl_pca_minutadesarrollada where iCveMinutaDesarrollada = " + minuta), 5);
                 Assert.Empty(frutas.Execute());
-                Assert.Contains("MANZANA PRUEBA", frutas.GetResult().Select(d => d.Pca_IngredienteDto.cDescripcion));
+                Assert.Equal(3m, frutas.GetResult().Single(d => d.Pca_IngredienteDto.cDescripcion == "MANZANA PRUEBA").dCantidadTotal);
             }
             finally
             {
