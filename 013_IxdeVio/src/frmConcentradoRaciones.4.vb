@@ -75,7 +75,9 @@ Partial Public Class frmConcentradoRaciones
         Dim frm As New frmAdministrarCenso()
         frm.dtoConteosConcentradoRaciones = ConteosCenso
         frm.listHorariosValidos = _conteosConcentradoCenso.Last().Lista_Pca_Censo_Detalle.Select(Function(d) d.iCveHorarioAlimentacion).ToList()
-        frm.ShowDialog(Me)
+        ' ShowDialog(Me) from an MDI child makes frmMain the owner; the dialog writes to its owner.
+        frm.Owner = Me
+        frm.ShowDialog()
     End Sub
 
     Private Sub btnGenerarPlaneacionAtomatica_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGenerarPlaneacionAtomatica.Click

@@ -8,6 +8,7 @@ Partial Public Class frmMain
     Private Sub opcSolPenRegistro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcSolPenRegistro.Click
         Dim frmToLoad As New frmAcciones
         frmToLoad.setEstado("1")
+        frmToLoad.setNomPersona(BELDETOR.Framework.Util.Constants.NombreCompleto)
         frmToLoad.btnCambioEstado.Text = "&Tramitar"
         frmToLoad.MdiParent = Me
         frmToLoad.Text = "Registro de Solicitudes Pendientes"
@@ -17,6 +18,7 @@ Partial Public Class frmMain
     Private Sub opcSolTramRegistro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcSolTramRegistro.Click
         Dim frmToLoad As New frmAcciones
         frmToLoad.setEstado("2")
+        frmToLoad.setNomPersona(BELDETOR.Framework.Util.Constants.NombreCompleto)
         frmToLoad.btnCambioEstado.Text = "&Inscribir"
         frmToLoad.MdiParent = Me
         frmToLoad.Text = "Registro de Solicitudes en Trámite"

@@ -99,6 +99,48 @@ Namespace Placa
         End Sub
 
         <Fact>
+        Public Sub ConcentradoRaciones_VisualizarCenso_GuardarValidaYDevuelveElCensoEditado()
+            ' A child present on Monday 3 March 2025; the census dialog as Visualizar Censo opens it.
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH58CENSO000000001', 'MATERNAL', '2022-12-01', 3)")
+            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH58CENSO000000001')")
+            Try
+                Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim frm = AbrePlaca(Of Global.IxdeVio.frmConcentradoRaciones)(main, "opcPcaConcentradoRacionesServ_Click")
+                    Busca(Of DateTimePicker)(frm, "dtpFechaInicio").Value = New Date(2025, 3, 3)
+                    Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2025, 3, 9)
+                    Pulsa(frm, "btnCalcularCenso")
+                    Dim visto As Boolean = False, hecho As Boolean = False
+                    avisos.Responde = Function(f As Form)
+                                          If Si(avisos, f) Then Return True
+                                          If Not TypeOf f Is Global.IxdeVio.frmAdministrarCenso Then Return False
+                                          If Not visto Then
+                                              visto = True
+                                              f.BeginInvoke(New Action(Sub()
+                                                                           Try
+                                                                               Busca(Of TextBox)(f, "txtN2DT1").Text = ""
+                                                                               Pulsa(f, "btnGuardar")
+                                                                               Busca(Of TextBox)(f, "txtN2DT1").Text = "7"
+                                                                               Pulsa(f, "btnGuardar")
+                                                                           Finally
+                                                                               hecho = True
+                                                                           End Try
+                                                                       End Sub))
+                                          End If
+                                          Return Not hecho
+                                      End Function
+                    Pulsa(frm, "btnVisualizarCenso")
+                    Assert.Contains("Deberá capturar todas las asistencias del censo, verifique nuevamente.", avisos.Textos)
+                    Assert.Equal(7, frm.ConteosCenso.iRacNorm2_Des)
+                    Assert.True(frm.CensoEditado)
+                    Assert.False(Busca(Of Button)(frm, "btnVisualizarCenso").Enabled)
+                End Using
+            Finally
+                Sql("delete from asistencias where CURPNino = 'TH58CENSO000000001'")
+                Sql("delete from ninos where CURPNino = 'TH58CENSO000000001'")
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub ReporteConcentradoMensual_RechazaUnMesFuturo()
             Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                 Dim frm = AbrePlaca(Of Global.IxdeVio.frmReporteConcentradoMensual)(main, "opcPcaRptConcentradoRaciones_Click")

@@ -538,6 +538,33 @@ Namespace Solicitudes
             End Try
         End Sub
 
+        ''' <summary>The exam's log row (bitacora, described by year and folio) carries the name of the user of the session.</summary>
+        <Fact>
+        Public Sub ExamenMedico_LaBitacoraLlevaElNombreDelUsuario()
+            Catalogos()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            Dim curpNino As String = Curp("EXBI")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9311, curpNino, nss, 2)
+            Dim descripcion As String = Date.Today.Year.ToString("0000") & "9311"
+            Dim usuario As String = Constants.NombreCompleto
+            Constants.NombreCompleto = "USUARIO " & curpNino
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Examen(avisos, main, folio, Sub(f) LlenaExamen(f, False))
+                End Using
+                Assert.Equal("USUARIO " & curpNino, CStr(Sql("select NombreUsuario from bitacora where Descripcion = @p0", descripcion)))
+            Finally
+                Constants.NombreCompleto = usuario
+                Sql("delete from bitacora where Descripcion = @p0", descripcion)
+                Sql("delete from examenmedico where CURPNino = @p0", curpNino)
+                BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
         ''' <summary>Aceptar on the first tab, the doctor's fields on another one left empty: the form asks for them and saves nothing.</summary>
         <Fact>
         Public Sub ExamenMedico_SinDatosDelMedico_PideLosCamposObligatorios()
