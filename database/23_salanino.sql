@@ -252,7 +252,8 @@ $$;
 -- ===================== Room changes =====================
 -- SEARCH_NINO_SIN_CAMBIO_SALA (month close alarm): enrolled children whose age at the end of the
 -- month fits another room of the unit than the one of their record in force, with no record for
--- the next month yet; the date is the end of the month (dd/MM/yyyy).
+-- the next month yet, and that the close does not move itself (CREATE_EJECUTA_CAMBIOS_SALA leaves
+-- the rooms 111-115 to Cambio de Sala); the date is the end of the month (dd/MM/yyyy).
 create or replace function usp_readalarmacambiossalacierremes(p_cmesingreso varchar)
 returns table (CURPNino varchar, NombreMenor varchar, CveNumeroSala varchar, Descripcion varchar, FechaCambioSala varchar)
 language sql stable as $$
@@ -265,7 +266,7 @@ language sql stable as $$
                         and x.MesIngreso = to_char(f.fin + interval '1 day', 'YYYYMM')))
   select c.CURPNino, sala_nombre_nino(c.CURPNino), c.CveNumeroSala, ns.Descripcion, to_char(c.fin, 'DD/MM/YYYY')::varchar
   from c left join numerossala ns on ns.CveNumeroSala = c.CveNumeroSala
-  where c.sig is not null and c.sig <> c.CveNumeroSala
+  where c.sig is not null and c.sig <> c.CveNumeroSala and c.sig in ('111', '112', '113', '114', '115')
   order by c.CveNumeroSala, 2;
 $$;
 

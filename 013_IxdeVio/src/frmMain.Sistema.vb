@@ -70,7 +70,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' The month cannot be closed while children lack an exit, a withdrawal is pending, a room
-    ''' change or an evaluation is due; each list is shown to the user.
+    ''' change the close does not make or an evaluation is due; each list is shown to the user.
     ''' </summary>
     Private Function ValidaPendientesCierre(ByVal mes As Integer, ByVal anio As Integer, ByVal sMesCierre As String) As Boolean
         Dim asistencia As New AsistenciaExtendedDto
@@ -110,7 +110,7 @@ Partial Public Class frmMain
             MuestraErroresCierre("- Niños sin Cambio de Sala :")
             Return False
         End If
-        If sinCambioCmd.GetResultNinosSinCambioSala().Count > 0 Then
+        If Not sinCambioCmd.GetResultOpcion() AndAlso sinCambioCmd.GetResultNinosSinCambioSala().Count > 0 Then
             MuestraPendientes("Existen niños que deben cambiar de sala:", sinCambioCmd.GetResultNinosSinCambioSala().ConvertAll(Function(s) s.sCURPNino))
             Return False
         End If

@@ -99,6 +99,43 @@ Namespace Sistema
             End Try
         End Sub
 
+        ''' <summary>
+        ''' Room changes at the end of May 2020 (unit Z998): the close moves by age a child who outgrows
+        ''' LACTANTES C (103); a child turning 72 months in PREESCOLAR 2 (110), whose move to 111 is left
+        ''' to Cambio de Sala, holds it back until that change is made; one who turns 72 only in June does not.
+        ''' </summary>
+        <Fact>
+        Public Sub CierreMes_SoloLoDetienenLosCambiosDeSalaQueElCierreNoHace()
+            Unidad()
+            Dim ninos As New Dictionary(Of String, String)
+            For Each n As String() In {New String() {"2018-10-15", "103"}, New String() {"2014-05-15", "110"}, New String() {"2014-06-15", "110"}}
+                Dim curp As String = Nino(New Date(2020, 5, 1))
+                AccesoTests.Ejecuta("update ninos set FechaNacimiento = @p1 where CURPNino = @p0", curp, Date.Parse(n(0)))
+                AccesoTests.Ejecuta("update salasnino set CveNumeroSala = @p1, CveNumeroUnidad = 'Z998' where CURPNino = @p0", curp, n(1))
+                ninos.Add(n(0), curp)
+            Next
+            AccesoTests.Ejecuta("delete from bitacoracierre where MesCierre = '202005'; delete from bitacoraenvios where MesInfo = '202005'; " &
+                                "insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad) select s, 'Z998', '99', 10 from unnest(array['103', '104', '110', '111']) s")
+            Try
+                Using respuestas As New Respuestas(New Date(2020, 5, 1)), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "opcSistCierreMes")
+                    Assert.Contains("Existen niños que deben cambiar de sala:" & vbCr & ninos("2014-05-15") & vbCr & vbCr & "No es posible realizar el cierre de mes.", respuestas.Textos)
+                End Using
+                AccesoTests.Ejecuta("insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion) values (@p0, '202006', '01', '111', 'Z998', '99')", ninos("2014-05-15"))
+                Using respuestas As New Respuestas(New Date(2020, 5, 1)), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "opcSistCierreMes")
+                    Assert.Contains("El cierre del mes Mayo de 2020 se realizó correctamente.", respuestas.Textos)
+                End Using
+                Assert.Equal("104", AccesoTests.Ejecuta("select CveNumeroSala from salasnino where CURPNino = @p0 and MesIngreso = '202006'", ninos("2018-10-15")))
+            Finally
+                AccesoTests.Ejecuta("delete from bitacoracierre where MesCierre = '202005'; delete from salas where CveNumeroUnidad = 'Z998'")
+                For Each curp As String In ninos.Values
+                    AccesoTests.Ejecuta("delete from tbl_evdprogramacionninoexamen where cCURPNino = @p0", curp)
+                    Borra(curp)
+                Next
+            End Try
+        End Sub
+
         <Fact>
         Public Sub Sincronizar_BajaLaUnidadDeCentral_YListaLosArchivosLog()
             ConexionBd()
