@@ -471,7 +471,7 @@ Namespace Solicitudes
 
         ''' <summary>
         ''' A child found fit keeps its request in process (2) without cancellation data and its room
-        ''' keeps its places; Inscribir then enrols it (3) in the catalogue's room of its age (104,
+        ''' keeps its places, and the exam's log row names the session's user; Inscribir then enrols it (3) in the catalogue's room of its age (104,
         ''' the room key as the enrolment age check reads it).
         ''' </summary>
         <Fact>
@@ -481,10 +481,14 @@ Namespace Solicitudes
             Dim curpNino As String = Curp("EXAP")
             Dim nss As String = NssValido()
             Dim folio As String = Pendiente(9307, curpNino, nss, 2)
+            Dim usuario As String = Constants.NombreCompleto
+            Constants.NombreCompleto = "USUARIO " & curpNino
             Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
             Try
                 Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
                     Examen(avisos, main, folio, Sub(f) LlenaExamen(f, False))
+                    ' The exam's log row (described by year and folio) names the session's user.
+                    Assert.Equal("USUARIO " & curpNino, CStr(Sql("select NombreUsuario from bitacora where Descripcion = @p0", Date.Today.Year.ToString("0000") & "9307")))
                     Assert.Equal(1, CInt(Sql("select count(*) from examenmedico where CURPNino = @p0", curpNino)))
                     Assert.Equal(2, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
                     Assert.IsType(Of DBNull)(Sql("select iIdMotivoCancelacion from solicitudes where CURPNino = @p0", curpNino))
@@ -506,6 +510,8 @@ Namespace Solicitudes
                 Assert.Equal(3, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
                 Assert.Equal("104", CStr(Sql("select CveNumeroSala from salasnino where CURPNino = @p0", curpNino)))
             Finally
+                Constants.NombreCompleto = usuario
+                Sql("delete from bitacora where Descripcion = @p0", Date.Today.Year.ToString("0000") & "9307")
                 Sql("delete from examenmedico where CURPNino = @p0", curpNino)
                 Borra(curpNino)
                 BorraPendiente(curpNino, nss)
@@ -531,33 +537,6 @@ Namespace Solicitudes
                 Assert.Equal(6, CInt(Sql("select iIdMotivoCancelacion from solicitudes where CURPNino = @p0", curpNino)))
                 Assert.Equal(6, CInt(Sql("select DispAutorizada from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")))
             Finally
-                Sql("delete from examenmedico where CURPNino = @p0", curpNino)
-                BorraPendiente(curpNino, nss)
-                Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
-                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
-            End Try
-        End Sub
-
-        ''' <summary>The exam's log row (bitacora, described by year and folio) carries the name of the user of the session.</summary>
-        <Fact>
-        Public Sub ExamenMedico_LaBitacoraLlevaElNombreDelUsuario()
-            Catalogos()
-            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
-            Dim curpNino As String = Curp("EXBI")
-            Dim nss As String = NssValido()
-            Dim folio As String = Pendiente(9311, curpNino, nss, 2)
-            Dim descripcion As String = Date.Today.Year.ToString("0000") & "9311"
-            Dim usuario As String = Constants.NombreCompleto
-            Constants.NombreCompleto = "USUARIO " & curpNino
-            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('104', 'Z999', '99', 10, 5)")
-            Try
-                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
-                    Examen(avisos, main, folio, Sub(f) LlenaExamen(f, False))
-                End Using
-                Assert.Equal("USUARIO " & curpNino, CStr(Sql("select NombreUsuario from bitacora where Descripcion = @p0", descripcion)))
-            Finally
-                Constants.NombreCompleto = usuario
-                Sql("delete from bitacora where Descripcion = @p0", descripcion)
                 Sql("delete from examenmedico where CURPNino = @p0", curpNino)
                 BorraPendiente(curpNino, nss)
                 Sql("delete from salas where CveNumeroSala = '104' and CveNumeroUnidad = 'Z999'")
