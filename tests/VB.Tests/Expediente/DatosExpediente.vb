@@ -77,4 +77,30 @@ Friend Module DatosExpediente
         Return True
     End Function
 
+    ''' <summary>
+    ''' The job's Yes/No questions answered Sí, and llena run once on the first modal form of type T, which
+    ''' the Avisos leave open until llena ends (and close after if it still stands). The answer tells
+    ''' whether the form was seen.
+    ''' </summary>
+    Public Function LlenaUnaVez(Of T As Form)(ByVal dialogos As Avisos, ByVal llena As Action(Of Form)) As Func(Of Boolean)
+        Dim visto As Boolean = False
+        Dim hecho As Boolean = False
+        dialogos.Responde = Function(f As Form)
+                                If Si(dialogos, f) Then Return True
+                                If Not TypeOf f Is T Then Return False
+                                If Not visto Then
+                                    visto = True
+                                    f.BeginInvoke(New Action(Sub()
+                                                                 Try
+                                                                     llena(f)
+                                                                 Finally
+                                                                     hecho = True
+                                                                 End Try
+                                                             End Sub))
+                                End If
+                                Return Not hecho
+                            End Function
+        Return Function() visto
+    End Function
+
 End Module

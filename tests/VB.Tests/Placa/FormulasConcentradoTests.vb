@@ -109,25 +109,12 @@ Namespace Placa
                     Busca(Of DateTimePicker)(frm, "dtpFechaInicio").Value = New Date(2025, 3, 3)
                     Busca(Of DateTimePicker)(frm, "dtpFechaFin").Value = New Date(2025, 3, 9)
                     Pulsa(frm, "btnCalcularCenso")
-                    Dim visto As Boolean = False, hecho As Boolean = False
-                    avisos.Responde = Function(f As Form)
-                                          If Si(avisos, f) Then Return True
-                                          If Not TypeOf f Is Global.IxdeVio.frmAdministrarCenso Then Return False
-                                          If Not visto Then
-                                              visto = True
-                                              f.BeginInvoke(New Action(Sub()
-                                                                           Try
+                    LlenaUnaVez(Of Global.IxdeVio.frmAdministrarCenso)(avisos, Sub(f)
                                                                                Busca(Of TextBox)(f, "txtN2DT1").Text = ""
                                                                                Pulsa(f, "btnGuardar")
                                                                                Busca(Of TextBox)(f, "txtN2DT1").Text = "7"
                                                                                Pulsa(f, "btnGuardar")
-                                                                           Finally
-                                                                               hecho = True
-                                                                           End Try
-                                                                       End Sub))
-                                          End If
-                                          Return Not hecho
-                                      End Function
+                                                                           End Sub)
                     Pulsa(frm, "btnVisualizarCenso")
                     Assert.Contains("Deberá capturar todas las asistencias del censo, verifique nuevamente.", avisos.Textos)
                     Assert.Equal(7, frm.ConteosCenso.iRacNorm2_Des)

@@ -434,28 +434,12 @@ Namespace Solicitudes
         ''' is closed if it still stands after.
         ''' </summary>
         Private Shared Sub Examen(ByVal avisos As Avisos, ByVal main As Global.IxdeVio.frmMain, ByVal folio As String, ByVal llena As Action(Of Form))
-            Dim atendido As Boolean = False
-            Dim hecho As Boolean = False
-            avisos.Responde = Function(f As Form)
-                                  If Si(avisos, f) Then Return True
-                                  If Not TypeOf f Is Global.IxdeVio.frmExamenMedico Then Return False
-                                  If Not atendido Then
-                                      atendido = True
-                                      f.BeginInvoke(New Action(Sub()
-                                                                   Try
-                                                                       llena(f)
-                                                                   Finally
-                                                                       hecho = True
-                                                                   End Try
-                                                               End Sub))
-                                  End If
-                                  Return Not hecho
-                              End Function
+            Dim atendido As Func(Of Boolean) = LlenaUnaVez(Of Global.IxdeVio.frmExamenMedico)(avisos, llena)
             Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolTramRegistro_Click")
             Texto(frm, "txtFolio", folio)
             Clic(frm, "btnModificar")
             Clic(frm, "btnNExamenMedico")
-            Assert.True(atendido, String.Join(" | ", avisos.Textos))
+            Assert.True(atendido(), String.Join(" | ", avisos.Textos))
             avisos.Responde = Nothing
         End Sub
 
