@@ -172,7 +172,7 @@ Partial Public Class frmAcciones
     ''' in process gets its place back.
     ''' </summary>
     Private Sub AceptarCancelar()
-        If cmbMotivoCancelacion.SelectedValue Is Nothing OrElse txtObservaCancela.Text.Trim = "" Then
+        If cmbMotivoCancelacion.SelectedValue Is Nothing OrElse CInt(cmbMotivoCancelacion.SelectedValue) = 0 OrElse txtObservaCancela.Text.Trim = "" Then
             MsgBox("Favor de capturar el motivo y las observaciones de la cancelación.", MsgBoxStyle.Information, "Solicitudes")
             Exit Sub
         End If

@@ -302,6 +302,46 @@ Namespace Solicitudes
         End Sub
 
         ''' <summary>
+        ''' Registro, folio, Cancelar (btnEliminar, Sí), Aceptar: with the reason list left on its placeholder the
+        ''' form asks for the reason and the request keeps its status; with a reason chosen it is
+        ''' cancelled (4) with that reason and its log row names the session's user.
+        ''' </summary>
+        <Fact>
+        Public Sub Cancelar_PideElMotivoYCancelaConElElegido()
+            Catalogos()
+            Dim curpNino As String = Curp("CANA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9311, curpNino, nss)
+            Dim usuario As String = Constants.NombreCompleto
+            Constants.NombreCompleto = "USUARIO " & curpNino
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    avisos.Responde = Function(f) Si(avisos, f)
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnConsultar")
+                    ' The designer hides Cancelar (btnEliminar): its click raised as the issue's try did.
+                    GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Busca(Of Button)(frm, "btnEliminar"), New Object() {EventArgs.Empty})
+                    Texto(frm, "txtObservaCancela", "LO PIDE LA TUTORA")
+                    Clic(frm, "btnAceptar")
+                    Assert.Contains("Favor de capturar el motivo y las observaciones de la cancelación.", avisos.Textos)
+                    Assert.Equal(1, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
+
+                    Busca(Of ComboBox)(frm, "cmbMotivoCancelacion").SelectedValue = 3S
+                    Clic(frm, "btnAceptar")
+                    Assert.True(avisos.Textos.Contains("La solicitud se canceló correctamente."), String.Join(" | ", avisos.Textos))
+                End Using
+                Assert.Equal(4, CInt(Sql("select CveEstatus from solicitudes where CURPNino = @p0", curpNino)))
+                Assert.Equal(3, CInt(Sql("select iIdMotivoCancelacion from solicitudes where CURPNino = @p0", curpNino)))
+                Assert.Equal("USUARIO " & curpNino, CStr(Sql("select NombreUsuario from bitacora where Descripcion = @p0", Date.Today.Year.ToString("0000") & "9311")))
+            Finally
+                Constants.NombreCompleto = usuario
+                Sql("delete from bitacora where Descripcion = @p0", Date.Today.Year.ToString("0000") & "9311")
+                BorraPendiente(curpNino, nss)
+            End Try
+        End Sub
+
+        ''' <summary>
         ''' Solicitudes en Trámite › Registro, Inscribir: the request in process (2) is accepted and
         ''' its child enrolled (3) in the room of its age; with the orientation talk not before the
         ''' enrolment date it is refused.
