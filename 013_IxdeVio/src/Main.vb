@@ -1,5 +1,4 @@
 Imports BELDETOR.Dto
-Imports BELDETOR.Dto.ControlPoblacion
 Imports BELDETOR.Command.Inicio
 Imports BELDETOR.Framework.Exceptions
 
@@ -85,45 +84,6 @@ Public Class Main
         For i As Integer = 0 To asistencias.Length - 1
             If DL > 0 Then
                 promedios(i) = CInt(Math.Round(asistencias(i) / DL, MidpointRounding.AwayFromZero))
-            End If
-        Next
-        Return promedios
-    End Function
-
-    ''' <summary>
-    ''' One daily average per room row of a statistical report, in list order: the ordinary rooms
-    ''' (regulares) fill the eleven slots of one Promedio_Diario_de_Asistencia call and the special
-    ''' rooms (especiales) four slots of another, with the first row's days worked; a room of
-    ''' neither kind gets 0.
-    ''' </summary>
-    Public Function PromediosPorSala(ByVal salas As List(Of ReporteEstadisticoDto), ByVal regulares() As String, ByVal especiales() As String) As Integer()
-        Dim asistencias(10) As Long
-        Dim asistenciasEspeciales(3) As Long
-        Dim r As Integer = 0
-        Dim e As Integer = 0
-        For Each sala As ReporteEstadisticoDto In salas
-            If regulares.Contains(sala.sCveNumeroSala) Then
-                asistencias(r) = sala.iAsistencias
-                r += 1
-            End If
-            If especiales.Contains(sala.sCveNumeroSala) Then
-                asistenciasEspeciales(e) = sala.iAsistencias
-                e += 1
-            End If
-        Next
-        Dim promediosRegulares() As Integer = Promedio_Diario_de_Asistencia(asistencias(0), asistencias(1), asistencias(2), asistencias(3), asistencias(4), asistencias(5), asistencias(6), asistencias(7), asistencias(8), asistencias(9), asistencias(10), salas(0).iDiasLaborados)
-        Dim promediosEspeciales() As Integer = Promedio_Diario_de_Asistencia(asistenciasEspeciales(0), asistenciasEspeciales(1), asistenciasEspeciales(2), asistenciasEspeciales(3), 0, 0, 0, 0, 0, 0, 0, salas(0).iDiasLaborados)
-        Dim promedios(salas.Count - 1) As Integer
-        r = 0
-        e = 0
-        For i As Integer = 0 To salas.Count - 1
-            If regulares.Contains(salas(i).sCveNumeroSala) Then
-                promedios(i) = promediosRegulares(r)
-                r += 1
-            End If
-            If especiales.Contains(salas(i).sCveNumeroSala) Then
-                promedios(i) = promediosEspeciales(e)
-                e += 1
             End If
         Next
         Return promedios

@@ -186,7 +186,7 @@ Partial Public Class frmDocEstadistico
                 vIndex = vIndex + 1
                 iRow = iRow + 1
             End While
-            Dim PromedioDiarioAsistencias() As Integer = Main.PromediosPorSala(lReporteEstadistico, salasRegulares, salasEspeciales)
+            Dim PromedioDiarioAsistencias() As Integer = ReporteEstadisticoDto.PromediosPorSala(lReporteEstadistico, salasRegulares, salasEspeciales, AddressOf Main.Promedio_Diario_de_Asistencia)
 
             ' The second pass rewinds to row 18 so each computed average lands on the same row as
             ' its room.

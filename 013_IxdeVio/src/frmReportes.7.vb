@@ -311,7 +311,7 @@ Partial Public Class frmReportes
             End While
 
             'proceso que calcula el promedio diario de asistencias
-            Dim promedio() As Integer = My.Forms.Main.PromediosPorSala(listReporteEstadistico, salasRegulares, salasEspeciales)
+            Dim promedio() As Integer = ReporteEstadisticoDto.PromediosPorSala(listReporteEstadistico, salasRegulares, salasEspeciales, AddressOf My.Forms.Main.Promedio_Diario_de_Asistencia)
             ord = 18
             totalSalas = 0
             columnaSala = 0

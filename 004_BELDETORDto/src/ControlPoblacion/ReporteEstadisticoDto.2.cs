@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using BELDETOR.Dto;
 
 namespace BELDETOR.Dto.ControlPoblacion
@@ -511,6 +512,40 @@ namespace BELDETOR.Dto.ControlPoblacion
         public static string ConstruyeTipoNivelEstadistico(string sCveNumeroSala)
         {
             return (sCveNumeroSala ?? "").Trim();
+        }
+
+        /// <summary>
+        /// One daily average per room row of a statistical report, in list order: the ordinary rooms
+        /// (regulares) fill the eleven attendance slots of one promedioDiario call and the special
+        /// rooms (especiales) four slots of another, with the first row's days worked; a room of
+        /// neither kind gets 0.
+        /// </summary>
+        public static int[] PromediosPorSala(List<ReporteEstadisticoDto> salas, IList<string> regulares, IList<string> especiales,
+            Func<long, long, long, long, long, long, long, long, long, long, long, long, int[]> promedioDiario)
+        {
+            long[] asistencias = new long[11];
+            long[] asistenciasEspeciales = new long[4];
+            int r = 0, e = 0;
+            foreach (ReporteEstadisticoDto sala in salas)
+            {
+                if (regulares.Contains(sala.sCveNumeroSala))
+                    asistencias[r++] = sala.iAsistencias;
+                if (especiales.Contains(sala.sCveNumeroSala))
+                    asistenciasEspeciales[e++] = sala.iAsistencias;
+            }
+            int[] promediosRegulares = promedioDiario(asistencias[0], asistencias[1], asistencias[2], asistencias[3], asistencias[4], asistencias[5], asistencias[6], asistencias[7], asistencias[8], asistencias[9], asistencias[10], salas[0].iDiasLaborados);
+            int[] promediosEspeciales = promedioDiario(asistenciasEspeciales[0], asistenciasEspeciales[1], asistenciasEspeciales[2], asistenciasEspeciales[3], 0, 0, 0, 0, 0, 0, 0, salas[0].iDiasLaborados);
+            int[] promedios = new int[salas.Count];
+            r = 0;
+            e = 0;
+            for (int i = 0; i < salas.Count; i++)
+            {
+                if (regulares.Contains(salas[i].sCveNumeroSala))
+                    promedios[i] = promediosRegulares[r++];
+                if (especiales.Contains(salas[i].sCveNumeroSala))
+                    promedios[i] = promediosEspeciales[e++];
+            }
+            return promedios;
         }
 
         /// <summary>

@@ -449,37 +449,18 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
                     //Se calcula el pda.
                     int count = listReporteEstadistico.Count;
                     // One slot per room, in list order: room j's attendance and average.
-                    int[] PDAs = new int[count];
                     int[] itemPDA = new int[count];
-                    // The ordinary rooms fill the eleven slots of one PDA call and the special rooms
-                    // four slots of another, each in list order; a room of neither kind gets 0.
-                    List<string> salasRegulares = new List<string>() { "101", "102", "103", "104", "105", "106", "107", "108", "109", "110", "111" };
-                    List<string> salasEspeciales = new List<string>() { "112", "113", "114", "115" };
-                    int[] asistenciasRegulares = new int[11];
-                    int[] asistenciasEspeciales = new int[4];
-                    int r = 0, e = 0;
 
                     int j = 0;
 
                     while (j < count)
                     {
                         itemPDA[j] = listReporteEstadistico[j].iAsistencias;
-                        if (salasRegulares.Contains(listReporteEstadistico[j].sCveNumeroSala))
-                            asistenciasRegulares[r++] = itemPDA[j];
-                        if (salasEspeciales.Contains(listReporteEstadistico[j].sCveNumeroSala))
-                            asistenciasEspeciales[e++] = itemPDA[j];
                         j++;
                     }
-                    // The days worked come from the first room only.
-                    int[] PDAsRegulares = CalcularPDA(asistenciasRegulares[0], asistenciasRegulares[1], asistenciasRegulares[2], asistenciasRegulares[3], asistenciasRegulares[4], asistenciasRegulares[5], asistenciasRegulares[6], asistenciasRegulares[7], asistenciasRegulares[8], asistenciasRegulares[9], asistenciasRegulares[10], listReporteEstadistico[0].iDiasLaborados);
-                    int[] PDAsEspeciales = CalcularPDA(asistenciasEspeciales[0], asistenciasEspeciales[1], asistenciasEspeciales[2], asistenciasEspeciales[3], 0, 0, 0, 0, 0, 0, 0, listReporteEstadistico[0].iDiasLaborados);
-                    for (j = 0, r = 0, e = 0; j < count; j++)
-                    {
-                        if (salasRegulares.Contains(listReporteEstadistico[j].sCveNumeroSala))
-                            PDAs[j] = PDAsRegulares[r++];
-                        if (salasEspeciales.Contains(listReporteEstadistico[j].sCveNumeroSala))
-                            PDAs[j] = PDAsEspeciales[e++];
-                    }
+                    int[] PDAs = ReporteEstadisticoDto.PromediosPorSala(listReporteEstadistico,
+                        new List<string>() { "101", "102", "103", "104", "105", "106", "107", "108", "109", "110", "111" },
+                        new List<string>() { "112", "113", "114", "115" }, CalcularPDA.Invoke);
 
                     //Se crea el archivo y se envia la información
                     if (CreaArchivo(ref itemPDA, ref listReporteEstadistico))
