@@ -122,7 +122,8 @@ Namespace Bajas
         ''' <summary>
         ''' Age limit (reason 01) on a day after the 12th, with the date format the log-in loads from
         ''' the server's language (frmMain.CargaVariables): the age check gets the date as text and reads
-        ''' it in that order, and the withdrawal keeps the day.
+        ''' it in that order, and the withdrawal keeps the day; the child stays in that month's room and
+        ''' leaves the later months' rooms.
         ''' </summary>
         <Fact>
         Public Sub Registro_PorLimiteDeEdadUnDiaDespuesDel12_GuardaEseDia()
@@ -134,38 +135,6 @@ Namespace Bajas
                 dia = dia.AddDays(-1)
             Loop
             Dim curp As String = Nino(dia.AddMonths(-2), "LIMITE")
-            Sql("update ninos set FechaNacimiento = @p1 where CURPNino = @p0", curp, dia.AddYears(-7))
-            Try
-                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
-                    main.GetType().GetMethod("CargaVariables", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, Nothing)
-                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
-                    Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia
-                    Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "01"
-                    Pulsa(frm, "btnAceptar")
-                    Assert.Empty(dialogos.Textos)
-                End Using
-                Assert.Equal(dia, CDate(Sql("select FechaBaja from bajas where CURPNino = @p0 and CveMotivoBaja = '01'", curp)).Date)
-            Finally
-                Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
-                Sql("delete from unidad")
-                Borra(curp)
-            End Try
-        End Sub
-
-        ''' <summary>
-        ''' A withdrawal of a past day keeps the child in that month's room and removes it from the
-        ''' later months' rooms.
-        ''' </summary>
-        <Fact>
-        Public Sub Registro_BajaPasada_DejaLaSalaDeSuMesYQuitaLasPosteriores()
-            Unidad()
-            Dim anteriores As String() = UnidadCentral()
-            Dim dia As Date = New Date(Date.Today.Year, Date.Today.Month, 15)
-            If dia > Date.Today Then dia = dia.AddMonths(-1)
-            Do While dia.DayOfWeek = DayOfWeek.Saturday Or dia.DayOfWeek = DayOfWeek.Sunday
-                dia = dia.AddDays(-1)
-            Loop
-            Dim curp As String = Nino(dia.AddMonths(-2), "SALAS")
             Sql("update ninos set FechaNacimiento = @p1 where CURPNino = @p0", curp, dia.AddYears(-7))
             For Each mes As Date In {dia, dia.AddMonths(1)}
                 Sql("insert into salasnino (CURPNino, MesIngreso, CveTurno, CveNumeroSala, CveNumeroUnidad, CveDelegacion) values (@p0, @p1, '01', 'Z91', 'Z999', '99')", curp, mes.ToString("yyyyMM"))
@@ -179,6 +148,7 @@ Namespace Bajas
                     Pulsa(frm, "btnAceptar")
                     Assert.Empty(dialogos.Textos)
                 End Using
+                Assert.Equal(dia, CDate(Sql("select FechaBaja from bajas where CURPNino = @p0 and CveMotivoBaja = '01'", curp)).Date)
                 Assert.Equal(dia.AddMonths(-2).ToString("yyyyMM") & "," & dia.ToString("yyyyMM"),
                              Sql("select string_agg(MesIngreso, ',' order by MesIngreso) from salasnino where CURPNino = @p0", curp))
             Finally

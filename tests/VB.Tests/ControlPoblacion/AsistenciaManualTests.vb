@@ -139,17 +139,10 @@ Namespace ControlPoblacion
             Try
                 Using dialogos As New Avisos() With {.Confirma = True}, main As New Global.IxdeVio.frmMain()
                     Assert.StartsWith("Entrada", Registra(AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaManual_Click"), curp & "1"))
-                    Dim enviado As Boolean = False
-                    dialogos.Responde = Function(f As Form)
-                                            If Not TypeOf f Is Global.IxdeVio.frmBuscaMenor Then Return False
-                                            If enviado Then Return True
-                                            enviado = True
-                                            f.BeginInvoke(New MethodInvoker(Sub()
-                                                                                Busca(Of ComboBox)(f, "cbNinos").SelectedValue = curp
-                                                                                Pulsa(f, "btnAceptar")
-                                                                            End Sub))
-                                            Return True
-                                        End Function
+                    LlenaUnaVez(Of Global.IxdeVio.frmBuscaMenor)(dialogos, Sub(f)
+                                                                            Busca(Of ComboBox)(f, "cbNinos").SelectedValue = curp
+                                                                            Pulsa(f, "btnAceptar")
+                                                                        End Sub)
                     Dim frm As Global.IxdeVio.frmAsistenciaManual = AbreDesdeMenu(Of Global.IxdeVio.frmAsistenciaManual)(main, "opcCtrlPobAsistenciaEmergencia_Click")
                     Application.DoEvents()
                     Assert.StartsWith("Salida", Busca(Of Label)(frm, "lblMovimiento").Text)
