@@ -125,6 +125,7 @@ Partial Public Class frmAcciones
 
             If ChecarFolio() Then
                 tcAcciones.SelectedTab = tbNino
+                CambiarEdad()
                 btnAceptar.Tag = "Cancelar"
                 btnAceptar.Enabled = True
             End If

@@ -342,6 +342,41 @@ Namespace Solicitudes
         End Sub
 
         ''' <summary>
+        ''' Solicitudes en Trámite › Registro, folio, Cancelar, Aceptar: the cancelled request in process
+        ''' gives its place back to the room of the child's age, not to the first room of the list.
+        ''' </summary>
+        <Fact>
+        Public Sub Cancelar_EnTramiteDevuelveElLugarASuSala()
+            Catalogos()
+            Dim curpNino As String = Curp("CATA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9313, curpNino, nss, 2)
+            ' The first regular room is for babies; the 20-month-old's room comes second.
+            Sql("insert into numerossala (CveNumeroSala, Descripcion, EdadMinima, UnidadEdadMinima, EdadMaxima, UnidadEdadMaxima, CveRegimen) values ('995', 'SALA PRUEBA BEBES', 0, 'M', 6, 'M', '01'), ('996', 'SALA PRUEBA MATERNALES', 12, 'M', 71, 'M', '01')")
+            Sql("insert into salas (CveNumeroSala, CveNumeroUnidad, CveDelegacion, Capacidad, DispAutorizada) values ('995', 'Z999', '99', 10, 0), ('996', 'Z999', '99', 10, 0)")
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    avisos.Responde = Function(f) Si(avisos, f)
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolTramRegistro_Click")
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnConsultar")
+                    GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Busca(Of Button)(frm, "btnEliminar"), New Object() {EventArgs.Empty})
+                    Texto(frm, "txtObservaCancela", "LO PIDE LA TUTORA")
+                    Busca(Of ComboBox)(frm, "cmbMotivoCancelacion").SelectedValue = 1S
+                    Clic(frm, "btnAceptar")
+                    Assert.True(avisos.Textos.Contains("La solicitud se canceló correctamente."), String.Join(" | ", avisos.Textos))
+                End Using
+                Assert.Equal(1, CInt(Sql("select DispAutorizada from salas where CveNumeroSala = '996'")))
+                Assert.Equal(0, CInt(Sql("select DispAutorizada from salas where CveNumeroSala = '995'")))
+            Finally
+                Sql("delete from bitacora where Descripcion = @p0", Date.Today.Year.ToString("0000") & "9313")
+                BorraPendiente(curpNino, nss)
+                Sql("delete from salas where CveNumeroSala in ('995', '996')")
+                Sql("delete from numerossala where CveNumeroSala in ('995', '996')")
+            End Try
+        End Sub
+
+        ''' <summary>
         ''' Solicitudes en Trámite › Registro, Inscribir: the request in process (2) is accepted and
         ''' its child enrolled (3) in the room of its age; with the orientation talk not before the
         ''' enrolment date it is refused.
