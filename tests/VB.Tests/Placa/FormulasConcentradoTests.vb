@@ -64,12 +64,10 @@ Namespace Placa
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     ' The search dialog: the infant found by its CURP is accepted.
-                    avisos.Responde = Function(f As Form)
-                                          If Not TypeOf f Is Global.IxdeVio.frmBuscaNinoCurp Then Return False
-                                          Busca(Of TextBox)(f, "txtCurp").Text = "TH6LACTANTE0000001"
-                                          Pulsa(f, "btnAceptar")
-                                          Return True
-                                      End Function
+                    LlenaUnaVez(Of Global.IxdeVio.frmBuscaNinoCurp)(avisos, Sub(f)
+                                                                           Busca(Of TextBox)(f, "txtCurp").Text = "TH6LACTANTE0000001"
+                                                                           Pulsa(f, "btnAceptar")
+                                                                       End Sub)
                     Dim frm = AbrePlaca(Of Global.IxdeVio.frmFormulasLacteas)(main, "opcPcaCalcularFormulasLacteas_Click")
                     Dim pestanas = Busca(Of TabControl)(frm, "tcFormulas")
                     pestanas.SelectedTab = pestanas.TabPages("tpLecheMaterna")

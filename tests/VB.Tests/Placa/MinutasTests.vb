@@ -183,12 +183,10 @@ Namespace Placa
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     ' The search dialog: the supplier found by its company is accepted.
-                    avisos.Responde = Function(f As Form)
-                                          If Not TypeOf f Is Global.IxdeVio.frmBuscaProveedorRFC Then Return False
-                                          Busca(Of TextBox)(f, "txtBuscadorEmpresa").Text = "ABARROTES PRUEBA H8"
-                                          Pulsa(f, "btnAceptar")
-                                          Return True
-                                      End Function
+                    LlenaUnaVez(Of Global.IxdeVio.frmBuscaProveedorRFC)(avisos, Sub(f)
+                                                                               Busca(Of TextBox)(f, "txtBuscadorEmpresa").Text = "ABARROTES PRUEBA H8"
+                                                                               Pulsa(f, "btnAceptar")
+                                                                           End Sub)
                     Dim frm = AbrePlaca(Of Global.IxdeVio.frmOrdenCompra)(main, "opcPcaGenerarOrdenCompra_Click")
                     Dim pestanas = Busca(Of TabControl)(frm, "tbcOrdenesCompra")
                     pestanas.SelectedTab = pestanas.TabPages("TabPage")
