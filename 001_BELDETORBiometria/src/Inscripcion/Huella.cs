@@ -881,7 +881,7 @@ namespace BELDETOR.Biometria.Inscripcion
                 while (enumerator.MoveNext())
                 {
                     HDDigitalHuellaDto record = enumerator.Current;
-                    if (record.bHuella.Length > 0)
+                    if (record.bHuella != null && record.bHuella.Length > 0)
                     {
                         // Poner en el progressbar el avance de la búsqueda
                         progressForm.setProgress(100 * matchedCount / dbCount);
