@@ -443,8 +443,17 @@ namespace BELDETOR.Biometria.Personal
                 bool canceled;
                 // The duplicate search runs with matchAll off, so it stops at the first record
                 // scoring above zero and reports that record.
-                MatchingResult? match = this.Identify((byte[])this.Template.Save(),
-                    false, false, out matchedCount, out countThreshold, out results, out matchTime, out seTime, out canceled);
+                MatchingResult? match;
+                try
+                {
+                    match = this.Identify((byte[])this.Template.Save(),
+                        false, false, out matchedCount, out countThreshold, out results, out matchTime, out seTime, out canceled);
+                }
+                catch (Exception ex)
+                {
+                    txtResultado.Text = GetStatusString(Utils.ErrorHuella.Error_Dispositivo, 0, "", ex.Message, 0, 0);
+                    return;
+                }
                 // Cancelling the duplicate search discards all captures, so enrolment restarts
                 // from the first image.
                 if (canceled)
@@ -1134,6 +1143,7 @@ namespace BELDETOR.Biometria.Personal
                     // The shown image is re-encoded as BMP in memory, reloaded and extracted again
                     // to produce the template bytes.
                     picResultado.Image.Save(Escritura, System.Drawing.Imaging.ImageFormat.Bmp);
+                    Escritura.Position = 0;
 
                     Bitmap Lectura = (Bitmap)Image.FromStream(Escritura);
                     NGrayscaleImage Imagen = openBitmap(Lectura);
