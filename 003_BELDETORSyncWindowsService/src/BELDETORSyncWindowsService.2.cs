@@ -24,6 +24,7 @@ namespace BELDETORSyncWindowsService
         private string horaInicio = "";
         private string horaFin = "";
         private string ultimaSync = "";
+        private bool syncActivoAlPausar = false;
 
         private AldeVan.PruebaServicioWeb objPruebaServicio = new AldeVan.PruebaServicioWeb();
         private DataTable dtMonitor = new DataTable();
@@ -99,6 +100,7 @@ namespace BELDETORSyncWindowsService
  
         protected override void OnPause()
         {
+            syncActivoAlPausar = timerBELDETORSync.Enabled;
             timerMonitoreoLanza.Enabled = false;
             timerBELDETORSync.Enabled = false;
             base.OnPause();
@@ -110,7 +112,7 @@ namespace BELDETORSyncWindowsService
             // effect on resume.
             CargaValores();
             timerMonitoreoLanza.Enabled = true;
-            timerBELDETORSync.Enabled = true;
+            timerBELDETORSync.Enabled = syncActivoAlPausar;
             base.OnContinue();
         }
 
@@ -267,6 +269,7 @@ namespace BELDETORSyncWindowsService
             {
                 Console.WriteLine(ex.Message);
                 dsConfig = objDatasetConfig.CreaDatasetDefault();
+                CargaValoresDefault();
             }
             catch (Exception ex)
             {
