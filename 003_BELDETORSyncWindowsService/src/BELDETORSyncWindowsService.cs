@@ -24,6 +24,8 @@ namespace BELDETORSyncWindowsService
         private AldeVan.LogSync log;
                
         private int numIntentos = 0;
+        private DateTime fechaMonitor = System.DateTime.Today;
+        private bool syncActivoAlPausar = false;
         private string horaInicio = "";
         private string horaFin = "";
         private string ultimaSync = "";
@@ -93,6 +95,7 @@ namespace BELDETORSyncWindowsService
 
         protected override void OnPause()
         {
+            syncActivoAlPausar = timerBELDETORSync.Enabled;
             timerMonitoreoLanza.Enabled = false;
             timerBELDETORSync.Enabled = false;
             base.OnPause();
@@ -100,11 +103,11 @@ namespace BELDETORSyncWindowsService
 
         protected override void OnContinue()
         {
-            // Reloads the config and rebuilds the schedule before resuming. Both timers come back
-            // on, so a sync attempt follows ten minutes later even if no hour is due.
+            // Reloads the config and rebuilds the schedule before resuming. The monitor comes back
+            // on, and the sync timer only if it was running when the service paused.
             CargaValores();
             timerMonitoreoLanza.Enabled = true;
-            timerBELDETORSync.Enabled = true;
+            timerBELDETORSync.Enabled = syncActivoAlPausar;
             
             base.OnContinue();
         }
@@ -125,10 +128,11 @@ namespace BELDETORSyncWindowsService
 
             //Si ya es otro dia, primero modifico el estado a 0 de todos de la tabla monitor
 
-            if (((System.DateTime.Now.Hour >= 0) && (System.DateTime.Now.Hour < 7))  && (int.Parse(dtMonitor.Compute("count(Hora)", "Lanzado='1'").ToString()) > 0 ))
+            if (System.DateTime.Today != fechaMonitor)
             {
-                // Any hour from 0 to 6 with a run still marked means a new day, so all flags are
-                // cleared. A scheduled hour before 7 would be cleared and run again on each tick.
+                // A date different from the one the flags belong to means a new day, so all flags
+                // are cleared once for that day.
+                fechaMonitor = System.DateTime.Today;
                 for (int i = 0; i <= dtMonitor.Rows.Count - 1; i++)
                 {
                     dtMonitor.Rows[i]["Lanzado"] = "0";
@@ -303,6 +307,7 @@ namespace BELDETORSyncWindowsService
         private void CalculaLanzamientos()
         {
             dtMonitor.Rows.Clear();
+            fechaMonitor = System.DateTime.Today;
 
             char[] char_spli_hora = { ':' };
             char[] char_spli_hora2 = { '/' };
