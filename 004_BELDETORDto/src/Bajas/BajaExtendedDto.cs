@@ -419,11 +419,10 @@ namespace BELDETOR.Dto.Bajas
         {
             string svalue = "";
             svalue += base.ToString();
-            // Requires dFechaInscripcion to hold a value, because .Value throws
-            // InvalidOperationException on null. StartNullDto leaves it null, so set it again
-            // before calling this. The date is written in the current culture's short date form,
+            // A null dFechaInscripcion, as StartNullDto leaves it, prints as empty.
+            // The date is written in the current culture's short date form,
             // without the time.
-            svalue = svalue + this.dFechaInscripcion.Value.ToShortDateString() + '|';
+            svalue = svalue + (this.dFechaInscripcion.HasValue ? this.dFechaInscripcion.Value.ToShortDateString() : "") + '|';
             svalue = svalue + this.sDescripcionSala + '|';
             svalue = svalue + this.sDescripcionTipoBaja + '|';
             svalue = svalue + this.sDescripcionMotivo + '|';
@@ -431,7 +430,7 @@ namespace BELDETOR.Dto.Bajas
             svalue = svalue + this.sApellidoMaterno + '|';
             svalue = svalue + this.sNombre + '|';
             // Unlike the inscription date, these two print with their time part in the current
-            // culture's default format, and print as empty when null.
+            // culture's default format. Like it, they print as empty when null.
             svalue = svalue + this.dFechaInicio + '|';
             svalue = svalue + this.dFechaFin + '|';
             svalue = svalue + this.sCveDelegacion + '|';
