@@ -73,6 +73,9 @@ namespace BELDETOR.Dto.ControlPoblacion
             this.inumFaltas = dto.inumFaltas;
             this.inumFaltasInicial = dto.inumFaltasInicial;
             this.inumFaltasFinal = dto.inumFaltasFinal;
+            this.dfechaNacimiento = dto.dfechaNacimiento;
+            this.shora = dto.shora;
+            this.itotalES = dto.itotalES;
         }
 
         public Nullable<short> siFolioCredencial
