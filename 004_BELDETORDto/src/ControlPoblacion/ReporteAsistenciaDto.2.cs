@@ -76,6 +76,12 @@ namespace BELDETOR.Dto.ControlPoblacion
             this.scvenumerosala = dto.scvenumerosala;
             this.scveturno = dto.scveturno;
             this.ffactornino = dto.ffactornino;
+            this.itipoTutorInicio = dto.itipoTutorInicio;
+            this.itipoTutorFinal = dto.itipoTutorFinal;
+            this.dfechaCambioTipoTutor = dto.dfechaCambioTipoTutor;
+            this.bcontinuidadInicio = dto.bcontinuidadInicio;
+            this.bcontinuidadFinal = dto.bcontinuidadFinal;
+            this.dfechaContinuidad = dto.dfechaContinuidad;
         }
 
         public string sTipoAsistencia { get { return stipoasistencia; } set { stipoasistencia = value; } }
