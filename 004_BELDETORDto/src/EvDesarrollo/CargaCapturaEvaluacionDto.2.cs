@@ -121,6 +121,8 @@ namespace BELDETOR.Dto.EvDesarrollo
 	        this.sdspregunta        = dto.sdspregunta;
 	        this.srespuesta         = dto.srespuesta;
 	        this.sobservaciones     = dto.sobservaciones;
+            this.scveNumeroSala     = dto.scveNumeroSala;
+            this.scverespuesta      = dto.scverespuesta;
             this.itotalpreguntas    = dto.itotalpreguntas;
             this.fpuntosobtenidos   = dto.fpuntosobtenidos;
             this.fporcentaje        = dto.fporcentaje;
@@ -130,6 +132,7 @@ namespace BELDETOR.Dto.EvDesarrollo
             this.imes               = dto.imes;
             this.ianio              = dto.ianio;
             this.scverespuestaCve   = dto.scverespuestaCve;
+            this.sfechamesatrasado  = dto.sfechamesatrasado;
             this.dprogramadoDel     = dto.dprogramadoDel;
             this.dprogramadoAl      = dto.dprogramadoAl;
             this.scvearea           = dto.scvearea;
