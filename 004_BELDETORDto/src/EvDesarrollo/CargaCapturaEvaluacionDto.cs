@@ -117,7 +117,9 @@ namespace BELDETOR.Dto.EvDesarrollo
             scvepregunta = dto.scvepregunta;
             sdspregunta = dto.sdspregunta;
             srespuesta = dto.srespuesta;
+            scverespuesta = dto.scverespuesta;
             sobservaciones = dto.sobservaciones;
+            scveNumeroSala = dto.scveNumeroSala;
             itotalpreguntas = dto.itotalpreguntas;
             fpuntosobtenidos = dto.fpuntosobtenidos;
             fporcentaje = dto.fporcentaje;
@@ -127,6 +129,7 @@ namespace BELDETOR.Dto.EvDesarrollo
             imes = dto.imes;
             ianio = dto.ianio;
             scverespuestaCve = dto.scverespuestaCve;
+            sfechamesatrasado = dto.sfechamesatrasado;
             this.dprogramadoDel = dto.dprogramadoDel;
             this.dprogramadoAl = dto.dprogramadoAl;
             scvearea = dto.scvearea;
