@@ -71,7 +71,7 @@ namespace BELDETOR.Dto.EvDesarrollo
             }
 
             /// <summary>
-            /// Copy constructor: assigns the string and int fields listed below from the source
+            /// Copy constructor: assigns the fields listed below from the source
             /// instance.
             /// </summary>
             public ReporteCapturaEvaluacionDto(ReporteCapturaEvaluacionDto dto)
@@ -92,6 +92,7 @@ namespace BELDETOR.Dto.EvDesarrollo
                 this.sobservacionEstatus = dto.sobservacionEstatus;
                 this.iconsecutivo = dto.iconsecutivo;
                 this.sdsexamen = dto.sdsexamen;
+                this.dfechaNacimiento = dto.dfechaNacimiento;
             }
         public String sDsTipoEvaluacion
         {
