@@ -38,6 +38,7 @@ namespace BELDETOR.Dto.Expediente
 			snombreGuarderia			= dto.snombreGuarderia;
 			scveNumeroUnidad			= dto.scveNumeroUnidad;
 			sicveEstatus                = dto.sicveEstatus;
+			dfecha						= dto.dfecha;
 		}
 		
         public String sCURPNino 
