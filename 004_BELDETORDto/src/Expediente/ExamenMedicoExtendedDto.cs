@@ -27,6 +27,7 @@ namespace BELDETOR.Dto.Expediente
         /// </summary>
         /// <param name="dto">ExamenMedicoExtendedDto value.</param>
         public ExamenMedicoExtendedDto(ExamenMedicoExtendedDto dto)
+            : base(dto)
         {
             this.sfoliosol = dto.sFolioSol;
         }
