@@ -30,8 +30,7 @@ namespace BELDETOR.Dto.Expediente
         #region Default constructor
         public UnidadMedicaExtendedDto() { }
         /// <summary>
-        /// The copy constructor does not copy dfecha, so a copy keeps its own construction time
-        /// instead of the source's date.
+        /// The copy constructor copies dfecha, so a copy keeps the source's date.
         /// </summary>
         public UnidadMedicaExtendedDto(UnidadMedicaExtendedDto dto):base(dto)
         {
@@ -45,6 +44,7 @@ namespace BELDETOR.Dto.Expediente
             this.scveNumeroUnidad = dto.scveNumeroUnidad;
             this.sicveEstatus = dto.sicveEstatus;
             this.sCveEsquema = dto.sCveEsquema;
+            this.dfecha = dto.dfecha;
         }
         #endregion
         #region Implementation of abstract methods
