@@ -52,6 +52,12 @@ namespace BELDETOR.Dto.HuellaDigital
             this.snss = dto.snss;
             this.scurpnino = dto.scurpnino;
             this.bhuella = dto.bhuella;
+            this.cCURP = dto.cCURP;
+            this.dfecregistro = dto.dfecregistro;
+            this.icvetipoPersona = dto.icvetipoPersona;
+            this.bstatus = dto.bstatus;
+            this.imano = dto.imano;
+            this.idedo = dto.idedo;
         }
         #endregion Constructors
 
