@@ -35,8 +35,8 @@ namespace BELDETOR.Dto.HuellaDigital
             : base(dto)
         {
             // Because the base copy constructor copies only NSS, child CURP and fingerprint, the
-            // copy also leaves the base hand, finger and CURP at their defaults; iAccionRegistro
-            // is not copied either.
+            // copy also leaves the base hand, finger and CURP at their defaults.
+            this.iaccionRegistro = dto.iaccionRegistro;
             this.sdescMano = dto.sdescMano;
             this.sdescDedo = dto.sdescDedo;
             this.scurpDigitalH = dto.scurpDigitalH;
