@@ -21,6 +21,7 @@ namespace BELDETOR.Dto.HuellaDigital
 
         public HDDigitalHuellaExtendedDto(HDDigitalHuellaExtendedDto dto) : base(dto)
         {
+            this.iaccionRegistro = dto.iaccionRegistro;
             this.sdescMano = dto.sdescMano;
             this.sdescDedo = dto.sdescDedo;
             this.scurpDigitalH = dto.scurpDigitalH;
