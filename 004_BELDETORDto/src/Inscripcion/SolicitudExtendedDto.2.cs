@@ -73,9 +73,7 @@ namespace BELDETOR.Dto.Inscripcion
         }
 
         /// <summary>
-        /// Copy constructor. sfolio, dfechaNacimiento, sedad, idiasHabilesParaCumplir4Anios,
-        /// stipotutor, scurpasegurado and itipoTutor are not copied; they keep their defaults ("",
-        /// now, 0) in the new object.
+        /// Copy constructor.
         /// </summary>
         public SolicitudExtendedDto(SolicitudExtendedDto dto)
         {
@@ -118,6 +116,13 @@ namespace BELDETOR.Dto.Inscripcion
             dfechaVencimiento   = dto.dfechaVencimiento;
             
             icveNumeroSala      = dto.icveNumeroSala;
+            sfolio              = dto.sfolio;
+            dfechaNacimiento    = dto.dfechaNacimiento;
+            sedad               = dto.sedad;
+            idiasHabilesParaCumplir4Anios = dto.idiasHabilesParaCumplir4Anios;
+            stipotutor          = dto.stipotutor;
+            scurpasegurado      = dto.scurpasegurado;
+            itipoTutor          = dto.itipoTutor;
 
 
             //Atributos base
