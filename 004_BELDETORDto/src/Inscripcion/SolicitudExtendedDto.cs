@@ -35,6 +35,7 @@ namespace BELDETOR.Dto.Inscripcion
             this.sapellidoMaterno = dto.sapellidoMaterno;
             this.snombre = dto.snombre;
             this.icveEstatus2 = dto.icveEstatus2;
+            this.sfolio = dto.sfolio;
             this.scveDelegacion = dto.scveDelegacion;
             this.snumeroUnidad = dto.snumeroUnidad;
             this.smesCierre = dto.smesCierre;
@@ -154,8 +155,7 @@ namespace BELDETOR.Dto.Inscripcion
 
         /// <summary>
         /// Clears this level's fields first and then the base. iCountSalas keeps its value because
-        /// a long cannot hold null. The base clears dFechaTramite, so ToString throws on the result
-        /// until that date is set.
+        /// a long cannot hold null.
         /// </summary>
         public override void StartNullDto()
         {
