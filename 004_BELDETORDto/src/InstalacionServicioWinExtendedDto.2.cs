@@ -19,10 +19,10 @@ namespace BELDETOR.Dto
         }
 
         /// <summary>
-        /// Only sTabla and bFlag come from the source; the base constructor called here is the
-        /// default one, so inherited fields start at their defaults.
+        /// sTabla and bFlag come from the source; the base copy constructor called here
+        /// copies the inherited fields from the source as well.
         /// </summary>
-        public InstalacionServicioWinExtendedDto(InstalacionServicioWinExtendedDto dto) : base()
+        public InstalacionServicioWinExtendedDto(InstalacionServicioWinExtendedDto dto) : base(dto)
         {
             this.stabla = dto.sTabla;
             this.bflag = dto.bFlag;
