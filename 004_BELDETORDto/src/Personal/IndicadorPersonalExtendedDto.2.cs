@@ -227,9 +227,8 @@ namespace BELDETOR.Dto.Personal
             cadena = cadena + sCveNumeroSala + "|";
             cadena = cadena + sDescSala + "|";
             cadena = cadena + sNombreCompleto + "|";
-            // This reads dDia.Value, so dDia must hold a date when ToString is called; after
-            // StartNullDto it is null and this line throws InvalidOperationException.
-            cadena = cadena + dDia.Value.ToShortDateString() + "|";
+            // An empty date adds an empty segment rather than failing.
+            cadena = cadena + (dDia.HasValue ? dDia.Value.ToShortDateString() : "") + "|";
             cadena = cadena + sTipoAsistencia + "|";
             cadena = cadena + sCurp + "|";
             cadena = cadena + sHoraEntrada + "|";
@@ -255,8 +254,7 @@ namespace BELDETOR.Dto.Personal
             this.sCveNumeroSala = null;
             this.sDescSala = null;
             this.sNombreCompleto = null;
-            // After this, ToString cannot be called until dDia is assigned again, because it reads
-            // dDia.Value.
+            // After this, ToString writes an empty segment for dDia until it is assigned again.
             this.dDia = null;
             this.sTipoAsistencia = null;
             this.sCurp = null;
