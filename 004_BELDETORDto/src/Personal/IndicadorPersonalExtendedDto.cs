@@ -162,9 +162,9 @@ namespace BELDETOR.Dto.Personal
             str = str + this.sCveNumeroSala + "|";
             str = str + this.sDescSala + "|";
             str = str + this.sNombreCompleto + "|";
-            // Prints the short date only, in the current culture. Reading .Value needs dDia to
-            // hold a value; after StartNullDto this line throws InvalidOperationException.
-            str = str + this.dDia.Value.ToShortDateString() + "|";
+            // Prints the short date only, in the current culture. A null dDia prints as "|",
+            // as after StartNullDto.
+            str = str + (this.dDia.HasValue ? this.dDia.Value.ToShortDateString() : "") + "|";
             str = str + this.sTipoAsistencia + "|";
             str = str + this.sCurp + "|";
             str = str + this.sHoraEntrada + "|";
