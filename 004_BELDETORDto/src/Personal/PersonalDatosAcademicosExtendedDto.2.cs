@@ -34,6 +34,9 @@ namespace BELDETOR.Dto.Personal
         public PersonalDatosAcademicosExtendedDto(PersonalDatosAcademicosExtendedDto dto)
             : base(dto)
         {
+            iaccionRegistro = dto.iAccionRegistro;
+            speriodo = dto.sPeriodo;
+            sdescDocumento = dto.sDescDocumento;
         }
         #endregion
 
@@ -44,7 +47,7 @@ namespace BELDETOR.Dto.Personal
         /// </summary>
         public short iAccionRegistro
         {
-            // This value is not copied by the copy constructor and does not appear in ToString.
+            // This value is copied by the copy constructor but does not appear in ToString.
             get { return iaccionRegistro; }
             set { iaccionRegistro = value; }
         }
