@@ -157,9 +157,9 @@ namespace BELDETOR.Dto.Personal
             cadena = cadena + sMesConsulta + "|";
             cadena = cadena + sCveNumeroSalaDia + "|";
             cadena = cadena + sNombreCompleto + "|";
-            // This reads dDia.Value, so dDia must hold a date; after StartNullDto this line throws
-            // InvalidOperationException. The format follows the current culture.
-            cadena = cadena + dDia.Value.ToShortDateString() + "|";
+            // An empty dDia prints as an empty segment, as after StartNullDto. The format follows
+            // the current culture.
+            cadena = cadena + (dDia.HasValue ? dDia.Value.ToShortDateString() : "") + "|";
             cadena = cadena + sTipoAsistencia + "|";
             // Empty nullable sequence numbers print as empty segments, which keeps the field count
             // fixed.
