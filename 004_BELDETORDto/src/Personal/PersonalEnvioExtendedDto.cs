@@ -114,7 +114,7 @@ namespace BELDETOR.Dto.Personal
             Trama += sNombreCompleto + "|";
             // The date follows the current culture's short date pattern, so the same day can
             // render in day-month or month-day order depending on the machine.
-            Trama += dDia.Value.ToShortDateString() + "|";
+            Trama += (dDia.HasValue ? dDia.Value.ToShortDateString() : "") + "|";
             Trama += sTipoAsistencia + "|";
             // A null consecutive number renders as an empty field.
             Trama += iConsecutivoEntrada.ToString() + "|";
