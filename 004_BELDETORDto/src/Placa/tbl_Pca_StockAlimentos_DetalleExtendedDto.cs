@@ -84,6 +84,8 @@ namespace BELDETOR.Dto.Placa
                 this.cUnidadMedidaPresentacion = dto.cUnidadMedidaPresentacion;
                 this.dCantidadNecesaria = dto.dCantidadNecesaria;
                 this.dCantidadFaltante = dto.dCantidadFaltante;
+                this.iNumeroRaciones = dto.iNumeroRaciones;
+                this.iPresentacionesRequeridas = dto.iPresentacionesRequeridas;
             }
 
         public override string ToString()
