@@ -131,7 +131,6 @@ namespace BELDETOR.Dto.Placa
 			svalue = svalue + this._cCantidadSolicitada + '|';
 			svalue = svalue + this._cJustificacion + '|';
 			svalue = svalue + this._cFolio + '|';
-			svalue = svalue + this._cJustificacion + '|';
 			svalue = svalue + this._cFechaCreacion + '|';
 			svalue = svalue + this._cCapacidad + '|';
 			svalue = svalue + this._cPresentacion + '|';
