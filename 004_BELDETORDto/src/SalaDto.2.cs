@@ -13,8 +13,8 @@ namespace BELDETOR.Dto
         string scveNumeroUnidad = "";
         string scveDelegacion = "";
         /// <summary>
-        /// Locality and scheme keys are set by neither constructor, so new or copied objects keep
-        /// them empty.
+        /// Locality and scheme keys are not set by the parameterised constructor; the copy
+        /// constructor takes them from its source.
         /// </summary>
         string scveLocalidad = "";
         string scveEsquema = "";
@@ -54,13 +54,14 @@ namespace BELDETOR.Dto
             this.dultimaActualizacion = ultimaActualizacion;
         }
         /// <summary>
-        /// The copy leaves locality and scheme empty, so the copy is not equal to its source when
-        /// those are set.
+        /// The copy takes every key and count from its source, locality and scheme included.
         /// </summary>
         public SalaDto(SalaDto dto)
         {
             this.scveNumeroSala = dto.scveNumeroSala;
             this.scveNumeroUnidad = dto.scveNumeroUnidad;
+            this.scveLocalidad = dto.scveLocalidad;
+            this.scveEsquema = dto.scveEsquema;
             this.scveDelegacion = dto.scveDelegacion;
             this.icapacidad = dto.icapacidad;
             this.iinscritos = dto.iinscritos;
