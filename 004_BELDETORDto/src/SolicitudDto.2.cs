@@ -32,7 +32,7 @@ namespace BELDETOR.Dto
         private Int16? iidMotivoCancelacion = 0;
         private Int16? icveEstatusAlCancelar = 0;
         /// <summary>
-        /// The continuity fields have no default, no constructor parameter and no copy. They stay
+        /// The continuity fields have no default and no constructor parameter. They stay
         /// null until set through their properties.
         /// </summary>
         private bool? bcontinuidad;
@@ -77,8 +77,8 @@ namespace BELDETOR.Dto
             this.dfechaExamenNoRequisitado = dfechaExamenNoRequisitado;
         }
         /// <summary>
-        /// The continuity, bDiscapacidad and sCveNumeroSalaDiscapacidad values are not copied, so
-        /// the copy leaves them null. A null dto throws NullReferenceException.
+        /// The continuity, bDiscapacidad and sCveNumeroSalaDiscapacidad values are copied as well.
+        /// A null dto throws NullReferenceException.
         /// </summary>
         public SolicitudDto(SolicitudDto dto)
         {
@@ -102,6 +102,12 @@ namespace BELDETOR.Dto
             iidMotivoCancelacion = dto.iidMotivoCancelacion;
             icveEstatusAlCancelar = dto.icveEstatusAlCancelar;
             dfechaExamenNoRequisitado = dto.dfechaExamenNoRequisitado;
+            bcontinuidad = dto.bcontinuidad;
+            dfechaContinuidad = dto.dfechaContinuidad;
+            sianioReferenciaContinuidad = dto.sianioReferenciaContinuidad;
+            dcfolioReferenciaContinuidad = dto.dcfolioReferenciaContinuidad;
+            bDiscapacidad = dto.bDiscapacidad;
+            sCveNumeroSalaDiscapacidad = dto.sCveNumeroSalaDiscapacidad;
         }
         public Int16? siAnio { get { return sianio; } set { sianio = value; } }
         public decimal? dcFolio { get { return dcfolio; } set { dcfolio = value; } }
@@ -130,7 +136,7 @@ namespace BELDETOR.Dto
         public decimal? dcFolioReferenciaContinuidad { get { return dcfolioReferenciaContinuidad; } set { dcfolioReferenciaContinuidad = value; } }
 
         /// <summary>
-        /// Auto-properties with no backing field. StartNullDto, the copy constructor and ToString
+        /// Auto-properties with no backing field. StartNullDto and ToString
         /// leave them out.
         /// </summary>
         public bool? bDiscapacidad { get; set; }
@@ -153,10 +159,10 @@ namespace BELDETOR.Dto
             cadena += sObservaciones + "|";
             cadena += iCveEstatus.ToString() + "|";
             cadena += dFechaInscripcion.ToString() + "|";
-            // This is the only field read through .Value. It throws InvalidOperationException when
+            // This is the only field read through .Value. It prints as an empty segment when
             // dFechaTramite is null, for example after StartNullDto. It also prints as a long date
             // without a time, unlike the other dates.
-            cadena += dFechaTramite.Value.ToLongDateString() + "|";
+            cadena += (dFechaTramite.HasValue ? dFechaTramite.Value.ToLongDateString() : "") + "|";
             cadena += bEnviar.ToString() + "|";
             cadena += sFolioInternet + "|";
             cadena += iIdInternet.ToString() + "|";
@@ -171,7 +177,7 @@ namespace BELDETOR.Dto
         }
         /// <summary>
         /// Sets every backed field to null, including the continuity fields. After this call
-        /// ToString throws because of dFechaTramite, and bDiscapacidad and
+        /// bDiscapacidad and
         /// sCveNumeroSalaDiscapacidad keep their values.
         /// </summary>
         public override void StartNullDto()
