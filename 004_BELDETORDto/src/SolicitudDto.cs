@@ -195,9 +195,8 @@ namespace BELDETOR.Dto
             str = str + this.sObservaciones + "|";
             str = str + this.iCveEstatus + "|";
             str = str + this.dFechaInscripcion + "|";
-            // This date is printed as a long date with no time. Reading .Value needs dFechaTramite
-            // to hold a value; when it is null this throws InvalidOperationException.
-            str = str + this.dFechaTramite.Value.ToLongDateString() + "|";
+            // This date is printed as a long date with no time; when it is null nothing is printed.
+            str = str + (this.dFechaTramite.HasValue ? this.dFechaTramite.Value.ToLongDateString() : "") + "|";
             str = str + this.bEnviar + "|";
             str = str + this.sFolioInternet + "|";
             str = str + this.iIdInternet + "|";
@@ -207,8 +206,7 @@ namespace BELDETOR.Dto
         }
 
         /// <summary>
-        /// Sets every field to null, so all dates and numbers read as missing. ToString cannot run
-        /// on the result until dFechaTramite is set again.
+        /// Sets every field to null, so all dates and numbers read as missing.
         /// </summary>
         public override void StartNullDto()
         {
