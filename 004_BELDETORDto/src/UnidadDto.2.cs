@@ -62,8 +62,7 @@ namespace BELDETOR.Dto
 		}
 
         /// <summary>
-        /// The copy constructor copies the fields from the number through the employer
-        /// registration.
+        /// The copy constructor copies every field of the unit.
         /// </summary>
         public UnidadDto(UnidadDto dto)
 		{
@@ -95,11 +94,16 @@ namespace BELDETOR.Dto
 			this.sdomicilioFiscal=dto.sdomicilioFiscal;
 			this.sdescLocalidad=dto.sdescLocalidad;
 			this.sdescRegion=dto.sdescRegion;
+			this.srfc=dto.srfc;
 			this.dfechainicio=dto.dfechainicio;
 			this.scvePrei=dto.scvePrei;
 			this.dhoraEntrada=dto.dhoraEntrada;
 			this.dhoraSalida=dto.dhoraSalida;
 			this.sregistroPatronal=dto.sregistroPatronal;
+			this.sincorporacionSEP=dto.sincorporacionSEP;
+			this.sregistroSEP=dto.sregistroSEP;
+			this.icveestatus=dto.icveestatus;
+			this.dcierreDefinitivo=dto.dcierreDefinitivo;
 		}
 
 		public System.String sCveNumeroUnidad
