@@ -82,6 +82,10 @@ namespace BELDETOR.Dto.WebServices
             this.sdescEntidadFederativa = dto.sdescEntidadFederativa;
             this.sregistroPatronal = dto.sregistroPatronal;
             this.smatricula = dto.smatricula;
+            this.sTipoTutor = dto.sTipoTutor;
+            this.sNinosDependientes = dto.sNinosDependientes;
+            this.iAnioReferenciaContinuidad = dto.iAnioReferenciaContinuidad;
+            this.iFolioReferenciaContinuidad = dto.iFolioReferenciaContinuidad;
             // From here on the members are not declared in this class, so they come from
             // AseguradoDto and are assigned again from dto after base(dto) has run.
             this.sApellidoPaterno = dto.sApellidoPaterno;
