@@ -74,6 +74,7 @@ namespace BELDETOR.Dto
             this._dCostoTotal = dto._dCostoTotal;
             this._cObservaciones = dto._cObservaciones;
             this._iCveOrdenCompra = dto._iCveOrdenCompra;
+            this._iCveCatProveedor = dto._iCveCatProveedor;
         }
 
         public long iCveOrdenCompra_Detalle
