@@ -272,7 +272,7 @@ namespace IxdeVio.Web.Service
             }
             catch (Exception exAux)
             {
-                strValue = exAux.Message;
+                throw exAux;
             }
 
             return strValue;
