@@ -57,12 +57,13 @@ namespace IxdeVio.Web.Service.Command {
         
         /// <summary>
         /// Queues one email per application. Applications whose lookup returns null are skipped
-        /// without any error. Registration results inside the loop are overwritten by the
-        /// assignment after it, so a completed loop returns true.
+        /// without any error. A completed loop returns true only when every registration
+        /// inside it succeeded.
         /// </summary>
         protected override bool PerformOperation() {
 
             bool retVal = false;
+            bool registrados = true;
 
             // Only WebException is caught. Null fields met by the Trim and .Value calls throw
             // other exceptions, which escape after earlier applications were already queued.
@@ -218,12 +219,13 @@ namespace IxdeVio.Web.Service.Command {
                         // The singleton reads the DTO from its property, so the assignment above
                         // must come right before this call.
                         retVal = EnvioCorreoBitacora.Instancia.RegistrarEnvioCorreoBitacoraDto(Constants.gsServerInscripcion);
+                        registrados = registrados && retVal;
 
                     }
 
                 }
 
-                retVal = true;
+                retVal = registrados;
 
             }catch (WebException exWeb){
                 // Applications queued before the failure remain registered, because nothing here
