@@ -172,6 +172,7 @@ namespace IxdeVio.Web.Service.Command
                 PROCESO_OK = false;
             }            
 
+            result = PROCESO_OK;
             return PROCESO_OK;
         }
 
