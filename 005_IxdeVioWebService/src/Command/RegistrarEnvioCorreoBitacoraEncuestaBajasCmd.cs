@@ -107,10 +107,13 @@ namespace IxdeVio.Web.Service.Command
                enviocorreobitacoradto.cErrorEnvio = null;
 
                // The proxy is a shared instance whose DTO property is set before the call, so
-               // concurrent commands using it could overwrite each other's payload.
+               // setting the payload and calling are done under a lock on that instance.
                EnvioCorreoBitacora proxyEnvioCorreoBitacora = EnvioCorreoBitacora.Instancia;
-               proxyEnvioCorreoBitacora.EnvioCorreoBitacoraDto = enviocorreobitacoradto;
-               bIsPerformOperation = proxyEnvioCorreoBitacora.RegistrarEnvioCorreoBitacoraDto(Constants.gsServerInscripcion);
+               lock (proxyEnvioCorreoBitacora)
+               {
+                   proxyEnvioCorreoBitacora.EnvioCorreoBitacoraDto = enviocorreobitacoradto;
+                   bIsPerformOperation = proxyEnvioCorreoBitacora.RegistrarEnvioCorreoBitacoraDto(Constants.gsServerInscripcion);
+               }
                  
             
             }
