@@ -61,6 +61,7 @@ namespace IxdeVio.Web.Service.Command
                 IxdeVio.Web.Service.Proxy.Inscripcion.SalaDisponibilidadLugar salaDisponibilidadLugarService = SalaDisponibilidadLugar.getInstance();
                 // Assigns the field result, not the local resultado that the method returns.
                 result = salaDisponibilidadLugarService.ActualizaSalaDisponibilidadLugar(BELDETOR.Framework.Util.Constants.gsServerInscripcion, listaSalaDtoWS);
+                resultado = true;
             }
             catch (System.Net.WebException e)
             {
