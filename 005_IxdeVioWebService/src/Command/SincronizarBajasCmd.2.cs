@@ -398,7 +398,10 @@ namespace IxdeVio.Web.Service.Command
                     solicitudDto.iIdInternet = solicitudlocal.iIdInternet;
                     solicitudDto.iRedictaminacion = solicitudlocal.iRedictaminacion;
                     solicitudDto.iIdPrioridad = solicitudlocal.iPrioridad;
-                    solicitudDto.dFechaCancelacion = solicitudlocal.dFechaCancelacion.Value;
+                    if (solicitudlocal.dFechaCancelacion.HasValue)
+                    {
+                        solicitudDto.dFechaCancelacion = solicitudlocal.dFechaCancelacion.Value;
+                    }
                     solicitudDto.iIdMedioCancelacion = solicitudlocal.iIdMedioCancelacion;
                     solicitudDto.iIdMotivoCancelacion = solicitudlocal.iIdMotivoCancelacion;
                     solicitudDto.iCveEstatusAlCancelar = solicitudlocal.iCveEstatusAlCancelar;
