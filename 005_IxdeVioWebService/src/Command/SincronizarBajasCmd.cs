@@ -405,9 +405,10 @@ namespace IxdeVio.Web.Service.Command
                     loWSSol.iIdInternet = Sols.iIdInternet;
                     loWSSol.iRedictaminacion = Sols.iRedictaminacion;
                     loWSSol.iIdPrioridad = Sols.iPrioridad;
-                    // A null dFechaCancelacion throws here. The catch records it and stops adding
-                    // applications, while those already added are still sent.
-                    loWSSol.dFechaCancelacion = Sols.dFechaCancelacion.Value;
+                    // dFechaCancelacion is null for applications that were never cancelled, so it
+                    // is copied only when it has a value.
+                    if (Sols.dFechaCancelacion.HasValue)
+                        loWSSol.dFechaCancelacion = Sols.dFechaCancelacion.Value;
                     loWSSol.iIdMedioCancelacion=  Sols.iIdMedioCancelacion;
                     loWSSol.iIdMotivoCancelacion= Sols.iIdMotivoCancelacion;
                     loWSSol.iCveEstatusAlCancelar = Sols.iCveEstatusAlCancelar;
