@@ -314,7 +314,7 @@ namespace IxdeVio.Web.Service.Command
 
                 // Only these two reasons create a programming record. The returned ids are
                 // collected for GetResultListaIdEncBajaProgramacionRegistro.
-                if (niñoExtendidoDto.iBajaCveMotivo == (Int16)Constants.EMotivoBaja.BajaPorProgramacionBajaPorContinuidad || niñoExtendidoDto.iBajaCveMotivo == (Int16)Constants.EMotivoBaja.BajaPorProgramacionBajaPorLimiteServicio)
+                if (seleccionaFecBajaDto != null && (niñoExtendidoDto.iBajaCveMotivo == (Int16)Constants.EMotivoBaja.BajaPorProgramacionBajaPorContinuidad || niñoExtendidoDto.iBajaCveMotivo == (Int16)Constants.EMotivoBaja.BajaPorProgramacionBajaPorLimiteServicio))
                 {
                     EncBajaProgramacionDto encBajaProgramacionDto = new EncBajaProgramacionDto();
                     encBajaProgramacionDto.Anio = Convert.ToInt16(niñoExtendidoDto.iSolicitudBajaAnio);
@@ -328,7 +328,7 @@ namespace IxdeVio.Web.Service.Command
                 #region BAJAS POR FALTAS CONSECUTIVAS
                 // A child withdrawn for consecutive absences is immediately re-registered in the
                 // renewal period with a new request.
-                if (niñoExtendidoDto.iBajaCveMotivo == Convert.ToInt16(Constants.EMotivoBaja.BajaPorFaltasConsecutivas))
+                if (seleccionaFecBajaDto != null && niñoExtendidoDto.iBajaCveMotivo == Convert.ToInt16(Constants.EMotivoBaja.BajaPorFaltasConsecutivas))
                 {
                     DiaNoLaborableDao diaNoLaborableDao = new DiaNoLaborableDao(this.sqlConnection, this.sqlTransaction);
                     // The next working day after the withdrawal date is used as both the probable
