@@ -231,9 +231,8 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
                 reporteEstRecord.dFechaUltimoDiaServicio = asistenciaDto.dFecha;
             }
 
-            // ObtieneDescripcionSala walks listReporteEstadistico, which at this point still holds
-            // whatever an earlier run left in it, and not listReporteEstadisticoGlobal. On the
-            // first run that list is empty, so the call does nothing and returns true.
+            // ObtieneDescripcionSala walks listReporteEstadisticoGlobal, so the filtered lists built
+            // later share the same records and already carry the room descriptions.
             if (ObtieneDescripcionSala())
             {
                 //Envia Reportes Estadisticos
@@ -614,7 +613,7 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
             NumeroSalaDto dto = new NumeroSalaDto();
             NumeroSalaDao daoNumSala = new NumeroSalaDao(this.sqlConnection, this.sqlTransaction);
 
-            foreach (ReporteEstadistico reporteEstRecord in listReporteEstadistico)
+            foreach (ReporteEstadistico reporteEstRecord in listReporteEstadisticoGlobal)
             {
                 dto.sCveNumeroSala = reporteEstRecord.sCveNumeroSala;
                 dto = daoNumSala.GET_DESC_SALA_BY_CVE(dto);
@@ -1068,10 +1067,11 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
             }
             catch(System.Net.WebException ex)
             {
-                // Like the attendance step, a failure rolls back document "01" but returns true,
-                // so PerformOperation goes on to the attendance list.
+                // Like the attendance step, a failure rolls back document "01" and disables the
+                // attendance send, but returns true.
                 this.ObtieneError(ex);
                 this.CancelaEnvio("01");
+                this.validaEnvisListaAsistencia = false;
                 return true;
             }
 
