@@ -908,9 +908,9 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
                 // indicators.
                 if (!sTemp.Equals(persona.sCurp))
                 {
-                    // The previous person's indicator is added only when attendance entries were
-                    // collected for them. The buffer is then cleared for the new CURP.
-                    if (EnvioEstadistico.Instancia.AsistenciasPersonal.Count > 0)
+                    // The previous person's indicator is added, even when no attendance entries
+                    // were collected for them. The buffer is then cleared for the new CURP.
+                    if (indicadorPersonal != null)
                     {
                         indicadorPersonal.Asistencia = EnvioEstadistico.Instancia.AsistenciasPersonal.Arreglo();
                         EnvioEstadistico.Instancia.DatosIndicadorPersonal.Add(indicadorPersonal);
@@ -1019,9 +1019,9 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
             {
                 ObtieneError(exWeb);
                 // The statistical document is reset and the error is recorded, and the method
-                // still returns true.
+                // returns false so the chain stops.
                 CancelaEnvio("01");
-                return true;
+                return false;
             }
 
             return resultado;
