@@ -169,7 +169,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
             Solicitud.dFechaOrientacionInicial = solDto.dFechaOrientacionInicial.Value;
             Solicitud.sObservaciones = solDto.sObservaciones;
             Solicitud.iCveEstatus = solDto.iCveEstatus.Value;
-            Solicitud.dFechaInscripcion = solDto.dFechaInscripcion.Value;
+            Solicitud.dFechaInscripcion = solDto.dFechaInscripcion.HasValue ? solDto.dFechaInscripcion.Value : DateTime.MinValue;
             Solicitud.dFechaTramite = solDto.dFechaTramite.Value;
             Solicitud.iIdInternet = solDto.iIdInternet;
             Solicitud.iRedictaminacion = solDto.iRedictaminacion;
