@@ -5,8 +5,8 @@ using BELDETOR.Framework.Exceptions;
 namespace IxdeVio.Web.Service.Proxy.Inscripcion
 {
     /// <summary>
-    /// Singleton holding the DTOs for one withdrawal. Callers set the properties, then call
-    /// EnvioBaja, and the values stay on the shared instance between calls.
+    /// Per-thread instance holding the DTOs for one withdrawal. Callers set the properties, then call
+    /// EnvioBaja, and the values stay on that thread's instance between calls.
     /// </summary>
     public class Baja
     {
@@ -37,8 +37,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
         }
 
         /// <summary>
-        /// Created on first access. Every later call returns that same instance, so the DTOs and
-        /// the service URL carry over from one caller to the next.
+        /// Created on first access on each thread. Every later call on that thread returns that same
+        /// instance, so the DTOs and the service URL carry over only between calls on the same thread.
         /// </summary>
         private static Baja getInstance()
         {
@@ -114,6 +114,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
         #endregion
 
         #region "Variables Privadas"
+        [ThreadStatic]
         private static Baja _Baja = null;
         #endregion
     }
