@@ -58,7 +58,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
 
 		protected override Boolean PerformOperation()
 		{
-			Boolean bPerformOperation = false;
+			Boolean bPerformOperation = true;
 
             NinoDao ninoDao = new NinoDao(this.sqlConnection, this.sqlTransaction);
             CredencialDao credencialDao = new CredencialDao(this.sqlConnection, this.sqlTransaction);
@@ -187,6 +187,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         /*BORRAMOS LOS REGISTROS DE SALA NIÑO QUE NO SE PROCESARON*/
                         SalaNinoDto salaninoPkDto = new SalaNinoDto();
                         SalaNinoDto salaninoDtoAux = new SalaNinoDto();
+                        salaninoPkDto.sCURPNino = nino.sCURPNino.Trim();
+                        salaninoPkDto.sMesIngreso = year + month;
                         // The month key is year followed by the two-digit month, as built above.
                         salaninoDtoAux.sMesIngreso = year + month;
                         salaninoDao.DELETE_SALA_NINO(salaninoDtoAux);
@@ -209,6 +211,11 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         empresaDto = empresaAseguradoDao.GET_EMPRESA_ASEGURADO_BY_NSS(empresaDto);
                     }
 
+                    if (bajaDtoAux == null)
+                    {
+                        continue;
+                    }
+
                     // Only WebException is caught here; it is turned into validation messages and
                     // the loop goes on with the next child. Any other exception leaves the method.
                     try
@@ -216,15 +223,14 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         // Baja.Instancia is reused for every child, so each field is overwritten
                         // before each send.
                         Baja baja = Baja.Instancia;
-                        // The withdrawal data sent comes from this.bajasDto, not from the
-                        // per-child record read above.
-                        baja.BajaDto.iConsecutivo = this.bajasDto.iConsecutivo.Value;
-                        baja.BajaDto.dFechaBaja = this.bajasDto.dFechaBaja.Value;
-                        baja.BajaDto.dFechaReingreso = this.bajasDto.dFechaReingreso.Value;
-                        baja.BajaDto.sCURPNino = this.bajasDto.sCURPNino;
-                        baja.BajaDto.sCveMotivoBaja = this.bajasDto.sCveMotivoBaja;
-                        baja.BajaDto.sCveTipoBaja = this.bajasDto.sCveTipoBaja;
-                        baja.BajaDto.sObservaciones = this.bajasDto.sObservaciones;
+                        // The withdrawal data sent comes from the per-child record read above.
+                        baja.BajaDto.iConsecutivo = bajaDtoAux.iConsecutivo.Value;
+                        baja.BajaDto.dFechaBaja = bajaDtoAux.dFechaBaja.Value;
+                        baja.BajaDto.dFechaReingreso = bajaDtoAux.dFechaReingreso.Value;
+                        baja.BajaDto.sCURPNino = bajaDtoAux.sCURPNino;
+                        baja.BajaDto.sCveMotivoBaja = bajaDtoAux.sCveMotivoBaja;
+                        baja.BajaDto.sCveTipoBaja = bajaDtoAux.sCveTipoBaja;
+                        baja.BajaDto.sObservaciones = bajaDtoAux.sObservaciones;
 
                         // Nullable fields are read with .Value, which throws
                         // InvalidOperationException when the value is null.
@@ -296,9 +302,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                 }
             }
 
-            // The method returns true once the loop ends, including when a WebException was
+            // The method returns true once the loop ends, unless a WebException was
             // recorded; callers see failures through the validation errors.
-            bPerformOperation = true;
 
 			return bPerformOperation;
 		}
