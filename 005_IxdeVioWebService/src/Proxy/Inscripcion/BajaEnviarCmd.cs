@@ -235,10 +235,12 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     bajasDto.sCveMotivoBaja = sCveMotivoBaja;
                     // A withdrawal is inserted only when no later one exists; otherwise bRealizada
                     // keeps the previous update's result.
+                    bool bInsertada = false, bDatosEnvio = false;
                     if (bajasDao.COUNT_EXISTE_BAJA_POSTERIOR(bajasDto) < 1)
                     {
                         bajasDto.iConsecutivo = (Int32)lConsecutivo;
                         bRealizada = bajasDao.INSERT_BAJA(bajasDto);
+                        bInsertada = bRealizada;
                     }
 
                     if (bajasDto.dFechaBaja < DateTime.Now && bRealizada)
@@ -267,17 +269,21 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         empresaDto = new EmpresaAseguradoDto();
                         empresaDto.sNSS = ninoDto.sNSS;
                         empresaDto = empresaAseguradoDao.GET_EMPRESA_ASEGURADO_BY_NSS(empresaDto);
+                        bDatosEnvio = true;
                     }
 
+                    if (!bInsertada || !bDatosEnvio)
+                        return bRealizada;
                     // Baja.Instancia is shared, so each field is overwritten here before sending.
                     Baja enviarBajaDto = Baja.Instancia;
+                    lock (enviarBajaDto)
                     try
                     {
                         // Every .Value here throws InvalidOperationException when the field is
                         // null, and that is not caught by the WebException handler.
                         enviarBajaDto.BajaDto.iConsecutivo = bajasDto.iConsecutivo.Value;
                         enviarBajaDto.BajaDto.dFechaBaja = bajasDto.dFechaBaja.Value;
-                        enviarBajaDto.BajaDto.dFechaReingreso = bajasDto.dFechaReingreso.Value;
+                        enviarBajaDto.BajaDto.dFechaReingreso = bajasDto.dFechaReingreso.GetValueOrDefault();
                         enviarBajaDto.BajaDto.sCURPNino = bajasDto.sCURPNino;
                         enviarBajaDto.BajaDto.sCveMotivoBaja = bajasDto.sCveMotivoBaja;
                         enviarBajaDto.BajaDto.sCveTipoBaja = bajasDto.sCveTipoBaja;
