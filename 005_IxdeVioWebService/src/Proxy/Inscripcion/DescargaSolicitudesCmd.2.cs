@@ -341,7 +341,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                 {
                     // Items with a priority at or below the current one are saved before the
                     // current application.
-                    if (SolDto.Prioridad.iPrioridad <= solicitudDto.iPrioridad)
+                    if (SolDto.Prioridad.iPrioridad < solicitudDto.iPrioridad || (SolDto.Prioridad.iPrioridad == solicitudDto.iPrioridad && i != lstSolicitudes.Length - 1))
                     {
                         if (this.GuardaExpediente(dtoSol, asegdto, empDto, nindto))
                         {
@@ -377,10 +377,9 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         }
                     }
 
-                    // The last item has the same priority as the current one and was already saved
-                    // by the first block. It is saved a second time here, then the current
-                    // application is saved. This runs even if the current application was already
-                    // saved earlier in the loop.
+                    // The last item has the same priority as the current one and is saved here,
+                    // then the current application is saved unless it was already saved earlier
+                    // in the loop.
                     if (SolDto.Prioridad.iPrioridad == solicitudDto.iPrioridad && i == lstSolicitudes.Length - 1)
                     {
                         if (this.GuardaExpediente(dtoSol, asegdto, empDto, nindto))
@@ -392,7 +391,10 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                             this.solicitudesIncorrectas.Add(dtoSol);
                         }
 
-                        this.GuardaExpediente(this.solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto);
+                        if (!lsoloBuscaInTutor)
+                        {
+                            this.GuardaExpediente(this.solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto);
+                        }
                         lsoloBuscaInTutor = true;
                     }
                 }
