@@ -353,7 +353,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     // Pending local request (solicitudDto) is saved once, in priority order among
                     // the downloaded ones. A downloaded request whose priority value is at or
                     // below the local one is saved before it.
-                    if (solicitudDtoWS.Prioridad.iPrioridad <= solicitudDto.iPrioridad)
+                    if ((solicitudDtoWS.Prioridad.iPrioridad < solicitudDto.iPrioridad)
+                        || ((solicitudDtoWS.Prioridad.iPrioridad == solicitudDto.iPrioridad) && (i != lstSolicitudes.Length - 1)))
                     {
                         if (GuardaExpediente(solDto, aseguradoDto, empAsegDto, ninoDto))
                             solicitudesCorrectas.Add(solicitudDtoWS);
@@ -367,7 +368,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     {
                         if (solicitudDto!=null)
                         {
-                            GuardaExpediente(solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto);
+                            if (!GuardaExpediente(solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto))
+                                solicitudesIncorrectas.Add(solicitudDto);
                             precesaExpediente = true;
                         }
                     }
@@ -387,7 +389,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                             solicitudesCorrectas.Add(solicitudDtoWS);
                         else
                             solicitudesIncorrectas.Add(solDto); 
-                        GuardaExpediente(solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto);
+                        if (!precesaExpediente)
+                            GuardaExpediente(solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto);
                         precesaExpediente = true;
                     }
                 }
