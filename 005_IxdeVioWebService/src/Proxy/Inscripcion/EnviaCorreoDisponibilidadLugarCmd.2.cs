@@ -29,6 +29,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
 
         List<BELDETOR.Dto.SolicitudDto> listSolicitudDto = new List<BELDETOR.Dto.SolicitudDto>();
         string strServer = "";
+        private static readonly object SyncLock = new object();
 
         #endregion
 
@@ -92,6 +93,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                 IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion envioInformacion = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia;
                 // EnvioInformacion is a shared singleton, so this URL stays set on the instance
                 // for every later user of it.
+                lock (SyncLock)
+                {
                 envioInformacion.UrlServer = this.strServer;
                 SolicitudDao solDao = new SolicitudDao(sqlConnection, sqlTransaction);
                 BELDETOR.Dao.SalaNinoDao salaDao = new BELDETOR.Dao.SalaNinoDao(sqlConnection, sqlTransaction);
@@ -260,6 +263,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         GeneraSolicitudDto(solExaDto);
 
                     }
+                }
                 }
                 // This return is reached only if no WebException escaped the loop. Other exception
                 // types are not caught here and go to the caller.
