@@ -198,6 +198,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                         sol.siAnio = solMailDto.siAnio;
                         sol.dFechaEmision = solMailDto.dFechaEmision;
                         sol.sFolioInternet = solMailDto.sFolioInternet;
+                        listsol.Add(sol);
                         // Each of these three calls sends one record to the sync server and marks
                         // it locally before the next call starts. The order is worker, child, then
                         // request. A WebException in one step is recorded inside that step, and
