@@ -36,20 +36,22 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion {
         }
 
         public bool PrioridadReubicacionDerivadoQueja(String sServerInscripcion, String sCURPNino) {
-            // Reset on every call because the single shared proxy may be pointed at different
-            // servers.
-            wService.Url = sServerInscripcion;
-            try {
-                return wService.ReubicacionDerivadoQueja(sCURPNino);
-            }
-            catch (WebException ex) {
-                // The rethrown WebException keeps only the message and the Status.
-                throw new WebException(ex.Message, ex.Status);
-            }
-            catch (Exception ex) {
-                // Other failures get the "Error de Comunicación." prefix, and the original is kept
-                // as the inner exception.
-                throw new Exception("Error de Comunicación. " + ex.Message, ex);
+            lock (wService) {
+                // Reset on every call because the single shared proxy may be pointed at different
+                // servers.
+                wService.Url = sServerInscripcion;
+                try {
+                    return wService.ReubicacionDerivadoQueja(sCURPNino);
+                }
+                catch (WebException ex) {
+                    // The rethrown WebException keeps only the message and the Status.
+                    throw new WebException(ex.Message, ex.Status);
+                }
+                catch (Exception ex) {
+                    // Other failures get the "Error de Comunicación." prefix, and the original is kept
+                    // as the inner exception.
+                    throw new Exception("Error de Comunicación. " + ex.Message, ex);
+                }
             }
         }
     }
