@@ -38,6 +38,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion {
         public bool PrioridadReubicacionMenorInscrito(String sServerInscripcion, String sCURPNino) {
             // Reset on every call because the single shared proxy may be pointed at different
             // servers.
+            lock (wService) {
             wService.Url = sServerInscripcion;
             try {
                 return wService.ReubicacionMenorInscrito(sCURPNino);
@@ -50,6 +51,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion {
                 // Other failures get the "Error de Comunicación." prefix, and the original is kept
                 // as the inner exception.
                 throw new Exception("Error de Comunicación. " + ex.Message, ex);
+            }
             }
         }
     }
