@@ -498,7 +498,7 @@ namespace IxdeVio.Web.Service.Proxy.Sincronizacion
                             if (wex.Status == WebExceptionStatus.ProtocolError)
                             {
                                 int cantidadErrores = 0;
-                                foreach (AseguradoDto ConteoTablasDtoError in busConteoTablasDto)
+                                foreach (ConteoTablasDto ConteoTablasDtoError in busConteoTablasDto)
                                 {
                                     try
                                     {
@@ -520,7 +520,7 @@ namespace IxdeVio.Web.Service.Proxy.Sincronizacion
                                         // other failure on a single row ends the whole send.
                                         if (wex2.Status == WebExceptionStatus.ProtocolError)
                                         {
-                                            BELDETOR.Framework.Logger.CommonLogger.EscribeLog("Error al sincronizar la información del Asegurado con NSS: " + ConteoTablasDtoError.sNSS + " | Error: " + wex2.Message);
+                                            BELDETOR.Framework.Logger.CommonLogger.EscribeLog("Error al sincronizar la información del Conteo de Tablas | Error: " + wex2.Message);
                                             listExceptionSinc.Add(wex2);
                                             busConteoTablasDtoRecomposicion = new ConteoTablasRows();
 
