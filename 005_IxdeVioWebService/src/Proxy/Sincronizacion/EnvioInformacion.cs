@@ -101,9 +101,9 @@ namespace IxdeVio.Web.Service.Proxy.Sincronizacion
             set { datosEvDRespuestaExamen = value; }
         }
 
-        private EvDRespuestaExamenRows datosNinoResponsable= new EvDRespuestaExamenRows();
+        private NinoResponsableRows datosNinoResponsable= new NinoResponsableRows();
 
-        public EvDRespuestaExamenRows DatosNinoResponsable
+        public NinoResponsableRows DatosNinoResponsable
         {
             get { return datosNinoResponsable; }
             set { datosNinoResponsable = value; }
