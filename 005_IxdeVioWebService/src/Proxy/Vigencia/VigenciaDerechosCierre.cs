@@ -75,15 +75,16 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia {
             VigenciaDto dtoVigencias = new VigenciaDto();   
             WebServicesCierrePeriodoCmd rrc = new WebServicesCierrePeriodoCmd(dtoVigencias,url);
 
-            listException = rrc.Execute();
-
-            // The timer restarts only after a run with no errors. After any error, sending stops
-            // for the life of this instance.
-            if (listException.Count == 0)
+            try
             {
+                listException = rrc.Execute();
+            }
+            finally
+            {
+                // The timer restarts after every run, so pending closings are retried on the next tick.
                 timer.Enabled = true;
                 timer.Start();
-            }            
+            }
         }
 
         /// <summary>
