@@ -17,6 +17,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
     public class WebServicesVerificarInscritosCmd : AbstractCmd
     {
         private Timer TimeOutSINDO;
+        private DateTime InicioSINDO;
         /// <summary>
         /// Status stored when the remote call throws or returns an unknown movement type, so those
         /// rows can be told apart from real answers.
@@ -34,6 +35,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
             TimeOutSINDO = new Timer();
             TimeOutSINDO.Interval = 300000;
             TimeOutSINDO.Start();
+            InicioSINDO = DateTime.Now;
             TimeOutSINDO.Tick += new EventHandler(TimeOutSINDO_Tick);
             ListAseguradoDto = lista;
             vigenciaDto = dto;
@@ -111,7 +113,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
 
                 // The time limit is checked before each call, so the person whose call is running
                 // when it expires is still processed in full.
-                if (TimeOutAlcanzado)
+                if (TimeOutAlcanzado || (DateTime.Now - InicioSINDO).TotalMilliseconds >= TimeOutSINDO.Interval)
                 {
                     base.AddValidationError("El proceso excedió el tiempo límite. No se completo la Verificación de Derechos de todos los asegurados, revise los Resultados para mayor información.");
                     return false;
