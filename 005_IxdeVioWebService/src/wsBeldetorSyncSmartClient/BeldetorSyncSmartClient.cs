@@ -198,6 +198,8 @@ namespace IxdeVio.Web.Service.wsBeldetorSyncSmartClient {
 
         public event PruebaServiciosCompletedEventHandler PruebaServiciosCompleted;
 
+        public event System.EventHandler<System.Web.Services.Protocols.InvokeCompletedEventArgs> InsertaRegistroSyncCompleted;
+
         public event SyncVersionCompletedEventHandler SyncVersionCompleted;
 
         public event SyncAseguradosCompletedEventHandler SyncAseguradosCompleted;
@@ -518,9 +520,9 @@ namespace IxdeVio.Web.Service.wsBeldetorSyncSmartClient {
         }
         private void OnSyncInsertaRegistroOperationCompleted(object arg) 
 		{
-            if ((this.PruebaServiciosCompleted != null)) {
+            if ((this.InsertaRegistroSyncCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.PruebaServiciosCompleted(this, new PruebaServiciosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertaRegistroSyncCompleted(this, invokeArgs);
             }
         }
 
