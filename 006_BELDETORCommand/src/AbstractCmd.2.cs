@@ -119,6 +119,7 @@ namespace BELDETOR.Command
                 // already be open.
                 if (!this.receivedConnection)
                 {
+                    sqlTransaction = null;
                     this.sqlConnection = new SqlConnection(GetConnection());
                     sqlConnection.Open();
                 }
@@ -212,7 +213,7 @@ namespace BELDETOR.Command
                 }
                 // Rolls back when an exception came before the rollback or commit step. After a
                 // successful commit bSuccess is true, so it is not rolled back again.
-                if (!this.receivedConnection && IsTransactional() && !bSuccess && !bSuccessRollback)
+                if (!this.receivedConnection && IsTransactional() && !bSuccess && !bSuccessRollback && sqlTransaction != null)
                 {
                     sqlTransaction.Rollback();
                 }
