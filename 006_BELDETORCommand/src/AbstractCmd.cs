@@ -265,7 +265,7 @@ namespace BELDETOR.Command
                 connection.Append("DataBase=" + sDB + ";");
                 connection.Append("User ID=" + sUser + ";");
                 connection.Append("Password=" + sPwd + ";");
-                connection.Append("Connect Timeout=" + iTimeOut.ToString() + ";");
+                connection.Append("Connect Timeout=" + (iTimeOut / 1000).ToString() + ";");
                 connection.Append("Pooling=true;");
 
                 return connection.ToString(); ;
