@@ -52,6 +52,8 @@ namespace BELDETOR.Command.AccesoComun
 
             dtoPermiso.sOIDPermiso = oidFactoryDao.CREATE_OIDFactory();
             b = permisoDao.INSERT_PERMISO(dtoPermiso);
+            if (b)
+                sOID = dtoPermiso.sOIDPermiso;
 
             return b;
         }
