@@ -96,7 +96,7 @@ namespace BELDETOR.Command.Alarmas
     {
       if (this.cartillaVacunacionExtendedDto.alVacunasOmitidas.Count > 0)
       {
-            this.cartillaVacunacionExtendedDto.sVacunasOmitidas = this.cartillaVacunacionExtendedDto.alVacunasOmitidas[1].ToString();
+            this.cartillaVacunacionExtendedDto.sVacunasOmitidas = this.cartillaVacunacionExtendedDto.alVacunasOmitidas[0].ToString();
       }
       else
       {
