@@ -290,9 +290,9 @@ namespace BELDETOR.Command.Bajas
 
                         // Reasons "04" and "07" schedule a follow-up survey; Convert.ToInt16
                         // compares them as numbers, so "4" also matches. It uses the status-3
-                        // application found above, and .Value throws if that application is
-                        // missing or has no year or folio.
-                        if (Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("04")/*Baja por no recoger credencial*/ || Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("07")/*Baja por cambio de unidad*/)
+                        // application found above, is skipped when that application is missing,
+                        // and .Value throws if it has no year or folio.
+                        if (solicitudDto != null && (Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("04")/*Baja por no recoger credencial*/ || Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("07")/*Baja por cambio de unidad*/))
                         {
                             BELDETOR.Dto.EncBajas.EncBajaProgramacionDto encProgramacionDto = new BELDETOR.Dto.EncBajas.EncBajaProgramacionDto();
                             
