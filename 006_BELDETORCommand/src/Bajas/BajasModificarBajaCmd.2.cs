@@ -224,7 +224,7 @@ namespace BELDETOR.Command.Bajas
 
                 // The survey is scheduled again for reasons "04" and "07" each time a past-dated
                 // withdrawal is modified, and it needs the status-3 application found above.
-                if (Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("04")/*Baja por no recoger credencial*/ || Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("07")/*Baja por cambio de unidad*/)
+                if (solicitudDto != null && (Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("04")/*Baja por no recoger credencial*/ || Convert.ToInt16(bajasDto.sCveMotivoBaja) == Convert.ToInt16("07")/*Baja por cambio de unidad*/))
                 {
                     BELDETOR.Dto.EncBajas.EncBajaProgramacionDto encProgramacionDto = new BELDETOR.Dto.EncBajas.EncBajaProgramacionDto();
                     encProgramacionDto.Anio = solicitudDto.siAnio.Value;
