@@ -186,7 +186,10 @@ namespace BELDETOR.Command.ControlPoblacion
                         {
                             // Inserts only when no justification exists for that day, so rerunning
                             // the same range does not duplicate rows.
-                            InsertarJustificacion();
+                            if (!InsertarJustificacion())
+                            {
+                                return false;
+                            }
 
                             JustificacionDto justificacionDto = new JustificacionDto();
                             justificacionDto.dFecha = dFecha;
@@ -211,10 +214,8 @@ namespace BELDETOR.Command.ControlPoblacion
             else
             {
                 // The update path touches only the day in dFecha; dFechaHasta is not used here.
-                ActualizarJustificacion();
-
                 iTipoJustificacion = 2;
-                flag = true;
+                flag = ActualizarJustificacion();
             }
 
             return flag;
