@@ -77,14 +77,7 @@ namespace BELDETOR.Command.ControlPoblacion
 			// Holds the last day of the registration month.
 			DateTime dateTime = this.dtoSalasNino.dFechaRegistro;
 			int day = DateTime.DaysInMonth(dateTime.Year, dateTime.Month);
-			dateTime = Convert.ToDateTime(string.Concat(new object[]
-			{
-				day,
-				"/",
-				dateTime.Month,
-				"/",
-				dateTime.Year
-			}));
+			dateTime = new DateTime(dateTime.Year, dateTime.Month, day);
 			// The following month as yyyyMM. Only the year and month are used, so any day
 			// adjustment by DateAdd has no effect. A December registration gives the next year
 			// with "01".
