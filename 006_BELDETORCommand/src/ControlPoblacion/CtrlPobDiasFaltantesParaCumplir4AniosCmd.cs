@@ -71,8 +71,8 @@ namespace BELDETOR.Command.ControlPoblacion
             AsistenciaDao asistenciaDao = new AsistenciaDao(sqlConnection, sqlTransaction);
             // The day count comes entirely from the DAO; the command does not check or change it.
             diasFaltantes = asistenciaDao.GET_DIAS_FALTANTES_PARA_CUMPLIR_4_ANIOS(_fechaDeNacimiento);
-            // results is never set, so PerformOperation always returns false even when the count
-            // was obtained.
+            results = true;
+            // results is set once the count was obtained.
             return results;
         }
 
