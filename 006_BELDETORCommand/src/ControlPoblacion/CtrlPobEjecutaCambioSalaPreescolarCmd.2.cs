@@ -101,7 +101,7 @@ namespace BELDETOR.Command.ControlPoblacion
             {
                 try
                 {
-                    for (int i = 0; i < listCargaDatosGrid.Count - 1; i++)
+                    for (int i = 0; i < listCargaDatosGrid.Count; i++)
                     {                        
                         //Obtiene la fecha de nacimiento del niño
                         dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
@@ -196,9 +196,10 @@ namespace BELDETOR.Command.ControlPoblacion
                 }
                 catch (Exception ex)
                 {
-                    // Exceptions are turned into a validation message and do not propagate, so
-                    // bResult stays true.
+                    // Exceptions are turned into a validation message and do not propagate, and
+                    // bResult is set to false.
                     AddValidationError("Error al ejecutar el cambio de sala." + ex.ToString());
+                    bResult = false;
                 }
             }
             else
@@ -213,7 +214,7 @@ namespace BELDETOR.Command.ControlPoblacion
                 // through validaFechasCambioSala.
                 if ((sMesActual == "200702" || sMesActual == "200701" || sMesActual == "200612") && (dtMesActual < new DateTime(2007, 3, 1)) && dFechaRegistro <= dtMesActual)
                 {
-                    for (int i = 0; i < (listCargaDatosGrid.Count - 1); i++)
+                    for (int i = 0; i < listCargaDatosGrid.Count; i++)
                     {
                         dtoFecInscAnterior.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
                         dtoFecInscAnterior.dFechaInscripcionNueva = listCargaDatosGrid[i].dFechaInscripcion;
@@ -239,13 +240,13 @@ namespace BELDETOR.Command.ControlPoblacion
                                 {
                                     SalaNinoExtendedDto dto = new SalaNinoExtendedDto();
                                     dto.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dto.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
                                     dto.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dto.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dto.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
                                     dto.sSalaPropuesta2 = listCargaDatosGrid[i].sSalaPropuesta2;
                                     dto.sDescripcionTurno = listCargaDatosGrid[i].sDescripcionTurno;
-                                    // This case does not copy sCveTurno, unlike the other two, so
-                                    // the later write uses whatever the new dto holds.
+                                    dto.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[i]).sCveTurno;
                                     listSalasExtendedDto.Add(dto);
                                 }
                                 break;
@@ -255,6 +256,7 @@ namespace BELDETOR.Command.ControlPoblacion
                                 {
                                     SalaNinoExtendedDto dto = new SalaNinoExtendedDto();
                                     dto.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dto.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
                                     dto.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dto.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dto.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
@@ -270,6 +272,7 @@ namespace BELDETOR.Command.ControlPoblacion
                                 {
                                     SalaNinoExtendedDto dto = new SalaNinoExtendedDto();
                                     dto.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dto.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
                                     dto.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dto.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dto.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
@@ -296,8 +299,7 @@ namespace BELDETOR.Command.ControlPoblacion
                         {
                             dFechaNacimiento = listSalasExtendedDto[j].dFechaNacimiento;
 
-                            // This reads sCveSalaPropuesta from the copied dto, but only other
-                            // fields were copied into it above.
+                            // This reads sCveSalaPropuesta from the copied dto.
                             returnDtoNumeroSala.sCveNumeroSala = listSalasExtendedDto[j].sCveSalaPropuesta;
                             returnDtoNumeroSala = oDaoNum.GET_EDAD_MINIMA_BY_CVE_NUM_SALA(returnDtoNumeroSala);
                             edadmin = returnDtoNumeroSala.iEdadMinima;
@@ -446,6 +448,7 @@ namespace BELDETOR.Command.ControlPoblacion
                         catch (Exception ex)
                         {
                             AddValidationError("Error al ejecutar el cambio de sala." + ex.ToString());
+                            bResult = false;
                         }
                     }
                 }
