@@ -204,6 +204,8 @@ namespace BELDETOR.Command.ControlPoblacion
                                 {
                                     SalaNinoExtendedDto dtoAux = new SalaNinoExtendedDto();
                                     dtoAux.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dtoAux.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
+                                    dtoAux.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[i]).sCveTurno;
                                     dtoAux.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dtoAux.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dtoAux.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
@@ -217,6 +219,7 @@ namespace BELDETOR.Command.ControlPoblacion
                                 {
                                     SalaNinoExtendedDto dtoAux = new SalaNinoExtendedDto();
                                     dtoAux.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dtoAux.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
                                     dtoAux.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dtoAux.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dtoAux.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
@@ -231,6 +234,7 @@ namespace BELDETOR.Command.ControlPoblacion
                                 {
                                     SalaNinoExtendedDto dtoAux = new SalaNinoExtendedDto();
                                     dtoAux.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dtoAux.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
                                     dtoAux.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dtoAux.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dtoAux.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
