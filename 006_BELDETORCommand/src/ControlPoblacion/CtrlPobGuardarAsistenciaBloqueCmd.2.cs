@@ -30,7 +30,7 @@ namespace BELDETOR.Command.ControlPoblacion
             this.listAsistenciaDto = lisDto;
             this.asistenciaFinSemana = asistecia;
             // With an empty list asistenciaDto stays null, and IsValidInput and GetArgumentString
-            // dereference it.
+            // allow for that.
             if (lisDto.Count > 0)
             {
                 asistenciaDto = lisDto[0];
@@ -44,7 +44,7 @@ namespace BELDETOR.Command.ControlPoblacion
         }
         protected override string GetArgumentString()
         {
-            return this.asistenciaDto.ToString();
+            return this.asistenciaDto == null ? string.Empty : this.asistenciaDto.ToString();
         }
         protected override bool IsTransactional()
         {
@@ -54,6 +54,10 @@ namespace BELDETOR.Command.ControlPoblacion
         {
 
             bool respuesta = true;
+            if (asistenciaDto == null)
+            {
+                return respuesta;
+            }
             BitacoraEnviosDao bitacoraEnviosDao = new BitacoraEnviosDao(this.sqlConnection, this.sqlTransaction);
             BitacoraEnviosDto bitacoraEnviosDto = new BitacoraEnviosDto();
             // Month key as year plus two-digit month, e.g. 2023-03-05 gives "202303". dFecha must
@@ -153,9 +157,12 @@ namespace BELDETOR.Command.ControlPoblacion
                                 personaDto.iConsecutivo = this.asistenciaDto.iConsecutivo;
                                 personaDto.sCURPNino = this.asistenciaDto.sCURPNino;
                                 personaDto.sCvePersonaAutorizada = this.asistenciaDto.sCvePersonaAutorizada;
-                                // A failure here sets respuesta false without breaking, so a later
-                                // successful record can set it back to true.
+                                // A failure here sets respuesta false and stops the batch.
                                 respuesta = personaDao.INSERT_ASISTENCIA_AUTORIZADOS(personaDto);
+                                if (!respuesta)
+                                {
+                                    break;
+                                }
 
                             }
                             else
