@@ -167,6 +167,10 @@ namespace BELDETOR.Command.ControlPoblacion
                                 personaAutDto.sCURPNino = asistenciaDto.sCURPNino;
                                 personaAutDto.sCvePersonaAutorizada = asistenciaDto.sCvePersonaAutorizada;
                                 bIsSuccessful = asistenciaPersonaAutDao.INSERT_ASISTENCIA_AUTORIZADOS(personaAutDto);
+                                if (!bIsSuccessful)
+                                {
+                                    break;
+                                }
                            }
                            else
                            {
