@@ -73,22 +73,22 @@ namespace BELDETOR.Command.ControlPoblacion
             {
                 // Person type 2 also writes an authorised pick-up row that is linked to the same
                 // consecutive number.
+                exito = true;
                 if (asistenciaDto.iCveTipoPersona == 2)
                 {
                     exito = InsertarAsistenciaAutorizados();                    
                 }
                                                     
                 // A log entry is written only for manual entries that received a non-zero OID.
-                if (iOID != 0)
+                if (exito && iOID != 0)
                 {
                     if (asistenciaDto.iEsManual == 1)
                     {
-                        InsertarBitacora();                        
+                        exito = InsertarBitacora();
                     }
                 }
-                // Once the attendance row is inserted, the operation reports success whatever the
-                // authorised-person and log inserts return.
-                exito = true;
+                // Once the attendance row is inserted, the operation reports success only when the
+                // authorised-person and log inserts that apply also succeed.
             }
             else
             {
