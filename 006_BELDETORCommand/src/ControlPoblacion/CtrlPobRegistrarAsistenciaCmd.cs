@@ -108,6 +108,7 @@ namespace BELDETOR.Command.ControlPoblacion
             // written.
             if (InsertarAsistencia())
             {
+                bExito = true;
                 ///AGRGAMOS LA VALIDACION DE PERSONA AUTORIZADA
                 if (asistenciaDto.iCveTipoPersona == 2)
                 {
@@ -120,11 +121,10 @@ namespace BELDETOR.Command.ControlPoblacion
                 {
                     if (asistenciaDto.iEsManual == 1)
                     {
-                        InsertarBitacora();
+                        bExito = bExito && InsertarBitacora();
                     }
 
                 }
-                bExito = true;
             }
             else
             {
