@@ -93,7 +93,7 @@ namespace BELDETOR.Command.ControlPoblacion
                     if (Microsoft.VisualBasic.DateAndTime.DateDiff(Microsoft.VisualBasic.DateInterval.Day, Convert.ToDateTime(resultNino.dFechaInscripcion), DateTime.Now.Date, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1) < 0)
                     {
                         sMensaje = "La Fecha de Asistencia es Anterior a la Fecha de Inscripción";
-                        return true;
+                        return false;
                     }
 
                     else if (ObtenerTurnoSalaByCurpMesIngreso()) 
@@ -102,6 +102,8 @@ namespace BELDETOR.Command.ControlPoblacion
                         ObtenerHoraByCurp();
 
                         ObtenerTotalEntradasSalidas();
+
+                        bRespuesta = true;
                     }
                     else
                     {
