@@ -207,10 +207,10 @@ namespace BELDETOR.Command.DBConfig
                     salaDto.sCveDelegacion = objDVSalas[i]["CveDelegacion"].ToString().Trim();
                     salaDto.iCapacidad = Convert.ToInt32(objDVSalas[i]["Capacidad"]);
 
-                    // Each iteration overwrites resultado, so only the last insert decides the
-                    // return value, and an earlier failure is lost. With zero rows the step
+                    // The results are ANDed so that a failure in any insert makes the whole
+                    // step fail. With zero rows the step
                     // returns true.
-                    resultado = salaDao.INSERT_CAPACIDAD_SALA(salaDto);
+                    resultado &= salaDao.INSERT_CAPACIDAD_SALA(salaDto);
                 }
             }
 
