@@ -71,7 +71,7 @@ namespace BELDETOR.Command.EvDesarrollo
             }
 
             // bAplicado 2 marks an editable assessment whose answers are updated in place; any
-            // other value inserts. Only the last answer's result sets bPerformOp, and an empty
+            // other value inserts. The first failed answer stops the loop and leaves bPerformOp false, and an empty
             // list leaves it false.
             foreach (EvDRespuestaExamenDto evDRespuestaExamenDto in listdtoEvDRespuestaExamen)
             {
@@ -82,6 +82,10 @@ namespace BELDETOR.Command.EvDesarrollo
                 else
                 {
                     bPerformOp = oDao.INSERT_RESPUESTA_EXAMEN(evDRespuestaExamenDto);
+                }
+                if (!bPerformOp)
+                {
+                    break;
                 }
             }
 
