@@ -94,9 +94,13 @@ namespace BELDETOR.Command.EvDesarrollo
                 {
                     bOp = daoEvDRespuestaExamen.INSERT_RESPUESTA_EXAMEN(dtoEvDRespuesta);
                 }
+                if (!bOp)
+                {
+                    break;
+                }
             }
 
-            // bOp holds the result of the last answer only. With an empty list it stays false and
+            // bOp is false if any answer failed. With an empty list it stays false and
             // the schedule is not updated.
             if (bOp)
             {
