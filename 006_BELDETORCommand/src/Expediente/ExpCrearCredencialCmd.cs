@@ -80,13 +80,14 @@ namespace BELDETOR.Command.Expediente
         if (CrearCredencial())
         {
 
+          bool bResponsable = true;
           if(credencialExtendedDto.iCveTipoPersona == 2)//Niño es menor
           {
-            CrearCredencialResponsable();
+            bResponsable = CrearCredencialResponsable();
           }
 
 
-          if (InsertarBitacora())
+          if (bResponsable && InsertarBitacora())
           {
             bReturn = true;
           }
@@ -95,7 +96,7 @@ namespace BELDETOR.Command.Expediente
 
       if (!bReturn)
       {
-        // The same message covers a failed credential insert and a failed log insert.
+        // The same message covers a failed credential, responsible-person or log insert.
         AddValidationError("No fue posible crear la Credencial.");
       }
 
