@@ -75,9 +75,12 @@ namespace BELDETOR.Command.Expediente
 				bSuccessful = CreadDosis();
 			}
 			
-			// The card entry is always created. Its result alone decides success and the
-			// validation message.
-			bSuccessful = CrearVacunaCartilla();
+			// The card entry is created only when no new dose was needed or the dose was
+			// inserted. The combined result decides success and the validation message.
+			if (!bNuevaDosis || bSuccessful)
+			{
+				bSuccessful = CrearVacunaCartilla();
+			}
 			
 			if (!bSuccessful)
 			{
