@@ -69,11 +69,14 @@ namespace BELDETOR.Command.Expediente
                 retorno = CreadDosis();
             }
 
-            retorno = CrearVacunaCartilla();
+            if (!bNuevaDosis || retorno)
+            {
+                retorno = CrearVacunaCartilla();
+            }
 
             if (!retorno)
             {
-                // Added when the final step reports false, telling the caller nothing was recorded
+                // Added when any step reports false, telling the caller nothing was recorded
                 // on the card.
                 AddValidationError("No se pudo crear la dosis en la cartilla de vacunación del niño seleccionado.");
             }
