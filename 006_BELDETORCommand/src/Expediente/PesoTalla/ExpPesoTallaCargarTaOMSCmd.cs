@@ -30,7 +30,7 @@ namespace BELDETOR.Command.Expediente.PesoTalla
 
         protected override string GetArgumentString()
         {
-            return dto.ToString();
+            return dto == null ? string.Empty : dto.ToString();
         }
 
         protected override bool IsTransactional()
