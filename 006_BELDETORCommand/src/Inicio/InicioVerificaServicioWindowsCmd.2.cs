@@ -36,7 +36,7 @@ namespace BELDETOR.Command.Inicio
     }
 
     /// <summary>
-    /// Dots are stripped so versions compare as integers, e.g. "1.2.3" becomes 123.
+    /// Dots are stripped from the app version, e.g. "1.2.3" becomes 123.
     /// </summary>
     public InicioVerificaServicioWindowsCmd(InstalacionServicioWinExtendedDto dto)
     {
@@ -215,7 +215,7 @@ namespace BELDETOR.Command.Inicio
       sVersionUlt = listUltimaVersionSerWin[0].sVersion.Replace(".", "");
 
       //Compara si la versión de la APP es igual a la última versión del servicio de windows
-      if (Convert.ToInt32(sVersionUlt) == Convert.ToInt32(sVersionApp))
+      if (ComparaVersiones(listUltimaVersionSerWin[0].sVersion, instalacionSerWinExtDto.sVersion) == 0)
       {
         //Verifica el estatus del servicio de windows
         if (listUltimaVersionSerWin[0].bEstatus == false)
@@ -241,12 +241,26 @@ namespace BELDETOR.Command.Inicio
         }
       }
       //Compara si la versión de la APP es mayor a la última versión del servicio de windows
-      else if (Convert.ToInt32(sVersionUlt) < Convert.ToInt32(sVersionApp))
+      else if (ComparaVersiones(listUltimaVersionSerWin[0].sVersion, instalacionSerWinExtDto.sVersion) < 0)
       {
         bRes = GeneraVersion();
       }
 
       return bRes;
+    }
+
+    private static int ComparaVersiones(string sA, string sB)
+    {
+      string[] pa = sA.Split('.');
+      string[] pb = sB.Split('.');
+      int n = Math.Max(pa.Length, pb.Length);
+      for (int i = 0; i < n; i++)
+      {
+        int va = i < pa.Length ? Convert.ToInt32(pa[i]) : 0;
+        int vb = i < pb.Length ? Convert.ToInt32(pb[i]) : 0;
+        if (va != vb) return va.CompareTo(vb);
+      }
+      return 0;
     }
 
     /// <summary>
