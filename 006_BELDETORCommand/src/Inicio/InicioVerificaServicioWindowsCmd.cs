@@ -41,8 +41,8 @@ namespace BELDETOR.Command.Inicio
         public InicioVerificaServicioWindowsCmd(InstalacionServicioWinExtendedDto dto)
         {
             instalacionSerWinExtDto = dto;
-            // Dots are removed so versions compare as whole numbers, e.g. "2.1.4" becomes "214".
-            // The result must be all digits, or Convert.ToInt32 in ActualizaVersion throws.
+            // Dots are removed to keep the version as one string of digits, e.g. "2.1.4" becomes "214".
+            // ActualizaVersion compares versions part by part; each part must be all digits, or Convert.ToInt32 throws.
             sVersionApp = instalacionSerWinExtDto.sVersion.Replace(".", "");
         }
 
@@ -220,7 +220,7 @@ namespace BELDETOR.Command.Inicio
             sVersionDB = listUltimaVersionSerWin[0].sVersion.Replace(".", "");
 
             //Se obtiene la última versión, si la versión registrada es igual es igual a la última versión del sistema verificamos le estatus.
-            if (Convert.ToInt32(sVersionDB) == Convert.ToInt32(sVersionApp))
+            if (ComparaVersiones(listUltimaVersionSerWin[0].sVersion, instalacionSerWinExtDto.sVersion) == 0)
             {
                 // Same version but bEstatus false means the install did not complete, so it is
                 // raised again for the registered version.
@@ -250,7 +250,7 @@ namespace BELDETOR.Command.Inicio
             }
 
             //Si la versión del sistema es superior a la versión registrada en la BD, manda a llamar la función que genera una nueva versión.
-            else if (Convert.ToInt32(sVersionDB) < Convert.ToInt32(sVersionApp))
+            else if (ComparaVersiones(listUltimaVersionSerWin[0].sVersion, instalacionSerWinExtDto.sVersion) < 0)
             {
                 // Application newer than the database: a new version row is inserted and
                 // installed.
@@ -259,6 +259,26 @@ namespace BELDETOR.Command.Inicio
 
             // A registered version higher than the application's leaves resultado false.
             return resultado;
+        }
+
+        //Compara dos versiones parte por parte; las partes faltantes cuentan como 0.
+        private static int ComparaVersiones(string sVersionA, string sVersionB)
+        {
+            string[] partesA = sVersionA.Split('.');
+            string[] partesB = sVersionB.Split('.');
+            int total = Math.Max(partesA.Length, partesB.Length);
+
+            for (int i = 0; i < total; i++)
+            {
+                int iParteA = i < partesA.Length ? Convert.ToInt32(partesA[i]) : 0;
+                int iParteB = i < partesB.Length ? Convert.ToInt32(partesB[i]) : 0;
+                if (iParteA != iParteB)
+                {
+                    return iParteA.CompareTo(iParteB);
+                }
+            }
+
+            return 0;
         }
 
         /// <summary>
