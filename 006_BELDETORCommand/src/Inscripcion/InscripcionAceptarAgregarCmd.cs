@@ -74,35 +74,35 @@ namespace BELDETOR.Command.Inscripcion
             if (bIsPerformed = ValidaSolicitud())
             {
 
-                // Each step below overwrites bIsPerformed, so the value returned is that of the
-                // last call made.
+                // Each step below is combined into bIsPerformed, so the value returned is false
+                // when any call made fails.
                 aseguradoDtoTemp = aseguradoDao.GET_ASEGURADO_BY_NSS(aseguradoDto);
                 // This is set before the branch, so both update and insert store "00" whatever the
                 // caller sent.
                 aseguradoDto.sCveEstadoCivil = "00";
                 if (aseguradoDtoTemp != null)
-                    bIsPerformed = aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
+                    bIsPerformed &= aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
                 else
-                    bIsPerformed = aseguradoDao.INSERT_ASEGURADO(aseguradoDto);
+                    bIsPerformed &= aseguradoDao.INSERT_ASEGURADO(aseguradoDto);
 
 
                 ninoDtoTemp = ninoDao.GET_NINO_BY_CURP(ninoDto);
                 if (ninoDtoTemp != null)
-                    bIsPerformed = ninoDao.UPDATE_NINO(ninoDto);
+                    bIsPerformed &= ninoDao.UPDATE_NINO(ninoDto);
                 else
-                    bIsPerformed = ninoDao.INSERT_NINO(ninoDto);
+                    bIsPerformed &= ninoDao.INSERT_NINO(ninoDto);
 
 
                 empAsegDtoTemp = empAsegDao.GET_EMPRESA_ASEGURADO_BY_NSS(empAsegDto);
                 if (empAsegDtoTemp != null)
-                    bIsPerformed = empAsegDao.UPDATE_EMPRESA_ASEGURADO(empAsegDto);
+                    bIsPerformed &= empAsegDao.UPDATE_EMPRESA_ASEGURADO(empAsegDto);
                 else
-                    bIsPerformed = empAsegDao.INSERT_EMPRESA_ASEGURADO(empAsegDto);
+                    bIsPerformed &= empAsegDao.INSERT_EMPRESA_ASEGURADO(empAsegDto);
 
                 // The folio must be assigned before INSERT_SOLICITUD. Convert.ToInt32 throws if
                 // CREATE_OID yields a non-numeric value or one outside the Int32 range.
                 solicitudDto.dcFolio = Convert.ToInt32(solicitudDao.CREATE_OID(solicitudDto));
-                bIsPerformed = solicitudDao.INSERT_SOLICITUD(solicitudDto);
+                bIsPerformed &= solicitudDao.INSERT_SOLICITUD(solicitudDto);
 
                 /*Descontar la disponibilidad de la sala en caso de autorización*/
                 if (solicitudDto.iCveEstatus == 2)
@@ -124,7 +124,7 @@ namespace BELDETOR.Command.Inscripcion
                     salaDto.sCveNumeroSala = snd.GET_CALCULA_SALA_NINO_SOLICITUD(salaNinoNew).sCveNumeroSala;
                     salaDto.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                     salaDto.sCveDelegacion = Constants.gsCveDelegacion;
-                    bIsPerformed = sd.UPDATE_SALA_DISP_AUTORIZADA(salaDto);
+                    bIsPerformed &= sd.UPDATE_SALA_DISP_AUTORIZADA(salaDto);
 
                 }
 
