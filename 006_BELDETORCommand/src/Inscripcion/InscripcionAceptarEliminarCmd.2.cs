@@ -53,14 +53,14 @@ namespace BELDETOR.Command.Inscripcion
             BitacoraDao bitacoraDao = new BitacoraDao(sqlConnection, sqlTransaction);
             String sBitacoraOID = "";
 
-            // As in the other commands, only the audit insert's result decides the return value.
+            // The return value is true only if every update and the audit insert succeed.
             bRes = solicitudDao.UPDATE_SOLICITUD(this.solicitudDto);
-            bRes = ninoDao.UPDATE_NINO(this.ninoDto);
+            bRes &= ninoDao.UPDATE_NINO(this.ninoDto);
 
             // A new OID is generated per audit entry and assigned before the insert that uses it.
             sBitacoraOID = bitacoraDao.CREATE_OID();
             this.bitacoraDto.sOIDBitacora = sBitacoraOID;
-            bRes = bitacoraDao.INSERT_BITACORA(this.bitacoraDto);
+            bRes &= bitacoraDao.INSERT_BITACORA(this.bitacoraDto);
 
             return bRes;
         }
