@@ -60,21 +60,21 @@ namespace BELDETOR.Command.Inscripcion
             BitacoraDao bitDao = new BitacoraDao(sqlConnection, sqlTransaction);
             string newID = "";
 
-            // bIsPerformed is overwritten at each step, so the returned value is the result of
-            // INSERT_BITACORA.
+            // bIsPerformed is combined at each step, so the returned value is true only if
+            // every step succeeded.
             bIsPerformed = solicitudDao.UPDATE_SOLICITUD(solicitudDto);
-            bIsPerformed = ninoDao.UPDATE_NINO(ninoDto);
+            bIsPerformed = bIsPerformed && ninoDao.UPDATE_NINO(ninoDto);
 
 
             // A null room skips the availability adjustment entirely.
             if (salaExtendedDto != null)
             {
-               bIsPerformed = ActualizaDisponibilidadSala();
+               bIsPerformed = bIsPerformed && ActualizaDisponibilidadSala();
             }
             // The log key is generated first because INSERT_BITACORA stores sOIDBitacora.
             newID = bitDao.CREATE_OID();
             bitacoraDto.sOIDBitacora = newID;
-            bIsPerformed = bitDao.INSERT_BITACORA(bitacoraDto);
+            bIsPerformed = bIsPerformed && bitDao.INSERT_BITACORA(bitacoraDto);
             return bIsPerformed;
         }
 
