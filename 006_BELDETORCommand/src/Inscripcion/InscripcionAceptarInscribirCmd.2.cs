@@ -383,9 +383,13 @@ namespace BELDETOR.Command.Inscripcion
                     }
                     else
                     {
-                        // The result of the lookup is dereferenced directly, so a null result
-                        // throws here instead of reaching the null branch below.
-                        salaNinoDto.sCveNumeroSala = (salaNinoDao.GET_CALCULA_SALA_NINO_SOLICITUD(salaNinoDto)).sCveNumeroSala;
+                        // A null lookup result clears the local DTO so the null branch below
+                        // reports the error.
+                        var salaCalculada = salaNinoDao.GET_CALCULA_SALA_NINO_SOLICITUD(salaNinoDto);
+                        if (salaCalculada != null)
+                            salaNinoDto.sCveNumeroSala = salaCalculada.sCveNumeroSala;
+                        else
+                            salaNinoDto = null;
                     }
                 }
                 else
