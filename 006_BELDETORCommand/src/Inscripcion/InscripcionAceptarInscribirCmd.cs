@@ -217,9 +217,9 @@ namespace BELDETOR.Command.Inscripcion
                             {
                                 // If creating the card throws, the scheduled date is rebuilt from
                                 // CURP characters 9-10, 7-8 and 5-6 joined with slashes and parsed
-                                // with the current culture. A CURP shorter than 11 characters, or
+                                // with the current culture. A CURP shorter than 10 characters, or
                                 // text that does not parse, throws from inside the catch.
-                                string vFechaProgCartilla = ninoDto.sCURPNino.Substring(9, 2) + "/" + ninoDto.sCURPNino.Substring(7, 2) + "/" + ninoDto.sCURPNino.Substring(5, 2);
+                                string vFechaProgCartilla = ninoDto.sCURPNino.Substring(8, 2) + "/" + ninoDto.sCURPNino.Substring(6, 2) + "/" + ninoDto.sCURPNino.Substring(4, 2);
                                 dtoCartillaVacunacion.dFechaProg = Convert.ToDateTime(vFechaProgCartilla);
                                 cartillaVacunacionDao.UPDATE_FECHA_PROG_CARTILLA(dtoCartillaVacunacion);
                             }                          
@@ -417,7 +417,7 @@ namespace BELDETOR.Command.Inscripcion
                 if (dtoSalaNinoObtiene != null)
                     dtoSalaNinoExtended.sCveNumeroSala = dtoSalaNinoObtiene.sCveNumeroSala;
                 else
-                    dtoSalaNinoExtended.sCveNumeroSala = ((SalaNinoExtendedDto)salaNinoDao.GET_CALCULA_SALA_NINO_SOLICITUD(dtoSalaNinoExtended)).sCveNumeroSala;
+                    dtoSalaNinoExtended = salaNinoDao.GET_CALCULA_SALA_NINO_SOLICITUD(dtoSalaNinoExtended);
                 
                 if (dtoSalaNinoExtended != null)
                 {
