@@ -249,7 +249,8 @@ namespace BELDETOR.Command.Inscripcion
 
         /// <summary>
         /// Walks month by month from the request's enrollment date, creating or updating a room
-        /// assignment for each month until the lookup returns an existing assignment.
+        /// assignment for each month until the lookup returns an existing assignment or the month
+        /// is past the current one.
         /// </summary>
         private Boolean ModificaSalaNino() 
         {
@@ -262,11 +263,15 @@ namespace BELDETOR.Command.Inscripcion
             Boolean existeSol = false;
 
             dFechaIngreso = solicitudDto.dFechaInscripcion.Value;
-            // The loop ends only when GET_SALA_BY_CURP_MESING returns non-null.
+            // The loop ends when GET_SALA_BY_CURP_MESING returns non-null or the month is past the
+            // current one.
             while (!existeSol)
             {
                 mesIngreso = dFechaIngreso.Year.ToString() + dFechaIngreso.Month.ToString().PadLeft(2, '0');                
-                sala_ninoDto = salaNinoDao.GET_SALA_BY_CURP_MESING(salaNinoDto);
+                SalaNinoDto buscaSalaNinoDto = new SalaNinoDto();
+                buscaSalaNinoDto.sCURPNino = ninoDto.sCURPNino;
+                buscaSalaNinoDto.sMesIngreso = mesIngreso;
+                sala_ninoDto = salaNinoDao.GET_SALA_BY_CURP_MESING(buscaSalaNinoDto);
 
                 if (sala_ninoDto == null)
                 {
@@ -309,6 +314,10 @@ namespace BELDETOR.Command.Inscripcion
                 // Advances one month per iteration; AddMonths clamps the day to the last day of a
                 // shorter month.
                 dFechaIngreso = dFechaIngreso.AddMonths(1);
+                if (new DateTime(dFechaIngreso.Year, dFechaIngreso.Month, 1) > System.DateTime.Now)
+                {
+                    existeSol = true;
+                }
             }
 
             return bRes;
