@@ -236,7 +236,7 @@ namespace BELDETOR.Command.Inscripcion
         /// <summary>
         /// Starting at the request's enrollment month, it advances one month per pass. Each pass
         /// where GET_SALA_BY_CURP_MESING on salaNinoDto returns null upserts a room row for that
-        /// month. The loop ends only when that lookup returns a row.
+        /// month. The loop ends when the lookup for the month returns a row or the month is past the current one.
         /// </summary>
         private bool ModificaSalaNino()
         {            
@@ -254,7 +254,12 @@ namespace BELDETOR.Command.Inscripcion
             {  
                 // The key has the same year-plus-two-digit-month form used in HayCupoSala.
                 idMesIngreso = currentDate.Year.ToString() + currentDate.Month.ToString().PadLeft(2, '0'); 
-                snDto = salaNinoDao.GET_SALA_BY_CURP_MESING(salaNinoDto);
+                SalaNinoDto snBusquedaDto = new SalaNinoDto();
+                snBusquedaDto.sCURPNino = salaNinoDto.sCURPNino;
+                snBusquedaDto.sMesIngreso = idMesIngreso;
+                snBusquedaDto.sCveNumeroUnidad = salaNinoDto.sCveNumeroUnidad;
+                snBusquedaDto.sCveDelegacion = salaNinoDto.sCveDelegacion;
+                snDto = salaNinoDao.GET_SALA_BY_CURP_MESING(snBusquedaDto);
 
                 if (snDto == null)//Si el niño no está registrado en alguna sala para ese mes
                 { 
@@ -302,6 +307,10 @@ namespace BELDETOR.Command.Inscripcion
                     finished = true;
                 }
                 currentDate = currentDate.AddMonths(1);
+                if (new DateTime(currentDate.Year, currentDate.Month, 1) > DateTime.Now)
+                {
+                    finished = true;
+                }
             }
             return bIsPerformed;
         }
