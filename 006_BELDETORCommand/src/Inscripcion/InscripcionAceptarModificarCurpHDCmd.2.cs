@@ -193,8 +193,9 @@ namespace BELDETOR.Command.Inscripcion
                         if (ninoDtoConsulta != null)
                         {
                             // A history row is written only when the date actually changes. Both
-                            // dates are read with .Value, so either one being null throws.
-                            if (ninoDtoConsulta.dFechaInscripcion != ninoDto.dFechaInscripcion)
+                            // dates are read with .Value, so both must have a value.
+                            if (ninoDtoConsulta.dFechaInscripcion != ninoDto.dFechaInscripcion
+                                && ninoDtoConsulta.dFechaInscripcion.HasValue && ninoDto.dFechaInscripcion.HasValue)
                             {
                                 histDto.sCURPNino = ninoDto.sCURPNino;
                                 histDto.dFechaInscripcionAnterior = ninoDtoConsulta.dFechaInscripcion.Value;
@@ -318,7 +319,8 @@ namespace BELDETOR.Command.Inscripcion
             {
                 sMesIngreso = dFecha.Year.ToString() + dFecha.Month.ToString().PadLeft(2, '0');
                 // The lookup uses the salaNinoDto field and not snDto, so its arguments do not
-                // depend on sMesIngreso. The loop ends the first time this call returns a row.
+                // depend on sMesIngreso. The loop ends when this call returns a row, when no room is
+                // computed, or once sMesIngreso reaches the month of that field.
                 snDto = snDao.GET_SALA_BY_CURP_MESING(salaNinoDto);
                 if (snDto == null)
                 {
@@ -329,7 +331,7 @@ namespace BELDETOR.Command.Inscripcion
                     solicitudSearchDto.dFechaNacimiento = ninoDto.dFechaNacimiento.Value;
                     solicitudSearchDto.dFechaProbableInscripcion = solicitudDto.dFechaInscripcion.Value;
                     // The room is computed from the birth date and the requested enrolment date,
-                    // and the first result is used. An empty result writes nothing for that month.
+                    // and the first result is used. An empty result writes nothing and ends the walk.
                     listSalNinDto = snDao.SEARCH_CALCULA_SALA_POR_NINO_FECHA(solicitudSearchDto);
                     if (listSalNinDto.Count > 0)
                     {
@@ -355,8 +357,12 @@ namespace BELDETOR.Command.Inscripcion
                             bResultado = snDao.INSERT_SALANINO(snDto);
                         }
                     }
+                    else
+                        tieneSala = true;
                 }
                 else
+                    tieneSala = true;
+                if (string.CompareOrdinal(sMesIngreso, salaNinoDto.sMesIngreso) >= 0)
                     tieneSala = true;
                 dFecha = dFecha.AddMonths(1);
             }
