@@ -77,8 +77,8 @@ namespace BELDETOR.Command.Inscripcion
 
         /// <summary>
         /// The modality check and the CURP/NSS check both run before any write, so a failure in
-        /// either leaves the data untouched. Every step reassigns bValid, so the value returned is
-        /// the result of UPDATE_NINO alone.
+        /// either leaves the data untouched. Every step combines its result into bValid, so the
+        /// value returned is false when any write fails.
         /// </summary>
         protected override bool PerformOperation()
         {
@@ -114,19 +114,19 @@ namespace BELDETOR.Command.Inscripcion
                     this.AddValidationError("No se pudo obtener el niño.");
                     return false;
                 }
-                bValid = solDao.UPDATE_SOLICITUD(solicitudDto);
-                bValid = aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
-                bValid = huellaDao.UPDATE_HUELLA_DIGITAL_CURP(dtoHD);
+                bValid &= solDao.UPDATE_SOLICITUD(solicitudDto);
+                bValid &= aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
+                bValid &= huellaDao.UPDATE_HUELLA_DIGITAL_CURP(dtoHD);
                 // The employer link is updated when a row exists for the NSS and inserted
                 // otherwise.
                 tmpEmpasegDto = empAsegDao.GET_EMPRESA_ASEGURADO_BY_NSS(empAsegDto);
                 if (tmpEmpasegDto != null)
                 {
-                    bValid = empAsegDao.UPDATE_EMPRESA_ASEGURADO(empAsegDto);
+                    bValid &= empAsegDao.UPDATE_EMPRESA_ASEGURADO(empAsegDto);
                 }
                 else
                 {
-                    bValid = empAsegDao.INSERT_EMPRESA_ASEGURADO(empAsegDto);
+                    bValid &= empAsegDao.INSERT_EMPRESA_ASEGURADO(empAsegDto);
                 }
                 // For status 3 the month-by-month room rows are filled in before the initial room
                 // row is updated. The result of ModificaSalaNino is not used.
@@ -136,7 +136,7 @@ namespace BELDETOR.Command.Inscripcion
                 }
                 if (ninoDto.bEnableCboSalaInicial)
                 {
-                    bValid = salNinDao.UPDATE_SALANINO(salaNinoDto);
+                    bValid &= salNinDao.UPDATE_SALANINO(salaNinoDto);
                 }
 
                 // The child is read again before UPDATE_NINO, so the stored enrolment date is
@@ -155,7 +155,7 @@ namespace BELDETOR.Command.Inscripcion
                             histDto.dFechaInscripcionAnterior = tmpNinoDto.dFechaInscripcion.Value;
                             histDto.dFechaInscripcionNueva = ninoDto.dFechaInscripcion.Value;
                             histDto.dFechaCambio = DateTime.Now;
-                            bValid = hisInsDao.INSERT_HISTORIAL_FECHA_INSCRIPCION(histDto);
+                            bValid &= hisInsDao.INSERT_HISTORIAL_FECHA_INSCRIPCION(histDto);
                         }
                     }
                     else
@@ -169,7 +169,7 @@ namespace BELDETOR.Command.Inscripcion
                     ninoDto.dFechaNacimiento = null;
                 }
                 ninoDto.iNumeroModificacion = 1; 
-                bValid = ninoDao.UPDATE_NINO(ninoDto);
+                bValid &= ninoDao.UPDATE_NINO(ninoDto);
             }
 
             return bValid;
