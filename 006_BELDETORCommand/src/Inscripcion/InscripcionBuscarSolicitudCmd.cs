@@ -85,7 +85,7 @@ namespace BELDETOR.Command.Inscripcion
 
                     // DateTime.MinValue counts as "no enrolment date"; in that case no classroom
                     // data is loaded and the result stays true.
-                    if (ninoDto.dFechaInscripcion != fechaDefault)
+                    if (resultNinoDto.dFechaInscripcion != fechaDefault)
                     {
 
                         //Buscar_SALA_NINO_BY_CURP_MESING
@@ -170,7 +170,7 @@ namespace BELDETOR.Command.Inscripcion
             salaNinoDto.sCURPNino = ninoDto.sCURPNino;
             // Year followed by a two-digit month (yyyyMM), so a March enrolment ends in "03"
             // rather than "3".
-            salaNinoDto.sMesIngreso = ninoDto.dFechaInscripcion.Value.Year.ToString() + ninoDto.dFechaInscripcion.Value.Month.ToString("00");
+            salaNinoDto.sMesIngreso = resultNinoDto.dFechaInscripcion.Value.Year.ToString() + resultNinoDto.dFechaInscripcion.Value.Month.ToString("00");
 
             resultSalaNinoDto = salaNinoDao.GET_SALA_BY_CURP_MESING(salaNinoDto);
 
@@ -205,7 +205,7 @@ namespace BELDETOR.Command.Inscripcion
                 // negative when birth comes first. A child enrolled at 400 days old gives -400, so
                 // the value is today minus 401 days, a birth date matching the child's age at
                 // enrolment plus one day.
-                salaNinoExtendedDto.dFechaNacimiento = System.DateTime.Now.AddDays((DateAndTime.DateDiff(DateInterval.Day, ninoDto.dFechaInscripcion.Value.Date, ninoDto.dFechaNacimiento.Value.Date, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) - 1));
+                salaNinoExtendedDto.dFechaNacimiento = System.DateTime.Now.AddDays((DateAndTime.DateDiff(DateInterval.Day, resultNinoDto.dFechaInscripcion.Value.Date, resultNinoDto.dFechaNacimiento.Value.Date, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) - 1));
                 salaNinoExtendedDto.iParametroCalculaSala = (int)solicitudExtendedDto.iCveEstatus.Value;            
 
                 if (salaNinoExtendedDto.iParametroCalculaSala  == 1 || salaNinoExtendedDto.iParametroCalculaSala == 3)
