@@ -66,15 +66,17 @@ namespace BELDETOR.Command.Inscripcion
             BitacoraDao bitacoraDao = new BitacoraDao(sqlConnection, sqlTransaction);
             String bitacoraId = "";
 
-            // Each call overwrites resultado, so only the log insert decides the return value.
-            // Earlier false results are ignored.
+            // Each step must succeed; a false result stops the operation and is returned.
             resultado = solicitudDao.UPDATE_SOLICITUD(solicitudDto);
+            if (!resultado) return false;
             resultado = ninoDao.UPDATE_NINO(ninoDto);
+            if (!resultado) return false;
 
             // A null room means the status change frees no place.
             if (salaExtendedDto != null)
             {
                 resultado = AumentaDisponibilidadSala();
+                if (!resultado) return false;
             }
 
             bitacoraId = bitacoraDao.CREATE_OID();
