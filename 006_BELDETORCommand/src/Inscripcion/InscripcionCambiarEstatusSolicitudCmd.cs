@@ -61,19 +61,19 @@ namespace BELDETOR.Command.Inscripcion
             BitacoraDao bitDao = new BitacoraDao(sqlConnection, sqlTransaction);
             string cadenaOid= "";
             bResult = solDao.UPDATE_SOLICITUD(solicitudDto);
-            bResult = ninDao.UPDATE_NINO(ninoDto);
+            bResult &= ninDao.UPDATE_NINO(ninoDto);
             
 
             // A place is freed only when a room was passed in. With null, room availability is
             // left as it is.
             if (salaExtendedDto != null)
             {
-                bResult = AumentaDisponibilidadSala();
+                bResult &= AumentaDisponibilidadSala();
             }
             // A new OID is generated for every call, so each status change adds its own log row.
             cadenaOid = bitDao.CREATE_OID();
             bitacoraDto.sOIDBitacora =cadenaOid ;
-            bResult = bitDao.INSERT_BITACORA(bitacoraDto);
+            bResult &= bitDao.INSERT_BITACORA(bitacoraDto);
             return bResult;
         }
         /// <summary>
