@@ -97,7 +97,7 @@ namespace BELDETOR.Command.Inscripcion
             resultAseguradoDto = aseguradoDao.GET_ASEGURADO_BY_NSS(aseguradoDto);
             // Only an insured person with status 1 is removed, together with the employer links,
             // which are deleted first. Any other status leaves both in place.
-            if (resultAseguradoDto.siCveEstatus == 1)
+            if (resultAseguradoDto != null && resultAseguradoDto.siCveEstatus == 1)
             {
                 empresaAseguradoDto.sNSS = resultNinoDto.sNSS;
                 eliminarEmpresaAsegurado = empresaAseguradoDao.DELETE_EMPRESA_ASEGURADO(empresaAseguradoDto);
