@@ -102,7 +102,7 @@ namespace BELDETOR.Command.Inscripcion
 
             // Only status 1 removes the insured records; any other status leaves them and returns
             // false.
-            if (resultAseguradoDto.siCveEstatus == 1) 
+            if (resultAseguradoDto != null && resultAseguradoDto.siCveEstatus == 1) 
             {
                 empresaAseguradoDto.sNSS = resultNinoDto.sNSS;
 
