@@ -52,10 +52,10 @@ namespace BELDETOR.Command.Inscripcion
 
             int countNinoInPendiente = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.INSCRITO)).Count();
 
-            // An application counts as another centre only when all four keys differ from this
+            // An application counts as another centre when any of the four keys differs from this
             // centre's constants: delegation, locality, scheme and unit number. An application
-            // that shares even one key, such as the same delegation, is not counted.
-            int countNinoInInscritoOtroCentro = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.INSCRITO) && x.sCveDelegacion != Constants.gsCveDelegacion && x.sCveLocalidad != Constants.gsCveLocalidad && x.sCveEsquema != Constants.gsCveEsquema && x.sNumeroUnidad != Constants.gsCveNumeroUnidad).Count();
+            // that shares only some keys, such as the same delegation, is still counted.
+            int countNinoInInscritoOtroCentro = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.INSCRITO) && (x.sCveDelegacion != Constants.gsCveDelegacion || x.sCveLocalidad != Constants.gsCveLocalidad || x.sCveEsquema != Constants.gsCveEsquema || x.sNumeroUnidad != Constants.gsCveNumeroUnidad)).Count();
             
             //obtiene las solicitudes validadas del niño
             IList<SolicitudExtendedDto> list = new List<SolicitudExtendedDto>();
