@@ -59,10 +59,10 @@ namespace BELDETOR.Command.Inscripcion
             nRegsPendientes = listaSolicitudDto.Where(x=>x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.PendienteDeValidacion)).Count();
             nRegsEnTramite = listaSolicitudDto.Where(x=>x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.EnProceso)).Count();
             nRegsInscrito = listaSolicitudDto.Where(x=>x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Historica)).Count();
-            // Each Where drops records matching the current unit on that one field, so a record
-            // survives only if delegation, locality, scheme and unit number all differ from the
-            // current unit's constants.
-            nRegsAprobadoEnUnidadPropia = listaSolicitudDto.Where(x=>x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Historica)).Where(x=>x.sCveDelegacion!=Constants.gsCveDelegacion).Where(x=>x.sCveLocalidad!=Constants.gsCveLocalidad).Where(x=>x.sCveEsquema!=Constants.gsCveEsquema).Where(x=>x.sNumeroUnidad!=Constants.gsCveNumeroUnidad).Count();
+            // The second Where drops only records matching the current unit on every field, so a
+            // record survives if any of delegation, locality, scheme or unit number differs from
+            // the current unit's constants.
+            nRegsAprobadoEnUnidadPropia = listaSolicitudDto.Where(x=>x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Historica)).Where(x=>x.sCveDelegacion!=Constants.gsCveDelegacion || x.sCveLocalidad!=Constants.gsCveLocalidad || x.sCveEsquema!=Constants.gsCveEsquema || x.sNumeroUnidad!=Constants.gsCveNumeroUnidad).Count();
             IList<SolicitudExtendedDto> listHistoricas = new List<SolicitudExtendedDto>();
             SolicitudExtendedDto oUltimaSolicitudAprobada = new SolicitudExtendedDto();
 
