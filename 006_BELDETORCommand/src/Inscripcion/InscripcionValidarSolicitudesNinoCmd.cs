@@ -59,12 +59,12 @@ namespace BELDETOR.Command.Inscripcion
             int cantPendientesMismaGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Pendiente)).Count();
             int cantProrrogaMismaGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Activa)).Count();
             int cantPendienteOtraGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.EnTramite)).Count();
-            // Counts only EnTramite requests whose delegación, localidad, esquema and unit all
-            // differ from the Constants values. A request sharing any one of these is left out, so
+            // Counts only EnTramite requests whose delegación, localidad, esquema or unit
+            // differs from the Constants values. A request matching all four is left out, so
             // this count never exceeds cantPendienteOtraGuarderia.
             int cantSolAceptada = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.EnTramite))
-                   .Where(x => x.sCveDelegacion != Constants.gsCveDelegacion).Where(x => x.sCveLocalidad != Constants.gsCveLocalidad)
-                   .Where(x => x.sCveEsquema != Constants.gsCveEsquema).Where(x => x.sNumeroUnidad != Constants.gsCveNumeroUnidad).Count();
+                   .Where(x => !(x.sCveDelegacion == Constants.gsCveDelegacion && x.sCveLocalidad == Constants.gsCveLocalidad
+                   && x.sCveEsquema == Constants.gsCveEsquema && x.sNumeroUnidad == Constants.gsCveNumeroUnidad)).Count();
             IList<SolicitudExtendedDto> litadoSolicituditadesMismaGuarderia = new List<SolicitudExtendedDto>();
             SolicitudExtendedDto ultimaSolicitudPendienteDto = new SolicitudExtendedDto();
             litadoSolicituditadesMismaGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Pendiente)).ToList<SolicitudExtendedDto>();
