@@ -54,14 +54,15 @@ namespace BELDETOR.Command.Inscripcion
             {
                 // The room link is updated only when the staff member has a room number, and the
                 // update carries only the CURP.
+                bValid = true;
                 if (string.IsNullOrEmpty(personalDto.sCveNumeroSala) == false)
                 {
                     bValid = personalSalaDao.UPDATE_PERSONAL_SALA(perSalaDto);
                 }
                 personalDto.siEstatus = 0;
-                // The value returned is the result of DELETE_PERSONAL, because it overwrites the
-                // result of the room update.
-                bValid = personalDao.DELETE_PERSONAL(personalDto);
+                // The value returned is true only when both the room update and DELETE_PERSONAL
+                // succeed.
+                bValid = bValid && personalDao.DELETE_PERSONAL(personalDto);
             }
             else
             {
