@@ -92,7 +92,7 @@ namespace BELDETOR.Command.Inscripcion
 
         protected override bool PerformOperation()
         {
-            bool status = false;
+            bool status = true;
             PersonalDao personalDao = new PersonalDao(this.sqlConnection, this.sqlTransaction);
 
             //INSERT AND UPDATE PERSONAL SALA.
@@ -105,7 +105,7 @@ namespace BELDETOR.Command.Inscripcion
             // is closed, whether or not the room itself changes.
             if (this.getPersonalDto.siCveCategoria == 30 && this.personalDto.siCveCategoria != 30)
             {
-                status = personalSalaDao.UPDATE_PERSONAL_SALA(personalSalaDto);
+                status &= personalSalaDao.UPDATE_PERSONAL_SALA(personalSalaDto);
             }
 
             // A first room assignment, with no stored room and a new one given, opens a history
@@ -115,25 +115,25 @@ namespace BELDETOR.Command.Inscripcion
                 // The round trip through ToShortDateString drops the time part, so the start date
                 // is midnight of today.
                 personalSalaDto.dFechaIncio = Convert.ToDateTime(DateTime.Now.ToShortDateString());
-                status = personalSalaDao.INSERT_PERSONAL_SALA(personalSalaDto);
+                status &= personalSalaDao.INSERT_PERSONAL_SALA(personalSalaDto);
             }
             else if (!string.IsNullOrEmpty(this.getPersonalDto.sCveNumeroSala) && this.getPersonalDto.sCveNumeroSala != this.personalDto.sCveNumeroSala)
             {
                 if (personalSalaDao.UPDATE_PERSONAL_SALA(personalSalaDto))
                 {
-                    if (this.personalDto.sCveNumeroSala != null)
+                    if (!string.IsNullOrEmpty(this.personalDto.sCveNumeroSala))
                     {
                         // The new assignment starts tomorrow, not today, so it does not share a
                         // start day with the assignment just closed.
                         personalSalaDto.dFechaIncio = Convert.ToDateTime(DateTime.Now.AddDays(1).ToShortDateString());
-                        status = personalSalaDao.INSERT_PERSONAL_SALA(personalSalaDto);
+                        status &= personalSalaDao.INSERT_PERSONAL_SALA(personalSalaDto);
                     }
                 }
             }
 
             // General data is updated after the room history, which compares against the stored
             // values loaded during validation.
-            status = personalDao.UPDATE_PERSONAL(this.personalDto);
+            status &= personalDao.UPDATE_PERSONAL(this.personalDto);
 
             PersonalDatosAcademicosDao personalDatosAcademicosDao = new PersonalDatosAcademicosDao(this.sqlConnection, this.sqlTransaction);
             // Each entry carries iAccionRegistro: 1 inserts, 2 deletes, 3 updates the row if it
@@ -143,11 +143,11 @@ namespace BELDETOR.Command.Inscripcion
             {
                 if (personalDatosAcademicosDto.iAccionRegistro == 1)
                 {
-                    status = personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                    status &= personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                 }
                 else if (personalDatosAcademicosDto.iAccionRegistro == 2)
                 {
-                    status = personalDatosAcademicosDao.DELETE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                    status &= personalDatosAcademicosDao.DELETE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                 }
                 else if (personalDatosAcademicosDto.iAccionRegistro == 3)
                 {
@@ -157,11 +157,11 @@ namespace BELDETOR.Command.Inscripcion
                     aux = personalDatosAcademicosDao.GET_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                     if (aux != null)
                     {
-                        status = personalDatosAcademicosDao.UPDATE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                        status &= personalDatosAcademicosDao.UPDATE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                     }
                     else
                     { 
-                        status = personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                        status &= personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                     }
                 }
             }
@@ -171,11 +171,11 @@ namespace BELDETOR.Command.Inscripcion
             {
                 if (personalDatosComplementariosDto.iAccionRegistro == 1)
                 {
-                    status = personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                    status &= personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                 }
                 else if (personalDatosComplementariosDto.iAccionRegistro == 2)
                 {
-                    status = personalDatosComplementariosDao.DELETE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                    status &= personalDatosComplementariosDao.DELETE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                 }
                 else if (personalDatosComplementariosDto.iAccionRegistro == 3)
                 {
@@ -183,11 +183,11 @@ namespace BELDETOR.Command.Inscripcion
                     aux = personalDatosComplementariosDao.GET_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                     if (aux != null)
                     {
-                        status = personalDatosComplementariosDao.UPDATE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                        status &= personalDatosComplementariosDao.UPDATE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                     }
                     else
                     {
-                        status = personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                        status &= personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                     }
                 }
             }
@@ -197,11 +197,11 @@ namespace BELDETOR.Command.Inscripcion
             {
                 if (personalExperienciaProfesionalDto.iAccionRegistro == 1)
                 {
-                    status = personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                    status &= personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                 }
                 else if (personalExperienciaProfesionalDto.iAccionRegistro == 2)
                 {
-                    status = personalExperienciaProfesionalDao.DELETE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                    status &= personalExperienciaProfesionalDao.DELETE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                 }
                 else if (personalExperienciaProfesionalDto.iAccionRegistro == 3)
                 {
@@ -209,11 +209,11 @@ namespace BELDETOR.Command.Inscripcion
                     aux = personalExperienciaProfesionalDao.GET_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                     if (aux != null)
                     {
-                        status = personalExperienciaProfesionalDao.UPDATE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                        status &= personalExperienciaProfesionalDao.UPDATE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                     }
                     else
                     {
-                        status = personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                        status &= personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                     }
                 }
             }
@@ -223,11 +223,11 @@ namespace BELDETOR.Command.Inscripcion
             {
                 if (personalIdiomasDto.iAccionRegistro == 1)
                 {
-                    status = personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
+                    status &= personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
                 }
                 else if (personalIdiomasDto.iAccionRegistro == 2)
                 {
-                    status = personalIdiomasDao.DELETE_PERSONAL_IDIOMAS(personalIdiomasDto);
+                    status &= personalIdiomasDao.DELETE_PERSONAL_IDIOMAS(personalIdiomasDto);
                 }
                 else if (personalIdiomasDto.iAccionRegistro == 3)
                 {
@@ -235,16 +235,16 @@ namespace BELDETOR.Command.Inscripcion
                     aux = personalIdiomasDao.GET_PERSONAL_IDIOMAS(personalIdiomasDto);
                     if (aux != null)
                     {
-                        status = personalIdiomasDao.UPDATE_PERSONAL_IDIOMAS(personalIdiomasDto);
+                        status &= personalIdiomasDao.UPDATE_PERSONAL_IDIOMAS(personalIdiomasDto);
                     }
                     else
                     {
-                        status = personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
+                        status &= personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
                     }
                 }
             }
 
-            // The returned status is the result of the last write performed.
+            // The returned status is true only when every write performed succeeded.
             return status;
         }
 
