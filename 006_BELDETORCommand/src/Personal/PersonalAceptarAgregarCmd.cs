@@ -142,11 +142,11 @@ namespace BELDETOR.Command.Personal
                 // A record marked with any other action value is left untouched.
                 if (personalDatosAcademicosDto.iAccionRegistro == 1) //Alta
                 {
-                    bResultado = personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                    bResultado &= personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                 }
                 else if (personalDatosAcademicosDto.iAccionRegistro == 2) //Baja
                 {
-                    bResultado = personalDatosAcademicosDao.DELETE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                    bResultado &= personalDatosAcademicosDao.DELETE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                 }
                 else if (personalDatosAcademicosDto.iAccionRegistro == 3) //Cambio
                 {
@@ -156,11 +156,11 @@ namespace BELDETOR.Command.Personal
                     personalDatosAcademicosDto_ = personalDatosAcademicosDao.GET_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                     if (personalDatosAcademicosDto_ != null)
                     {
-                        bResultado = personalDatosAcademicosDao.UPDATE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                        bResultado &= personalDatosAcademicosDao.UPDATE_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                     }
                     else
                     {
-                        bResultado = personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
+                        bResultado &= personalDatosAcademicosDao.INSERT_PERSONAL_DATOS_ACADEMICOS(personalDatosAcademicosDto);
                     }
                 }
             }
@@ -173,11 +173,11 @@ namespace BELDETOR.Command.Personal
             {
                 if (personalDatosComplementariosDto.iAccionRegistro == 1) //Alta
                 {
-                    bResultado = personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                    bResultado &= personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                 }
                 else if (personalDatosComplementariosDto.iAccionRegistro == 2) //Baja
                 {
-                    bResultado = personalDatosComplementariosDao.DELETE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                    bResultado &= personalDatosComplementariosDao.DELETE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                 }
                 else if (personalDatosComplementariosDto.iAccionRegistro == 3) //Cambio
                 {
@@ -185,11 +185,11 @@ namespace BELDETOR.Command.Personal
                     personalDatosComplementariosDto_ = personalDatosComplementariosDao.GET_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                     if (personalDatosComplementariosDto_ != null)
                     {
-                        bResultado = personalDatosComplementariosDao.UPDATE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                        bResultado &= personalDatosComplementariosDao.UPDATE_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                     }
                     else
                     {
-                       bResultado = personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
+                       bResultado &= personalDatosComplementariosDao.INSERT_PERSONAL_DATOS_COMPLEMENTARIOS(personalDatosComplementariosDto);
                     }
                 }
             }
@@ -202,11 +202,11 @@ namespace BELDETOR.Command.Personal
             {
                 if (personalExperienciaProfesionalDto.iAccionRegistro == 1) //Alta
                 {
-                    bResultado = personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                    bResultado &= personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                 }
                 else if (personalExperienciaProfesionalDto.iAccionRegistro == 2) //Baja
                 {
-                    bResultado = personalExperienciaProfesionalDao.DELETE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                    bResultado &= personalExperienciaProfesionalDao.DELETE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                 }
                 else if (personalExperienciaProfesionalDto.iAccionRegistro == 3) //Cambio
                 {
@@ -214,11 +214,11 @@ namespace BELDETOR.Command.Personal
                     personalExperienciaProfesionalDto_ = personalExperienciaProfesionalDao.GET_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                     if (personalExperienciaProfesionalDto_ != null)
                     {
-                        bResultado = personalExperienciaProfesionalDao.UPDATE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                        bResultado &= personalExperienciaProfesionalDao.UPDATE_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                     }
                     else
                     {
-                        bResultado = personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
+                        bResultado &= personalExperienciaProfesionalDao.INSERT_PERSONAL_EXPERIENCIA_PROFESIONAL(personalExperienciaProfesionalDto);
                     }
                 }
             }
@@ -231,11 +231,11 @@ namespace BELDETOR.Command.Personal
             {
                 if (personalIdiomasDto.iAccionRegistro == 1) //Alta
                 {
-                    bResultado = personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
+                    bResultado &= personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
                 }
                 else if (personalIdiomasDto.iAccionRegistro == 2) //Baja
                 {
-                    bResultado = personalIdiomasDao.DELETE_PERSONAL_IDIOMAS(personalIdiomasDto);
+                    bResultado &= personalIdiomasDao.DELETE_PERSONAL_IDIOMAS(personalIdiomasDto);
                 }
                 else if (personalIdiomasDto.iAccionRegistro == 3) //Cambio
                 {
@@ -243,11 +243,11 @@ namespace BELDETOR.Command.Personal
                     personalIdiomasDto_ = personalIdiomasDao.GET_PERSONAL_IDIOMAS(personalIdiomasDto);
                     if (personalIdiomasDto_ != null)
                     {
-                        bResultado = personalIdiomasDao.UPDATE_PERSONAL_IDIOMAS(personalIdiomasDto);
+                        bResultado &= personalIdiomasDao.UPDATE_PERSONAL_IDIOMAS(personalIdiomasDto);
                     }
                     else
                     {
-                        bResultado = personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
+                        bResultado &= personalIdiomasDao.INSERT_PERSONAL_IDIOMAS(personalIdiomasDto);
                     }
                 }
             }
