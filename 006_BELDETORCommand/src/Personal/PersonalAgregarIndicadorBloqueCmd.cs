@@ -107,11 +107,11 @@ namespace BELDETOR.Command.Personal
                         IndicadorPersonalDto indicadorPersonalDto = new IndicadorPersonalDto();
                         long iCont = 0;
                       
-                        // The round trip through ToShortDateString leaves midnight today. The
-                        // count therefore uses today, not the attendance date.
-                        indicadorPersonalDto.dFecha = Convert.ToDateTime(DateTime.Now.ToShortDateString());
+                        // Only the date part of the attendance date is kept, at midnight. The
+                        // count therefore uses the attendance date.
+                        indicadorPersonalDto.dFecha = indicadorDto.dFecha.Value.Date;
                         iCont = indicadorPersonalDao.GET_TOTAL_ENTRADAS_SALIDAS(indicadorPersonalDto);
-                        // For example, 2 entries and exits today while unconfirmed stops the run
+                        // For example, 2 entries and exits on that date while unconfirmed stops the run
                         // and asks for confirmation. With 3 it goes ahead.
                         if (iCont < 3 && indicadorFinSemana == false)
                         {
