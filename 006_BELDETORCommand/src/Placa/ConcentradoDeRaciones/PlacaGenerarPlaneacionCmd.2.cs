@@ -365,7 +365,7 @@ namespace BELDETOR.Command.Placa.ConcentradoDeRaciones
                         _semanaCicloActual = 0;
                         miCicloMenu = 0;
                     }
-                    else if (diferencia >= -14 && diferencia <= 8)
+                    else if (diferencia >= -14 && diferencia <= -8)
                     {
                         _semanaCicloActual = 7;
                         miCicloMenu = 1;
