@@ -266,10 +266,10 @@ namespace BELDETOR.Command.Placa.ConcentradoDeRacionesManual
                     
 
                 // Recoger minuta a insertar y no se hayan hecho saltos de minutas //
-                if (diferenciaSemanalAInsertarMinuta >= 6)
+                if (!isPlaneacionManual && diferenciaSemanalAInsertarMinuta >= 6)
                 {
-                    // A difference of 6 or more weeks restarts at number 1, whatever the latest
-                    // number is.
+                    // In automatic mode, a difference of 6 or more weeks restarts at number 1,
+                    // whatever the latest number is.
                     iNumeroMinutaAInsertar = 1;
                 }
                 else
