@@ -40,7 +40,7 @@ namespace BELDETOR.Command.Placa.OrdenCompra
             // The staff category is fixed here, while the census report command takes it as a
             // constructor argument.
             listPersonal = personalDao.SEARCH_PERSONAL_BY_CAT(10);
-            bReturn = (listPersonal != null);
+            bReturn = bReturn && (listPersonal != null);
             return bReturn;
         }
 
