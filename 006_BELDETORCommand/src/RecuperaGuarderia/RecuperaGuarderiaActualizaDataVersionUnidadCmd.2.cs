@@ -23,7 +23,7 @@ namespace BELDETOR.Command.RecuperaGuarderia
 
         protected override String GetArgumentString()
         {
-            return dtoVersionUnidad.ToString();
+            return dtoVersionUnidad == null ? String.Empty : dtoVersionUnidad.ToString();
         }
 
         protected override Boolean IsTransactional()
@@ -37,8 +37,8 @@ namespace BELDETOR.Command.RecuperaGuarderia
         }
 
         /// <summary>
-        /// Takes no input; dtoVersionUnidad is never set, so GetArgumentString would throw if
-        /// called.
+        /// Takes no input; dtoVersionUnidad is never set, so GetArgumentString returns an empty
+        /// string.
         /// </summary>
         protected override Boolean PerformOperation()
         {
