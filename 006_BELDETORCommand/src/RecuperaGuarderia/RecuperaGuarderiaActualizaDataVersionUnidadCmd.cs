@@ -26,7 +26,7 @@ namespace BELDETOR.Command.RecuperaGuarderia
 
         protected override string GetArgumentString()
         {
-            return dtoVersionUnidad.ToString();
+            return dtoVersionUnidad == null ? string.Empty : dtoVersionUnidad.ToString();
         }
 
         protected override bool IsTransactional()
