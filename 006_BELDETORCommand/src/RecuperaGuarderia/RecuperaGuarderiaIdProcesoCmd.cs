@@ -26,7 +26,7 @@ namespace BELDETOR.Command.RecuperaGuarderia
 
         protected override string GetArgumentString()
         {
-            return dtoEnviar.ToString();
+            return dtoEnviar == null ? string.Empty : dtoEnviar.ToString();
         }
 
         protected override bool IsTransactional()
