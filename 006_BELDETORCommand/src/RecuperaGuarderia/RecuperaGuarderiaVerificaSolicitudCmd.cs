@@ -23,7 +23,7 @@ namespace BELDETOR.Command.RecuperaGuarderia
 
         protected override string GetArgumentString()
         {
-            return dtoRCG_TablaEnviar.ToString();
+            return dtoRCG_TablaEnviar == null ? string.Empty : dtoRCG_TablaEnviar.ToString();
         }
 
         protected override bool IsTransactional()
