@@ -77,9 +77,10 @@ namespace BELDETOR.Command.Sistema
                BitacoraCierre();
                return true;
             }
-            // This step adds no validation error on failure. Only the log row records it.
+            // This step adds a validation error on failure, and the log row records it.
             if (!AplicaEvaluacionesMes())
             {
+               AddValidationError("Error al aplicar las Evaluaciones del Mes, el proceso de cierre de mes no pudo finalizar correctamente.");
                BitacoraCierre();
                return true;
             }
