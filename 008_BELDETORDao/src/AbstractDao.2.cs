@@ -102,7 +102,7 @@ namespace BELDETOR.Dao
 			// The type is resolved only for a non-null value, because GetType() on null would
 			// throw.
 			if (parameterValue == null)
-                return NewInputParameterNull(parameterName, parameterValue);
+                return NewInputParameterNull(parameterName);
             else 
                 return NewInputParameter(parameterName, DBTypeConverter.ToSqlDbType(parameterValue.GetType()), parameterValue);
 
@@ -110,8 +110,8 @@ namespace BELDETOR.Dao
 		
         protected static SqlParameter NewParameter(string parameterName, object parameterValue)
         {
-            // Null becomes DBNull.Value with no SqlDbType set, unlike NewInputParameter(string,
-            // object), which passes the null itself on.
+            // Null becomes DBNull.Value with no SqlDbType set, as in NewInputParameter(string,
+            // object).
             if (parameterValue == null)
                 return NewInputParameterNull(parameterName);
             else 
