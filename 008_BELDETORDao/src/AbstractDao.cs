@@ -93,7 +93,7 @@ namespace BELDETOR.Dao
         protected static SqlParameter NewInputParameter(string parameterName, object parameterValue)
         {
             // A null value has no runtime type to map to a SqlDbType, so the type is left unset.
-            if (parameterValue == null) return NewInputParameterNull(parameterName, parameterValue);
+            if (parameterValue == null) return NewInputParameterNull(parameterName, System.DBNull.Value);
             return NewInputParameter(parameterName, DBTypeConverter.ToSqlDbType(parameterValue.GetType()), parameterValue);
         }
 
