@@ -14,11 +14,11 @@ namespace BELDETOR.Dao.BDConfig
         public BDConfigDao(SqlConnection sqlConnection, SqlTransaction sqlTransaction) : base(sqlConnection, sqlTransaction) { }
         public bool CREATE_GENERA_BD(BDConfigDto dto)
         {
-            SP_CREATE_GENERA_BD = SP_CREATE_GENERA_BD.Replace("ArchivoBackUpNew", EscapeLiteral(dto.sArchivoBackUpNew));
-            SP_CREATE_GENERA_BD = SP_CREATE_GENERA_BD.Replace("ArchivoData", EscapeLiteral(dto.sArchivoData));
-            SP_CREATE_GENERA_BD = SP_CREATE_GENERA_BD.Replace("ArchivoLog", EscapeLiteral(dto.sArchivoLog));
+            string sql = SP_CREATE_GENERA_BD.Replace("ArchivoBackUpNew", EscapeLiteral(dto.sArchivoBackUpNew));
+            sql = sql.Replace("ArchivoData", EscapeLiteral(dto.sArchivoData));
+            sql = sql.Replace("ArchivoLog", EscapeLiteral(dto.sArchivoLog));
 
-            SqlCommand newCommand = base.GetNewCommand(SP_CREATE_GENERA_BD);
+            SqlCommand newCommand = base.GetNewCommand(sql);
             newCommand.CommandType = CommandType.Text;
             bool flag = false;
             int num = newCommand.ExecuteNonQuery();
