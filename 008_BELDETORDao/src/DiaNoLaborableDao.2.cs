@@ -88,8 +88,8 @@ namespace BELDETOR.Dao
 
                 _querylog = "usp_ReadDiaNoLaborableFecha @dFechaProgramada = " + dto.dFechaProgramada.ToShortDateString();
 
-                // This reader is never closed here, so the caller must let it be disposed before
-                // running another command on the same connection.
+                // This reader is closed here before returning, so the connection is free for the
+                // next command.
                 SqlDataReader sqlDataReader = sqlCommand.ExecuteReader();
 
                 List<DiaNoLaborableDto> listDiaNoLaborable = new List<DiaNoLaborableDto>();
@@ -104,6 +104,7 @@ namespace BELDETOR.Dao
 
                     listDiaNoLaborable.Add(diaNoLaborable);
                 }
+                sqlDataReader.Close();
 
                 return listDiaNoLaborable;
             }
@@ -146,6 +147,7 @@ namespace BELDETOR.Dao
                     listDiaNoLaborable.Add(diaNoLaborable);
                     diaNoLaborable = null;
                 }
+                sqlDataReader.Close();
 
                 return listDiaNoLaborable;
             }
