@@ -76,20 +76,22 @@ namespace BELDETOR.Dao
                 cadenaLogEjec = DiaNoLaborableDao.SP_SEARCH_DIAS_NO_LABORABLES_FECHA
                     + " @dFechaProgramada = " + dto.dFechaProgramada.ToShortDateString();
 
-                SqlDataReader sqlDataReader = sqlCommand.ExecuteReader();
-                List<DiaNoLaborableDto> diaNoLaborableDtos = new List<DiaNoLaborableDto>();
-                DiaNoLaborableDto diaNoLaborableDto;
-
-                while (sqlDataReader.Read())
+                using (SqlDataReader sqlDataReader = sqlCommand.ExecuteReader())
                 {
-                    int i = 0;
+                    List<DiaNoLaborableDto> diaNoLaborableDtos = new List<DiaNoLaborableDto>();
+                    DiaNoLaborableDto diaNoLaborableDto;
 
-                    diaNoLaborableDto = new DiaNoLaborableDto();
-                    diaNoLaborableDto.dFechaProgramada = DBNullToNotNull.GetDateTime(sqlDataReader, i++);
-                    diaNoLaborableDto.sDescripcion = DBNullToNotNull.GetString(sqlDataReader, i++);
-                    diaNoLaborableDtos.Add(diaNoLaborableDto);
+                    while (sqlDataReader.Read())
+                    {
+                        int i = 0;
+
+                        diaNoLaborableDto = new DiaNoLaborableDto();
+                        diaNoLaborableDto.dFechaProgramada = DBNullToNotNull.GetDateTime(sqlDataReader, i++);
+                        diaNoLaborableDto.sDescripcion = DBNullToNotNull.GetString(sqlDataReader, i++);
+                        diaNoLaborableDtos.Add(diaNoLaborableDto);
+                    }
+                    return diaNoLaborableDtos;
                 }
-                return diaNoLaborableDtos;
             }
             catch (SqlException sqlException)
             {
@@ -114,18 +116,20 @@ namespace BELDETOR.Dao
                     + " @p_dFechaInicio = " + dtoFachaInicio.dFechaProgramada.ToShortDateString()
                     + ", @p_dFechaFin = " + dtoFechaFin.dFechaProgramada.ToShortDateString();
 
-                SqlDataReader sqlDataReader = sqlCommand.ExecuteReader();
-                List<DiaNoLaborableDto> diaNoLaborableDtos = new List<DiaNoLaborableDto>();
-                DiaNoLaborableDto diaNoLaborableDto;
-                while (sqlDataReader.Read())
+                using (SqlDataReader sqlDataReader = sqlCommand.ExecuteReader())
                 {
-                    int i = 0;
-                    diaNoLaborableDto = new DiaNoLaborableDto();
-                    diaNoLaborableDto.dFechaProgramada = DBNullToNotNull.GetDateTime(sqlDataReader, i++);
-                    diaNoLaborableDtos.Add(diaNoLaborableDto);
-                    diaNoLaborableDto = null;
+                    List<DiaNoLaborableDto> diaNoLaborableDtos = new List<DiaNoLaborableDto>();
+                    DiaNoLaborableDto diaNoLaborableDto;
+                    while (sqlDataReader.Read())
+                    {
+                        int i = 0;
+                        diaNoLaborableDto = new DiaNoLaborableDto();
+                        diaNoLaborableDto.dFechaProgramada = DBNullToNotNull.GetDateTime(sqlDataReader, i++);
+                        diaNoLaborableDtos.Add(diaNoLaborableDto);
+                        diaNoLaborableDto = null;
+                    }
+                    return diaNoLaborableDtos;
                 }
-                return diaNoLaborableDtos;
             }
             catch (SqlException sqlException)
             {
