@@ -137,9 +137,9 @@ namespace BELDETOR.Dao
                     reportediccionmedica.iCveIndPeso = DBNullToNotNull.GetSmallInt( sqlDataReader, nIndice++ ); 
                     reportediccionmedica.sObservaciones = DBNullToNotNull.GetString( sqlDataReader, nIndice++ );
                     reportediccionmedica.bRequiereRevaloracion = DBNullToNotNull.GetBool( sqlDataReader, nIndice++ );
-                    // Through the positional reader a database null does not come back as null,
-                    // unlike the name-based check in the sync method.
-                    reportediccionmedica.dFechaRevaloracion =DBNullToNotNull.GetDateTime( sqlDataReader, nIndice++ );
+                    // A database null is checked by position here and comes back as null, like the
+                    // name-based check in the sync method.
+                    reportediccionmedica.dFechaRevaloracion = sqlDataReader.IsDBNull( nIndice ) ? (DateTime?)null : DBNullToNotNull.GetDateTime( sqlDataReader, nIndice );
                     numres++;
                 }
                 sqlDataReader.Close();
