@@ -129,7 +129,8 @@ namespace BELDETOR.Dao
                     dictamenMedicoReturn.iCveIndPeso = DBNullToNotNull.GetSmallInt(sqlDataReader, i++);
                     dictamenMedicoReturn.sObservaciones = DBNullToNotNull.GetString(sqlDataReader, i++);
                     dictamenMedicoReturn.bRequiereRevaloracion = DBNullToNotNull.GetBool(sqlDataReader, i++);
-                    dictamenMedicoReturn.dFechaRevaloracion = DBNullToNotNull.GetDateTime(sqlDataReader, i++);
+                    dictamenMedicoReturn.dFechaRevaloracion = sqlDataReader.IsDBNull(i) ? (DateTime?)null : DBNullToNotNull.GetDateTime(sqlDataReader, i);
+                    i++;
 
                     contador++;
                 }
