@@ -107,8 +107,8 @@ namespace BELDETOR.Dao.EncBajas {
             sqlCommand.CommandType = CommandType.StoredProcedure;
             sComandoSql = SP_SEARCH_ALARMA_PROGRAMACION;
             
-            // The reader starts as null. If ExecuteReader throws, reader.Close() in the catch
-            // would throw a NullReferenceException.
+            // The reader starts as null. If ExecuteReader throws, the catch leaves it unclosed
+            // because there is nothing to close.
             SqlDataReader reader = null;
             try
             {
@@ -139,7 +139,7 @@ namespace BELDETOR.Dao.EncBajas {
             }
             catch (SqlException ex)
             {
-                reader.Close();
+                if (reader != null) reader.Close();
                 // The log prefix names a different class and method.
                 CommonLogger.EscribeLog("SolicitudDao - SEARCH_SOLICITUD_CAMBIO_TIPO_TUTOR" + " : " + sComandoSql + " | Error: " + ex.Message);
                 throw ex;
