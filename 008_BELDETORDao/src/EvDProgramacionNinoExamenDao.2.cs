@@ -334,11 +334,10 @@ namespace BELDETOR.Dao
                 objCmd.CommandType = CommandType.StoredProcedure;
                 objCmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cCveExamen", SqlDbType.VarChar, dto.sCveExamen));
                 objCmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cCURPNino", SqlDbType.VarChar, dto.sCURPNino));
-                // For a null nullable date, ToString gives an empty string. The procedure then
-                // receives "" rather than NULL. A date with a value is formatted by the current
-                // thread culture.
-                objCmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cProgramadoDel", SqlDbType.VarChar, dto.dProgarmadoDel.ToString()));
-                objCmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cProgramadoAl", SqlDbType.VarChar, dto.dProgramadoAl.ToString()));
+                // A null nullable date is sent as NULL. A date with a value is formatted with the
+                // server date format, the same text the log shows.
+                objCmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cProgramadoDel", SqlDbType.VarChar, dto.dProgarmadoDel.HasValue ? (object)Strings.Format(dto.dProgarmadoDel, Constants.sFormatoFechaIdiomaServidor) : DBNull.Value));
+                objCmd.Parameters.Add(AbstractDao.NewInputParameter("@p_cProgramadoAl", SqlDbType.VarChar, dto.dProgramadoAl.HasValue ? (object)Strings.Format(dto.dProgramadoAl, Constants.sFormatoFechaIdiomaServidor) : DBNull.Value));
                 // The evaluation type is sent as SmallInt here, while the update methods send it
                 // as TinyInt.
                 objCmd.Parameters.Add(AbstractDao.NewInputParameter("@p_iCveTipoEvaluacion", SqlDbType.SmallInt, dto.iCveTipoEvaluacion));
