@@ -342,12 +342,11 @@ namespace BELDETOR.Dao
                 sqlCommandLocal.CommandType = CommandType.StoredProcedure;
                 sqlCommandLocal.Parameters.Add(NewInputParameter("@p_cCveExamen", SqlDbType.VarChar, dto.sCveExamen));
                 sqlCommandLocal.Parameters.Add(NewInputParameter("@p_cCURPNino", SqlDbType.VarChar, dto.sCURPNino));
-                // Both dates are sent as text from DateTime.ToString(), so their format follows
-                // the current thread culture and the server has to parse that text. The log line
-                // below formats them with Constants.sFormatoFechaIdiomaServidor instead, so the
-                // logged text can differ from what was actually sent.
-                sqlCommandLocal.Parameters.Add(NewInputParameter("@p_cProgramadoDel", SqlDbType.VarChar, dto.dProgarmadoDel.ToString() ));
-                sqlCommandLocal.Parameters.Add(NewInputParameter("@p_cProgramadoAl", SqlDbType.VarChar, dto.dProgramadoAl.ToString() ));
+                // Both dates are sent as text formatted with Constants.sFormatoFechaIdiomaServidor,
+                // and the server has to parse that text. The log line below uses the same format,
+                // so the logged text matches what was actually sent.
+                sqlCommandLocal.Parameters.Add(NewInputParameter("@p_cProgramadoDel", SqlDbType.VarChar, Strings.Format( dto.dProgarmadoDel, Constants.sFormatoFechaIdiomaServidor ) ));
+                sqlCommandLocal.Parameters.Add(NewInputParameter("@p_cProgramadoAl", SqlDbType.VarChar, Strings.Format( dto.dProgramadoAl, Constants.sFormatoFechaIdiomaServidor ) ));
                 // The evaluation type goes as SmallInt on create, while the capture and delete
                 // updates send it as TinyInt and the sync update as Int.
                 sqlCommandLocal.Parameters.Add(NewInputParameter("@p_iCveTipoEvaluacion", SqlDbType.SmallInt, dto.iCveTipoEvaluacion));
