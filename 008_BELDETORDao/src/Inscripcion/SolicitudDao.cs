@@ -944,7 +944,7 @@ namespace BELDETOR.Dao.Inscripcion
                     dto.siAnio = DBNullToNotNull.GetInt16(reader, indice++);
                     dto.dcFolio = DBNullToNotNull.GetDecimal(reader, indice++);
                     dto.dFechaProbableInscripcion = DBNullToNotNull.GetDateTime(reader, indice++);
-                    dto.dFechaVencimiento = CommonUtils.sumaDiasLaborales(7, dto.dFechaTramite.Value);
+                    if (dto.dFechaTramite.HasValue) dto.dFechaVencimiento = CommonUtils.sumaDiasLaborales(7, dto.dFechaTramite.Value);
                     dto.sNombreAsegurado = DBNullToNotNull.GetString(reader, indice++);
                     dto.sTelefonoAsegurado = DBNullToNotNull.GetString(reader, indice++);
                     dto.sCorreoElectronicoAsegurado = DBNullToNotNull.GetString(reader, indice++);
