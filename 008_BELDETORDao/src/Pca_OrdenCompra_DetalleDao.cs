@@ -165,7 +165,8 @@ namespace BELDETOR.Dao
                 // as a parameter.
                 tran = SP_SEARCH_ORDEN_COMPRA_DETALLE_REPORTE + " @p_iCveOrdenCompra = " + iCveOrdenCompra;
 
-                SqlDataReader reader = cmd.ExecuteReader();
+                using (SqlDataReader reader = cmd.ExecuteReader())
+                {
                 List<Pca_OrdenCompra_DetalleExtendedDto> dtoResult = new List<Pca_OrdenCompra_DetalleExtendedDto>();
 
                 while (reader.Read())
@@ -238,6 +239,7 @@ namespace BELDETOR.Dao
                 }
                 reader.Close();
                 return dtoResult;
+                }
             }
             catch (SqlException ex)
             {
