@@ -815,8 +815,8 @@ namespace BELDETOR.Dao.Personal
                 cmd.Parameters.Add(BELDETOR.Dao.AbstractDao.NewInputParameter("@p_icveCategoria", SqlDbType.SmallInt, iCveCategoria));
 
                 List<BELDETOR.Dto.Personal.PersonalExtendedDto> result = new List<BELDETOR.Dto.Personal.PersonalExtendedDto>();
-                // This reader is not closed before the method returns, so the connection cannot
-                // run another command until the reader is closed or disposed elsewhere.
+                // This reader is closed before the method returns, so the connection can run
+                // another command afterwards.
                 SqlDataReader sqlDataReader = cmd.ExecuteReader();
 
                 while (sqlDataReader.Read())
@@ -836,6 +836,7 @@ namespace BELDETOR.Dao.Personal
                     
                     result.Add(dtoTemp);
                 }
+                sqlDataReader.Close();
                 return result;
             }
             catch (System.Data.SqlClient.SqlException ex)
