@@ -36,9 +36,8 @@ namespace BELDETOR.Dao.Personal {
                 SqlCommand command = base.GetNewCommand(SP_GET_PERSONAL_DATOS_ACADEMICOS);
                 command.CommandType = CommandType.StoredProcedure;
 
-                // The key is sent here as TinyInt, while update and delete send the same parameter
-                // as Int.
-                command.Parameters.Add(NewInputParameter("@p_iCveDatoAcademico", SqlDbType.TinyInt, dto.iCveDatoAcademico));
+                // The key is sent here as Int, the same as update and delete send it.
+                command.Parameters.Add(NewInputParameter("@p_iCveDatoAcademico", SqlDbType.Int, dto.iCveDatoAcademico));
                 command.Parameters.Add(NewInputParameter("@p_cCurp", SqlDbType.Char, dto.sCurp));
                 // Text kept only for the error log; the command itself uses the parameters above.
                 // A null CURP is written as the word null.
