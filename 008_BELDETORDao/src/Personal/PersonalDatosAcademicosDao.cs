@@ -42,7 +42,7 @@ namespace BELDETOR.Dao.Personal
                 PersonalDatosAcademicosDto _dto = null;
                 SqlCommand cmd = GetNewCommand(SP_GET_PERSONAL_DATOS_ACADEMICOS);
                 cmd.CommandType = CommandType.StoredProcedure;
-                cmd.Parameters.Add(NewInputParameter("@p_iCveDatoAcademico", SqlDbType.TinyInt, dto.iCveDatoAcademico));
+                cmd.Parameters.Add(NewInputParameter("@p_iCveDatoAcademico", SqlDbType.Int, dto.iCveDatoAcademico));
                 cmd.Parameters.Add(NewInputParameter("@p_cCurp", SqlDbType.Char, dto.sCurp));
                 // Built only for the log. The procedure gets its values from the parameters above,
                 // so editing this text never changes the call. It is set before execution so a
