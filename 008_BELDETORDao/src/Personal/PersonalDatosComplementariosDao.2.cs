@@ -40,9 +40,8 @@ namespace BELDETOR.Dao.Personal
                 PersonalDatosComplementariosExtendedDto result = null;
                 SqlCommand cmd = GetNewCommand(SP_GET_PERSONAL_DATOS_COMPLEMENTARIOS);
                 cmd.CommandType = CommandType.StoredProcedure;
-                // The key is sent as TinyInt here but as Int in update and delete, so values above
-                // 255 cannot be passed through this read.
-                cmd.Parameters.Add(NewInputParameter("@p_iCveDatoComplementario", SqlDbType.TinyInt, dto.iCveDatoComplementario));
+                // The key is sent as Int here, as in update and delete.
+                cmd.Parameters.Add(NewInputParameter("@p_iCveDatoComplementario", SqlDbType.Int, dto.iCveDatoComplementario));
                 cmd.Parameters.Add(NewInputParameter("@p_cCurp", SqlDbType.Char, dto.sCurp));
                 // The text is built only for the log message and is never executed; the parameters
                 // above carry the real values.
