@@ -42,7 +42,7 @@ namespace BELDETOR.Dao.Personal
                 PersonalDatosComplementariosExtendedDto objDto = null;
                 SqlCommand sqlCommand = GetNewCommand(SP_GET_PERSONAL_DATOS_COMPLEMENTARIOS);
                 sqlCommand.CommandType = CommandType.StoredProcedure;
-                sqlCommand.Parameters.Add(NewInputParameter("@p_iCveDatoComplementario", SqlDbType.TinyInt, dto.iCveDatoComplementario));
+                sqlCommand.Parameters.Add(NewInputParameter("@p_iCveDatoComplementario", SqlDbType.Int, dto.iCveDatoComplementario));
                 sqlCommand.Parameters.Add(NewInputParameter("@p_cCurp", SqlDbType.Char, dto.sCurp));
                 // This text is only written to the log and is never executed. The command runs
                 // with the parameters above. If an exception is thrown before this assignment, the
