@@ -35,7 +35,7 @@ namespace BELDETOR.Dao.Personal
                 PersonalExperienciaProfesionalExtendedDto dto1 = null;
                 SqlCommand oCmd = GetNewCommand(SP_GET_PERSONAL_EXPERIENCIA_PROFESIONAL);
                 oCmd.CommandType = CommandType.StoredProcedure;
-                oCmd.Parameters.Add(NewInputParameter("@p_iCveExperienciaProfesional", SqlDbType.TinyInt, dto.iCveExperienciaProfesional));  
+                oCmd.Parameters.Add(NewInputParameter("@p_iCveExperienciaProfesional", SqlDbType.Int, dto.iCveExperienciaProfesional));  
                 oCmd.Parameters.Add(NewInputParameter("@p_cCurp", SqlDbType.Char, dto.sCurp));
                 // The log text is built before the command runs, so a failing call still records
                 // the key and CURP that were sent.
@@ -149,8 +149,7 @@ namespace BELDETOR.Dao.Personal
             {
                 SqlCommand oCmd = GetNewCommand(SP_UPDATE_PERSONAL_EXPERIENCIA_PROFESIONAL);
                 oCmd.CommandType = CommandType.StoredProcedure;
-                // The key goes out as Int here and in the delete, but as TinyInt in the
-                // single-entry read, so keys above 255 reach the procedures differently.
+                // The key goes out as Int here, in the delete and in the single-entry read.
                 oCmd.Parameters.Add(NewInputParameter("@p_iCveExperienciaProfesional", SqlDbType.Int, dto.iCveExperienciaProfesional));
                 oCmd.Parameters.Add(NewInputParameter("@p_cCurp", SqlDbType.Char, dto.sCurp));
                 oCmd.Parameters.Add(NewInputParameter("@p_dPeriodoDesde", SqlDbType.DateTime, dto.dPeriodoDesde));
