@@ -40,7 +40,7 @@ namespace BELDETOR.Dao.Personal
                 vSqlCommand.CommandType = CommandType.StoredProcedure;
 
                 #region PARAMETROS
-                vSqlCommand.Parameters.Add(NewInputParameter("@p_iCvePersonalIdiomas", SqlDbType.TinyInt, dto.iCvePersonalIdiomas));
+                vSqlCommand.Parameters.Add(NewInputParameter("@p_iCvePersonalIdiomas", SqlDbType.Int, dto.iCvePersonalIdiomas));
                 vSqlCommand.Parameters.Add(NewInputParameter("@p_cCurp", SqlDbType.Char, dto.sCurp));
                 #endregion
                 #region LOG
