@@ -40,7 +40,7 @@ namespace BELDETOR.Dao.Personal
                 PersonalIdiomasExtendedDto GET_PERSONAL_IDIOMAS = null;
                 SqlCommand mySqlCommand = GetNewCommand(SP_GET_PERSONAL_IDIOMAS);
                 mySqlCommand.CommandType = System.Data.CommandType.StoredProcedure;
-                mySqlCommand.Parameters.Add(NewInputParameter("@p_iCvePersonalIdiomas", System.Data.SqlDbType.TinyInt, dto.iCvePersonalIdiomas));
+                mySqlCommand.Parameters.Add(NewInputParameter("@p_iCvePersonalIdiomas", System.Data.SqlDbType.Int, dto.iCvePersonalIdiomas));
                 mySqlCommand.Parameters.Add(NewInputParameter("@p_cCurp", System.Data.SqlDbType.Char, dto.sCurp));
                 // Filled before execution so that a SqlException raised by the call is logged with
                 // the values that were sent.
