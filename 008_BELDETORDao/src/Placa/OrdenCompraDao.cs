@@ -358,10 +358,9 @@ namespace BELDETOR.Dao.Placa
 
                 while (reader.Read())
                 {
-                    // Unlike SEARCH_ORDEN_COMPRA_DETALLE, where the supplier is nullable,
-                    // CveCatProveedor is converted here without a DBNull check. A line with no
-                    // supplier makes Convert.ToInt32 throw InvalidCastException, which escapes the
-                    // catch unlogged. Every row gets its own nested supplier object.
+                    // Unlike SEARCH_ORDEN_COMPRA_DETALLE, where the supplier is nullable, a line
+                    // with no supplier gets CveCatProveedor 0 in the nested supplier object.
+                    // Every row gets its own nested supplier object.
                     tbl_Pca_OrdenCompra_DetalleExtendedDto ordenCompraDetalle = new tbl_Pca_OrdenCompra_DetalleExtendedDto
                     {
                         iCveOrdenCompra = (!DBNull.Value.Equals(reader["CveOrdenCompra"]) ? Convert.ToInt32(reader["CveOrdenCompra"]) : (int?)null),
@@ -394,7 +393,7 @@ namespace BELDETOR.Dao.Placa
                         cObservaciones = Convert.ToString(reader["Observaciones"]),
                         Proveedor = new tbl_Pca_CatProveedorDto
                         {
-                            iCveCatProveedor = Convert.ToInt32(reader["CveCatProveedor"]),
+                            iCveCatProveedor = (!DBNull.Value.Equals(reader["CveCatProveedor"]) ? Convert.ToInt32(reader["CveCatProveedor"]) : 0),
                             cEmpresa = Convert.ToString(reader["Empresa"]),
                             cRepresentante = Convert.ToString(reader["Representante"]),
                             cGiro = Convert.ToString(reader["Giro"]),
