@@ -62,7 +62,7 @@ namespace BELDETOR.Dao.RecuperacionGuarderia
             string msg = "";
             SqlCommand cmd = GetNewCommand(SP_INSERT_DATAVERSIONUNIDAD);
             cmd.CommandType = CommandType.StoredProcedure;
-            cmd.Parameters.Add(NewInputParameter("@p_cComando", SqlDbType.DateTime, dto.sComando));
+            cmd.Parameters.Add(NewInputParameter("@p_cComando", SqlDbType.VarChar, dto.sComando.ToString()));
 
             msg = "usp_CreateDataVersionUnidad" + " @p_cComando = " + (dto.sComando == null ? "null" : dto.sComando.ToString());
 
