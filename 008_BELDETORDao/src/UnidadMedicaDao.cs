@@ -144,7 +144,7 @@ namespace BELDETOR.Dao
                     // usp_ReadValoracionMedica. The maternal surname is read before the child's
                     // name and the paternal surname.
                     valor.dFecha = DBNullToNotNull.GetDateTime(reader, c++);
-                    valor.sNombreGuarderia = DBNullToNotNull.GetString(reader, c++);
+                    valor.sNombre = DBNullToNotNull.GetString(reader, c++);
                     valor.sCURPNino = DBNullToNotNull.GetString(reader, c++);
                     valor.sApellidoMaterno = DBNullToNotNull.GetString(reader, c++);
                     valor.sNombreNino = DBNullToNotNull.GetString(reader, c++);
