@@ -450,7 +450,7 @@ namespace BELDETOR.Dao.WebServices
                     // true, so 1 and -1 are both true.
                     oDto.bEsAseguradoDRARONO = Convert.ToBoolean(DBNullToNotNull.GetInt16(drReader, iIndex++));
                     oDto.sSalaAnterior = DBNullToNotNull.GetString(drReader, iIndex++);
-                    oDto.sSalaAnterior = DBNullToNotNull.GetString(drReader, iIndex++);
+                    iIndex++; // SalaSiguiente: the next room is not kept in ListaAsistenciaDto
                     oDto.dBaja = DBNullToNotNull.GetDateTime(drReader, iIndex++);
                     oDto.sHoraEntrada = DBNullToNotNull.GetString(drReader, iIndex++);
                     oDto.sHoraSalida = DBNullToNotNull.GetString(drReader, iIndex++);
