@@ -39,13 +39,12 @@ namespace BELDETOR.Framework.Cryptography
             string FileOut = "";
             string signedFile = "";
             string inputFileB64 = "";
-            System.Random rnd = new System.Random();
-            inputFileB64 = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) + "\\" + "BASE64X509" + rnd.Next(10000).ToString() + ".tmp";
+            inputFileB64 = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) + "\\" + "BASE64X509" + Guid.NewGuid().ToString("N") + ".tmp";
             //Convertir el archivo a BASE64
             Bin2Base64(inputFile, inputFileB64);
             // Bin2Base64 has already run outside the try, so its failure reaches the caller with
             // its own "(B64)" message instead of the wrapper below.
-            FileOut = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) + "\\" + "CAPIX509" + rnd.Next(10000).ToString() + ".tmp";
+            FileOut = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) + "\\" + "CAPIX509" + Guid.NewGuid().ToString("N") + ".tmp";
             try
             {
                 //Load des archivos in certificates 
@@ -742,6 +741,9 @@ namespace BELDETOR.Framework.Cryptography
 
                 if (E.Length < ind)
                     E = GetParameterResize(ind, E);
+
+                if (D.Length < MODULUS.Length)
+                    D = GetParameterResize(MODULUS.Length, D);
 
                 //"components generados correctamente .. "
                 Console.WriteLine("showing components ..");
