@@ -173,13 +173,13 @@ namespace BELDETOR.Framework.Exceptions
 		}
 
 		/// <summary>
-		/// Always null, so callers must not read from or add to Data.
+		/// Returns the base exception's data dictionary.
 		/// </summary>
 		public override IDictionary Data
 		{
 			get
 			{
-				return null;
+				return base.Data;
 			}
 		}
 	}
