@@ -23,13 +23,8 @@ public class ListToTable<T>
         foreach (PropertyInfo prop in type.GetProperties())
         {
             var column = new DataColumn(prop.Name);
-            // Strips the nullable wrapper and the namespace, so nullable properties get the
-            // underlying column type. For example, "System.Nullable`1[System.Int32]" becomes
-            // "Int32".
-            string typeName = prop.PropertyType.ToString().Replace("System.Nullable`1[", "").Replace("]", "").Replace("System.", "");
-            if (typeName == "Byte[")
-                typeName = "Byte";
-            column.DataType = Type.GetType("System." + typeName);
+            // Nullable properties get the underlying column type, e.g. Int32 for "Int32?".
+            column.DataType = Nullable.GetUnderlyingType(prop.PropertyType) ?? prop.PropertyType;
             tb.Columns.Add(column);
         }
         foreach (T item in items)
