@@ -186,6 +186,7 @@ namespace SetupBELDETOR
                 {
                     procesosEjecutar.Where(p => p.Numero == 1).First().Progreso = error;
                     procesosEjecutar.Where(p => p.Numero == 1).First().Informacion = ex.Message;
+                    IniciarServicioSQL(serviceNameSql);
                 }
                 // Runs after both success and failure, so the row always leaves the "proceso"
                 // state on screen.
