@@ -21,6 +21,7 @@ namespace BELDETORSyncWindowsService
         private System.Diagnostics.EventLog oEventos = new System.Diagnostics.EventLog();
 
         private int numIntentos = 0;
+        private DateTime fechaMonitor = DateTime.Today;
         private string horaInicio = "";
         private string horaFin = "";
         private string ultimaSync = "";
@@ -127,10 +128,11 @@ namespace BELDETORSyncWindowsService
           si ya se lanzo alguna que corresponda al campo Hora */
         void timerMonitoreoLanza_Elapsed(object sender, System.Timers.ElapsedEventArgs e)
         {
-            // Between midnight and 07:00 every launched flag is cleared so the schedule runs again
-            // for the new day. Flags are only rewritten while some row still holds '1'.
-            if (DateTime.Now.Hour >= 0 && DateTime.Now.Hour < 7) //empezar a descartar valores 0 encerados del dia anterior
+            // On the first tick of a new day every launched flag is cleared so the schedule runs
+            // again for that day. Flags are only rewritten while some row still holds '1'.
+            if (DateTime.Today != fechaMonitor) //empezar a descartar valores 0 encerados del dia anterior
             {
+                fechaMonitor = DateTime.Today;
                 if (int.Parse(dtMonitor.Compute("count(Hora)", "Lanzado='1'").ToString()) > 0)
                 {
                     for (int i = 0; i <= dtMonitor.Rows.Count - 1; i++) //es un nuevo dia, vuelvo a poner todos los valores en cero
@@ -299,6 +301,7 @@ namespace BELDETORSyncWindowsService
         {
             //minimo desde las 7 am hasta las 5 pm son 10 horas que quiero checar
             dtMonitor.Rows.Clear();
+            fechaMonitor = DateTime.Today;
             char[] delimH = {':'};
             char[] delimInicio = { '/' };
             char[] delimFin = { '|' };
