@@ -1215,6 +1215,7 @@ namespace BELDETOR.Biometria.Inscripcion
                     // Bitmap rather than the one the box displays.
                     MemoryStream memory = new MemoryStream();
                     picResultado.Image.Save(memory, ImageFormat.Bmp);
+                    memory.Position = 0;
                     Bitmap ea = (Bitmap)Image.FromStream(memory);
                     NGrayscaleImage image = openBitmap(ea);
 
