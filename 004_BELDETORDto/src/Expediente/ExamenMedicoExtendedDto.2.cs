@@ -21,6 +21,7 @@ namespace BELDETOR.Dto.Expediente
         }
             
         public ExamenMedicoExtendedDto(ExamenMedicoExtendedDto dto)
+            : base(dto)
         {
             this.sFolioSol = dto.sFolioSol;
         }
