@@ -32,7 +32,7 @@ namespace BELDETOR.Dto
         /// Constructor por copia.
         /// </summary>
         /// <param name="dto">Dto inicial.</param>
-        public InstalacionServicioWinExtendedDto(InstalacionServicioWinExtendedDto dto)
+        public InstalacionServicioWinExtendedDto(InstalacionServicioWinExtendedDto dto) : base(dto)
         {
             stabla = dto.stabla;
             bflag = dto.bflag;
