@@ -4,10 +4,13 @@ namespace BELDETOR.Dto.Personal {
 		public PersonalDatosAcademicosExtendedDto() { 
 		}
 		/// <summary>
-		/// Nothing of this class is copied. iAccionRegistro stays 0 and sPeriodo and sDescDocumento
-		/// stay "" in the copy.
+		/// iAccionRegistro, sPeriodo and sDescDocumento are copied after the base fields.
 		/// </summary>
-		public PersonalDatosAcademicosExtendedDto(PersonalDatosAcademicosExtendedDto dto) : base(dto) { }
+		public PersonalDatosAcademicosExtendedDto(PersonalDatosAcademicosExtendedDto dto) : base(dto) {
+			iaccionRegistro = dto.iaccionRegistro;
+			speriodo = dto.speriodo;
+			sdescDocumento = dto.sdescDocumento;
+		}
 
 		private short iaccionRegistro				= 0;
 		private string speriodo 					= "";
