@@ -265,10 +265,9 @@ namespace BELDETOR.Dto.Bajas
             String line = "";
             line += base.ToString();
 
-            // Uses .Value, so this line throws InvalidOperationException when the registration
-            // date is null, as after StartNullDto. The date is written in the current culture's
-            // short format.
-            line += dFechaInscripcion.Value.ToShortDateString() + "|";
+            // A null registration date, as after StartNullDto, prints as empty. The date is written
+            // in the current culture's short format.
+            line += (dFechaInscripcion.HasValue ? dFechaInscripcion.Value.ToShortDateString() : "") + "|";
             line += sDescripcionSala + "|";
             line += sDescripcionTipoBaja + "|";
             line += sDescripcionMotivo + "|";
