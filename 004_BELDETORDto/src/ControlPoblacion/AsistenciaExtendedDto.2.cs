@@ -65,6 +65,9 @@ namespace BELDETOR.Dto.ControlPoblacion
             this.inumFaltas = dto.inumFaltas;
             this.inumFaltasInicial = dto.inumFaltasInicial;
             this.inumFaltasFinal = dto.inumFaltasFinal;
+            this.dFechaNacimiento = dto.dFechaNacimiento;
+            this.shora = dto.shora;
+            this.itotalES = dto.itotalES;
         }
 
         public Int16? siFolioCredencial { get { return sifolioCredencial; } set { sifolioCredencial = value; } }
