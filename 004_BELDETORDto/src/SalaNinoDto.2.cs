@@ -56,6 +56,8 @@ namespace BELDETOR.Dto
             this.scveNumeroSala = dto.scveNumeroSala;
             this.scveNumeroUnidad = dto.scveNumeroUnidad;
             this.scveDelegacion = dto.scveDelegacion;
+            this.scveLocalidad = dto.scveLocalidad;
+            this.scveEsquema = dto.scveEsquema;
             this.dfechaRegistro = dto.dfechaRegistro;
             this.benviar = dto.benviar;
         }
