@@ -12,7 +12,7 @@ namespace BELDETOR.Dto.WebServices {
 		}
 		/// <summary>
 		/// Only the fields assigned in this constructor come from dto. Any other field of this
-		/// class, such as sNinosDependientes, keeps its declared default in the copy. A field added
+		/// class keeps its declared default in the copy. A field added
 		/// to the class has to be added here as well, or copies will lose it.
 		/// </summary>
 		public AseguradoExtendedDto(AseguradoExtendedDto dto) : base(dto) {
@@ -36,6 +36,7 @@ namespace BELDETOR.Dto.WebServices {
 			this.sdescEntidadFederativa				= dto.sdescEntidadFederativa;
 			this.sregistroPatronal					= dto.sregistroPatronal;
 			this.smatricula							= dto.smatricula;
+			this.sNinosDependientes					= dto.sNinosDependientes;
 
 			// **********************************
 			//  datos de AseguradoDto
