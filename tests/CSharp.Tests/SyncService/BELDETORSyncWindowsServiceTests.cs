@@ -72,6 +72,11 @@ namespace CSharp.Tests.SyncService
             return (Timer)Campo(nombre);
         }
 
+        private void Fija(string nombre, object valor)
+        {
+            servicio.GetType().GetField(nombre, BindingFlags.NonPublic | BindingFlags.Instance).SetValue(servicio, valor);
+        }
+
         [Fact]
         public void Horario_reparte_los_intentos_y_marca_los_ya_corridos_hoy()
         {
@@ -89,14 +94,41 @@ namespace CSharp.Tests.SyncService
             Assert.True(Timer("timerBELDETORSync").Enabled);
             Assert.False(Timer("timerMonitoreoLanza").Enabled);
 
-            // Every hour run today: by day nothing is left to launch; from 0 to 6 a new day begins.
+            // Every hour run today: nothing is left to launch that day, at any hour; the first tick
+            // of a new day clears the flags.
             Llama("OnStop");
             Assert.Equal("0:1 1:1", Inicia("2", "00:00", "02:00", DateTime.Now.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) + "|23:00"));
             Llama("timerMonitoreoLanza_Elapsed", null, null);
 
-            bool noche = DateTime.Now.Hour < 7;
-            Assert.Equal(noche ? "0:0 1:0" : "0:1 1:1", Monitor());
-            Assert.Equal(noche, Timer("timerBELDETORSync").Enabled);
+            Assert.Equal("0:1 1:1", Monitor());
+            Assert.False(Timer("timerBELDETORSync").Enabled);
+
+            Fija("fechaMonitor", DateTime.Today.AddDays(-1));
+            Llama("timerMonitoreoLanza_Elapsed", null, null);
+
+            Assert.Equal("0:0 1:0", Monitor());
+            Assert.True(Timer("timerBELDETORSync").Enabled);
+        }
+
+        [Fact]
+        public void Pausa_y_reanuda_deja_el_timer_de_sincronizacion_como_estaba()
+        {
+            // No hour handed over yet: resuming launches no sync.
+            Inicia("1", "23:00", "23:59", "");
+            Llama("OnPause");
+            Llama("OnContinue");
+
+            Assert.False(Timer("timerBELDETORSync").Enabled);
+            Assert.True(Timer("timerMonitoreoLanza").Enabled);
+
+            // A due hour handed to the sync timer before the pause is still being synced after it.
+            Llama("OnStop");
+            Inicia("2", "00:00", "02:00", "");
+            Llama("timerMonitoreoLanza_Elapsed", null, null);
+            Llama("OnPause");
+            Llama("OnContinue");
+
+            Assert.True(Timer("timerBELDETORSync").Enabled);
         }
 
         [Fact]
