@@ -113,6 +113,35 @@ namespace CSharp.Tests.Biometria
             }
         }
 
+        /// <summary>A stored print without a template is passed over: the identification still finds the print.</summary>
+        [Fact]
+        public void IdentificaConUnaHuellaGuardadaSinPlantilla()
+        {
+            ConexionBd.Asegura();
+            Bitmap b = Imagen(44, 36, 5.0);
+            Huella huella = NuevaHuella();
+            huella.activate(Huella.ProgramMode.Enrolar);
+            // Behind the licence step.
+            Data.NFExtractor = new NFExtractor();
+            Data.NMatcher = new NMatcher();
+            Data.Database = new Database();
+            try
+            {
+                Assert.Equal("0@Huella digitalizada correctamente.@0@TUBB000101MDFXXX02@0@0", Enrola(huella, b, "TUBB000101MDFXXX02"));
+                HDDigitalHuellaDto sinPlantilla = new HDDigitalHuellaDto("TUAA000101HDFXXX01", null, DateTime.Now, 1, true, 1, 2);
+                Assert.Equal(0, new HDAgregaHuellaCmd(sinPlantilla).Execute().Count);
+
+                huella.activate(Huella.ProgramMode.Identificar);
+                huella.RecognizeBitmap(b);
+                Assert.Equal("0@Huella digitalizada correctamente.@100@TUBB000101MDFXXX02@1@2", txtResultado.Text);
+            }
+            finally
+            {
+                foreach (string curp in new[] { "TUAA000101HDFXXX01", "TUBB000101MDFXXX02" })
+                    new HDEliminarHuellaCmd(new HDDigitalHuellaDto { sCURP = curp, iMano = 1, iDedo = 2 }).Execute();
+            }
+        }
+
         /// <summary>Captures the print and stores its template as the forms do (HDAgregaHuellaCmd).</summary>
         private string Enrola(Huella huella, Bitmap imagen, string curp)
         {
