@@ -689,8 +689,8 @@ namespace IxdeVio.Web.Service.Command
                 // The room DTO gets only the yyyyMM key, for example "…03" for March.
                 objBajaDto = objBajasDao.GET_MAX_FECHA_BAJA(objBajaDto);
 
-                // The header creation and continuity blocks below read dFechaBaja outside this
-                // null check. They depend on GET_MAX_FECHA_BAJA returning a row that has a date.
+                // The header creation and continuity blocks below read dFechaBaja too, so they also
+                // run only when GET_MAX_FECHA_BAJA returned a row.
                 if (objBajaDto != null)
                 {
 
@@ -715,7 +715,7 @@ namespace IxdeVio.Web.Service.Command
 
                 // Headers are created only for motives 4 and 7. The id returned for each one is
                 // added to the list exposed by GetResultListaIdEncBajaProgramacionRegistro.
-                if (oNino.iBajaCveMotivo == 4 || oNino.iBajaCveMotivo == 7)
+                if (objBajaDto != null && (oNino.iBajaCveMotivo == 4 || oNino.iBajaCveMotivo == 7))
                 {
                     EncBajaProgramacionDto objEncBajaProgramacionDto = new EncBajaProgramacionDto();
                     objEncBajaProgramacionDto.Anio = Convert.ToInt16(oNino.iSolicitudBajaAnio);
@@ -733,7 +733,7 @@ namespace IxdeVio.Web.Service.Command
                 // dated from the withdrawal and with enrollment on the next working day after it.
                 // The child and the insured person are set back to pending enrollment, and the
                 // credentials get back the statuses read before this iteration's update.
-                if (oNino.iBajaCveMotivo == Convert.ToInt16(Constants.EMotivoBaja.StioEstanciaRemodelacion))
+                if (objBajaDto != null && oNino.iBajaCveMotivo == Convert.ToInt16(Constants.EMotivoBaja.StioEstanciaRemodelacion))
                 {
                     DiaNoLaborableDao objDiaNoLaborableDao = new DiaNoLaborableDao(sqlConnection, sqlTransaction);
                     DateTime dFechaProbable = objDiaNoLaborableDao.GET_SIGUIENTE_DIA_LABORABLE((System.DateTime)objBajaDto.dFechaBaja);
