@@ -234,11 +234,12 @@ namespace IxdeVio.Web.Service.Command {
                 retVal = false;
             }
             
+            result = retVal;
             return retVal;
         }
 
         /// <summary>
-        /// Returns the result field, which this class only initializes to false.
+        /// Returns the outcome of the last PerformOperation.
         /// </summary>
         public bool GetResult() {
             return result;
