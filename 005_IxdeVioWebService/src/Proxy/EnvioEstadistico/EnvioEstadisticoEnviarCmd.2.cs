@@ -957,10 +957,9 @@ namespace IxdeVio.Web.Service.Proxy.EnvioEstadistico
             {
                 if (!CurpRecord.Equals(IndicadorRecord.sCurp))
                 {
-                    // The previous person is added only if it collected at least one attendance.
-                    // People with no attendance rows are dropped here, but not when they are the
-                    // last person, which is handled below.
-                    if (EnvioEstadistico.Instancia.AsistenciasPersonal.Count > 0)
+                    // The previous person is added, even when no attendance was collected for
+                    // them, as the last person is below.
+                    if (indicadorPersonal != null)
                     {
                         indicadorPersonal.Asistencia = EnvioEstadistico.Instancia.AsistenciasPersonal.Arreglo();
                         EnvioEstadistico.Instancia.DatosIndicadorPersonal.Add(indicadorPersonal);
