@@ -16,6 +16,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
     public class WebServicesVerificarSolicitudesCmd : AbstractCmd
     {
         private Timer TimeOutSINDO;
+        private DateTime InicioSINDO;
         const Int32 EstatusSINDOTimeOut = 9999;
         private List<AseguradoDto> ListAseguradoDto = new List<AseguradoDto>();
         Boolean TimeOutAlcanzado = false;
@@ -26,6 +27,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
             TimeOutSINDO = new Timer();
             TimeOutSINDO.Interval = 300000;
             TimeOutSINDO.Start();
+            InicioSINDO = DateTime.Now;
             TimeOutSINDO.Tick += new EventHandler(TimeOutSINDO_Tick);
             ListAseguradoDto = lista;
             this.bIsEncrypted = true;
@@ -103,7 +105,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
 
             foreach (AseguradoDto asegurado in ListAseguradoDto)
             {
-                if (TimeOutAlcanzado)
+                if (TimeOutAlcanzado || (DateTime.Now - InicioSINDO).TotalMilliseconds >= TimeOutSINDO.Interval)
                 {
                     base.AddValidationError("El proceso excedió el tiempo límite. No se completo la Verificación de Derechos de todos los asegurados, revise los Resultados para mayor información.");
                     return false;
