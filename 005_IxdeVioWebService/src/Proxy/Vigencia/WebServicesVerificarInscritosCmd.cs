@@ -27,6 +27,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
     public class WebServicesVerificarInscritosCmd : AbstractCmd
     {
         private Timer TimeOutSINDO;
+        private DateTime InicioSINDO;
         /// <summary>
         /// Status stored when the service call throws or returns a code with no branch of its own.
         /// No branch tests 9999, so it always ends in the final else.
@@ -51,6 +52,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
             // 1000 ms × 60 × 5 = 300000 ms, which is five minutes.
             TimeOutSINDO.Interval = (1000 * 60) * 5;
             TimeOutSINDO.Start();
+            InicioSINDO = DateTime.Now;
             TimeOutSINDO.Tick += new EventHandler(TimeOutSINDO_Tick);
             ListAseguradoDto = lista;
             vigenciaDto = dto;
@@ -136,7 +138,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
             {
                 // Checked once per person, before the call. On timeout the remaining people are
                 // left unprocessed.
-                if (TimeOutAlcanzado)
+                if (TimeOutAlcanzado || (DateTime.Now - InicioSINDO).TotalMilliseconds >= TimeOutSINDO.Interval)
                 {
                     AddValidationError("El proceso excedió el tiempo límite. No se completo la Verificación de Derechos de todos los asegurados, revise los Resultados para mayor información.");
                     return false;
