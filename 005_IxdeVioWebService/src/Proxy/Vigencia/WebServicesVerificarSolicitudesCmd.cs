@@ -25,6 +25,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
     public class WebServicesVerificarSolicitudesCmd : AbstractCmd
     {
         private Timer TimeOutSINDO;
+        private DateTime InicioSINDO;
         /// <summary>
         /// Stored when the call throws or returns an unhandled code. No branch tests 9999, so it
         /// ends in the final else.
@@ -48,6 +49,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
             // 1000 ms × 60 × 5 = 300000 ms, which is five minutes.
             TimeOutSINDO.Interval = (1000 * 60) * 5;
             TimeOutSINDO.Start();
+            InicioSINDO = DateTime.Now;
             TimeOutSINDO.Tick += new EventHandler(TimeOutSINDO_Tick);
             ListAseguradoDto = lista;
             bIsEncrypted = true;
@@ -138,7 +140,7 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia
             foreach (AseguradoDto item in ListAseguradoDto)
             {
                 // Checked once per person. On timeout the process date is not stamped.
-                if (TimeOutAlcanzado)
+                if (TimeOutAlcanzado || (DateTime.Now - InicioSINDO).TotalMilliseconds >= TimeOutSINDO.Interval)
                 {
                     AddValidationError("El proceso excedió el tiempo límite. No se completo la Verificación de Derechos de todos los asegurados, revise los Resultados para mayor información.");
                     return false;
