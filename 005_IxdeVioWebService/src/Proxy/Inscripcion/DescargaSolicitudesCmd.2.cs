@@ -358,7 +358,8 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     {
                         if (this.solicitudDto != null)
                         {
-                            this.GuardaExpediente(this.solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto);
+                            if (!this.GuardaExpediente(this.solicitudDto, this.aseguradoDto, this.empAsegDto, this.ninoDto))
+                                this.solicitudesIncorrectas.Add(this.solicitudDto);
                             lsoloBuscaInTutor = true;
                         }
                     }
