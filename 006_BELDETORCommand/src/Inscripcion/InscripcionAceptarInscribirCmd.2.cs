@@ -200,10 +200,10 @@ namespace BELDETOR.Command.Inscripcion
                             catch (Exception e)
                             {
                                 // When creating the card fails, a date is rebuilt from CURP
-                                // characters 5–10 (YYMMDD) in dd/yy/MM order and parsed with
+                                // characters 5–10 (YYMMDD) in dd/MM/yy order and parsed with
                                 // Convert.ToDateTime. The result depends on the current culture's
                                 // date format.
-                                String fecProg = ninoDto.sCURPNino.Substring(9, 2) + "/" + ninoDto.sCURPNino.Substring(7, 2) + "/" + ninoDto.sCURPNino.Substring(5, 2);
+                                String fecProg = ninoDto.sCURPNino.Substring(8, 2) + "/" + ninoDto.sCURPNino.Substring(6, 2) + "/" + ninoDto.sCURPNino.Substring(4, 2);
                                 cartillaVacunacion.dFechaProg = Convert.ToDateTime(fecProg);
                                 cartillaVacunacionDao.UPDATE_FECHA_PROG_CARTILLA(cartillaVacunacion);
                             }
