@@ -147,9 +147,10 @@ namespace BELDETOR.Command.Inscripcion
                     tmpNinoDto = ninoDao.GET_NINO_BY_CURP(ninoDto);
                     if (tmpNinoDto != null)
                     {
-                        // Both the stored and the new enrolment date must be non-null here,
-                        // because .Value throws InvalidOperationException otherwise.
-                        if (tmpNinoDto.dFechaInscripcion.Value != ninoDto.dFechaInscripcion)
+                        // A history row needs both the stored and the new enrolment date, so it
+                        // is written only when both are set and they differ.
+                        if (tmpNinoDto.dFechaInscripcion.HasValue && ninoDto.dFechaInscripcion.HasValue
+                            && tmpNinoDto.dFechaInscripcion != ninoDto.dFechaInscripcion)
                         {
                             histDto.sCURPNino = ninoDto.sCURPNino;
                             histDto.dFechaInscripcionAnterior = tmpNinoDto.dFechaInscripcion.Value;
@@ -248,9 +249,10 @@ namespace BELDETOR.Command.Inscripcion
 
         /// <summary>
         /// Starts at the application's enrolment month, writes a computed room row for the month,
-        /// and moves one month ahead on each pass. The loop ends only when the lookup with the
-        /// command's own salaNinoDto returns a row. Returns the result of the last write, or true
-        /// when none was made.
+        /// and moves one month ahead on each pass. The loop ends when the lookup with the
+        /// command's own salaNinoDto returns a row, when no room is computed, or once the month
+        /// reaches that salaNinoDto's month. Returns the result of the last write, or true when
+        /// none was made.
         /// </summary>
         private Boolean ModificaSalaNino()
         {
@@ -281,7 +283,7 @@ namespace BELDETOR.Command.Inscripcion
 
                     // The room is computed from the birth date and the application's enrolment
                     // date, not from the loop month, and the first result is taken. With no
-                    // result, nothing is written for that month.
+                    // result, nothing is written and the walk ends.
                     listSalasNinoDto = salaNinoDao.SEARCH_CALCULA_SALA_POR_NINO_FECHA(calcSalaDto);
                     if (listSalasNinoDto.Count > 0)
                     {
@@ -306,11 +308,15 @@ namespace BELDETOR.Command.Inscripcion
                             bValid = salaNinoDao.INSERT_SALANINO(salaNinoDto);
                         }
                     }
+                    else
+                        fin = true;
                 }
                 else
                 {
                     fin = true;
                 }
+                if (string.CompareOrdinal(mesIni, this.salaNinoDto.sMesIngreso) >= 0)
+                    fin = true;
                 // AddMonths clamps the day to the length of the month. This does not affect the
                 // key, since only the year and month are used.
                 date = date.AddMonths(1);
