@@ -156,21 +156,21 @@ namespace BELDETOR.Command.Inscripcion
                     AddValidationError("No se pudo obtener el niño.");
                     return false;
                 }
-                    // Each call overwrites bResultado, so only the result of the last DAO call in
-                    // this block reaches the caller. Earlier false results are not checked here.
-                    bResultado = solDao.UPDATE_SOLICITUD(solicitudDto);
-                    bResultado = asegDao.UPDATE_ASEGURADO(aseguradoDto);
-                    bResultado = huellaDigDAO.UPDATE_HUELLA_DIGITAL_CURP(dtoHD);
+                    // Each call is combined into bResultado, so a false result from any DAO call in
+                    // this block reaches the caller.
+                    bResultado &= solDao.UPDATE_SOLICITUD(solicitudDto);
+                    bResultado &= asegDao.UPDATE_ASEGURADO(aseguradoDto);
+                    bResultado &= huellaDigDAO.UPDATE_HUELLA_DIGITAL_CURP(dtoHD);
                     // The employer link is keyed by NSS. If no row exists for that NSS one is
                     // inserted, otherwise the existing row is updated.
                     empAseguradoConsultaDto = empAseguraodDao.GET_EMPRESA_ASEGURADO_BY_NSS(empAsegDto);
                     if (empAseguradoConsultaDto != null)
                     {
-                        bResultado = empAseguraodDao.UPDATE_EMPRESA_ASEGURADO(empAsegDto);
+                        bResultado &= empAseguraodDao.UPDATE_EMPRESA_ASEGURADO(empAsegDto);
                     }
                     else
                     {
-                        bResultado = empAseguraodDao.INSERT_EMPRESA_ASEGURADO(empAsegDto);
+                        bResultado &= empAseguraodDao.INSERT_EMPRESA_ASEGURADO(empAsegDto);
                     }
                     // Status 3 is the only status for which room months are generated and
                     // enrolment-date history is recorded.
@@ -182,7 +182,7 @@ namespace BELDETOR.Command.Inscripcion
                     }
                     if (ninoDto.bEnableCboSalaInicial != false)
                     {
-                        bResultado = salaNinoDao.UPDATE_SALANINO(salaNinoDto);
+                        bResultado &= salaNinoDao.UPDATE_SALANINO(salaNinoDto);
                     }
                     if (solicitudDto.iCveEstatus == 3)
                     {
@@ -201,7 +201,7 @@ namespace BELDETOR.Command.Inscripcion
                                 histDto.dFechaInscripcionAnterior = ninoDtoConsulta.dFechaInscripcion.Value;
                                 histDto.dFechaInscripcionNueva = ninoDto.dFechaInscripcion.Value;
                                 histDto.dFechaCambio = DateTime.Now;
-                                bResultado = historialFIDao.INSERT_HISTORIAL_FECHA_INSCRIPCION(histDto);
+                                bResultado &= historialFIDao.INSERT_HISTORIAL_FECHA_INSCRIPCION(histDto);
                             }
                         }
                         else
@@ -220,7 +220,7 @@ namespace BELDETOR.Command.Inscripcion
                     // The modification counter is always set to 1 on this path, whatever value it
                     // had.
                     ninoDto.iNumeroModificacion = 1;
-                    bResultado = ninoDao.UPDATE_NINO(ninoDto);
+                    bResultado &= ninoDao.UPDATE_NINO(ninoDto);
             }
             return bResultado;
         }
