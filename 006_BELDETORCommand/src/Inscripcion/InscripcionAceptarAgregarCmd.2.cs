@@ -72,11 +72,11 @@ namespace BELDETOR.Command.Inscripcion
                 // Upsert keyed by NSS: an existing insured worker is updated, otherwise inserted.
                 if (validaAseguradoDto != null)
                 {                    
-                    bRes = aseguradoDao.UPDATE_ASEGURADO(this.aseguradoDto);
+                    bRes &= aseguradoDao.UPDATE_ASEGURADO(this.aseguradoDto);
                 }
                 else
                 {
-                    bRes = aseguradoDao.INSERT_ASEGURADO(this.aseguradoDto);
+                    bRes &= aseguradoDao.INSERT_ASEGURADO(this.aseguradoDto);
                 }
 
 
@@ -84,11 +84,11 @@ namespace BELDETOR.Command.Inscripcion
                 validaNinoDto = ninoDao.GET_NINO_BY_CURP(this.ninoDto);
                 if (validaNinoDto != null)
                 {
-                    bRes = ninoDao.UPDATE_NINO(this.ninoDto);                    
+                    bRes &= ninoDao.UPDATE_NINO(this.ninoDto);                    
                 }
                 else
                 {
-                    bRes = ninoDao.INSERT_NINO(this.ninoDto);
+                    bRes &= ninoDao.INSERT_NINO(this.ninoDto);
                 }
                 
 
@@ -96,19 +96,19 @@ namespace BELDETOR.Command.Inscripcion
                 validaEmpAsegDto = empresaAseguradoDao.GET_EMPRESA_ASEGURADO_BY_NSS(this.empAsegDto);
                 if (validaEmpAsegDto != null)
                 {
-                    bRes = empresaAseguradoDao.UPDATE_EMPRESA_ASEGURADO(this.empAsegDto);
+                    bRes &= empresaAseguradoDao.UPDATE_EMPRESA_ASEGURADO(this.empAsegDto);
                 } else 
                 {
-                    bRes = empresaAseguradoDao.INSERT_EMPRESA_ASEGURADO(this.empAsegDto);
+                    bRes &= empresaAseguradoDao.INSERT_EMPRESA_ASEGURADO(this.empAsegDto);
                 }
 
 
                 // The folio comes from a freshly generated OID and must be set before the insert
                 // that uses it; Convert.ToInt32 throws if the OID does not fit in an int.
                 solicitudDto.dcFolio = Convert.ToInt32(solicitudDao.CREATE_OID(this.solicitudDto));
-                // Each DAO call overwrites bRes, so only the last step's result is returned;
-                // earlier false results are not kept.
-                bRes = solicitudDao.INSERT_SOLICITUD(solicitudDto);
+                // Each DAO call is combined into bRes, so a false result from any step is
+                // returned.
+                bRes &= solicitudDao.INSERT_SOLICITUD(solicitudDto);
 
 
                 // Room availability is only touched for accepted requests; other states only save
@@ -135,7 +135,7 @@ namespace BELDETOR.Command.Inscripcion
                     salaDto.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                     salaDto.sCveDelegacion = Constants.gsCveDelegacion;
 
-                    bRes = salaDao.UPDATE_SALA_DISP_AUTORIZADA(salaDto);
+                    bRes &= salaDao.UPDATE_SALA_DISP_AUTORIZADA(salaDto);
                 }
             }
 
