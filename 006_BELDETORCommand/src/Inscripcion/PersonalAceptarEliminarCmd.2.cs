@@ -87,15 +87,16 @@ namespace BELDETOR.Command.Inscripcion
                 // Si el personal ya esta en una sala entonces se actualiza a null
                 // la sala donde se encuentra para que este disponible de nuevo
                 // el sitio en la sala correspondiente.
+                bResultado = true;
                 if (!string.IsNullOrEmpty(personalDto.sCveNumeroSala))
                 {
                     // The room is only released when a room number is set. Its result is then
-                    // overwritten by the result of the delete.
+                    // combined with the result of the delete.
                     bResultado = personalSalaDao.UPDATE_PERSONAL_SALA(personalSalaDto);
                 }
                 // Realizar una baja lógica.
                 personalDto.siEstatus = 0;
-                bResultado = personalDao.DELETE_PERSONAL(personalDto);
+                bResultado = bResultado && personalDao.DELETE_PERSONAL(personalDto);
             }
             else
             {
