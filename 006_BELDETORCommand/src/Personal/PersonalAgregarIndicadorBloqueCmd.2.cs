@@ -87,11 +87,11 @@ namespace BELDETOR.Command.Personal
                         IndicadorPersonalDao _indicadorDao = new IndicadorPersonalDao(sqlConnection, sqlTransaction);
                         IndicadorPersonalDto _indicadorDto = new IndicadorPersonalDto();
                         Int64 iTotRegistros = 0;
-                        // The count uses today's date with time removed, not the indicator's date;
-                        // for example a Saturday entry is checked against today's totals.
-                        _indicadorDto.dFecha = Convert.ToDateTime(DateTime.Now.ToShortDateString());
+                        // The count uses the indicator's date with time removed; for example a
+                        // Saturday entry is checked against that Saturday's totals.
+                        _indicadorDto.dFecha = indicadorDto.dFecha.Value.Date;
                         iTotRegistros = _indicadorDao.GET_TOTAL_ENTRADAS_SALIDAS(_indicadorDto);
-                        // Fewer than 3 entries/exits recorded today sets necesitaConfirmar and
+                        // Fewer than 3 entries/exits recorded that day sets necesitaConfirmar and
                         // stops the save, so the caller can ask and resend with indicador true.
                         if (iTotRegistros < 3 && !indicadorFinSemana)
                         {
