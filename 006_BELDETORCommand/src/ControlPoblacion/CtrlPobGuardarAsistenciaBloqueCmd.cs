@@ -122,13 +122,13 @@ namespace BELDETOR.Command.ControlPoblacion
                         AsistenciaDao asistenciaDao = new AsistenciaDao(sqlConnection, sqlTransaction);
                         AsistenciaDto asDto = new AsistenciaDto();
 
-                        // Counts today's entries and exits, not those on the attendance date.
-                        // Converting to a short date string and back drops the time of day.
+                        // Counts the entries and exits on the attendance date, without its time
+                        // of day.
                         long asistenciaTotales = 0;
                         //obtiene las asistencia en el sistema
-                        asDto.dFecha = Convert.ToDateTime(DateTime.Now.ToShortDateString());
+                        asDto.dFecha = this.asistenciaDto.dFecha.Value.Date;
                         asistenciaTotales = asistenciaDao.GET_TOTAL_ENTRADAS_SALIDAS(asDto);
-                        // Fewer than three movements today and no prior confirmation means
+                        // Fewer than three movements that day and no prior confirmation means
                         // returning false without saving. The caller reads GetNecesitaConfirm and
                         // runs again with the flag set.
                         if (asistenciaTotales < 3 && !this.asistenciaFinSemana)
