@@ -116,11 +116,10 @@ namespace BELDETOR.Command.ControlPoblacion
                         AsistenciaDao asiDao = new AsistenciaDao(this.sqlConnection, this.sqlTransaction);
                         AsistenciaDto asiDto = new AsistenciaDto();
                         long asistencias = 0;
-                        // Counts today's entries and exits, taking the server date without its
-                        // time, not the attendance date.
-                        asiDto.dFecha = Convert.ToDateTime(DateTime.Now.ToShortDateString());
+                        // Counts the entries and exits on the attendance date, without its time.
+                        asiDto.dFecha = this.asistenciaDto.dFecha.Value.Date;
                         asistencias = asiDao.GET_TOTAL_ENTRADAS_SALIDAS(asiDto);
-                        // With fewer than 3 today and no prior confirmation, the batch is held
+                        // With fewer than 3 that day and no prior confirmation, the batch is held
                         // back. necesitaConfirmar tells the caller to ask and resend with
                         // asistecia true.
                         if (asistencias < 3 && asistenciaFinSemana == false)
