@@ -332,7 +332,7 @@ namespace BELDETOR.Command.Placa.ConcentradoDeRaciones
                         // the next test accepts.
                         _resultProcess = "La versión de BELDETOR SmartClient que está ejecutando solo será funcional para realizar planeaciones de minutas desarrolladas a partir del " + lListaParametros.Last().dPrimeraMinuta.Date.AddDays(-14).ToShortDateString();
                     }
-                    else if (diasRestar >= -14 && diasRestar <= 8)
+                    else if (diasRestar >= -14 && diasRestar <= -8)
                     {
                         _semanaCicloActual = 7;
                         iNumeroMinutaPlaneacion = 1;
