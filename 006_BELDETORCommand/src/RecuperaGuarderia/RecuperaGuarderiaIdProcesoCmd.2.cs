@@ -23,7 +23,7 @@ namespace BELDETOR.Command.RecuperaGuarderia
 
         protected override string GetArgumentString()
         {
-            return dtoEnviar.ToString();
+            return dtoEnviar == null ? string.Empty : dtoEnviar.ToString();
         }
         protected override bool IsTransactional()
         {
