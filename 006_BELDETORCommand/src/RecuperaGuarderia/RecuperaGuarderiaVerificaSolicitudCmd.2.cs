@@ -25,7 +25,7 @@ namespace BELDETOR.Command.RecuperaGuarderia
         {
             // dtoRCG_TablaEnviar is never assigned in this class, so this depends on it being set
             // elsewhere.
-            return dtoRCG_TablaEnviar.ToString();
+            return dtoRCG_TablaEnviar == null ? string.Empty : dtoRCG_TablaEnviar.ToString();
         }
 
         protected override bool IsTransactional()
