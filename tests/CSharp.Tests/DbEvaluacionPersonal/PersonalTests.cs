@@ -131,6 +131,23 @@ namespace CSharp.Tests.DbEvaluacionPersonal
         }
 
         [Fact]
+        public void Modificacion_SinSala_CierraLaSalaYNoAbreOtraVacia()
+        {
+            const string curp = "PRUIPE0000000008AA";
+            PersonalDto persona = Persona(curp, "PRU00000108", "T93");
+            Assert.Empty(Alta(persona));
+
+            // The form sends a room left unselected as "" (CStr of no value).
+            persona.sCveNumeroSala = "";
+            persona.siEstatus = 1;
+            Assert.Empty(new PersonalAceptarModificarCmd(persona, new List<PersonalDatosAcademicosExtendedDto>(),
+                new List<PersonalDatosComplementariosExtendedDto>(), new List<PersonalExperienciaProfesionalExtendedDto>(),
+                new List<PersonalIdiomasExtendedDto>()).Execute());
+            Assert.Equal(1, Bd.Cuenta("select count(*) from tbl_personalsala where cCurp = '" + curp + "'"));
+            Assert.Equal(0, Bd.Cuenta("select count(*) from tbl_personalsala where cCurp = '" + curp + "' and dFechaFin is null"));
+        }
+
+        [Fact]
         public void Huella_SeRegistraUnaVezPorDedo_SeComparaYSeQuita()
         {
             const string curp = "PRUIPE0000000007AA";

@@ -146,6 +146,30 @@ namespace CSharp.Tests.DbInscripcion
         }
 
         [Fact]
+        public void Depuracion_DosHermanosPendientes_BorraAmbasSolicitudes()
+        {
+            const string curp = "PRUINS0000000021DH", hermano = "PRUINS0000000022DH", nss = "PRI00000021";
+            Limpia(curp, nss);
+            Limpia(hermano, nss);
+            Sql("delete from modalidadaseguramiento where CveModalidad = 'T4'");
+            Sql("insert into modalidadaseguramiento (CveModalidad, Descripcion) values ('T4', 'PRUEBA')");
+            Assert.Empty(Registra(curp, nss, "T4"));
+            Assert.Empty(Registra(hermano, nss, "T4"));
+
+            // The first purge also removes the tutor, still registered only; the second then finds
+            // no insured person for the NSS.
+            foreach (string c in new[] { curp, hermano })
+            {
+                var solicitud = new SolicitudDto { siAnio = Anio, sCURPNino = c,
+                    dcFolio = Convert.ToDecimal(Valor("select Folio from solicitudes where CURPNino = @p0", c)) };
+                Assert.Empty(new InscripcionDepurarSolicitudPendienteCmd(solicitud).Execute());
+            }
+            Assert.Equal(0L, Convert.ToInt64(Valor("select count(*) from solicitudes where CURPNino in (@p0, @p1)", curp, hermano)));
+            Assert.Equal(0L, Convert.ToInt64(Valor("select count(*) from ninos where CURPNino in (@p0, @p1)", curp, hermano)));
+            Assert.Equal(0L, Convert.ToInt64(Valor("select count(*) from asegurados where NSS = @p0", nss)));
+        }
+
+        [Fact]
         public void CambiosDeNSSYDeCURP_LosSiguenSusRegistros()
         {
             const string curp = "PRUINS0000000003CA", nuevaCurp = "PRUINS0000000004CA";
