@@ -67,9 +67,7 @@ namespace BELDETOR.Dao.RecuperacionGuarderia
             string query = String.Empty;
             SqlCommand command = GetNewCommand(SP_INSERT_DATAVERSIONUNIDAD);
             command.CommandType = CommandType.StoredProcedure;
-            // The command value is declared as DateTime, so dto.sComando must be a value SqlClient
-            // can convert to a date, or the call fails when it runs.
-            command.Parameters.Add(NewInputParameter("@p_cComando", SqlDbType.DateTime, dto.sComando));
+            command.Parameters.Add(NewInputParameter("@p_cComando", SqlDbType.VarChar, dto.sComando.ToString()));
             // The logged text is built but not written anywhere in this method.
             query = "usp_CreateDataVersionUnidad " +
                 "@p_cComando = " + (dto.sComando == null ? "null" : dto.sComando.ToString());
