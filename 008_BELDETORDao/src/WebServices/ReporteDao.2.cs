@@ -550,7 +550,7 @@ namespace BELDETOR.Dao.WebServices {
                     // false.
                     registro.bEsAseguradoDRARONO = Convert.ToBoolean(DBNullToNotNull.GetInt16(dataReader, index++));
                     registro.sSalaAnterior = DBNullToNotNull.GetString(dataReader, index++);
-                    registro.sSalaAnterior = DBNullToNotNull.GetString(dataReader, index++);
+                    index++; // SalaSiguiente: the next room is not kept in ListaAsistenciaDto
                     registro.dBaja = DBNullToNotNull.GetDateTime(dataReader, index++);
                     registro.sHoraEntrada = DBNullToNotNull.GetString(dataReader, index++);
                     registro.sHoraSalida = DBNullToNotNull.GetString(dataReader, index++);
