@@ -158,10 +158,10 @@ namespace BELDETOR.Dao
 
         /// <summary>
         /// Loads every line item of one purchase order for the report, joined with order, menu,
-        /// ingredient, food group, unit of measure and supplier data. Only CveOrdenCompra, the five
-        /// usage dates and the five daily quantities may be NULL. Any other column that comes back
-        /// NULL makes Convert throw InvalidCastException, which the SqlException handler does not
-        /// catch.
+        /// ingredient, food group, unit of measure and supplier data. Only CveOrdenCompra, the
+        /// supplier key (read as 0), the five usage dates and the five daily quantities may be NULL.
+        /// Any other column that comes back NULL makes Convert throw InvalidCastException, which the
+        /// SqlException handler does not catch.
         /// </summary>
         public List<Pca_OrdenCompra_DetalleExtendedDto> SEARCH_ORDEN_COMPRA_DETALLE_REPORTE(int iCveOrdenCompra)
         {
@@ -174,9 +174,8 @@ namespace BELDETOR.Dao
                 cmd.Parameters.Add(NewInputParameter("@p_iCveOrdenCompra", iCveOrdenCompra));
                 query = SP_SEARCH_ORDEN_COMPRA_DETALLE_REPORTE + " @p_iCveOrdenCompra = " + iCveOrdenCompra;
 
-                // The reader is closed only on the success path. If a row fails to convert, it
-                // stays open on the shared connection until the connection is closed.
-                SqlDataReader drOrdenCompra_Detalle = cmd.ExecuteReader();
+                using (SqlDataReader drOrdenCompra_Detalle = cmd.ExecuteReader())
+                {
                 var ordenCompraDetalleList = new List<Pca_OrdenCompra_DetalleExtendedDto>();
                 while (drOrdenCompra_Detalle.Read())
                 {
@@ -228,7 +227,7 @@ namespace BELDETOR.Dao
                         cObservaciones = Convert.ToString(drOrdenCompra_Detalle["Observaciones"]),
                         Pca_CatProveedorDto = new Pca_CatProveedorDto
                         {
-                            iCveCatProveedor = Convert.ToInt32(drOrdenCompra_Detalle["CveCatProveedor"]),
+                            iCveCatProveedor = ((DBNull.Value == drOrdenCompra_Detalle["CveCatProveedor"])) ? 0 : Convert.ToInt32(drOrdenCompra_Detalle["CveCatProveedor"]),
                             cEmpresa = Convert.ToString(drOrdenCompra_Detalle["Empresa"]),
                             cRepresentante = Convert.ToString(drOrdenCompra_Detalle["Representante"]),
                             cGiro = Convert.ToString(drOrdenCompra_Detalle["Giro"]),
@@ -241,6 +240,7 @@ namespace BELDETOR.Dao
                 }
                 drOrdenCompra_Detalle.Close();
                 return ordenCompraDetalleList;
+                }
             }
             catch (SqlException ex)
             {
