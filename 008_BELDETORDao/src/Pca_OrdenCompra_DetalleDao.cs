@@ -224,7 +224,7 @@ namespace BELDETOR.Dao
 
                         Pca_CatProveedorDto = new Pca_CatProveedorDto
                         {
-                            iCveCatProveedor = Convert.ToInt32(reader["CveCatProveedor"]),
+                            iCveCatProveedor = reader["CveCatProveedor"] != DBNull.Value ? Convert.ToInt32(reader["CveCatProveedor"]) : 0,
                             cEmpresa = Convert.ToString(reader["Empresa"]),
                             cRepresentante = Convert.ToString(reader["Representante"]),
                             cGiro = Convert.ToString(reader["Giro"]),
