@@ -351,7 +351,8 @@ namespace BELDETOR.Dao.Placa
 
                 log = "usp_Pca_SearchOrdenCompraDetalleReporte" +
                     "@p_iCveOrdenCompra = " + dto.iCveOrdenCompra;
-                SqlDataReader reader = cmd.ExecuteReader();
+                using (SqlDataReader reader = cmd.ExecuteReader())
+                {
 
                 List<tbl_Pca_OrdenCompra_DetalleExtendedDto> ordenCompraDetalleList = new List<tbl_Pca_OrdenCompra_DetalleExtendedDto>();
 
@@ -407,6 +408,7 @@ namespace BELDETOR.Dao.Placa
                 }
                 reader.Close();
                 return ordenCompraDetalleList;
+                }
             }
             catch (SqlException ex)
             {
