@@ -178,7 +178,7 @@ namespace BELDETOR.Dao.EncBajas {
                 // is not a SqlException, so the reader stays open and nothing is logged.
                 return programacion[0];
             } catch(SqlException ex) {
-                reader.Close();
+                if (reader != null) reader.Close();
                 CommonLogger.EscribeLog("EncBajaProgramacionDao - READ_PROGRAMACION_CORREO" + " : " + sComandoSql + " | Error: " + ex.Message);
                 throw new Exception(ex.Message);
             }
@@ -222,9 +222,8 @@ namespace BELDETOR.Dao.EncBajas {
                 CommonLogger.EscribeLog("EncBajaProgramacionDao - SEARCH_ENC_BAJA_PROGRAMACION_SYNC" + " : " + sComandoSql + " | Error: " + ex.Message);
                 throw ex;
             } finally {
-                // In the finally block, a null reader from a failed ExecuteReader makes IsClosed
-                // throw, and that hides the original SqlException.
-                if(!reader.IsClosed) {
+                // A null reader from a failed ExecuteReader has nothing to close.
+                if(reader != null && !reader.IsClosed) {
                     reader.Close();
                 }
             }
