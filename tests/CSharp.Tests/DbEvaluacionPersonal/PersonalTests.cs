@@ -102,6 +102,32 @@ namespace CSharp.Tests.DbEvaluacionPersonal
         }
 
         [Fact]
+        public void Modificacion_EstudioConClaveMayorA255_SeActualiza()
+        {
+            const string curp = "PRUIPE0000000010AA";
+            // The unit already holds some 300 study records, so the new one's key does not fit in a byte.
+            Bd.Sql("select setval(pg_get_serial_sequence('tbl_personaldatosacademicos', 'icvedatoacademico'), " +
+                   "greatest(300, (select coalesce(max(iCveDatoAcademico), 0) from tbl_personaldatosacademicos)))");
+            PersonalDto persona = Persona(curp, "PRU00000110");
+            var estudio = new PersonalDatosAcademicosExtendedDto
+            {
+                iAccionRegistro = 1, sCurp = curp, dPeriodoDesde = new DateTime(2010, 1, 1), dPeriodoHasta = new DateTime(2014, 6, 30),
+                sCarrera = "PEDAGOGIA", sInstitucion = "UNIVERSIDAD", siCveTipoDocumento = 1
+            };
+            Assert.Empty(Alta(persona, estudio));
+
+            PersonalDatosAcademicosExtendedDto guardado = Detalle(curp).GetResultDatosAcademicos().Single();
+            Assert.True(guardado.iCveDatoAcademico > 255);
+            guardado.iAccionRegistro = 3;
+            guardado.sCarrera = "PSICOLOGIA";
+            persona.siEstatus = 1;
+            Assert.Empty(new PersonalAceptarModificarCmd(persona, new List<PersonalDatosAcademicosExtendedDto> { guardado },
+                new List<PersonalDatosComplementariosExtendedDto>(), new List<PersonalExperienciaProfesionalExtendedDto>(),
+                new List<PersonalIdiomasExtendedDto>()).Execute());
+            Assert.Equal("PSICOLOGIA", Detalle(curp).GetResultDatosAcademicos().Single().sCarrera);
+        }
+
+        [Fact]
         public void BajaYReingreso_SalaCerradaReporteDeBajasYHuellaRechazada()
         {
             const string curp = "PRUIPE0000000002AA";

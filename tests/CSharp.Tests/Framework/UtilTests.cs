@@ -33,6 +33,17 @@ namespace CSharp.Tests.Framework
         }
 
         [Fact]
+        public void ListToDatatableKeepsATutorsPhoto()
+        {
+            var tutor = new BELDETOR.Dto.AseguradoDto { sNSS = "99887766554", btFoto = new byte[] { 1, 2, 3 } };
+
+            DataTable table = ListToTable<BELDETOR.Dto.AseguradoDto>.ListToDatatable(new System.Collections.Generic.List<BELDETOR.Dto.AseguradoDto> { tutor });
+
+            Assert.Equal("99887766554", table.Rows[0]["sNSS"]);
+            Assert.Equal(new byte[] { 1, 2, 3 }, table.Rows[0]["btFoto"]);
+        }
+
+        [Fact]
         public void ConnXmlValuesDecryptWithTheSameKeyAndIv()
         {
             string cifrado = new Cryptography("<CRYPTO_PASSWORD>", "<CRYPTO_SALT>").Encrypt("127.0.0.1,14330");

@@ -88,6 +88,22 @@ namespace CSharp.Tests.SetupBELDETOR
         }
 
         [Fact]
+        public void Aceptar_SinCarpetaDeDatos_VuelveAIniciarElServicio()
+        {
+            Directory.CreateDirectory(Path.GetDirectoryName(servicio));
+            File.WriteAllText(servicio, "Running");
+            using (frmSetupBELDETOR form = new frmSetupBELDETOR())
+            {
+                Aceptar(form);
+
+                // The copy fails, and the service stopped for it runs again.
+                Assert.Equal("Running", File.ReadAllText(servicio));
+                DataGridView grid = (DataGridView)form.Controls["dgvProgress"];
+                Assert.Contains("DATA", (string)grid.Rows[0].Cells["Informacion"].Value);
+            }
+        }
+
+        [Fact]
         public void Aceptar_SinServicioNiLicencias_LoDiceEnElGrid()
         {
             if (File.Exists(servicio)) File.Delete(servicio);
