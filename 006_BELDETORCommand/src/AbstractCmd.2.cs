@@ -258,7 +258,7 @@ namespace BELDETOR.Command
                 sConnection.Append("DataBase=" + sDB + ";");
                 sConnection.Append("User ID=" + sUser + ";");
                 sConnection.Append("Password=" + sPwd + ";");
-                sConnection.Append("Connect Timeout=" + iTimeOut.ToString() + ";");
+                sConnection.Append("Connect Timeout=" + (iTimeOut / 1000).ToString() + ";");
                 sConnection.Append("Pooling=true;");
                 return sConnection.ToString();
             }
