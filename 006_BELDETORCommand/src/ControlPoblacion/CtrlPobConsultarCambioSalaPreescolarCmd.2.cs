@@ -143,10 +143,8 @@ namespace BELDETOR.Command.ControlPoblacion
 
             DateTime FechaRegistroAuxiliar = dtoSalasNino.dFechaRegistro;
             modValue = System.DateTime.DaysInMonth(FechaRegistroAuxiliar.Year, FechaRegistroAuxiliar.Month);
-            // The date string is built as day/month/year, so Convert.ToDateTime only yields the
-            // last day of the month when the current culture parses day first. Example: 15 Feb
-            // 2024 becomes "29/2/2024".
-            FechaRegistroAuxiliar = Convert.ToDateTime(modValue.ToString() + "/" + FechaRegistroAuxiliar.Month.ToString() + "/" + FechaRegistroAuxiliar.Year.ToString());
+            // The last day of the registration month. Example: 15 Feb 2024 becomes 29 Feb 2024.
+            FechaRegistroAuxiliar = new DateTime(FechaRegistroAuxiliar.Year, FechaRegistroAuxiliar.Month, modValue);
 
             DateTime sigFechaRegistro;
             // DateAdd by one month clamps to the end of the target month, so 31 Jan 2024 gives 29
