@@ -163,12 +163,13 @@ namespace BELDETOR.Command.ControlPoblacion
                         }
                     }
                     // Success and failure are both reported through AddValidationError. An
-                    // exception caught below becomes a message, and the method still returns true.
+                    // exception caught below becomes a message, and the method returns false.
                     AddValidationError("El proceso se efectuó satisfactoriamente!");
                 }
                 catch (Exception ex)
                 {
                     AddValidationError("Error al ejecutar el cambio de sala." + ex.ToString());
+                    bRes = false;
                 }
             }
             else
@@ -382,6 +383,7 @@ namespace BELDETOR.Command.ControlPoblacion
                         catch (Exception ex)
                         {
                             AddValidationError("Error al ejecutar el cambio de sala." + ex.ToString());
+                            bRes = false;
                         }
                     }
                 }
