@@ -57,6 +57,10 @@ namespace BELDETOR.Command.ControlPoblacion
         protected override bool IsValidInput()
         {
             bool bIsInValid = true;
+            if (this.asistenciaDto == null)
+            {
+                return bIsInValid;
+            }
 
             BitacoraEnviosDao bitacoraEnviosDao = new BitacoraEnviosDao(this.sqlConnection, this.sqlTransaction);
             BitacoraEnviosDto dto = new BitacoraEnviosDto();
