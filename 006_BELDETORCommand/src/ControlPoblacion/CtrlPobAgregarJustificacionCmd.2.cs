@@ -161,9 +161,12 @@ namespace BELDETOR.Command.ControlPoblacion {
                     {
                         if (!ObtenerJustificacion())
                         {
-                            // The insert result is not checked, so a day is listed as inserted
-                            // even if the insert returns false.
-                            InsertarJustificacion();
+                            // A failed insert stops the command before the day is listed as
+                            // inserted.
+                            if (!InsertarJustificacion())
+                            {
+                                return false;
+                            }
                             JustificacionDto justificacionDto = new JustificacionDto();
                             justificacionDto.dFecha = dFecha;
                             listJustificacionInsertaDto.Add(justificacionDto);
@@ -184,9 +187,8 @@ namespace BELDETOR.Command.ControlPoblacion {
             }
             else
             {
-                ActualizarJustificacion();
                 iTipoJustificacion = 2;
-                bReturn = true;
+                bReturn = ActualizarJustificacion();
             }
 
             return bReturn;
