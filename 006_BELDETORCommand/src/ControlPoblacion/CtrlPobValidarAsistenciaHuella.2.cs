@@ -64,21 +64,22 @@ namespace BELDETOR.Command.ControlPoblacion
                 {
                     
                     // DateDiff is negative when the enrolment date is later than today. This path
-                    // returns true with a warning message and skips the room, hour and total
+                    // returns false with a warning message and skips the room, hour and total
                     // lookups.
                     if (DateAndTime.DateDiff(DateInterval.Day, Convert.ToDateTime(resultNino.dFechaInscripcion),
                         DateTime.Now.Date, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < 0)
                     {
                         sMensaje = "La Fecha de Asistencia es Anterior a la Fecha de Inscripción";
-                        return true;
+                        return false;
                     }
 
                     // The hour and totals are looked up only if the child has a room for the
-                    // month. Even when they are, exito stays false, so this path returns false.
+                    // month, and then this path returns true.
                     if (ObtenerTurnoSalaByCurpMesIngreso() == true)
                     {
                         ObtenerHoraByCurp();                        
                         ObtenerTotalEntradasSalidas();
+                        exito = true;
                     }
                     else
                     {
