@@ -60,15 +60,16 @@ namespace BELDETOR.Command.Expediente
             bool result = false;
             if (CrearCredencial() == true)
             {
-                // The result of the responsible-person insert is ignored, so a failure there does
-                // not stop the log entry or change the result.
+                // A failed responsible-person insert stops the log entry and leaves the result
+                // false.
+                bool bResponsable = true;
                 if (Convert.ToInt32(credencialExtendedDto.iCveTipoPersona) == 2)
                 {
-                    CrearCredencialResponsable();
+                    bResponsable = CrearCredencialResponsable();
                 }
-                // The log entry is written only after the credential insert succeeds. When either
+                // The log entry is written only after the credential inserts succeed. When any
                 // step fails, result stays false and a validation error is added.
-                if (InsertarBitacora() == true)
+                if (bResponsable == true && InsertarBitacora() == true)
                 {
                     result = true;
                 }
