@@ -32,5 +32,19 @@ namespace CSharp.Tests.DbAcceso
             Assert.Equal(1, Verifica(nueva, true));    // so it is installed again, and recorded
             Assert.Equal(0, Verifica("1.0", true));    // an older program version installs nothing
         }
+
+        [Fact]
+        public void LasPartesDeLaVersionSeComparanComoNumeros()
+        {
+            try
+            {
+                DbAsistencia.DatosPrueba.Sql("insert into instalacionserviciowin (Version, Fecha, Estatus) values ('1.5.10', now(), true)");
+                Assert.Equal(1, Verifica("1.6.0", true));   // 1.6.0 is above 1.5.10
+            }
+            finally
+            {
+                DbAsistencia.DatosPrueba.Sql("delete from instalacionserviciowin where Version in ('1.5.10', '1.6.0')");
+            }
+        }
     }
 }

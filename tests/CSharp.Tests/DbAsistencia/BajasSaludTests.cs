@@ -87,6 +87,31 @@ namespace CSharp.Tests.DbAsistencia
         }
 
         [Fact]
+        public void Baja_PorNoRecogerCredencialSinSolicitudInscritaSeRegistraSinEncuesta()
+        {
+            DateTime hoy = DateTime.Today;
+            string curp = Nino(hoy.AddYears(-3), hoy.AddDays(-60));
+            try
+            {
+                var alta = new BajasCrearBajaCmd(new BajaDto
+                {
+                    sCURPNino = curp, dFechaBaja = hoy, sCveTipoBaja = "01", sCveMotivoBaja = "04", sObservaciones = "PRUEBA"
+                });
+                var errores = alta.Execute();
+                Assert.True(errores.Count == 0, Mensajes(errores));
+                Assert.Equal(0, alta.GetResultRegistroEncuestaBajas());
+
+                var consulta = new BajasConsultarBajasCmd(new BajaDto { sCURPNino = curp });
+                consulta.Execute();
+                Assert.Equal("04", consulta.GetResult().Single().sCveMotivoBaja);
+            }
+            finally
+            {
+                Borra(curp);
+            }
+        }
+
+        [Fact]
         public void Vacuna_LaDosisAdicionalSeNumeraAvisaVencidaYAplicadaSaleDeLaAlarma()
         {
             DateTime hoy = DateTime.Today;
