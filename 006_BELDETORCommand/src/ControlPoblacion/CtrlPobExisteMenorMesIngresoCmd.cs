@@ -61,7 +61,7 @@ namespace BELDETOR.Command.ControlPoblacion
                 // Pads a single digit, e.g. "4" becomes "04", so iAno 2007 queries "200704".
                 if (Convert.ToInt32(Constants.dtoVariableMes.sMes).ToString().Length == 1)
                 {
-                    Constants.dtoVariableMes.sMes = "0" + Convert.ToString(Constants.dtoVariableMes.sMes);
+                    Constants.dtoVariableMes.sMes = "0" + Constants.dtoVariableMes.sMes;
                 }
                 dtoSalasNino.sMesIngreso = Convert.ToString(Constants.dtoVariableMes.iAno) + "" + Constants.dtoVariableMes.sMes;
                 returnSalasNinoDto = SalaninoDao.GET_SALAS_NINO_MES_INGRESO(dtoSalasNino);

@@ -104,7 +104,7 @@ namespace BELDETOR.Command.Expediente
                         // name needs no special case. Each name ends with a newline, e.g. "PEREZ
                         // LOPEZ ANA\n".
                         dto.sNinosDependientes = dto.sNinosDependientes 
-                            + itemNinoDto.sApellidoPaterno.Trim() + " " + itemNinoDto.sApellidoMaterno.Trim() + " " + itemNinoDto.sNombre.Trim() + Convert.ToString("\n");
+                            + itemNinoDto.sApellidoPaterno.Trim() + " " + itemNinoDto.sApellidoMaterno.Trim() + " " + itemNinoDto.sNombre.Trim() + "\n";
                     }
                 }
             }

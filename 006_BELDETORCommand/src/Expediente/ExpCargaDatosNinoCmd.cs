@@ -139,7 +139,7 @@ namespace BELDETOR.Command.Expediente
       NumeroSalaDao numSalaDao = new NumeroSalaDao(sqlConnection, sqlTransaction);
       // Reads resultNinosDto without a null check. PerformOperation calls this only after
       // AsignaValoresMenor has returned true, which keeps that safe to rely on.
-      numSalaDto.sCveNumeroSala = Convert.ToString(resultNinosDto.sCveNumeroSala);
+      numSalaDto.sCveNumeroSala = resultNinosDto.sCveNumeroSala;
       resultNumSalaDto = numSalaDao.GET_DESC_SALA_BY_CVE(numSalaDto);
 
       if(resultNumSalaDto != null)

@@ -64,7 +64,7 @@ namespace BELDETOR.Command.Sistema
                 vigDerechoCierre.iAnio = Convert.ToInt32(vigenciaDto.iAnio);
                 vigDerechoCierre.iMes = Convert.ToInt32(vigenciaDto.iMes);
                 // Period 2 is the value passed for the closing period of the month.
-                vigDerechoCierre.iPeriodo = Convert.ToByte(2);
+                vigDerechoCierre.iPeriodo = 2;
 
                 // The previous period is closed before the specific one; result is overwritten by
                 // the second call, so only the second call's outcome is returned.

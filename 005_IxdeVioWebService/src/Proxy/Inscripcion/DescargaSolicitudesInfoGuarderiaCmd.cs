@@ -293,7 +293,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                 dtoAsegurado.sCveUnidadMedica = oSolicitud.Asegurado.sCveUnidadMedica;
                 dtoAsegurado.sCveParentesco = oSolicitud.Asegurado.sCveParentesco;
                 dtoAsegurado.sCveDelegacion = oSolicitud.Asegurado.sCveDelegacion;
-                dtoAsegurado.siCveMovimiento = Convert.ToInt16(0);
+                dtoAsegurado.siCveMovimiento = 0;
 
                 dtoAsegurado.bPuedeDarBaja = oSolicitud.Asegurado.bPuedeDarBaja;
                 dtoAsegurado.bBecario = oSolicitud.Asegurado.bBecario;
