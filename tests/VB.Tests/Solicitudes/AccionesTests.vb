@@ -320,7 +320,7 @@ Namespace Solicitudes
                     Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolPenRegistro_Click")
                     Texto(frm, "txtFolio", folio)
                     Clic(frm, "btnConsultar")
-                    ' The designer hides Cancelar (btnEliminar): its click raised as the issue's try did.
+                    ' The designer hides Cancelar (btnEliminar), so its click is raised directly.
                     GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Busca(Of Button)(frm, "btnEliminar"), New Object() {EventArgs.Empty})
                     Texto(frm, "txtObservaCancela", "LO PIDE LA TUTORA")
                     Clic(frm, "btnAceptar")
