@@ -38,25 +38,25 @@ namespace BELDETOR.Dao
                 // If Read or mapping throws a non-SQL exception, the reader is left open, since it
                 // is closed only on the normal path.
                 SqlDataReader reader = cmd.ExecuteReader();
-                CrearCuentaDtoSync nnn = null;
+                CrearCuentaDtoSync cuenta = null;
 
                 List<CrearCuentaDtoSync> list = new List<CrearCuentaDtoSync>();
                 // Colocamos datos en la lista a tomar:
                 while (reader.Read())
                 {
-                    int myint = 0;
-                    nnn = new CrearCuentaDtoSync();
+                    int indice = 0;
+                    cuenta = new CrearCuentaDtoSync();
                     // Columns are read by position, so the procedure must return name, first
                     // surname, second surname and user, in that order.
-                    nnn.Nombre = DBNullToNotNull.GetString(reader, myint++);
-                    nnn.PrimerApellido = DBNullToNotNull.GetString(reader, myint++);
-                    nnn.SegundoApellido = DBNullToNotNull.GetString(reader, myint++);
-                    nnn.Usuario = DBNullToNotNull.GetString(reader, myint++);
+                    cuenta.Nombre = DBNullToNotNull.GetString(reader, indice++);
+                    cuenta.PrimerApellido = DBNullToNotNull.GetString(reader, indice++);
+                    cuenta.SegundoApellido = DBNullToNotNull.GetString(reader, indice++);
+                    cuenta.Usuario = DBNullToNotNull.GetString(reader, indice++);
                     // The personal e-mail is taken from the user column, so both carry the same
                     // value.
-                    nnn.CorreoPersonal = nnn.Usuario;
+                    cuenta.CorreoPersonal = cuenta.Usuario;
 
-                    list.Add(nnn);
+                    list.Add(cuenta);
                     result++;
                 }
                 reader.Close();

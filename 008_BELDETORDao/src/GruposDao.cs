@@ -38,13 +38,13 @@ namespace BELDETOR.Dao
                 while (reader.Read())
                 {
                     GrupoDto grupoAux;
-                    int myint = 0;
+                    int indice = 0;
                     grupoAux = new GrupoDto();
                     // Columns are read by position: group id, name, legal name, parent group id.
-                    grupoAux.sOIDGrupo = DBNullToNotNull.GetString(reader, myint++);
-                    grupoAux.sNombre = DBNullToNotNull.GetString(reader, myint++);
-                    grupoAux.sRazonSocial = DBNullToNotNull.GetString(reader, myint++);
-                    grupoAux.sOIDGrupoPadre = DBNullToNotNull.GetString(reader, myint++);
+                    grupoAux.sOIDGrupo = DBNullToNotNull.GetString(reader, indice++);
+                    grupoAux.sNombre = DBNullToNotNull.GetString(reader, indice++);
+                    grupoAux.sRazonSocial = DBNullToNotNull.GetString(reader, indice++);
+                    grupoAux.sOIDGrupoPadre = DBNullToNotNull.GetString(reader, indice++);
                     list.Add(grupoAux);
                 }
                 return list;
