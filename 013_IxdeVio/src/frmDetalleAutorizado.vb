@@ -261,7 +261,7 @@ Public Class frmDetalleAutorizado
   Private Sub ActivarHuella(ByVal accion As Framework.Util.Constants.BiometricMode)
     Try
       If frmHuella Is Nothing Then
-        frmHuella = New Huella(Me, pbHuella, txtResultadoHuella, txtCurp, Constants.BiometricSubjectType.Aination)
+        frmHuella = New Huella(Me, pbHuella, txtResultadoHuella, txtCurp, Constants.BiometricSubjectType.Autorizado)
       End If
 
       frmHuella.activate(accion)
@@ -697,7 +697,7 @@ Public Class frmDetalleAutorizado
         Dim nuevaHuella As New HuellaDigital.HDDigitalHuellaDto
 
         If frmHuella Is Nothing Then
-          frmHuella = New Huella(Me, pbHuella, txtResultadoHuella, txtCurp, Constants.BiometricSubjectType.Aination)
+          frmHuella = New Huella(Me, pbHuella, txtResultadoHuella, txtCurp, Constants.BiometricSubjectType.Autorizado)
           Dim huellaCaptura As Byte()
           huellaCaptura = frmHuella.ObtenerTemplateHuella()
           frmHuella.dispose()

@@ -241,7 +241,7 @@ namespace BELDETOR.Framework.Util
         public enum BiometricSubjectType
         {
             Tutor = 1,
-            Aination = 2
+            Autorizado = 2
         }
 
         /// <summary>
