@@ -191,7 +191,7 @@ namespace BELDETOR.Command.Bajas
                 NinoDto ninoDto = new NinoDto();
                 ninoDto.StartNullDto();
                 ninoDto.sCURPNino = bajasDto.sCURPNino;
-                ninoDto.siCveEstatus = 4; //Estatus de Baja
+                ninoDto.siCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
                 x = ninoDao.UPDATE_NINO(ninoDto);
                 #endregion
 
@@ -236,7 +236,7 @@ namespace BELDETOR.Command.Bajas
                             AseguradoDto aseguradoDto = new AseguradoDto();
                             aseguradoDto.StartNullDto();
                             aseguradoDto.sNSS = ninoDebug.sNSS;
-                            aseguradoDto.siCveEstatus = 4;//Dado de baja
+                            aseguradoDto.siCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
                             x = aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
                         }
                     }

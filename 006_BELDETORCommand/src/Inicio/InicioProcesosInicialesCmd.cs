@@ -480,7 +480,7 @@ namespace BELDETOR.Command.Inicio
             {
                 ninoDto = new NinoDto();
                 ninoDto.StartNullDto();
-                ninoDto.siCveEstatus = 4;
+                ninoDto.siCveEstatus = (short)Constants.EEstatus.Baja;
                 ninoDto.sCURPNino = o.sCURPNino.Trim();
                 ninoDao.UPDATE_NINO(ninoDto);
 
@@ -491,7 +491,7 @@ namespace BELDETOR.Command.Inicio
 
                 solicitudDto = new SolicitudDto();
                 solicitudDto.StartNullDto();
-                solicitudDto.iCveEstatus = 4;
+                solicitudDto.iCveEstatus = (short)Constants.EEstatus.Baja;
                 solicitudDto.sCURPNino = o.sCURPNino;
                 solicitudDao.UPDATE_ESTATUS_SOLICITUD(solicitudDto);
                 
@@ -508,7 +508,7 @@ namespace BELDETOR.Command.Inicio
                     {
                         aseguradoDto = new AseguradoDto();
                         aseguradoDto.StartNullDto();
-                        aseguradoDto.siCveEstatus = 4;
+                        aseguradoDto.siCveEstatus = (short)Constants.EEstatus.Baja;
                         aseguradoDto.sNSS = ninoDto.sNSS;
                         aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
                     }
