@@ -55,7 +55,7 @@ Public Class DataSyncDiscapacidadesNinoCmd
         ' The service is called only when there are rows to send. With zero rows,
         ' iNumeroRegistrosCentral and bEstatus keep whatever values the caller's dto already had.
         If EnvioInformacion.Instancia.DatosDiscapacidadNino.Count > 0 Then
-            Dim mytt As List(Of DiscapacidadNinoDtoSync) = EnviarDiscapacidadNino()
+            Dim listDiscapacidadNino As List(Of DiscapacidadNinoDtoSync) = EnviarDiscapacidadNino()
             ' The central count is the number of rows handed to the service, not a count returned
             ' by the server. For example, 12 local rows sent gives iNumeroRegistrosCentral = 12.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosDiscapacidadNino.Count
