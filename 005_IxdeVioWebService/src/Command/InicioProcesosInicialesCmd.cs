@@ -636,7 +636,7 @@ namespace IxdeVio.Web.Service.Command
                 CredencialDto objCredencialDto = new CredencialDto();
                 objCredencialDto.StartNullDto();
                 objCredencialDto.sCURPNino = oNino.sCURPNino.Trim();
-                objCredencialDto.iCveEstatus = (short)8;
+                objCredencialDto.iCveEstatus = (short)Constants.ECredencial.BAJA;
 
                 List<CredencialDto> lNinoCredenciales = new List<CredencialDto>();
                 // The credentials are read before the status-8 update on the next line. The

@@ -208,7 +208,7 @@ namespace BELDETOR.Command.Bajas
                 SolicitudDto solDto = new SolicitudDto();
                 solDto.StartNullDto();
                 solDto.sCURPNino = bajasDto.sCURPNino;
-                solDto.iCveEstatus = (short)4;//Estatus de Baja
+                solDto.iCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
                 x = solDao.UPDATE_ESTATUS_SOLICITUD(solDto);
                 #endregion
 

@@ -214,7 +214,7 @@ namespace BELDETOR.Command.Bajas
       ninoDto.sCURPNino = this.bajasDto.sCURPNino;
       // The same status code 4 is written to the child, the application and, further down, the
       // insured person.
-      ninoDto.siCveEstatus = (short)4;
+      ninoDto.siCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
       result = ninoDao.UPDATE_NINO(ninoDto);
 
       CredencialDao credencialDao = new CredencialDao(this.sqlConnection, this.sqlTransaction);
@@ -227,7 +227,7 @@ namespace BELDETOR.Command.Bajas
       SolicitudDto solDto = new SolicitudDto();
       solDto.StartNullDto();
       solDto.sCURPNino = this.bajasDto.sCURPNino;
-      solDto.iCveEstatus = (short)4;
+      solDto.iCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
       result = solDao.UPDATE_ESTATUS_SOLICITUD(solDto);
 
       NinoDto ninoSindocaDto = new NinoDto();
@@ -250,7 +250,7 @@ namespace BELDETOR.Command.Bajas
             AseguradoDto aseguradoDto = new AseguradoDto();
             aseguradoDto.StartNullDto();
             aseguradoDto.sNSS = ninoSindocaDto.sNSS;
-            aseguradoDto.siCveEstatus = (short)4;
+            aseguradoDto.siCveEstatus = (short)BELDETOR.Framework.Util.Constants.EEstatus.Baja;
             result = aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
           }
         }
