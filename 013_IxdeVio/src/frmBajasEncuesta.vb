@@ -138,7 +138,7 @@ Public Class frmBajasEncuesta
                 ' Objeto que se guardara (uso en validacion)
                 Dim objetoTag = New With {.IdPregunta = pregunta.Id, .Categoria = estaCategoria.Nombre, .Excluyente = pregunta.Excluyente}
                 ' Hay respuesta tipo de seleccion.
-                If pregunta.TipoRespuesta = Convert.ToByte(1) Then
+                If pregunta.TipoRespuesta = 1 Then
                     ' Creamos el ckb de acuerdo a la pregunta y ubicacion.
                     Dim ckbPregunta As New CheckBox()
                     ckbPregunta.AutoSize = True
@@ -153,7 +153,7 @@ Public Class frmBajasEncuesta
                     AddHandler ckbPregunta.CheckedChanged, AddressOf ckbPregunta_CheckedChanged
 
                     pnlCuestionario.Controls.Add(ckbPregunta)
-                ElseIf pregunta.TipoRespuesta = Convert.ToByte(3) Then
+                ElseIf pregunta.TipoRespuesta = 3 Then
                     ' This value is used both as the text box height in pixels and as the extra
                     ' vertical advance after it.
                     Dim textoMaxLineas As Integer = 50
