@@ -46,11 +46,11 @@ namespace BELDETOR.Command.Inscripcion
         {
             bool result = true;
 
-            int countNinoInHPHP = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.VALIDADO)).Count();
+            int countNinoValidado = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.VALIDADO)).Count();
 
             int countNinoInAzcatpotzalco = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.PENDIENTE_AZCAPOTZALCO)).Count();
 
-            int countNinoInPendiente = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.INSCRITO)).Count();
+            int countNinoInscrito = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.INSCRITO)).Count();
 
             // An application counts as another centre when any of the four keys differs from this
             // centre's constants: delegation, locality, scheme and unit number. An application
@@ -77,10 +77,10 @@ namespace BELDETOR.Command.Inscripcion
 
             resultadoValidacionSolicitudesDto.Mensaje = "";
             resultadoValidacionSolicitudesDto.continuaProceso = true;
-            // Every application counted as another centre is also counted in countNinoInPendiente,
+            // Every application counted as another centre is also counted in countNinoInscrito,
             // so both counts are positive together. That also guarantees solicitudIns is not null
             // inside this block.
-            if (countNinoInPendiente > 0 && countNinoInInscritoOtroCentro > 0)
+            if (countNinoInscrito > 0 && countNinoInInscritoOtroCentro > 0)
             {
                 resultadoValidacionSolicitudesDto.Mensaje =  "El menor está inscrito en la guardería  " + solicitudIns.sCveEsquema.Trim() + "-" + solicitudIns.sNumeroUnidad.Trim() + " " + solicitudIns.sNombreUnidad.Trim() + ", favor de avisar al trabajador asegurado que debe de darlo de baja de lo contrario no procederá su inscripción.";
                 resultadoValidacionSolicitudesDto.continuaProceso = false;
