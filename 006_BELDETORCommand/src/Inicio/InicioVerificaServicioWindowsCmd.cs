@@ -35,15 +35,11 @@ namespace BELDETOR.Command.Inicio
                 EjecutaServicioWin(ref respuesta);
         }
 
-        private string sVersionApp = "";
         private List<InstalacionServicioWinDto> listUltimaVersionSerWin = new List<InstalacionServicioWinDto>();
 
         public InicioVerificaServicioWindowsCmd(InstalacionServicioWinExtendedDto dto)
         {
             instalacionSerWinExtDto = dto;
-            // Dots are removed to keep the version as one string of digits, e.g. "2.1.4" becomes "214".
-            // ActualizaVersion compares versions part by part; each part must be all digits, or Convert.ToInt32 throws.
-            sVersionApp = instalacionSerWinExtDto.sVersion.Replace(".", "");
         }
 
         protected override string GetName()
@@ -214,13 +210,11 @@ namespace BELDETOR.Command.Inicio
             bool resultado = false;
             ServiceController monitorProcesos = new ServiceController();
 
-            string sVersionDB = "";
-
-            //Se remplazan los punto de las versiones.
-            sVersionDB = listUltimaVersionSerWin[0].sVersion.Replace(".", "");
+            // The versions are compared part by part; each part must be all digits, or Convert.ToInt32 throws.
+            int iComparacion = ComparaVersiones(listUltimaVersionSerWin[0].sVersion, instalacionSerWinExtDto.sVersion);
 
             //Se obtiene la última versión, si la versión registrada es igual es igual a la última versión del sistema verificamos le estatus.
-            if (ComparaVersiones(listUltimaVersionSerWin[0].sVersion, instalacionSerWinExtDto.sVersion) == 0)
+            if (iComparacion == 0)
             {
                 // Same version but bEstatus false means the install did not complete, so it is
                 // raised again for the registered version.
@@ -250,7 +244,7 @@ namespace BELDETOR.Command.Inicio
             }
 
             //Si la versión del sistema es superior a la versión registrada en la BD, manda a llamar la función que genera una nueva versión.
-            else if (ComparaVersiones(listUltimaVersionSerWin[0].sVersion, instalacionSerWinExtDto.sVersion) < 0)
+            else if (iComparacion < 0)
             {
                 // Application newer than the database: a new version row is inserted and
                 // installed.
