@@ -294,7 +294,7 @@ Public Class TextValidator
                 Else
                     Dim iDigitoVerificador As Double
                     Dim i As Integer, iProducto As Integer, iTotal As Integer
-                    iDigitoVerificador = Val(Mid(Text, Len(Trim(Text)), 1))
+                    iDigitoVerificador = Val(Mid(Trim(Text), Len(Trim(Text)), 1))
                     iTotal = 0
                     Dim iBandera As Integer
                     iBandera = 0
@@ -303,10 +303,10 @@ Public Class TextValidator
                     ' which matches.
                     For i = Len(Trim(Text)) - 1 To 1 Step -1
                         If iBandera = 0 Then
-                            iProducto = Val(Mid(Text, i, 1)) * 2
+                            iProducto = Val(Mid(Trim(Text), i, 1)) * 2
                             iBandera = 1
                         Else
-                            iProducto = Val(Mid(Text, i, 1)) * 1
+                            iProducto = Val(Mid(Trim(Text), i, 1)) * 1
                             iBandera = 0
                         End If
                         If iProducto > 9 Then
@@ -346,7 +346,7 @@ Public Class TextValidator
                     End If
                     ' Uses the uppercase text from QuitaAcentos, so a leading letter is mapped
                     ' to a number.
-                    If DigitoVerifRegPatronal(Text) <> Integer.Parse(Mid(Text, Len(Text), 1)) Then
+                    If DigitoVerifRegPatronal(Text) <> Val(Mid(Text, Len(Text), 1)) Then
                         ep.SetError(Me, "Aviso en el dígito verificador del Número de Registro Patronal")
                     End If
                 End If
@@ -386,7 +386,7 @@ Public Class TextValidator
                     ep.SetError(Me, "El texto debe ser únicamente de numéricos, sin caracteres especiales y con un tamaño máximo de " & MaskSize & " caracteres")
                 End If
             Case Types.CP
-                Dim reg As Regex = New Regex("[0-9]{5}")
+                Dim reg As Regex = New Regex("^[0-9]{5}$")
                 If Not reg.IsMatch(Text) Then
                     ep.SetError(Me, "El formato de Código Postal es: aaaaa (a es numérico)")
                 End If
@@ -400,7 +400,7 @@ Public Class TextValidator
                 End If
             Case Types.Hora24
                 ' The minute alternatives together cover 00 to 59.
-                Dim reg As Regex = New Regex("(0[0-9]|1[0-9]|2[0123]):(0[0-9]|1[0-9]|2[0-9]|3[0-9]|4[0-9]|5[0-9])")
+                Dim reg As Regex = New Regex("^(0[0-9]|1[0-9]|2[0123]):(0[0-9]|1[0-9]|2[0-9]|3[0-9]|4[0-9]|5[0-9])$")
                 If Not reg.IsMatch(Text) Then
                     ep.SetError(Me, "El formato de la Hora es: hh:mm (hh entre 00 y 23 y mm entre 00 y 59)")
                 End If
