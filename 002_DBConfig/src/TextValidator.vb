@@ -115,7 +115,7 @@ Public Class TextValidator
             Me.Text = Replace(Me.Text, "Ü", "U")
         End If
 
-        Me.Text = Me.Text.ToUpper()
+        If mUpperCase Then Me.Text = Me.Text.ToUpper()
         ' Assigning Text moves the caret to the start. This puts it back after the last character.
         Me.Select(Len(Text), 0)
     End Sub
@@ -271,12 +271,13 @@ Public Class TextValidator
                     TelefonoMask(c)
             End Select
         End If
+        MyBase.OnKeyPress(e)
     End Sub
 
     'Validates all the text in the TextValidator
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         Dim reg As New TextValidator
-        ' Runs first so the type checks see text that is upper-case and has no accents. ToUpper
+        ' Runs first so the type checks see text with no accents, upper-case when UpperCase is set. ToUpper
         ' turns ñ into Ñ, which the Texto pattern allows.
         QuitaAcentos()
 
@@ -339,8 +340,8 @@ Public Class TextValidator
 
             Case Types.CURP
                 ' 18 characters: 4 letters, 6 digits for the birth date, H or M, 5 letters, a
-                ' letter or digit, and a final digit. The lower-case ranges are redundant after
-                ' QuitaAcentos.
+                ' letter or digit, and a final digit. The lower-case ranges matter only when
+                ' UpperCase is off.
                 Dim curp As String = "[A-Za-z]{4}[0-9]{6}[HM]{1}[A-Za-z]{5}[A-Za-z0-9]{1}[0-9]{1}"
 
                 regex = New Regex(curp)
@@ -350,7 +351,7 @@ Public Class TextValidator
                 End If
             Case Types.NRP
 
-                Dim nrp As String = "[A-Za-z0-9][0-9]{10}"
+                Dim nrp As String = "^[A-Za-z0-9][0-9]{10}$"
                 regex = New Regex(nrp)
                 If (regex.IsMatch(Me.Text) = False) Then
                     ep.SetError(Me, "El formato de NRP es: xaaaaaaaaaa (a es numérico y x alfanumérico)")
@@ -410,14 +411,14 @@ Public Class TextValidator
                 End If
 
             Case Types.CP
-                regex = New Regex("[0-9]{5}")
+                regex = New Regex("^[0-9]{5}$")
                 If (regex.IsMatch(Me.Text) = False) Then
                     ep.SetError(Me, "El formato de Código Postal es: aaaaa (a es numérico)")
                 End If
 
             Case Types.Email
 
-                regex = New Regex("\w+([-+.]\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*")
+                regex = New Regex("^\w+([-+.]\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*$")
                 If (regex.IsMatch(Me.Text) = False) Then
                     ' An empty e-mail is not flagged here. Emptiness is left to the Requerido
                     ' check below.
@@ -429,7 +430,7 @@ Public Class TextValidator
             Case Types.Hora24
 
                 ' Hours 00-23 and minutes 00-59, always two digits each.
-                regex = New Regex("(0[0-9]|1[0-9]|2[0123]):(0[0-9]|1[0-9]|2[0-9]|3[0-9]|4[0-9]|5[0-9])")
+                regex = New Regex("^(0[0-9]|1[0-9]|2[0123]):(0[0-9]|1[0-9]|2[0-9]|3[0-9]|4[0-9]|5[0-9])$")
                 If (regex.IsMatch(Me.Text) = False) Then
                     ep.SetError(Me, "El formato de la Hora es: hh:mm (hh entre 00 y 23 y mm entre 00 y 59)")
                 End If
@@ -447,6 +448,7 @@ Public Class TextValidator
         If mUpperCase Then
             Me.Text = Me.Text.ToUpper()
         End If
+        MyBase.OnValidated(e)
     End Sub
 
 
