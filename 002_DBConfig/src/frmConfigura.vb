@@ -60,6 +60,7 @@ Partial Public Class frmConfigura
         ' is.
         sPathXML = Path.GetDirectoryName(Assembly.GetEntryAssembly.Location) & "\"
         sArchivoConn = sPathXML & "conn.xml"
+        Me.sArchivoConn = sArchivoConn
 
         Try
 
@@ -91,6 +92,7 @@ Partial Public Class frmConfigura
 
         sPathXML = Path.GetDirectoryName(Assembly.GetEntryAssembly.Location) & "\"
         sArchivoConn = sPathXML & "conn.xml"
+        Me.sArchivoConn = sArchivoConn
 
         Try
 
