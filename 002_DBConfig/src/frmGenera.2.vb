@@ -83,6 +83,7 @@ Public Class frmGenera
 
         ' This connection targets master (see StrConnection), not the database being generated.
         Cn = New SqlConnection(StrConnection())
+        Try
         Cn.Open()
 
         Dim cmd As New DBConfGenerarBdCmd(bdao, Cn)
@@ -101,10 +102,12 @@ Public Class frmGenera
             MsgBox("La Base de Datos se genero exitosamente", MsgBoxStyle.Information, "Genera BD")
         End If
 
-        If Cn.State = ConnectionState.Open Then
-            Cn.Close()
-        End If
-        Cn = Nothing
+        Finally
+            If Cn.State = ConnectionState.Open Then
+                Cn.Close()
+            End If
+            Cn = Nothing
+        End Try
 
         Me.Close()
 
