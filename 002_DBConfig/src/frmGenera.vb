@@ -85,13 +85,14 @@ Public Class frmGenera
         Me.Cn = New SqlClient.SqlConnection(Me.StrConnection)
         ' StrConnection always names master as the database.
         Me.Cn.Open()
+        Try
 
         'Creación de Base de Datos....................
 
         Dim CmdInsert As New DBConfGenerarBdCmd(dto, Cn)
         Me.listException = CmdInsert.Execute
-        ' An empty list is the only success path. Only then are the connection and the form
-        ' closed. On any error the form stays open.
+        ' An empty list is the only success path. Only then is the form closed; the connection
+        ' is closed in every case. On any error the form stays open.
         If Me.listException.Count > 0 Then
             If ErrorHandler.HasFatalErrors(Me.listException) Then
                 Me.listException.OrderBySeverity()
@@ -107,6 +108,12 @@ Public Class frmGenera
             Cn = Nothing
             Me.Close()
         End If
+
+        Finally
+            If Cn IsNot Nothing AndAlso Cn.State = ConnectionState.Open Then
+                Cn.Close()
+            End If
+        End Try
 
     End Sub
 
