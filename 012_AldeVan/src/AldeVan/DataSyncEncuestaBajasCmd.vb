@@ -77,21 +77,21 @@ Public Class DataSyncEncuestaBajasCmd
         sent.UrlServer = strServer
         ' Este sera el orden en el cual se van a sincronizar las tablas
         ' 1. Encuesta Baja Programacion
-        GenerarListadoEncBajaProgramacion()
+        Dim generadoProgramacion As Boolean = GenerarListadoEncBajaProgramacion()
         Dim listadoDtoEncBajaProgramacion As List(Of EncBajaProgramacionDtoSync)
         ' Skips the send and the status update when no pending schedules were listed, so an empty
         ' table makes no server call.
-        If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosEncBajaProgramacion.Count > 0 Then
+        If generadoProgramacion AndAlso IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosEncBajaProgramacion.Count > 0 Then
             listadoDtoEncBajaProgramacion = EnviarEncBajaProgramacion()
             ActualizaStatusEnvioEncBajaProgramacion(listadoDtoEncBajaProgramacion)
         End If
         ' 2 .EncBajaRespuesta
 
-        GenerarListadoEncBajaRespuesta()
+        Dim generadoRespuesta As Boolean = CBool(GenerarListadoEncBajaRespuesta())
         ' Answers carry the IdProgramacion of a schedule, and schedules are sent first in this
         ' run.
         Dim ListadoEncBajaRespuesta As List(Of EncBajaRespuestaDtoSync)
-        If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosEncBajaRespuesta.Count > 0 Then
+        If generadoRespuesta AndAlso IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosEncBajaRespuesta.Count > 0 Then
             ListadoEncBajaRespuesta = EnviarEncBajaRespuesta()
             ActualizaStatusEnvioEncBajaRespuesta(ListadoEncBajaRespuesta)
         End If
@@ -159,8 +159,10 @@ Public Class DataSyncEncuestaBajasCmd
         RaiseEvent MandaMensaje("Enviando Información de Encuesta Baja Respuesta")
         Try
             lDto = sync.EnvioEncBajaRespuesta()
-        Catch ex As Exception
+        Catch ex As WebException
             ObtieneError(ex)
+        Catch ex As Exception
+            ExceptionList.Add(New AbstractException(ex.Message))
         End Try
 
         Return lDto
@@ -194,7 +196,7 @@ Public Class DataSyncEncuestaBajasCmd
             Return success
         Catch ex As Exception
             ExceptionList.Add(New AbstractException(ex.Message))
-            Exit Function
+            Return False
         End Try
     End Function
 
@@ -248,8 +250,10 @@ Public Class DataSyncEncuestaBajasCmd
         RaiseEvent MandaMensaje("Enviando Información de Encuesta Baja Programacion")
         Try
             lDto = sync.EnvioEncBajaProgramacion()
-        Catch ex As Exception
+        Catch ex As WebException
             ObtieneError(ex)
+        Catch ex As Exception
+            ExceptionList.Add(New AbstractException(ex.Message))
         End Try
 
         Return lDto
