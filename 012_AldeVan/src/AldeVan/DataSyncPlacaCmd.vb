@@ -184,12 +184,12 @@ Namespace AldeVan
             Dim dtoPca_ConcentradoRaciones As New Dto.Pca_ConcentradoRacionesDto
             Dim dao As Pca_ConcentradoRacionesDao
             Try
-                dao = New Pca_ConcentradoRacionesDao(Me.sqlConnection, Me.sqlTransaction)
-                Dim result = dao.SEARCH_PCA_CONCENTRADO_RACIONES_SYNC()
-                Dim dtowsPca_ConcentradoRaciones As BDSIAGSync.Pca_ConcentradoRacionesDtoSync
                 ' The list is emptied before filling, so rows left from an earlier fill of this
                 ' shared list are not sent again.
                 ProxySinc.EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones.Clear()
+                dao = New Pca_ConcentradoRacionesDao(Me.sqlConnection, Me.sqlTransaction)
+                Dim result = dao.SEARCH_PCA_CONCENTRADO_RACIONES_SYNC()
+                Dim dtowsPca_ConcentradoRaciones As BDSIAGSync.Pca_ConcentradoRacionesDtoSync
                 For Each dtoPca_ConcentradoRaciones In result
 
                     dtowsPca_ConcentradoRaciones = New BDSIAGSync.Pca_ConcentradoRacionesDtoSync
@@ -229,10 +229,12 @@ Namespace AldeVan
             RaiseEvent MandaMensaje("Enviando Información de Concentrado de Raciones Pla.C.A.")
             Try
                 resultEPca_ConcentradoRaciones = Proxy.EnvioPca_ConcentradoRaciones()
-            Catch ex As Exception
+            Catch ex As System.Net.WebException
                 ' Only the status message from ObtieneError is added here. The returned list stays
                 ' empty.
                 ObtieneError(ex)
+            Catch ex As Exception
+                Me.ExceptionList.Add(New AbstractException(ex.Message))
             End Try
             Return resultEPca_ConcentradoRaciones
         End Function
@@ -298,12 +300,12 @@ Namespace AldeVan
             Dim dtoPca_Censo As New Dto.Pca_CensoDto
             Dim dao As Pca_CensoDao
             Try
-                dao = New Pca_CensoDao(Me.sqlConnection, Me.sqlTransaction)
-                Dim result = dao.SEARCH_PCA_CENSO_SYNC()
-                Dim dtowsPca_Censo As BDSIAGSync.Pca_CensoDtoSync
                 ' Emptied before filling, so only rows from this search reach the Count test and
                 ' the send.
                 ProxySinc.EnvioInformacion.Instancia.DatosPca_Censo.Clear()
+                dao = New Pca_CensoDao(Me.sqlConnection, Me.sqlTransaction)
+                Dim result = dao.SEARCH_PCA_CENSO_SYNC()
+                Dim dtowsPca_Censo As BDSIAGSync.Pca_CensoDtoSync
                 For Each dtoPca_Censo In result
 
                     dtowsPca_Censo = New BDSIAGSync.Pca_CensoDtoSync
@@ -392,11 +394,11 @@ Namespace AldeVan
             Dim dtoPca_Censo_Detalle As New Dto.Pca_Censo_DetalleDto
             Dim dao As Pca_Censo_DetalleDao
             Try
+                ' Emptied before filling, like the other lists on the shared proxy.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_Censo_Detalle.Clear()
                 dao = New Pca_Censo_DetalleDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_CENSO_DETALLE_SYNC()
                 Dim dtowsPca_Censo_Detalle As BDSIAGSync.Pca_Censo_DetalleDtoSync
-                ' Emptied before filling, like the other lists on the shared proxy.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_Censo_Detalle.Clear()
                 For Each dtoPca_Censo_Detalle In result
 
                     dtowsPca_Censo_Detalle = New BDSIAGSync.Pca_Censo_DetalleDtoSync
@@ -488,12 +490,12 @@ Namespace AldeVan
             Dim dtoPca_CatProveedor As New Dto.Pca_CatProveedorDto
             Dim dao As Pca_CatProveedorDao
             Try
-                dao = New Pca_CatProveedorDao(Me.sqlConnection, Me.sqlTransaction)
-                Dim result = dao.SEARCH_PCA_CAT_PROVEEDOR_SYNC()
-                Dim dtowsPca_CatProveedor As BDSIAGSync.Pca_CatProveedorDtoSync
                 ' Emptied before filling, so supplier rows from an earlier fill are not sent
                 ' again.
                 ProxySinc.EnvioInformacion.Instancia.DatosPca_CatProveedor.Clear()
+                dao = New Pca_CatProveedorDao(Me.sqlConnection, Me.sqlTransaction)
+                Dim result = dao.SEARCH_PCA_CAT_PROVEEDOR_SYNC()
+                Dim dtowsPca_CatProveedor As BDSIAGSync.Pca_CatProveedorDtoSync
                 For Each dtoPca_CatProveedor In result
 
                     dtowsPca_CatProveedor = New BDSIAGSync.Pca_CatProveedorDtoSync
@@ -592,11 +594,11 @@ Namespace AldeVan
             Dim dtoPca_OrdenCompra As New Dto.Pca_OrdenCompraDto
             Dim dao As Pca_OrdenCompraDao
             Try
+                ' Emptied before filling, so only rows from this search are sent.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_OrdenCompra.Clear()
                 dao = New Pca_OrdenCompraDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_ORDEN_COMPRA_SYNC()
                 Dim dtowsPca_OrdenCompra As BDSIAGSync.Pca_OrdenCompraDtoSync
-                ' Emptied before filling, so only rows from this search are sent.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_OrdenCompra.Clear()
                 For Each dtoPca_OrdenCompra In result
 
                     dtowsPca_OrdenCompra = New BDSIAGSync.Pca_OrdenCompraDtoSync
@@ -689,11 +691,11 @@ Namespace AldeVan
             Dim dtoPca_OrdenCompra_Detalle As New Dto.Pca_OrdenCompra_DetalleDto
             Dim dao As Pca_OrdenCompra_DetalleDao
             Try
+                ' Emptied before filling, like the other lists on the shared proxy.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_OrdenCompra_Detalle.Clear()
                 dao = New Pca_OrdenCompra_DetalleDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_ORDEN_COMPRA_DETALLE_SYNC()
                 Dim dtowsPca_OrdenCompra_Detalle As BDSIAGSync.Pca_OrdenCompra_DetalleDtoSync
-                ' Emptied before filling, like the other lists on the shared proxy.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_OrdenCompra_Detalle.Clear()
                 For Each dtoPca_OrdenCompra_Detalle In result
 
                     dtowsPca_OrdenCompra_Detalle = New BDSIAGSync.Pca_OrdenCompra_DetalleDtoSync
@@ -860,11 +862,11 @@ Namespace AldeVan
             Dim dtoPca_MinutaDesarrollada As New Dto.Pca_MinutaDesarrolladaDto
             Dim dao As Pca_MinutaDesarrolladaDao
             Try
+                ' Emptied before filling, so only rows from this search are sent.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Clear()
                 dao = New Pca_MinutaDesarrolladaDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_MINUTA_DESARROLLADA_SYNC()
                 Dim dtowsPca_MinutaDesarrollada As BDSIAGSync.Pca_MinutaDesarrolladaDtoSync
-                ' Emptied before filling, so only rows from this search are sent.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Clear()
                 For Each dtoPca_MinutaDesarrollada In result
 
                     dtowsPca_MinutaDesarrollada = New BDSIAGSync.Pca_MinutaDesarrolladaDtoSync
@@ -976,11 +978,11 @@ Namespace AldeVan
             Dim dtoPca_MinutaDesarrollada_Detalle As New Dto.Pca_MinutaDesarrollada_DetalleDto
             Dim dao As Pca_MinutaDesarrollada_DetalleDao
             Try
+                ' Emptied before filling, like the other lists on the shared proxy.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Clear()
                 dao = New Pca_MinutaDesarrollada_DetalleDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_MINUTA_DESARROLLADA_DETALLE_SYNC()
                 Dim dtowsPca_MinutaDesarrollada_Detalle As BDSIAGSync.Pca_MinutaDesarrollada_DetalleDtoSync
-                ' Emptied before filling, like the other lists on the shared proxy.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Clear()
                 For Each dtoPca_MinutaDesarrollada_Detalle In result
 
                     dtowsPca_MinutaDesarrollada_Detalle = New BDSIAGSync.Pca_MinutaDesarrollada_DetalleDtoSync
@@ -1097,11 +1099,11 @@ Namespace AldeVan
             Dim dtoPca_IntercambioTiempoAlimentacion As New Dto.Pca_IntercambioTiempoAlimentacionDto
             Dim dao As Pca_IntercambioTiempoAlimentacionDao
             Try
+                ' Emptied before filling, so only rows from this search are sent.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_IntercambioTiempoAlimentacion.Clear()
                 dao = New Pca_IntercambioTiempoAlimentacionDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_INTERCAMBIO_TIEMPO_ALIMENTACION_SYNC()
                 Dim dtowsPca_IntercambioTiempoAlimentacion As BDSIAGSync.Pca_IntercambioTiempoAlimentacionDtoSync
-                ' Emptied before filling, so only rows from this search are sent.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_IntercambioTiempoAlimentacion.Clear()
                 For Each dtoPca_IntercambioTiempoAlimentacion In result
 
                     dtowsPca_IntercambioTiempoAlimentacion = New BDSIAGSync.Pca_IntercambioTiempoAlimentacionDtoSync
@@ -1194,11 +1196,11 @@ Namespace AldeVan
             Dim dtoPca_ControlFrutasMinutaDesarrollada As New Dto.Pca_ControlFrutasMinutaDesarrolladaDto
             Dim dao As Pca_ControlFrutasMinutaDesarrolladaDao
             Try
+                ' Emptied before filling, like the other lists on the shared proxy.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_ControlFrutasMinutaDesarrollada.Clear()
                 dao = New Pca_ControlFrutasMinutaDesarrolladaDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_CONTROL_FRUTAS_MINUTA_DESARROLLADA_SYNC()
                 Dim dtowsPca_ControlFrutasMinutaDesarrollada As BDSIAGSync.Pca_ControlFrutasMinutaDesarrolladaDtoSync
-                ' Emptied before filling, like the other lists on the shared proxy.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_ControlFrutasMinutaDesarrollada.Clear()
                 For Each dtoPca_ControlFrutasMinutaDesarrollada In result
 
                     dtowsPca_ControlFrutasMinutaDesarrollada = New BDSIAGSync.Pca_ControlFrutasMinutaDesarrolladaDtoSync
@@ -1291,14 +1293,14 @@ Namespace AldeVan
             Dim dtoPca_StockAlimentos_Detalle As New Dto.Pca_StockAlimentos_DetalleDto
             Dim dao As Pca_StockAlimentos_DetalleDao
             Try
+                ' Emptied before filling, so only rows from this search are sent.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Clear()
                 dao = New Pca_StockAlimentos_DetalleDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_STOCK_ALIMENTOS_DETALLE_SYNC()
                 ' This step uses the DtoDSync type, unlike the DtoSync types of the other steps.
                 ' Its Enviar, ConvertTo and ActualizaStatus methods use the same type, and the
                 ' proxy list has to accept it.
                 Dim dtowsPca_StockAlimentos_Detalle As BDSIAGSync.Pca_StockAlimentos_DetalleDtoDSync
-                ' Emptied before filling, so only rows from this search are sent.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Clear()
                 For Each dtoPca_StockAlimentos_Detalle In result
 
                     dtowsPca_StockAlimentos_Detalle = New BDSIAGSync.Pca_StockAlimentos_DetalleDtoDSync
@@ -1392,11 +1394,11 @@ Namespace AldeVan
             Dim dtoPca_MovimientosStock As New Dto.Pca_MovimientosStockDto
             Dim dao As Pca_MovimientosStockDao
             Try
+                ' Emptied before filling, like the other lists on the shared proxy.
+                ProxySinc.EnvioInformacion.Instancia.DatosPca_MovimientosStock.Clear()
                 dao = New Pca_MovimientosStockDao(Me.sqlConnection, Me.sqlTransaction)
                 Dim result = dao.SEARCH_PCA_MOVIMIENTOS_STOCK_SYNC()
                 Dim dtowsPca_MovimientosStock As BDSIAGSync.Pca_MovimientosStockDtoSync
-                ' Emptied before filling, like the other lists on the shared proxy.
-                ProxySinc.EnvioInformacion.Instancia.DatosPca_MovimientosStock.Clear()
                 For Each dtoPca_MovimientosStock In result
 
                     dtowsPca_MovimientosStock = New BDSIAGSync.Pca_MovimientosStockDtoSync
@@ -1493,9 +1495,15 @@ Namespace AldeVan
 
         ''' <summary>
         ''' Turns a WebException status into a Spanish message through AddValidationError. A status
-        ''' not listed here adds nothing, so the user sees no message for it.
+        ''' not listed here adds nothing, so the user sees no message for it. Any other exception
+        ''' only adds its message to ExceptionList.
         ''' </summary>
-        Private Sub ObtieneError(ByVal exWeb As System.Net.WebException)
+        Private Sub ObtieneError(ByVal ex As Exception)
+            Dim exWeb As System.Net.WebException = TryCast(ex, System.Net.WebException)
+            If exWeb Is Nothing Then
+                Me.ExceptionList.Add(New AbstractException(ex.Message))
+                Return
+            End If
             Select Case exWeb.Status
                 Case Net.WebExceptionStatus.ConnectFailure
                     Me.AddValidationError("No se ha podido establecer contacto con el Servidor (Sin conexión, Servidor fuera de Linea).")
