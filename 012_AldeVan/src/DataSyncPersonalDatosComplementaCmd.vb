@@ -130,6 +130,7 @@ Public Class DataSyncPersonalDatosComplementaCmd
       End If
       err = err & "StackTrace: " & ex.StackTrace
       Me.ExceptionList.Add(New AbstractException(err))
+      Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalDatosComplementa.Clear()
     End Try
   End Function
 
@@ -150,7 +151,11 @@ Public Class DataSyncPersonalDatosComplementaCmd
         Me.ExceptionList.Add(New AbstractException(dto.sMensaje))
       Next
     Catch exWeb As Exception
-      ObtieneError(exWeb)
+      If TypeOf exWeb Is WebException Then
+        ObtieneError(DirectCast(exWeb, WebException))
+      Else
+        Me.ExceptionList.Add(New AbstractException(exWeb.Message))
+      End If
     End Try
     Return ListaTmp
   End Function
