@@ -432,7 +432,7 @@ Public Class DataSync
                 End If
             End If
             'chechar que no exista la version 4 para que siga con la subida de datos al server
-            If _unidadDto.iCveEstatus <> 1 Then
+            If _unidadDto Is Nothing OrElse _unidadDto.iCveEstatus <> 1 Then
                 'Hacemos llamada al proceso de recuperacion de asistentes
                 Dim monitor As New DataSyncMonitorCmd(ServerBELDETORSync, barraDeCliente, msgAvance)
                 AddHandler monitor.MandaMensaje, AddressOf Me.MuestraMensaje
