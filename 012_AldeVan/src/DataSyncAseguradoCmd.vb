@@ -70,6 +70,7 @@ Public Class DataSyncAseguradoCmd
         ' status it arrived with.
         If DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Count > 0 Then
             dtosEnviados = EnviarAsegurados()
+            ActualizaStatusEnvioAsegurado(dtosEnviados)
             ' The central count is the number of records queued for sending, not a figure returned
             ' by the server, and it is set even when some records were rejected.
             dto.iNumeroRegistrosCentral = DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Count
@@ -223,7 +224,11 @@ Public Class DataSyncAseguradoCmd
                 ExceptionList.Add(New AbstractException(DatosSyncContactorAseg.sMensaje))
             Next
         Catch wex As Exception
-            ObtieneError(CType(wex, Net.WebException))
+            If TypeOf wex Is Net.WebException Then
+                ObtieneError(CType(wex, Net.WebException))
+            Else
+                ExceptionList.Add(New AbstractException(wex.Message))
+            End If
         End Try
         ' If the send throws before assignment, this is the empty list created at the top.
         Return lisDatosSyncContactorAseg
