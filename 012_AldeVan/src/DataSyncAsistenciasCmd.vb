@@ -64,6 +64,7 @@ Public Class DataSyncAsistenciasCmd
         ' caller put in the dto.
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistencia.Count > 0 Then
             Dim listReingresos As List(Of wsBeldetorSyncSmartClient.AsistenciaDto) = Me.EnviarAsistencias()
+            Me.ActualizaStatusEnvioAsistencias(listReingresos)
             ' The central count is taken as the number of rows just sent, not as a figure returned
             ' by the server.
             Me.dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistencia.Count
@@ -140,7 +141,6 @@ Public Class DataSyncAsistenciasCmd
                 message = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
 
-            message = "Mensage: " & ex.Message & Environment.NewLine
             message &= "StackTrace: " & ex.StackTrace
 
             Me.ExceptionList.Add(New AbstractException(message))
