@@ -53,11 +53,11 @@ Public Class DataSyncAsistenciasPersonasAutCmd
         EnvioInformacion.UrlServer = strServer
         Dim listaAsistenciapersonaAut As List(Of IxdeVio.Web.Service.wsBeldetorSyncSmartClient.AsistenciaPersonaAutDto)
 
-        GenerarListadoAsistenciaPersonaAut()
-        ' This list was filled just above. When it is empty, nothing is sent, and
+        ' This list is filled here. When it could not be fully built or is empty, nothing is sent, and
         ' iNumeroRegistrosCentral and bEstatus keep the values the dto came in with.
-        If (IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistenciaPersonaAut.Count > 0) Then
+        If GenerarListadoAsistenciaPersonaAut() AndAlso (IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistenciaPersonaAut.Count > 0) Then
             listaAsistenciapersonaAut = EnviarAsistenciaPersonaAut()
+            ActualizaStatusEnvioAsistenciaPersonaAut(listaAsistenciapersonaAut)
             ' This is the number of records queued for sending, so records the server rejected are
             ' still counted.
             dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistenciaPersonaAut.Count
