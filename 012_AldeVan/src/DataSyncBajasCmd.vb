@@ -70,14 +70,16 @@ Public Class DataSyncBajasCmd
         instaciaEnvio.UrlServer = strServer
 
         'Actualizamos la información
-        GenerarListadoBajas()
-        If EnvioInformacion.Instancia.DatosBaja.Count > 0 Then
-            EnviarBajas()
+        If GenerarListadoBajas() AndAlso EnvioInformacion.Instancia.DatosBaja.Count > 0 Then
+            Dim lstEnviadas As List(Of wsBeldetorSyncSmartClient.BajaDto) = EnviarBajas()
+            ActualizaStatusEnvioBajas(lstEnviadas)
 
             ' The central count is the number of records queued for sending, whether or not the
             ' service reported errors for some of them.
-            Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBaja.Count
-            Me.dto.bEstatus = True
+            If lstEnviadas.Count > 0 Then
+                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBaja.Count
+                Me.dto.bEstatus = True
+            End If
 
         End If
 
@@ -133,7 +135,9 @@ Public Class DataSyncBajasCmd
                 'Asignamos los valores
                 bajaWs.iConsecutivo = baja.iConsecutivo.Value
                 bajaWs.sCURPNino = baja.sCURPNino
-                bajaWs.dFechaReingreso = baja.dFechaReingreso.Value
+                If baja.dFechaReingreso.HasValue Then
+                    bajaWs.dFechaReingreso = baja.dFechaReingreso.Value
+                End If
                 bajaWs.dFechaBaja = baja.dFechaBaja.Value
                 bajaWs.sCveTipoBaja = baja.sCveTipoBaja
                 bajaWs.sCveMotivoBaja = baja.sCveMotivoBaja
