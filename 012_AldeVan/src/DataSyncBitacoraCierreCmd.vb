@@ -62,17 +62,23 @@ Public Class DataSyncBitacoraCierreCmd
         Dim objConteo As wsBeldetorSyncSmartClient.ConteoTablasDto
 
         'Lista objetos de bitácora
-        GenerarListadoBitacoraCierre()
+        Dim blnListado As Boolean = GenerarListadoBitacoraCierre()
 
-        ' With no local records nothing is sent, and iNumeroRegistrosCentral and bEstatus keep
-        ' whatever the caller put in the dto. The count record below is still sent.
-        If EnvioInformacion.Instancia.DatosBitacoraCierre.Count > 0 Then
-            EnviarBitacoraCierre()
+        ' With no local records, or when the read fails, nothing is sent, and
+        ' iNumeroRegistrosCentral and bEstatus keep whatever the caller put in the dto. The count
+        ' record below is still sent.
+        If blnListado AndAlso EnvioInformacion.Instancia.DatosBitacoraCierre.Count > 0 Then
+            Dim iErroresPrevios As Integer = ExceptionList.Count
+            Dim lstEnviados As List(Of BitacoraCierreDtoSync) = EnviarBitacoraCierre()
             ' This central count is the number of local records queued. It is not a figure
-            ' returned by the server, and it is set even when EnviarBitacoraCierre reported
-            ' errors.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBitacoraCierre.Count
-            dto.bEstatus = True
+            ' returned by the server, and it is set only when EnviarBitacoraCierre returned
+            ' records and reported no per-record errors.
+            If lstEnviados.Count > 0 AndAlso ExceptionList.Count = iErroresPrevios Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBitacoraCierre.Count
+                dto.bEstatus = True
+            Else
+                dto.bEstatus = False
+            End If
         End If
 
         ' Clearing first leaves exactly one count entry in the shared list, for this table, so
