@@ -17,6 +17,7 @@ Public Class DataSyncBitacoraEnviosCmd
     Private prgBarSync As ProgressBar
     Private lblMsgAvance As Label
     Dim dto As ConteoTablasDto
+    Private blnErrorEnvio As Boolean
 
     Public Delegate Sub Mensaje(ByVal mensaje As String)
     Public Event MandaMensaje As Mensaje
@@ -62,17 +63,22 @@ Public Class DataSyncBitacoraEnviosCmd
         Dim objConteo As wsBeldetorSyncSmartClient.ConteoTablasDto
 
         'Lista objetos de bitácora
-        GenerarListadoBitacoraEnvios()
+        If Not GenerarListadoBitacoraEnvios() Then EnvioInformacion.Instancia.DatosBitacoraEnvios.Clear()
 
         ' With no local records nothing is sent, and iNumeroRegistrosCentral and bEstatus keep
         ' whatever the caller put in the dto. The count record below is still sent.
         If EnvioInformacion.Instancia.DatosBitacoraEnvios.Count > 0 Then
+            Dim intErrores As Integer = ExceptionList.Count
             EnviarBitacoraEnvios()
             ' This central count is the number of local records queued. It is not a figure
-            ' returned by the server, and it is set even when EnviarBitacoraEnvios reported
+            ' returned by the server, and it is set only when EnviarBitacoraEnvios reported no
             ' errors.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBitacoraEnvios.Count
-            dto.bEstatus = True
+            If Not blnErrorEnvio AndAlso ExceptionList.Count = intErrores Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBitacoraEnvios.Count
+                dto.bEstatus = True
+            Else
+                dto.bEstatus = False
+            End If
         End If
 
         ' Clearing first leaves exactly one count entry in the shared list, for this table, so
@@ -150,21 +156,22 @@ Public Class DataSyncBitacoraEnviosCmd
         Dim listBitacoraEnvios As List(Of BitacoraEnviosDtoSync) = New List(Of BitacoraEnviosDtoSync)
         Dim envio As EnvioInformacion = EnvioInformacion.Instancia
         RaiseEvent MandaMensaje("Enviando Información de BitacoraEnvios")
+        blnErrorEnvio = False
         Try
             listBitacoraEnvios = envio.EnvioBitacoraEnvios()
             'Lista los registros con errores
             Dim lstMensajes As List(Of BitacoraEnviosDtoSync)
 
             ' Records returned with a non-empty sMensaje are treated as errors. A record whose
-            ' sMensaje is Nothing throws here, and the catch below adds that as a validation
-            ' error.
+            ' sMensaje is Nothing is not an error.
             lstMensajes = (From lis As BitacoraEnviosDtoSync In listBitacoraEnvios
-                           Where lis.sMensaje.Length > 0
+                           Where Not String.IsNullOrEmpty(lis.sMensaje)
                           Select lis).ToList()
             For Each cat As BitacoraEnviosDtoSync In lstMensajes
                 ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(CType(cat, BitacoraEnviosDtoSync).sMensaje))
             Next
         Catch ex As Exception
+            blnErrorEnvio = True
             ' Only a WebException gets a status-based message. Any other exception adds its own
             ' Message text.
             Dim exWeb As System.Net.WebException = TryCast(ex, System.Net.WebException)
