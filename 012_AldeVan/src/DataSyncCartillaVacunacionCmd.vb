@@ -76,6 +76,7 @@ Public Class DataSyncCartillaVacunacionCmd
         ' count and status it arrived with.
         If EnvioInformacion.Instancia.DatosCartillaVacunacion.Count > 0 Then
             listCartillaVacunacion = EnviarCartillaVacunacion()
+            ActualizaStatusEnvioCartillaVacunacion(listCartillaVacunacion)
             ' The central count is the number of records sent, not the number confirmed in the
             ' reply. For example, 12 sent with 2 rejected still reports 12.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCartillaVacunacion.Count
@@ -165,7 +166,6 @@ Public Class DataSyncCartillaVacunacionCmd
                 errorStr = "Mensage: " & exGenerico.Message &
                                 " | " & exGenerico.InnerException.Message & System.Environment.NewLine
             End If
-            errorStr = "Mensage: " & exGenerico.Message & System.Environment.NewLine
             errorStr += "StackTrace: " & exGenerico.StackTrace
             MyBase.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(errorStr))
         End Try
@@ -201,8 +201,10 @@ Public Class DataSyncCartillaVacunacionCmd
                 MyBase.AddValidationError("No se sincronizó la información de algunas Catillas de Vacunación, favor de verificar el archivo Log.")
             End If
 
-        Catch wsEx As Exception
-            ObtieneError(DirectCast(wsEx, WebException))
+        Catch wsEx As WebException
+            ObtieneError(wsEx)
+        Catch ex As Exception
+            MyBase.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
         End Try
 
         ' If the call fails, this is the empty list created at the start.
