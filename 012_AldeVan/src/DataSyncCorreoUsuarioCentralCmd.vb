@@ -93,7 +93,6 @@ Public Class DataSyncCorreoUsuarioCentralCmd
                 errorStr = "Mensage: " & exGenerico.Message &
                                 " | " & exGenerico.InnerException.Message & System.Environment.NewLine
             End If
-            errorStr = "Mensage: " & exGenerico.Message & System.Environment.NewLine
             errorStr += "StackTrace: " & exGenerico.StackTrace
             MyBase.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(errorStr))
         End Try
