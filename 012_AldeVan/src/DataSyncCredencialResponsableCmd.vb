@@ -17,6 +17,7 @@ Public Class DataSyncCredencialResponsableCmd
     Private prgBarSync As ProgressBar
     Private lblMsgAvance As Label
     Private dto As BELDETOR.Dto.ConteoTablasDto
+    Private bEnvioExitoso As Boolean
     ''' <summary>
     ''' Raised with progress text for the UI. An empty string clears it.
     ''' </summary>
@@ -76,8 +77,12 @@ Public Class DataSyncCredencialResponsableCmd
             ListCredencialeSync = EnviarCredencialResponsable()
             ' This counts records sent, not records accepted: 50 sent with 2 rejected still
             ' reports 50.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCredencialResponsable.Count
-            dto.bEstatus = True
+            If bEnvioExitoso Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCredencialResponsable.Count
+                dto.bEstatus = True
+            Else
+                dto.bEstatus = False
+            End If
         End If
 
 
@@ -115,11 +120,11 @@ Public Class DataSyncCredencialResponsableCmd
         Dim resultado = True
 
         Try
-            Dim credencialResponsable As New CredencialResponsableDao(MyBase.sqlConnection, MyBase.sqlTransaction)
-            Dim listaCredencialResponsable = credencialResponsable.ObtenerCredencialResponsableSync()
             ' The list is rebuilt from scratch on each run so links from an earlier run are not
             ' sent again.
             EnvioInformacion.Instancia.DatosCredencialResponsable.Clear()
+            Dim credencialResponsable As New CredencialResponsableDao(MyBase.sqlConnection, MyBase.sqlTransaction)
+            Dim listaCredencialResponsable = credencialResponsable.ObtenerCredencialResponsableSync()
             For Each item In listaCredencialResponsable
                 'Aqui converitmos el dto de BELDETOR a BELDETORSync
                 Dim objCredencialResponsableSync As New CredencialResponsableDtoSync
@@ -154,8 +159,10 @@ Public Class DataSyncCredencialResponsableCmd
         Dim listaRegresoCredencialResponsable As New List(Of CredencialResponsableDtoSync)
         Dim envio = EnvioInformacion.Instancia
         RaiseEvent MandaMensaje("Enviando Información de CredencialResponsable")
+        bEnvioExitoso = False
         Try
             listaRegresoCredencialResponsable = envio.EnvioCredencialResponsable()
+            bEnvioExitoso = True
             ' A record with a non-empty sMensaje is one the server rejected. Each such message
             ' becomes an entry in ExceptionList.
             Dim listaerrores As List(Of CredencialResponsableDtoSync) =
@@ -167,8 +174,10 @@ Public Class DataSyncCredencialResponsableCmd
                 Me.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(item.sMensaje))
             Next
 
+        Catch ex As Net.WebException
+            ObtieneError(ex)
         Catch ex As Exception
-            ObtieneError(CType(ex, Net.WebException))
+            Me.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
         End Try
 
         Return listaRegresoCredencialResponsable
