@@ -19,6 +19,7 @@ Public Class DataSyncCredencialesCmd
     Private prgBarSync As ProgressBar
     Private lblMsgAvance As Label
     Private dto As BELDETOR.Dto.ConteoTablasDto
+    Private bEnvioFallido As Boolean
 
 #Region "Constructores"
 
@@ -72,10 +73,14 @@ Public Class DataSyncCredencialesCmd
         ' arrived with.
         If EnvioInformacion.Instancia.DatosCredenciales.Count > 0 Then
             ListCredencialeSync = EnviarCredenciales()
-            ' This counts records sent, not records accepted: 120 sent with 3 rejected still
-            ' reports 120.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCredenciales.Count
-            dto.bEstatus = True
+            If bEnvioFallido Then
+                dto.bEstatus = False
+            Else
+                ' This counts records sent, not records accepted: 120 sent with 3 rejected still
+                ' reports 120.
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCredenciales.Count
+                dto.bEstatus = True
+            End If
         End If
 
         ' Cleared first so that only this table's single count entry goes out in this post.
@@ -113,11 +118,11 @@ Public Class DataSyncCredencialesCmd
         Dim resultado = True
 
         Try
-            Dim daoCredencial As New CredencialDao(MyBase.sqlConnection, MyBase.sqlTransaction)
-            Dim listaCredenciales = daoCredencial.ObtieneCredencialSync()
             ' The list is rebuilt from scratch on each run so cards from an earlier run are not
             ' sent again.
             EnvioInformacion.Instancia.DatosCredenciales.Clear()
+            Dim daoCredencial As New CredencialDao(MyBase.sqlConnection, MyBase.sqlTransaction)
+            Dim listaCredenciales = daoCredencial.ObtieneCredencialSync()
             For Each item In listaCredenciales
                 'Aqui converitmos el dto de BELDETOR a BELDETORSync
                 Dim objCredencialeSync As New CredencialesDtoSync
@@ -157,6 +162,7 @@ Public Class DataSyncCredencialesCmd
         ' Starts as an empty list so a failed call returns an empty list rather than Nothing.
         Dim listaRegresoCredenciales As New List(Of CredencialesDtoSync)
         Dim envio = EnvioInformacion.Instancia
+        bEnvioFallido = False
         RaiseEvent MandaMensaje("Enviando Información de Credenciales")
         Try
             listaRegresoCredenciales = envio.EnvioCredenciales()
@@ -171,8 +177,12 @@ Public Class DataSyncCredencialesCmd
                 Me.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(item.sMensaje))
             Next
 
+        Catch ex As Net.WebException
+            bEnvioFallido = True
+            ObtieneError(ex)
         Catch ex As Exception
-            ObtieneError(CType(ex, Net.WebException))
+            bEnvioFallido = True
+            Me.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
         End Try
 
         Return listaRegresoCredenciales
