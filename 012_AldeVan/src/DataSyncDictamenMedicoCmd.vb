@@ -70,8 +70,10 @@ Public Class DataSyncDictamenMedicoCmd
             lstDictamenMedicoSync = EnviarDictamenMedico()
             ' The central count is set to the number of records sent, not to a figure from the
             ' server's response.
-            Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosDictamenMedico.Count
-            Me.dto.bEstatus = True
+            If lstDictamenMedicoSync IsNot Nothing Then
+                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosDictamenMedico.Count
+                Me.dto.bEstatus = True
+            End If
         End If
 
         ' Cleared so that only this table's count goes in the request, since other commands use
@@ -112,13 +114,13 @@ Public Class DataSyncDictamenMedicoCmd
         Dim resultado As Boolean = True
         Try
 
+            ' EnvioInformacion is a shared singleton, so the list is cleared first to avoid
+            ' resending records left by an earlier run.
+            EnvioInformacion.Instancia.DatosDictamenMedico.Clear()
             Dim daoDictamenMedico As New BELDETOR.Dao.DictamenMedicoDao(sqlConnection, sqlTransaction)
             Dim lstTaDictamenMedico As List(Of BELDETOR.Dto.DictamenMedicoDto) = daoDictamenMedico.ObtenerDictamenMedicoSync()
 
 
-            ' EnvioInformacion is a shared singleton, so the list is cleared first to avoid
-            ' resending records left by an earlier run.
-            EnvioInformacion.Instancia.DatosDictamenMedico.Clear()
             For Each DictamenMedico As BELDETOR.Dto.DictamenMedicoDto In lstTaDictamenMedico
                 Dim DictamenMedicoSync As New DictamenMedicoDtoSync
 
@@ -138,7 +140,6 @@ Public Class DataSyncDictamenMedicoCmd
             If ex.InnerException IsNot Nothing Then
                 strExceptionMessage = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            strExceptionMessage = "Mensage: " & ex.Message & Environment.NewLine
             strExceptionMessage = strExceptionMessage + "StackTrace: " + ex.StackTrace
             ExceptionList.Add(New AbstractException(strExceptionMessage))
         End Try
@@ -156,8 +157,12 @@ Public Class DataSyncDictamenMedicoCmd
             For Each item As DictamenMedicoDtoSync In lstMensajes
                 ExceptionList.Add(New AbstractException(item.sMensaje))
             Next
-        Catch ex As Exception
+        Catch ex As WebException
+            resultado = Nothing
             ObtieneError(ex)
+        Catch ex As Exception
+            resultado = Nothing
+            ExceptionList.Add(New AbstractException("Mensage: " & ex.Message))
         End Try
 
         Return resultado
