@@ -51,15 +51,23 @@ Public Class DataSyncDiscapacidadesNinoCmd
         objWs.UrlServer = strServer
 
 
-        GenerarListadoDiscapacidadNino()
+        If Not GenerarListadoDiscapacidadNino() Then
+            EnvioInformacion.Instancia.DatosDiscapacidadNino.Clear()
+            blnRes = False
+        End If
         ' The service is called only when there are rows to send. With zero rows,
         ' iNumeroRegistrosCentral and bEstatus keep whatever values the caller's dto already had.
         If EnvioInformacion.Instancia.DatosDiscapacidadNino.Count > 0 Then
             Dim listDiscapacidadNino As List(Of DiscapacidadNinoDtoSync) = EnviarDiscapacidadNino()
             ' The central count is the number of rows handed to the service, not a count returned
             ' by the server. For example, 12 local rows sent gives iNumeroRegistrosCentral = 12.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosDiscapacidadNino.Count
-            dto.bEstatus = True
+            If listDiscapacidadNino.Count > 0 Then
+                ActualizaStatusEnvioDiscapacidadNino(listDiscapacidadNino)
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosDiscapacidadNino.Count
+                dto.bEstatus = True
+            Else
+                dto.bEstatus = False
+            End If
         End If
         ' DatosConteoTablas lives on the shared singleton, so it is cleared first. That way the
         ' count report carries only this table's entry.
@@ -162,7 +170,12 @@ Public Class DataSyncDiscapacidadesNinoCmd
                     "No se sincronizó la información de algunas Discapacidades de Niños, favor de verificar el archivo Log.")
             End If
         Catch Ex As Exception
-            ObtieneError(CType(Ex, Net.WebException))
+            Dim exWeb As Net.WebException = TryCast(Ex, Net.WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                Me.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(Ex.Message))
+            End If
         End Try
         Return listDiscapacidadNino
     End Function
