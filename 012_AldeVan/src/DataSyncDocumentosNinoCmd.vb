@@ -58,14 +58,17 @@ Public Class DataSyncDocumentosNinoCmd
         ' With no local records nothing is sent, dto keeps the count and status the caller
         ' gave it, and the count row is still submitted.
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDocumentosNino.Count > 0 Then
-            EnviarDocumentosNino()
-            ' The central count is the number of records sent, not a figure from the server.
-            ' For example, 120 local rows give 120 here even if some came back with an
-            ' sMensaje.
-            dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDocumentosNino.Count
-            ' Status is set to True once a send was attempted, including when records came
-            ' back with errors or the send threw.
-            dto.bEstatus = True
+            Dim erroresPrevios As Integer = ExceptionList.Count
+            Dim listaEnviada As List(Of BELDETOR.Dto.BDSIAGSync.DocumentosNinoDtoSync) = EnviarDocumentosNino()
+            If listaEnviada.Count > 0 AndAlso ExceptionList.Count = erroresPrevios Then
+                ' The central count is the number of records sent, not a figure from the server.
+                ' It is only set when the send returned records and none came back with an sMensaje.
+                dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDocumentosNino.Count
+                ' Status is set to True only when the send completed without errors.
+                dto.bEstatus = True
+            Else
+                dto.bEstatus = False
+            End If
 
         End If
 
@@ -96,13 +99,11 @@ Public Class DataSyncDocumentosNinoCmd
     Private Function GenerarListadoDocumentosNino() As Boolean
         Dim salida As Boolean = True
         Try
-            ' The DAO read runs before the Clear below, so if the read throws,
-            ' DatosDocumentosNino keeps whatever it already held.
+            ' Cleared before the DAO read so records from a previous run on the shared instance
+            ' are not sent again, even if the read throws.
+            Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDocumentosNino.Clear()
             Dim daoDocumentosNino As New DocumentosNinoDao(Me.sqlConnection, sqlTransaction)
             Dim docNino As List(Of DocumentosNinosDto) = daoDocumentosNino.ObtenerDocumentosNinosSync()
-            ' Cleared before filling so records from a previous run on the shared instance are
-            ' not sent again.
-            Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDocumentosNino.Clear()
             For Each documentoNino As DocumentosNinosDto In docNino
                 Dim documentoNinoDtoSync As New BDSIAGSync.DocumentosNinoDtoSync
                 documentoNinoDtoSync.CveDocumento = documentoNino.sCveDocumento
@@ -142,9 +143,13 @@ Public Class DataSyncDocumentosNinoCmd
             Next
 
         Catch ex As Exception
-            ' Send failures become validation errors through ObtieneError rather than entries
-            ' in ExceptionList. The list returned is then empty.
-            Me.ObtieneError(ex)
+            ' Web send failures become validation errors through ObtieneError; other failures
+            ' are added to ExceptionList. The list returned is then empty.
+            If TypeOf ex Is System.Net.WebException Then
+                Me.ObtieneError(DirectCast(ex, System.Net.WebException))
+            Else
+                ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
         Return listaDocumentosNinosSalida
 
