@@ -96,12 +96,10 @@ Public Class DataSyncDosisCmd
         Dim salida As Boolean = True
         Try
             Dim daoDosis As New DosisDao(Me.sqlConnection, sqlTransaction)
-            ' Read before Clear, so a failed read leaves the earlier contents of DatosDosis in
-            ' place for the send.
-            Dim dosis As List(Of DosisDto) = daoDosis.ObtenerDosisSync()
             ' Cleared first so doses from an earlier run on the shared instance are not sent
-            ' twice.
+            ' twice, even when the read below fails.
             Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDosis.Clear()
+            Dim dosis As List(Of DosisDto) = daoDosis.ObtenerDosisSync()
             For Each dosisObtenida As DosisDto In dosis
                 Dim dosisDtoSync As New BDSIAGSync.DosisDtoSync
                 dosisDtoSync.CveVacuna = dosisObtenida.sCveVacuna
@@ -141,10 +139,12 @@ Public Class DataSyncDosisCmd
                 ExceptionList.Add(New AbstractException(docNino.sMensaje))
             Next
 
-        Catch ex As Exception
+        Catch exWeb As System.Net.WebException
             ' Connection problems are reported as validation errors, and an empty list is
             ' returned.
-            Me.ObtieneError(ex)
+            Me.ObtieneError(exWeb)
+        Catch ex As Exception
+            ExceptionList.Add(New AbstractException(ex.Message))
         End Try
         Return listaDosissSalida
 
