@@ -121,7 +121,7 @@ Public Class DataSyncEmpresaAseguradoCmd
             Dim DaoEmpresaAfiliado As BELDETOR.Dao.EmpresaAseguradoDao = New BELDETOR.Dao.EmpresaAseguradoDao(Me.sqlConnection, Me.sqlTransaction)
             Dim listAsegurado As List(Of BELDETOR.Dto.EmpresaAseguradoDto)
             listAsegurado = DaoEmpresaAfiliado.SEARCH_EMPRESAASEGURADO_SYNC()
-            CType(Sincronizacion.EnvioInformacion.Instancia.DatosBaja, System.Collections.ArrayList).Clear()
+            CType(Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado, System.Collections.ArrayList).Clear()
             For Each asegurado In listAsegurado
                 Dim emp As New IxdeVio.Web.Service.wsBeldetorSyncSmartClient.EmpresaAseguradoDto
                 emp.sNSS = asegurado.sNSS
