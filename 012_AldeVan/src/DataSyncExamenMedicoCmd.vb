@@ -70,13 +70,13 @@ Public Class DataSyncExamenMedicoCmd
         serv.PrgBarSync = prgBarSync
         serv.UrlServer = strServer
 
-        GenerarListadoExamenMedico()
-        If EnvioInformacion.Instancia.DatosExamenMedico.Count > 0 Then
+        If GenerarListadoExamenMedico() AndAlso EnvioInformacion.Instancia.DatosExamenMedico.Count > 0 Then
             listExamenMedico = EnviarExamenMedico()
-            ' This is the number of rows queued for sending, not the number the service accepted.
-            ' If 120 rows are read and 3 come back with an error message, the value is still 120.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosExamenMedico.Count
-            dto.bEstatus = True
+            ' This is the number of records the service accepted, those returned with an empty
+            ' message. The status is True only when every queued row was accepted.
+            Dim iAceptados As Integer = listExamenMedico.Where(Function(lis) String.IsNullOrEmpty(lis.sMensaje)).Count()
+            dto.iNumeroRegistrosCentral = iAceptados
+            dto.bEstatus = (iAceptados = EnvioInformacion.Instancia.DatosExamenMedico.Count)
         End If
 
         'Envio de conteo de Registros
@@ -125,8 +125,8 @@ Public Class DataSyncExamenMedicoCmd
             listaExamenMedico = daoExamenMedico.SEARCH_EXAMEN_MEDICO_SYNC()
 
             ' The shared list is cleared only after the query succeeds. If the query throws,
-            ' whatever the list held from an earlier run stays in it, and PerformOperation sees
-            ' that count.
+            ' whatever the list held from an earlier run stays in it, and the method returns
+            ' False so PerformOperation does not send it.
             EnvioInformacion.Instancia.DatosExamenMedico.Clear()
             ' This loop variable shadows the class field dto. Inside the loop, dto is the local
             ' database row, not the ConteoTablasDto being reported.
@@ -268,7 +268,12 @@ Public Class DataSyncExamenMedicoCmd
             End If
 
         Catch ex As Exception
-            ObtieneError(CType(ex, WebException))
+            Dim exWeb As WebException = TryCast(ex, WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
 
         ' On success this is the full service response, including accepted records. If the call
