@@ -22,6 +22,7 @@ Public Class DataSyncGruposCmd
     Private prgBarSync As System.Windows.Forms.ProgressBar
     Private lblMsgAvance As System.Windows.Forms.Label
     Private dto As ConteoTablasDto
+    Private bErrorEnvio As Boolean
 
     ''' <summary>
     ''' The dto passed in is kept by reference and filled in during PerformOperation, so the caller
@@ -63,8 +64,10 @@ Public Class DataSyncGruposCmd
             r_Grupos = EnviarGrupos()
             ' This is the number of rows queued for sending, not the number the service accepted.
             ' Example: 10 queued with 2 returned carrying a message still gives 10.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosGrupos.Count
-            dto.bEstatus = True
+            If Not bErrorEnvio Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosGrupos.Count
+            End If
+            dto.bEstatus = Not bErrorEnvio
 
         End If
         ' The list lives on the shared instance, so it is cleared to post only this table's count.
@@ -108,9 +111,9 @@ Public Class DataSyncGruposCmd
 
         Try
 
+            EnvioInformacion.Instancia.DatosGrupos.Clear() 'Limpiamos arreglo de Grupos
             Dim daoSync As New GruposDao(sqlConnection, sqlTransaction)
             Dim listDatosGrupos = daoSync.ObtenerGruposSync()
-            EnvioInformacion.Instancia.DatosGrupos.Clear() 'Limpiamos arreglo de Grupos
             ' Inside this loop dto is the loop variable, not the command's ConteoTablasDto field.
             For Each dto As BELDETOR.Dto.GrupoDto In listDatosGrupos
                 Dim tmp As New GruposDtoSync
@@ -130,7 +133,6 @@ Public Class DataSyncGruposCmd
             Else
                 msg = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & System.Environment.NewLine
             End If
-            msg = "Mensage: " & ex.Message & Environment.NewLine
             msg = msg + "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New AbstractException(msg))
 
@@ -145,6 +147,7 @@ Public Class DataSyncGruposCmd
 
         Dim listGrupos = New List(Of GruposDtoSync)
         Dim obj As IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia
+        bErrorEnvio = False
         RaiseEvent MandaMensaje("Enviando Información de Grupos")
         Try
 
@@ -160,6 +163,7 @@ Public Class DataSyncGruposCmd
 
             ' Only a WebException gets a readable status message; any other exception is logged
             ' with its bare message.
+            bErrorEnvio = True
             Dim exWeb As WebException = TryCast(ex, WebException)
             If exWeb IsNot Nothing Then
                 ObtieneError(exWeb)
