@@ -56,12 +56,15 @@ Public Class DataSyncJustificacionesCmd
         envio.UrlServer = strServer
         ' Must run before the Count check, because it refills DatosJustificacion from the
         ' database.
-        GenerarListadoJustificacion()
+        If Not GenerarListadoJustificacion() Then
+            EnvioInformacion.Instancia.DatosJustificacion.Clear()
+        End If
         Dim r_Justificacion As List(Of JustificacionDtoSync)
         ' With no records nothing is sent, and dto keeps its incoming count and status. The count
         ' row below is still posted.
         If EnvioInformacion.Instancia.DatosJustificacion.Count > 0 Then
             r_Justificacion = EnviarJustificacion()
+            ActualizaStatusEnvioJustificacion(r_Justificacion)
             ' Counts the rows queued, not the rows the service accepted. Example: 8 queued with 3
             ' returned carrying a message still gives 8.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosJustificacion.Count
@@ -130,7 +133,6 @@ Public Class DataSyncJustificacionesCmd
             Else
                 msg = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & System.Environment.NewLine
             End If
-msg = "Mensage: " & ex.Message & Environment.NewLine
             msg = msg + "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New AbstractException(msg))
 
