@@ -70,6 +70,7 @@ Public Class DataSyncNinosResponsableCmd
         ' values they had when the dto was passed in. The table counts below are still sent.
         If EnvioInformacion.Instancia.DatosNinoResponsable.Count > 0 Then
             Dim listNinoResp = EnviarNinoResponsable()
+            ActualizaStatusEnvioNinoResponsable(listNinoResp)
             ' The central count is taken from the number of links read locally and sent, not from
             ' the server's reply. For example, if 120 links were sent and 5 came back with a
             ' message, the central count is still 120.
