@@ -73,6 +73,7 @@ Public Class DataSyncNinosTallaPesoCmd
         ' status it arrived with.
         If EnvioInformacion.Instancia.DatosNinosTallaPeso.Count > 0 Then
             Dim listNinosTallaPeso As List(Of NinosTallaPesoDtoSync) = EnviarNinoTallaPeso()
+            ActualizaStatusEnvioNinoTallaPeso(listNinosTallaPeso)
             ' The central count is the number of records sent, not the number the server
             ' reported as saved.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosNinosTallaPeso.Count
@@ -150,7 +151,6 @@ Public Class DataSyncNinosTallaPesoCmd
             Else
                 strException = "Mensage: " & ex.Message + " | " + ex.InnerException.Message & Environment.NewLine
             End If
-            strException = "Mensage: " & ex.Message & Environment.NewLine
             strException = strException + "StackTrace: " & ex.StackTrace
             Me.ExceptionList.Add(New AbstractException(strException))
         End Try
@@ -185,7 +185,12 @@ Public Class DataSyncNinosTallaPesoCmd
 
         Catch ex As Exception
             ' Connection failures become readable validation errors instead of propagating.
-            ObtieneError(CType(ex, WebException))
+            Dim exWeb As WebException = TryCast(ex, WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                Me.ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
         Return listaResultado
     End Function
