@@ -12,6 +12,7 @@ Public Class DataSyncPersonalDatosAcademicosCmd
     Private prgBarSync As ProgressBar
     Private lblMsgAvance As Label
     Private dto As BELDETOR.Dto.ConteoTablasDto
+    Private bErrorEnvio As Boolean
 
     Sub New(ByVal AddressServBELDETORSync As String, ByVal barra As ProgressBar, ByVal dto As BELDETOR.Dto.ConteoTablasDto)
         strServer = AddressServBELDETORSync
@@ -60,8 +61,10 @@ Public Class DataSyncPersonalDatosAcademicosCmd
             respuestaDto = EnviarPersonalDatosAcademicos()
             ' The central count is the number of records sent, not the number the server accepted;
             ' rejected rows are only reported through ExceptionList.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonalDatosAcademicos.Count
-            dto.bEstatus = True
+            If Not bErrorEnvio Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonalDatosAcademicos.Count
+                dto.bEstatus = True
+            End If
         End If
 
         ' The shared count list is cleared so that only this table's counts go out in the request
@@ -108,14 +111,13 @@ Public Class DataSyncPersonalDatosAcademicosCmd
     ''' </summary>
     Private Function GenerarListadoPersonalDatosAcademicos() As Boolean
         Dim resp As Boolean = True
+        ' The shared list is emptied so records from an earlier run are not sent again.
+        EnvioInformacion.Instancia.DatosPersonalDatosAcademicos.Clear()
         Try
             Dim dao As New PersonalDatosAcademicosDao(sqlConnection, sqlTransaction)
             Dim lista As List(Of BELDETOR.Dto.PersonalDatosAcademicosDto)
 
             lista = dao.ObtenerPersonalDatosAcadSync()
-
-            ' The shared list is emptied so records from an earlier run are not sent again.
-            EnvioInformacion.Instancia.DatosPersonalDatosAcademicos.Clear()
 
 
             For Each dto As BELDETOR.Dto.PersonalDatosAcademicosDto In lista
@@ -140,7 +142,6 @@ Public Class DataSyncPersonalDatosAcademicosCmd
             Else
                 mensage = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            mensage = "Mensage: " & ex.Message & Environment.NewLine
             mensage = mensage & "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(mensage))
         End Try
@@ -153,6 +154,7 @@ Public Class DataSyncPersonalDatosAcademicosCmd
     Private Function EnviarPersonalDatosAcademicos() As List(Of BELDETOR.Dto.BDSIAGSync.PersonalDatosAcademicosDtoSync)
         Dim respuesta As New List(Of BELDETOR.Dto.BDSIAGSync.PersonalDatosAcademicosDtoSync)
         Dim envio As EnvioInformacion = EnvioInformacion.Instancia
+        bErrorEnvio = False
         RaiseEvent MandaMensaje("Enviando Información de PersonalDatosAcademicos")
 
         Try
@@ -166,7 +168,12 @@ Public Class DataSyncPersonalDatosAcademicosCmd
                 ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(dtoErr.sMensaje))
             Next
         Catch ex As Exception
-            ObtieneError(ex)
+            bErrorEnvio = True
+            If TypeOf ex Is WebException Then
+                ObtieneError(DirectCast(ex, WebException))
+            Else
+                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
+            End If
         End Try
 
         Return respuesta
