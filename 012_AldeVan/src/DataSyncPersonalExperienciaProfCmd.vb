@@ -90,8 +90,10 @@ Public Class DataSyncPersonalExperienciaProfCmd
             datModificadosCentral = EnviarPersonalExperienciaProf()
             ' The central count is the number of rows sent, taken from the outgoing list. It
             ' is not the size of the list the server returned.
-            Me.dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Count
-            Me.dto.bEstatus = True
+            If datModificadosCentral IsNot Nothing Then
+                Me.dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Count
+                Me.dto.bEstatus = True
+            End If
         End If
 
         '------------------------Reporte---------------
@@ -133,11 +135,11 @@ Public Class DataSyncPersonalExperienciaProfCmd
     Private Function GenerarListadoPersonalExperienciaProf() As Boolean
         Dim result As Boolean = True
         Try
+            IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Clear()
             Dim pexepdao As New PersonalExperienciaProfesionalDao(sqlConnection, sqlTransaction)
             Dim lstPersonalExperienciaProf As List(Of PersonalExperienciaProfesionalDto) = pexepdao.ObtenerPersonalExpProfesionalSync
 
             'Comienza la asignación de objetos dto a dtos sincronizables y se almacenan en el singleton para su envio
-            IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Clear()
             For Each pexep As PersonalExperienciaProfesionalDto In lstPersonalExperienciaProf
                 Dim ppsync As New BELDETOR.Dto.BDSIAGSync.PersonalExperienciaProfDtoSync
                 ppsync.CveExperienciaProfesional = pexep.iCveExperienciaProfesional
@@ -167,8 +169,8 @@ Public Class DataSyncPersonalExperienciaProfCmd
     End Function
 
     ''' <summary>
-    ''' Sends the outgoing list and returns the server's per-row answer. If the call throws, the
-    ''' empty list created at the start is returned.
+    ''' Sends the outgoing list and returns the server's per-row answer. If the call throws,
+    ''' Nothing is returned.
     ''' </summary>
     Private Function EnviarPersonalExperienciaProf() As List(Of BELDETOR.Dto.BDSIAGSync.PersonalExperienciaProfDtoSync)
         Dim datModificadosCentral As New List(Of BELDETOR.Dto.BDSIAGSync.PersonalExperienciaProfDtoSync)
@@ -188,8 +190,12 @@ Public Class DataSyncPersonalExperienciaProfCmd
             For Each elemento As BELDETOR.Dto.BDSIAGSync.PersonalExperienciaProfDtoSync In Errores
                 MyBase.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(elemento.sMensaje))
             Next
-        Catch wex As Exception
-            ObtieneError(DirectCast(wex, WebException))
+        Catch wex As WebException
+            datModificadosCentral = Nothing
+            ObtieneError(wex)
+        Catch ex As Exception
+            datModificadosCentral = Nothing
+            MyBase.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
         End Try
         Return datModificadosCentral
     End Function
