@@ -34,6 +34,7 @@ Public Class DataSyncPersonalIdiomasCmd
     Private prgBarSync As System.Windows.Forms.ProgressBar
     Private lblMsgAvance As System.Windows.Forms.Label
     Private dto As ConteoTablasDto
+    Private bEnvioCorrecto As Boolean
 
     ''' <summary>
     ''' The address and progress bar are only stored here and handed to the shared sender in
@@ -87,10 +88,14 @@ Public Class DataSyncPersonalIdiomasCmd
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIdiomas.Count > 0 Then
             Dim datModificadosCentral As List(Of BELDETOR.Dto.BDSIAGSync.PersonalIdiomasDtoSync)
             datModificadosCentral = EnviarPersonalIdiomas()
-            ' Central count equals the number of rows sent from the outgoing list. The
-            ' server's returned list is not counted.
-            Me.dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIdiomas.Count
-            Me.dto.bEstatus = True
+            ' When the send succeeds, central count equals the number of rows sent from the
+            ' outgoing list. The server's returned list is not counted.
+            If bEnvioCorrecto Then
+                Me.dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIdiomas.Count
+                Me.dto.bEstatus = True
+            Else
+                Me.dto.bEstatus = False
+            End If
         End If
 
         '------------------------Reporte---------------
@@ -170,6 +175,7 @@ Public Class DataSyncPersonalIdiomasCmd
     Private Function EnviarPersonalIdiomas() As List(Of BELDETOR.Dto.BDSIAGSync.PersonalIdiomasDtoSync)
         Dim datModificadosCentral As New List(Of BELDETOR.Dto.BDSIAGSync.PersonalIdiomasDtoSync)
         Dim envio As IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia
+        bEnvioCorrecto = False
 
         ' Raised before the call so the progress text is visible while the request is pending.
         RaiseEvent MandaMensaje("Enviando Información de PersonalIdiomas")
@@ -184,8 +190,13 @@ Public Class DataSyncPersonalIdiomasCmd
             For Each elemento As BELDETOR.Dto.BDSIAGSync.PersonalIdiomasDtoSync In Errores
                 MyBase.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(elemento.sMensaje))
             Next
+            bEnvioCorrecto = (Errores.Count = 0)
         Catch wex As Exception
-            ObtieneError(DirectCast(wex, WebException))
+            If TypeOf wex Is WebException Then
+                ObtieneError(DirectCast(wex, WebException))
+            Else
+                MyBase.ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(wex.Message))
+            End If
         End Try
         Return datModificadosCentral
     End Function
