@@ -60,17 +60,22 @@ Public Class DataSyncPersonasAutorizadasCmd
         Dim sen = Sincronizacion.EnvioInformacion.Instancia
         sen.PrgBarSync = prgBarSync
         sen.UrlServer = strServer
-        GenerarListadoPersonasAutorizadas()
+        If Not GenerarListadoPersonasAutorizadas() Then EnvioInformacion.Instancia.DatosPersonaAutorizada.Clear()
         Dim listPersonasAutorizadas As List(Of wsBeldetorSyncSmartClient.PersonaAutorizadaDto)
         ' Nothing is sent when there are no local records. In that case
         ' iNumeroRegistrosCentral and bEstatus keep whatever values the caller put in the
         ' shared dto.
         If EnvioInformacion.Instancia.DatosPersonaAutorizada.Count > 0 Then
             listPersonasAutorizadas = EnviarPersonasAutorizadas()
+            ActualizaStatusEnvioPersonasAutorizadas(listPersonasAutorizadas)
             ' The central count is the number of records sent, rejected ones included, not the
             ' number the service accepted.
-            Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonaAutorizada.Count
-            Me.dto.bEstatus = True
+            If listPersonasAutorizadas.Count > 0 Then
+                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonaAutorizada.Count
+                Me.dto.bEstatus = True
+            Else
+                Me.dto.bEstatus = False
+            End If
         End If
         ' DatosConteoTablas belongs to the shared singleton and may still hold counts from an
         ' earlier command. Clearing it first means only this table's count is sent.
@@ -140,7 +145,6 @@ Public Class DataSyncPersonasAutorizadasCmd
             Else
                 MensajeError = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            MensajeError = "Mensage: " & ex.Message & Environment.NewLine
             MensajeError += "StackTrace: " & ex.StackTrace
             Me.ExceptionList.Add(New AbstractException(MensajeError))
         End Try
