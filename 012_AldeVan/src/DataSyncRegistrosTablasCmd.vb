@@ -71,7 +71,9 @@ Public Class DataSyncRegistrosTablasCmd
 
         ' This has to run before the Count check, because it is what fills DatosConteoTablas on
         ' the shared instance.
-        GenerarListaConteoTablasUpdt()
+        If Not GenerarListaConteoTablasUpdt() Then
+            Return False
+        End If
         Try
             ' With no counted tables the service is not called and listConteoTablas keeps its
             ' previous value, which is Nothing on a fresh command.
@@ -82,8 +84,15 @@ Public Class DataSyncRegistrosTablasCmd
             End If
 
         Catch ex As Exception
-            ObtieneError(CType(ex, WebException))
+            bExito = False
+            Dim exWeb As WebException = TryCast(ex, WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
+        Return bExito
     End Function
 
 #Region "Metodos Publicos"
