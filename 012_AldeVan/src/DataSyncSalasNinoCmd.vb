@@ -64,11 +64,15 @@ Public Class DataSyncSalasNinoCmd
         '*** Envio Información de Cambios de Sala de los Niños
 
         'Generar Listado de Salas de Niños a sincronizar
-        GenerarListadoSalasNino()
+        If Not GenerarListadoSalasNino() Then
+            EnvioInformacion.Instancia.DatosSalaNino.Clear()
+            EnvioCorrecto = False
+        End If
 
         'Enviar Información de Actualización de Salas de Niños
         If EnvioInformacion.Instancia.DatosSalaNino.Count > 0 Then
             Dim listSalasNinoDto As List(Of wsBeldetorSyncSmartClient.SalaNinoDto) = EnviarSalasNino()
+            ActualizaStatusEnvioSalasNino(listSalasNinoDto)
             ' This is the number of rows queued for sending, not the number the server accepted.
             ' For example, 5 pending rows with 2 rejected still record 5 here.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosSalaNino.Count
