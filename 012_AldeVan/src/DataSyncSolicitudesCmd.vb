@@ -66,11 +66,12 @@ Public Class DataSyncSolicitudesCmd
             ' bEstatus keep whatever values the caller put in dto.
             If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSolicitud.Count > 0 Then
                 lstSolicitudesEnviadas = EnviarSolicitudes()
-                ' The central count is the number of requests sent, not a figure returned by
-                ' the server. With 12 pending requests it becomes 12 and bEstatus becomes
-                ' True, even when the server reports an error on some of them.
-                dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSolicitud.Count
-                dto.bEstatus = True
+                ActualizaStatusEnvioSolicitud(lstSolicitudesEnviadas)
+                ' The central count is the number of results returned for the requests sent.
+                ' With 12 requests answered it becomes 12 and bEstatus becomes True, even when
+                ' the server reports an error on some of them.
+                dto.iNumeroRegistrosCentral = lstSolicitudesEnviadas.Count
+                dto.bEstatus = lstSolicitudesEnviadas.Count > 0
             End If
             ' The instance is shared, so it is cleared first. Otherwise counts left from an
             ' earlier table would be sent again along with this one.
@@ -102,10 +103,10 @@ Public Class DataSyncSolicitudesCmd
         Dim dtoSol As New SolicitudDto
         Try
             Dim solDao As New SolicitudDao(sqlConnection, sqlTransaction)
-            Dim lstSolicitudesDto As List(Of SolicitudDto) = solDao.SEARCH_SOLICITUD_SYNC()
-            ' The query runs before the shared list is cleared. It is cleared before refilling
-            ' so that rows from a previous run are not sent twice.
+            ' The shared list is cleared before the query runs, so that rows from a previous
+            ' run are not sent twice, even when the query fails.
             Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSolicitud.Clear()
+            Dim lstSolicitudesDto As List(Of SolicitudDto) = solDao.SEARCH_SOLICITUD_SYNC()
             ' This loop variable hides the dto field. Inside the loop, dto is the local
             ' SolicitudDto, not the ConteoTablasDto.
             For Each dto As SolicitudDto In lstSolicitudesDto
