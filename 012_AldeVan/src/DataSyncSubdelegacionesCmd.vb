@@ -54,17 +54,19 @@ Public Class DataSyncSubdelegacionesCmd : Inherits AbstractCmd
         With Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia
             .PrgBarSync = prgBarSync
             .UrlServer = strServer
-            Call GenerarListadoSubdelegaciones()
+            Dim bListado As Boolean = GenerarListadoSubdelegaciones()
 
             ' With no local rows, or when the listing failed, nothing is sent, and
             ' iNumeroRegistrosCentral and bEstatus keep the values the caller put in the dto.
-            If Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSubdelegaciones.Count > 0 Then
+            If bListado AndAlso Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSubdelegaciones.Count > 0 Then
                 Dim listaSub As List(Of BDSIAGSync.SubdelegacionesDtoSync) = EnviarSubdelegaciones()
 
                 ' The central count is the number of rows sent, not the length of the list the
                 ' service returned.
-                dto.iNumeroRegistrosCentral = Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSubdelegaciones.Count
-                dto.bEstatus = True
+                If listaSub IsNot Nothing Then
+                    dto.iNumeroRegistrosCentral = Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSubdelegaciones.Count
+                    dto.bEstatus = True
+                End If
 
 
             End If
@@ -180,10 +182,16 @@ Public Class DataSyncSubdelegacionesCmd : Inherits AbstractCmd
                 Next
 
             Catch ex As Exception
-                ObtieneError(DirectCast(ex, WebException))
+                Dim exWeb As WebException = TryCast(ex, WebException)
+                If exWeb IsNot Nothing Then
+                    ObtieneError(exWeb)
+                Else
+                    ExceptionList.Add(New AbstractException(ex.Message))
+                End If
+                listaIE = Nothing
             End Try
 
-            ' If the call fails, this is the empty list created at the start of the method.
+            ' If the call fails, Nothing is returned.
             Return listaIE
         End With
 
