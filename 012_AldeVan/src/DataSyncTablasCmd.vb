@@ -354,8 +354,8 @@ Public Class DataSyncTablasCmd
 			Dim dao As New AseguradoDao(sqlConnection, sqlTransaction)
 			Dim lst As List(Of BELDETOR.Dto.AseguradoDto) = dao.SEARCH_ASEGURADOS_SYNC()
 
-			' If the query above throws, this Clear is skipped. The count EnviarAsegurado then
-			' reads comes from the previous contents.
+			' If the query above throws, this Clear is skipped and the Catch empties the list
+			' instead, so EnviarAsegurado finds nothing to send.
 			Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsegurado.Clear()
 
 			For Each d In lst
@@ -392,6 +392,7 @@ Public Class DataSyncTablasCmd
 			Return bolRetorno
 		Catch ex As Exception
 			Me.ExceptionList.Add(New AbstractException(ex.Message))
+			Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsegurado.Clear()
 		End Try
 
 
@@ -1334,7 +1335,11 @@ Public Class DataSyncTablasCmd
 			Try
 				listAsegurados = .EnvioAsegurados()
 			Catch ex As Exception
-				ObtieneError(ex)
+				If TypeOf ex Is WebException Then
+					ObtieneError(DirectCast(ex, WebException))
+				Else
+					Me.ExceptionList.Add(New AbstractException(ex.Message))
+				End If
 			End Try
 
 			Return listAsegurados
