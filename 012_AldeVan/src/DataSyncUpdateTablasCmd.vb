@@ -68,7 +68,6 @@ Public Class DataSyncUpdateTablasCmd : Inherits AbstractCmd
             Else
                 result = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & System.Environment.NewLine
             End If
-            result = "Mensage: " & ex.Message & System.Environment.NewLine
             result = result + "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New AbstractException(result))
 
