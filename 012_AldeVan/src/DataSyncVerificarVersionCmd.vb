@@ -92,7 +92,6 @@ Public Class DataSyncVerificarVersionCmd
             Else
                 sMsg = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            sMsg = "Mensage: " & ex.Message & Environment.NewLine
             sMsg = sMsg & "StackTrace: " & ex.StackTrace
             MyBase.ExceptionList.Add(New AbstractException(sMsg))
         End Try
