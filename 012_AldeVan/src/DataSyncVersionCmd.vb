@@ -60,6 +60,7 @@ Public Class DataSyncVersionCmd : Inherits AbstractCmd
         ' values are still reported below.
         If EnvioInformacion.Instancia().DatosVersion.Count > 0 Then
             listVersion = EnviarVersion()
+            ActualizaStatusEnvioVersion(listVersion)
             ' Both counts take the size of the local list, not of the server's reply. For example,
             ' 3 local version rows make both counts 3.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia().DatosVersion.Count
