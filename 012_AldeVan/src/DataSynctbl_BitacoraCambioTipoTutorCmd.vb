@@ -65,10 +65,15 @@ Public Class DataSynctbl_BitacoraCambioTipoTutorCmd
         ' iNumeroRegistrosCentral and bEstatus keep whatever values the caller put in dto.
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Count > 0 Then
             bitacoraCambioTipoTutorFinal = EnviarBitacoraCambioTipoTutor()
-            ' The central count is the number of records sent, not a count returned by the server.
-            ' For example, 12 local log rows give iNumeroRegistrosCentral = 12.
-            dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Count
-            dto.bEstatus = True
+            If bitacoraCambioTipoTutorFinal IsNot Nothing AndAlso bitacoraCambioTipoTutorFinal.Count > 0 Then
+                ActualizaStatusEnvioBitacoraCambioTipoTutor(bitacoraCambioTipoTutorFinal)
+                ' The central count is the number of records sent, not a count returned by the server.
+                ' For example, 12 local log rows give iNumeroRegistrosCentral = 12.
+                dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Count
+                dto.bEstatus = True
+            Else
+                dto.bEstatus = False
+            End If
         End If
 
         ' The shared count list is cleared first so that only this table's count goes out in this
@@ -110,14 +115,15 @@ Public Class DataSynctbl_BitacoraCambioTipoTutorCmd
     Private Function GenerarListadoBitacoraCambioTipoTutor() As Boolean
         Dim bResult As Boolean = True
 
+        ' The shared list is cleared before filling so that records left from an earlier run
+        ' are not sent again.
+        IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Clear()
+
         Try
             Dim dao As New BELDETOR.Dao.BitacoraCambioTipoTutorDao(Me.sqlConnection, Me.sqlTransaction)
 
             Dim lista As List(Of BELDETOR.Dto.BitacoraCambioTipoTutorDto)
             lista = dao.SEARCH_BITACORA_CAMBIO_TIPO_TUTOR_SYNC()
-            ' The shared list is cleared before filling so that records left from an earlier run
-            ' are not sent again.
-            IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Clear()
 
             ' Each row is copied into the BDSIAGSync type, because that is the type the proxy list
             ' holds.
