@@ -75,14 +75,15 @@ Public Class DataSynctbl_EncBajaProgramacionCmd
         envio.PrgBarSync = Me.prgBarSync
         envio.UrlServer = strServer
 
-        Me.GenerarListadoEncBajaProgramacion()
+        Dim bListadoGenerado As Boolean = Me.GenerarListadoEncBajaProgramacion()
 
         Dim listEncBajaProgramacion As List(Of EncBajaProgramacionDtoSync)
 
-        ' With no local rows nothing is sent, and the central count and status keep the values the
-        ' caller passed in.
-        If EnvioInformacion.Instancia.DatosEncBajaProgramacion.Count > 0 Then
+        ' With no local rows, or if they could not be read, nothing is sent, and the central count
+        ' and status keep the values the caller passed in.
+        If bListadoGenerado AndAlso EnvioInformacion.Instancia.DatosEncBajaProgramacion.Count > 0 Then
             listEncBajaProgramacion = EnviarEncBajaProgramacion()
+            Me.ActualizaStatusEnvioEncBajaProgramacion(listEncBajaProgramacion)
             ' The central count is the number of rows sent, not the number of rows in the server's
             ' reply.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEncBajaProgramacion.Count
@@ -215,8 +216,13 @@ Public Class DataSynctbl_EncBajaProgramacionCmd
 
         Catch ex As Exception
             ' Each listed WebExceptionStatus adds one Spanish validation message. Any other status
-            ' adds none.
-            ObtieneError(DirectCast(ex, WebException))
+            ' adds none. Any other exception is recorded in ExceptionList.
+            Dim exWeb As WebException = TryCast(ex, WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                Me.ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
 
         Return listEncBajaProgramacion
