@@ -72,10 +72,13 @@ Public Class DataSynctbl_EncBajaRespuestaCmd
 		' it came in with.
 		If EnvioInformacion.Instancia.DatosEncBajaRespuesta.Count > 0 Then
 			Dim lista As List(Of BELDETOR.Dto.BDSIAGSync.EncBajaRespuestaDtoSync) = EnviarEncBajaRespuesta()
-			' This stores the number of rows gathered locally, read before any per-row server
-			' message is looked at. Rows the server rejected are still counted.
-			dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEncBajaRespuesta.Count
-			dto.bEstatus = True
+			ActualizaStatusEnvioEncBajaRespuesta(lista)
+			' When the server answered, this stores the number of rows gathered locally, read before
+			' any per-row server message is looked at. Rows the server rejected are still counted.
+			If lista.Count > 0 Then
+				dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEncBajaRespuesta.Count
+				dto.bEstatus = True
+			End If
 		End If
 
 		' The count report is cleared first so it carries exactly one entry, this table's, on the
@@ -104,11 +107,11 @@ Public Class DataSynctbl_EncBajaRespuestaCmd
 		Dim dto As New EncBajaRespuestaDto()
 		Dim EncBajaRespuestaDao As EncBajaRespuestaDao
 		Try
+			' The shared list is emptied before the search, so rows from an earlier run never stay
+			' in it.
+			EnvioInformacion.Instancia.DatosEncBajaRespuesta.Clear()
 			EncBajaRespuestaDao = New EncBajaRespuestaDao(sqlConnection, sqlTransaction)
 			Dim resultados = EncBajaRespuestaDao.SEARCH_ENC_BAJA_RESPUESTA_SYNC()
-			' The shared list is emptied only after the search returns. If the search throws, rows
-			' from an earlier run stay in it.
-			EnvioInformacion.Instancia.DatosEncBajaRespuesta.Clear()
 			For Each item In resultados
 				Dim newita As New BELDETOR.Dto.BDSIAGSync.EncBajaRespuestaDtoSync
 				newita.IdProgramacion = item.IdProgramacion
