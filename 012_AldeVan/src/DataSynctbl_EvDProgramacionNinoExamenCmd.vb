@@ -73,11 +73,15 @@ Public Class DataSynctbl_EvDProgramacionNinoExamenCmd
         Dim listEnviadosEvDProgramacionNinoExamen As List(Of SyncWs.EvDProgramacionNinoExamenDto) = Nothing
 
         ' Se obtienen los datos que van a ser enviados
-        GenerarListadoEvDProgramacionNinoExamen()
+        If Not GenerarListadoEvDProgramacionNinoExamen() Then
+            EnvioInformacion.Instancia.DatosEvDProgramacionNinoExamen.Clear()
+            estatus = False
+        End If
 
         ' Se envian los datos serializdos al servicio para su almacenamiento
         If EnvioInformacion.Instancia.DatosEvDProgramacionNinoExamen.Count > 0 Then
             listEnviadosEvDProgramacionNinoExamen = EnviarEvDProgramacionNinoExamen()
+            ActualizaStatusEnvioEvDProgramacionNinoExamen(listEnviadosEvDProgramacionNinoExamen)
 
             ' The central count is the number of rows queued for sending, not the number the
             ' service accepted. If 12 rows are queued and 2 come back with a message, it is still
