@@ -60,16 +60,17 @@ Public Class DataSynctbl_EvDRespuestaExamenCmd
 
         Dim listEvDRespuestaExamen As List(Of IxdeVio.Web.Service.wsBeldetorSyncSmartClient.EvDRespuestaExamenDto)
 
-        GenerarListadoEvDRespuestaExamen()
-        ' The service is called only when there are rows to send. Otherwise
+        Dim bListadoGenerado As Boolean = GenerarListadoEvDRespuestaExamen()
+        ' The service is called only when the list was built and there are rows to send. Otherwise
         ' iNumeroRegistrosCentral and bEstatus keep the values the caller placed in dto, and the
         ' count below is still sent.
-        If EnvioInformacion.Instancia.DatosEvDRespuestaExamen.Count > 0 Then
+        If bListadoGenerado AndAlso EnvioInformacion.Instancia.DatosEvDRespuestaExamen.Count > 0 Then
             listEvDRespuestaExamen = EnviarEvDRespuestaExamen()
-            ' The central count is set to the number of rows gathered for sending. For example, 25
-            ' pending rows gives 25, whatever the server accepted.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEvDRespuestaExamen.Count
-            dto.bEstatus = True
+            ActualizaStatusEnvioEvDRespuestaExamen(listEvDRespuestaExamen)
+            ' The central count is set to the number of rows the server reports as processed. For
+            ' example, 25 pending rows with 3 rejected gives 22.
+            dto.iNumeroRegistrosCentral = listEvDRespuestaExamen.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEvDRespuestaExamen.Count)
         End If
 
         'Enviando la información del conteo
@@ -167,7 +168,11 @@ Public Class DataSynctbl_EvDRespuestaExamenCmd
 
         Catch ex As Exception
             ' Connection failures are turned into a readable message instead of being rethrown.
-            ObtieneError(ex)
+            If TypeOf ex Is Net.WebException Then
+                ObtieneError(DirectCast(ex, Net.WebException))
+            Else
+                ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
 
         Return listEvDRespuestaExamen
