@@ -187,8 +187,10 @@ Public Class DataSynctbl_Pca_CatProveedorCmd
                 AddValidationError("No se sincronizó la información de algunos Proveedores, favor de verificar el archivo Log.")
             End If
 
-        Catch ex As Exception
+        Catch ex As WebException
             ObtieneError(ex)
+        Catch ex As Exception
+            ExceptionList.Add(New AbstractException(ex.Message))
         End Try
         Return listPca_CatProveedorSync
     End Function
