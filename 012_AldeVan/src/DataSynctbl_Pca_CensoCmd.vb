@@ -66,6 +66,7 @@ Public Class DataSynctbl_Pca_CensoCmd
         ' whatever values the caller's dto already held.
         If EnvioInformacion.Instancia.DatosPca_Censo.Count > 0 Then
             listaEnviada = EnviarPca_Censo()
+            ActualizaStatusEnvioPca_Censo(listaEnviada)
             ' The central count is the number of records sent, not a figure returned by the
             ' server.
             dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_Censo.Count
@@ -103,13 +104,13 @@ Public Class DataSynctbl_Pca_CensoCmd
         Dim returnValue As Boolean = True
         Dim dto As New Pca_CensoDto
         Try
+            ' EnvioInformacion.Instancia is shared, so stale records from an earlier run would be
+            ' sent again unless the list is cleared before filling.
+            EnvioInformacion.Instancia.DatosPca_Censo.Clear()
             Dim dao As New Pca_CensoDao(sqlConnection, sqlTransaction)
 
             Dim listPca_Censo As List(Of Pca_CensoDto) = dao.SEARCH_PCA_CENSO_SYNC()
 
-            ' EnvioInformacion.Instancia is shared, so stale records from an earlier run would be
-            ' sent again unless the list is cleared before filling.
-            EnvioInformacion.Instancia.DatosPca_Censo.Clear()
             For Each mud As Pca_CensoDto In listPca_Censo
                 Dim mudSync As New Pca_CensoDtoSync
                 mudSync.iCveCenso = mud.iCveCenso
@@ -130,7 +131,6 @@ Public Class DataSynctbl_Pca_CensoCmd
             Else
                 Mensaje = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            Mensaje = "Mensage: " & ex.Message & Environment.NewLine
             Mensaje += "StackTrace: " + ex.StackTrace
             ExceptionList.Add(New AbstractException(Mensaje))
         End Try
@@ -156,7 +156,11 @@ Public Class DataSynctbl_Pca_CensoCmd
                 ExceptionList.Add(New AbstractException(Pca_Censo.sMensaje))
             Next
         Catch ex As Exception
-            ObtieneError(ex)
+            If TypeOf ex Is WebException Then
+                ObtieneError(DirectCast(ex, WebException))
+            Else
+                ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
         Return listPca_Censo
     End Function
