@@ -63,11 +63,14 @@ Public Class DataSynctbl_Pca_Censo_DetalleCmd
         If EnvioInformacion.Instancia.DatosPca_Censo_Detalle.Count > 0 Then
             Dim listPca_Censo_DetalleDtoSync As List(Of Dto.BDSIAGSync.Pca_Censo_DetalleDtoSync)
             listPca_Censo_DetalleDtoSync = EnviarPca_Censo_Detalle()
+            ActualizaStatusEnvioPca_Censo_Detalle(listPca_Censo_DetalleDtoSync)
 
             ' The central count is the number of records sent, not a count taken from the server's
             ' reply.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_Censo_Detalle.Count
-            dto.bEstatus = True
+            If listPca_Censo_DetalleDtoSync.Count > 0 Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_Censo_Detalle.Count
+                dto.bEstatus = True
+            End If
 
         End If
         ' Clearing first means only this table's count entry is sent.
@@ -130,6 +133,7 @@ Public Class DataSynctbl_Pca_Censo_DetalleCmd
             End If
             strErr &= "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New AbstractException(strErr))
+            EnvioInformacion.Instancia.DatosPca_Censo_Detalle.Clear()
         End Try
     End Function
 
@@ -147,7 +151,12 @@ Public Class DataSynctbl_Pca_Censo_DetalleCmd
                 ExceptionList.Add(New AbstractException(dtowsErr.sMensaje))
             Next
         Catch ex As Exception
-            ObtieneError(CType(ex, Net.WebException))
+            Dim exWeb As Net.WebException = TryCast(ex, Net.WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                ExceptionList.Add(New AbstractException(ex.Message))
+            End If
         End Try
         ' If the send throws, this is the empty list created above.
         Return listTemp
