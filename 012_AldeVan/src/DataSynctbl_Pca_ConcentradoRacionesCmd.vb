@@ -70,6 +70,7 @@ Public Class DataSynctbl_Pca_ConcentradoRacionesCmd
         ' already had.
         If DirectCast(EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones, System.Collections.ArrayList).Count > 0 Then
             Dim lstPca_ConcentradoRaciones = Me.EnviarPca_ConcentradoRaciones()
+            Me.ActualizaStatusEnvioPca_ConcentradoRaciones(lstPca_ConcentradoRaciones)
             ' This counts the rows queued, not the rows the server accepted. For example, 12 rows
             ' queued gives 12 even if some come back with sMensaje errors.
             Me.dto.iNumeroRegistrosCentral = DirectCast(EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones, System.Collections.ArrayList).Count()
@@ -156,7 +157,6 @@ Public Class DataSynctbl_Pca_ConcentradoRacionesCmd
             Else
                 message = "Mensage: " & exs.Message & " | " & exs.InnerException.Message + Environment.NewLine
             End If
-            message = "Mensage: " & exs.Message + Environment.NewLine
             ' The stack trace is appended so the logged error shows where the read or mapping
             ' failed.
             message = message & "StackTrace: " + exs.StackTrace
