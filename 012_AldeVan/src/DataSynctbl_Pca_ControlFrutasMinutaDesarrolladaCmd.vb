@@ -81,6 +81,7 @@ Public Class DataSynctbl_Pca_ControlFrutasMinutaDesarrolladaCmd
         ' the values the caller passed in.
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_ControlFrutasMinutaDesarrollada.Count > 0 Then
             lidtoPca_ControlFrutasMinutaDesarrollada = EnviarPca_ControlFrutasMinutaDesarrollada()
+            ActualizaStatusEnvioPca_ControlFrutasMinutaDesarrollada(lidtoPca_ControlFrutasMinutaDesarrollada)
 
             ' Takes the number of rows built for sending, not a count returned by the server.
             dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_ControlFrutasMinutaDesarrollada.Count
@@ -170,7 +171,6 @@ Public Class DataSynctbl_Pca_ControlFrutasMinutaDesarrolladaCmd
             Else
                 strMensajeExcepcion = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            strMensajeExcepcion = "Mensage: " & ex.Message & Environment.NewLine
             strMensajeExcepcion += "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New AbstractException(strMensajeExcepcion))
             ' Jumps to the label below, which returns False.
@@ -206,8 +206,10 @@ FuncionSalida:
                 ExceptionList.Add(New AbstractException(dto.sMensaje))
             Next
 
+        Catch ex As WebException
+            ObtieneError(ex)
         Catch ex As Exception
-            ObtieneError(DirectCast(ex, WebException))
+            ExceptionList.Add(New AbstractException(ex.Message))
         End Try
 
         ' If the send failed, this is the empty list created at the start.
