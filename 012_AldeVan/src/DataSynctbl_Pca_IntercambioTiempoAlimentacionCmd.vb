@@ -63,6 +63,7 @@ Public Class DataSynctbl_Pca_IntercambioTiempoAlimentacionCmd
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_IntercambioTiempoAlimentacion.Count > 0 Then
             'Enviar informacion 
             listPca_IntercambioTiempoAlimentacionSync = EnviarPca_IntercambioTiempoAlimentacion()
+            ActualizaStatusEnvioPca_IntercambioTiempoAlimentacion(listPca_IntercambioTiempoAlimentacionSync)
             ' The central count is the number of rows queued for sending, not the number the
             ' server accepted. For example, 12 queued rows give 12 even if 3 come back with an
             ' sMensaje.
