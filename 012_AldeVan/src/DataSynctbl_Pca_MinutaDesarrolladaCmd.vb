@@ -62,8 +62,10 @@ Public Class DataSynctbl_Pca_MinutaDesarrolladaCmd
             listPca_MinutaDesarrollada = EnviarPca_MinutaDesarrollada()
             ' This counts the records sent, not the records accepted. For example, 12 records sent
             ' with 2 rejected still gives 12.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Count
-            dto.bEstatus = True
+            If listPca_MinutaDesarrollada IsNot Nothing Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Count
+                dto.bEstatus = True
+            End If
         End If
 
         ' The count list lives on the shared instance, so it is cleared to send only this table's
@@ -96,11 +98,11 @@ Public Class DataSynctbl_Pca_MinutaDesarrolladaCmd
         Dim Pca_MinutaDesarrolladaDto As New BELDETOR.Dto.Pca_MinutaDesarrolladaDto
 
         Try
+            ' Clear first so records left from an earlier run are not sent again.
+            EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Clear()
             Pca_MinutaDesarrolladadao = New BELDETOR.Dao.Pca_MinutaDesarrolladaDao(sqlConnection, sqlTransaction)
             Dim _pca_minutadesarrolladaDto As List(Of BELDETOR.Dto.Pca_MinutaDesarrolladaDto) = Pca_MinutaDesarrolladadao.SEARCH_PCA_MINUTA_DESARROLLADA_SYNC()
 
-            ' Clear first so records left from an earlier run are not sent again.
-            EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Clear()
             For Each pca_minutadesarrollada In _pca_minutadesarrolladaDto
                 Dim pca_minutadesarrolladasync As New BELDETOR.Dto.BDSIAGSync.Pca_MinutaDesarrolladaDtoSync
 
@@ -134,7 +136,6 @@ Public Class DataSynctbl_Pca_MinutaDesarrolladaCmd
             Else
                 errorMessage = "Mensage: " & exs.Message & " | " & exs.InnerException.Message & System.Environment.NewLine
             End If
-            errorMessage = "Mensage: " & exs.Message & System.Environment.NewLine
             errorMessage &= "StackTrace: " & exs.StackTrace
             ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(errorMessage))
         End Try
@@ -142,7 +143,7 @@ Public Class DataSynctbl_Pca_MinutaDesarrolladaCmd
 
     Private Function EnviarPca_MinutaDesarrollada() As List(Of BELDETOR.Dto.BDSIAGSync.Pca_MinutaDesarrolladaDtoSync)
         Dim bReturn As Boolean = False
-        Dim listPca_MinutaDesarrollada As New List(Of BELDETOR.Dto.BDSIAGSync.Pca_MinutaDesarrolladaDtoSync)
+        Dim listPca_MinutaDesarrollada As List(Of BELDETOR.Dto.BDSIAGSync.Pca_MinutaDesarrolladaDtoSync) = Nothing
         Dim webContext = EnvioInformacion.Instancia
         ' Raised before the blocking call so the text is shown while the send runs.
         RaiseEvent MandaMensaje("Enviando Información de Minuta Desarrollada Pla.C.A.")
@@ -156,7 +157,11 @@ Public Class DataSynctbl_Pca_MinutaDesarrolladaCmd
             Next
         Catch ex As Exception
             ' Turns network failures into readable messages.
-            ObtieneError(ex)
+            If TypeOf ex Is Net.WebException Then
+                ObtieneError(DirectCast(ex, Net.WebException))
+            Else
+                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
+            End If
         End Try
 
         Return listPca_MinutaDesarrollada
