@@ -76,6 +76,7 @@ Public Class DataSynctbl_Pca_MinutaDesarrollada_DetalleCmd
         ' keep the values the caller put in dto.
         If CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle, ArrayList).Count > 0 Then
             Dim listMinutaDesarrolladaDetalleEnviadas = EnviarPca_MinutaDesarrollada_Detalle()
+            ActualizaStatusEnvioPca_MinutaDesarrollada_Detalle(listMinutaDesarrolladaDetalleEnviadas)
             ' The central count is the number of rows queued for sending, not the number returned
             ' by the server. For example, 12 queued rows give 12, whatever the response holds.
             dto.iNumeroRegistrosCentral = CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle, ArrayList).Count
