@@ -73,12 +73,12 @@ Public Class DataSynctbl_Pca_MovimientosStockCmd
         If (Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MovimientosStock.Count > 0) Then
 
             'Envio de listado para monitar al Servidor
-            EnviarPca_MovimientosStock()
+            Dim lResultados As List(Of Pca_MovimientosStockDtoSync) = EnviarPca_MovimientosStock()
+            ActualizaStatusEnvioPca_MovimientosStock(lResultados)
 
-            ' The central count is the number of records queued for sending, not the number the
-            ' server accepted.
-            dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MovimientosStock.Count
-            dto.bEstatus = True
+            ' The central count is the number of records the server reports as accepted.
+            dto.iNumeroRegistrosCentral = lResultados.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (lResultados.Count > 0)
         End If
 
         'LOS METODOS DE FINALIZACION, PARA RESET EN LA BARRA DE PROGRESO.
@@ -122,8 +122,8 @@ Public Class DataSynctbl_Pca_MovimientosStockCmd
         Try
             Dim obj As Pca_MovimientosStockDao = New Pca_MovimientosStockDao(Me.sqlConnection, Me.sqlTransaction)
             Dim lstRes As List(Of Pca_MovimientosStockDto) = obj.SEARCH_PCA_MOVIMIENTOS_STOCK_SYNC
-            ' The list is cleared only after the search succeeds. If the search throws, the list
-            ' keeps whatever the previous run left in it.
+            ' The list is cleared after the search succeeds. If the search throws, the handler
+            ' below clears it instead.
             Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MovimientosStock.Clear()
 
             For Each low As Pca_MovimientosStockDto In lstRes
@@ -160,6 +160,7 @@ Public Class DataSynctbl_Pca_MovimientosStockCmd
 
             strError = strError & "StackTrace: " & ex.StackTrace
             Me.ExceptionList.Add(New AbstractException(strError))
+            Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MovimientosStock.Clear()
 
         End Try
 
@@ -192,7 +193,11 @@ Public Class DataSynctbl_Pca_MovimientosStockCmd
             End If
 
         Catch exWeb As Exception
-            ObtieneError(CType(exWeb, System.Net.WebException))
+            If TypeOf exWeb Is System.Net.WebException Then
+                ObtieneError(CType(exWeb, System.Net.WebException))
+            Else
+                Me.ExceptionList.Add(New AbstractException(exWeb.Message))
+            End If
         End Try
 
 
