@@ -59,6 +59,7 @@ Public Class DataSynctbl_Pca_OrdenCompraCmd
         objEInformacion.UrlServer = Me.strServer
         ' The result is ignored. Read errors reach the caller only through ExceptionList, and the
         ' send step uses whatever rows were added.
+        IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_OrdenCompra.Clear()
         GenerarListadoPca_OrdenCompra()
         Dim exitosDto As List(Of Pca_OrdenCompraDtoSync)
 		
@@ -66,6 +67,7 @@ Public Class DataSynctbl_Pca_OrdenCompraCmd
         ' and bEstatus keep whatever the caller put in dto.
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_OrdenCompra.Count > 0 Then
             exitosDto = EnviarPca_OrdenCompra()
+            ActualizaStatusEnvioPca_OrdenCompra(exitosDto)
 			
             ' The central count is the number of rows queued, not the number the server accepted.
             ' For example, 12 queued rows with 2 server messages still report 12, and bEstatus is
@@ -154,7 +156,6 @@ Public Class DataSynctbl_Pca_OrdenCompraCmd
                 msg = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & System.Environment.NewLine
 			
             End If
-            msg = "Mensage: " & ex.Message & System.Environment.NewLine
             msg = msg & "StackTrace: " & ex.StackTrace
 	
             ' The error is recorded instead of rethrown, so PerformOperation still goes on. On
