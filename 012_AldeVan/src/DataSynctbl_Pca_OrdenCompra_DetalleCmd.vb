@@ -64,12 +64,15 @@ Public Class DataSynctbl_Pca_OrdenCompra_DetalleCmd
         ' With no pending rows, no detail request is made, but the counts below are still posted.
         If EnvioInformacion.Instancia.DatosPca_OrdenCompra_Detalle.Count > 0 Then
             newValoresPca = EnviarPca_OrdenCompra_Detalle()
+            ActualizaStatusEnvioPca_OrdenCompra_Detalle(newValoresPca)
 
             ' The central count is the number of rows this run sent, not a count returned by the
             ' server. When nothing is pending, this line is skipped and both the count and
             ' bEstatus keep the values the dto already had.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_OrdenCompra_Detalle.Count
-            dto.bEstatus = True
+            If newValoresPca.Count > 0 Then
+                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_OrdenCompra_Detalle.Count
+                dto.bEstatus = True
+            End If
         End If
 
         ' The counts list is cleared so that only this table's entry is posted.
@@ -108,11 +111,11 @@ Public Class DataSynctbl_Pca_OrdenCompra_DetalleCmd
         Dim daoPca_OrdenCompra_Detalle As Pca_OrdenCompra_DetalleDao
         Dim dtoorigin As New Pca_OrdenCompra_DetalleDto
         Try
-            daoPca_OrdenCompra_Detalle = New Pca_OrdenCompra_DetalleDao(Me.sqlConnection, Me.sqlTransaction)
-            Dim valores As List(Of Pca_OrdenCompra_DetalleDto) = daoPca_OrdenCompra_Detalle.SEARCH_PCA_ORDEN_COMPRA_DETALLE_SYNC
             ' The shared list is cleared first so rows gathered by an earlier run are not sent
             ' again.
             EnvioInformacion.Instancia.DatosPca_OrdenCompra_Detalle.Clear()
+            daoPca_OrdenCompra_Detalle = New Pca_OrdenCompra_DetalleDao(Me.sqlConnection, Me.sqlTransaction)
+            Dim valores As List(Of Pca_OrdenCompra_DetalleDto) = daoPca_OrdenCompra_Detalle.SEARCH_PCA_ORDEN_COMPRA_DETALLE_SYNC
             For Each dtoWS As Pca_OrdenCompra_DetalleDto In valores
                 Dim newDtoWs As New Pca_OrdenCompra_DetalleDtoSync
                 newDtoWs.iCveOrdenCompra_Detalle = dtoWS.iCveOrdenCompra_Detalle
@@ -173,7 +176,6 @@ Public Class DataSynctbl_Pca_OrdenCompra_DetalleCmd
             Else
                 message = "Mensage: " & excep.Message & " | " & excep.InnerException.Message & Environment.NewLine
             End If
-            message = "Mensage: " & excep.Message & Environment.NewLine
             message = message & "StackTrace: " & excep.StackTrace
             ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(message))
         End Try
@@ -200,10 +202,12 @@ Public Class DataSynctbl_Pca_OrdenCompra_DetalleCmd
                 AddValidationError("No se sincronizó la información de algunos Detalles de Ordenes de Compra, favor de verificar el archivo Log.")
             End If
 
-        Catch ex As Exception
+        Catch ex As Net.WebException
             ' Network failures are turned into readable messages. The row list returned below is
             ' then empty.
-            ObtieneError(CType(ex, Net.WebException))
+            ObtieneError(ex)
+        Catch ex As Exception
+            ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
         End Try
 
         Return newValores
