@@ -67,11 +67,12 @@ Public Class DataSynctbl_Pca_StockAlimentos_DetalleCmd
         ' whatever values the caller put in the dto.
         If (Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Count > 0) Then
             listPca_StockAlimentos_Detalle = EnviarPca_StockAlimentos_Detalle()
+            ActualizaStatusEnvioPca_StockAlimentos_Detalle(listPca_StockAlimentos_Detalle)
 
             ' The central count is read from the shared list filled by
             ' GenerarListadoPca_StockAlimentos_Detalle, not from the list the server returned.
             dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Count
-            dto.bEstatus = True
+            dto.bEstatus = (listPca_StockAlimentos_Detalle.Count > 0)
         End If
 
         ' The EnvioInformacion instance is shared, so this clear makes sure only this table's
@@ -142,6 +143,7 @@ Public Class DataSynctbl_Pca_StockAlimentos_DetalleCmd
             End If
             sMensaje &= "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(sMensaje))
+            Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Clear()
         End Try
 
         ' Reached only when an exception was caught; success returns True from inside the Try.
@@ -170,9 +172,14 @@ Public Class DataSynctbl_Pca_StockAlimentos_DetalleCmd
                 ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(lis.sMensaje))
             Next
         Catch exWeb As Exception
-            ' Any exception caught here is cast to WebException and its status is turned into
-            ' a validation error rather than rethrown.
-            ObtieneError(CType(exWeb, Net.WebException))
+            ' A WebException has its status turned into a validation error; any other exception
+            ' is recorded in ExceptionList. Neither is rethrown.
+            Dim webEx As Net.WebException = TryCast(exWeb, Net.WebException)
+            If webEx IsNot Nothing Then
+                ObtieneError(webEx)
+            Else
+                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(exWeb.Message))
+            End If
         End Try
 
         Return listAllPca_StockAlimentos_Detalle
