@@ -79,7 +79,7 @@ Public Class DataSynctbl_PersonalBajaCmd
 
         'Enviando personas de bajas 
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Count > 0 Then
-            EnviarPersonalBaja()
+            ActualizaStatusEnvioPersonalBaja(EnviarPersonalBaja())
             ' The central count records how many dismissals were sent, not how many the server
             ' accepted. For example, 5 sent with 2 rejected still stores 5.
             dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Count
@@ -124,8 +124,8 @@ Public Class DataSynctbl_PersonalBajaCmd
             Dim PBDao As New Dao.Personal.PersonalBajaDao(sqlConnection, sqlTransaction)
             Dim listPBDto As List(Of Dto.PersonalBajaDto) = PBDao.SEARCH_PERSONALBAJA_SYNC()
 
-            ' The clear runs only after the query returns. If the query throws, the list keeps
-            ' whatever it held before.
+            ' The clear runs only after the query returns. If the query throws, the list is
+            ' cleared in the catch below.
             Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Clear()
 
             Dim PersonalBajatand As wsBeldetorSyncSmartClient.PersonalBajaDto
@@ -142,13 +142,13 @@ Public Class DataSynctbl_PersonalBajaCmd
         Catch ex As Exception
             ' The error is logged and not rethrown, so PerformOperation still goes on to send the
             ' table count.
+            Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Clear()
             Dim strMensaje As String
             If ex.InnerException Is Nothing Then
                 strMensaje = "Mensage: " & ex.Message & System.Environment.NewLine
             Else
                 strMensaje = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & System.Environment.NewLine
             End If
-            strMensaje = "Mensage: " & ex.Message & System.Environment.NewLine
             strMensaje &= "StackTrace: " & ex.StackTrace
             ExceptionList.Add(New AbstractException(strMensaje))
 
