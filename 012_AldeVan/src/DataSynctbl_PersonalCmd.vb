@@ -64,10 +64,15 @@ Public Class DataSynctbl_PersonalCmd
         ' put in the dto.
         If EnvioInformacion.Instancia.DatosPersonal.Count > 0 Then
             Dim listRetornoPersonal = EnviarPersonal()
-            ' The central count is the number of rows sent, not the number the service reports
-            ' back.
-            Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonal.Count
-            Me.dto.bEstatus = True
+            If listRetornoPersonal IsNot Nothing Then
+                ActualizaStatusEnvioPersonal(listRetornoPersonal)
+                ' The central count is the number of rows sent, not the number the service reports
+                ' back.
+                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonal.Count
+                Me.dto.bEstatus = True
+            Else
+                Me.dto.bEstatus = False
+            End If
 
         End If
 
@@ -125,7 +130,7 @@ Public Class DataSynctbl_PersonalCmd
                 dtoPersonal.sCodigoPostal = item.sCodigoPostal
                 dtoPersonal.sColonia = item.sColonia
                 ' Value on these Nullable fields throws when a row holds Nothing. The Catch logs
-                ' the error, and the rows already added stay in DatosPersonal and are still sent.
+                ' the error and empties DatosPersonal, so nothing is sent.
                 dtoPersonal.siCveEntidadFederativa = item.siCveEntidadFederativa.Value
                 dtoPersonal.siCveMunicipio = item.siCveMunicipio.Value
                 dtoPersonal.sTelefono = item.sTelefono
@@ -149,9 +154,10 @@ Public Class DataSynctbl_PersonalCmd
             Else
                 excepcion = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            excepcion = "Mensage: " & ex.Message & Environment.NewLine
             excepcion = excepcion + "StackTrace: " & ex.StackTrace
             MyBase.ExceptionList.Add(New AbstractException(excepcion))
+            EnvioInformacion.Instancia.DatosPersonal.Clear()
+            Return False
         End Try
 
     End Function
@@ -180,9 +186,15 @@ Public Class DataSynctbl_PersonalCmd
                 MyBase.AddValidationError("No se sincronizó la información de algunos Personales, favor de verificar el archivo Log.")
             End If
         Catch exNet As Exception
-            ' Any failure while sending is handled as a network error and turned into a Spanish
-            ' message by ObtieneError.
-            ObtieneError(CType(exNet, Net.WebException))
+            ' A network error is turned into a Spanish message by ObtieneError; any other failure
+            ' is logged with its message. Nothing is returned so the caller sees the failure.
+            Dim exWeb As Net.WebException = TryCast(exNet, Net.WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                MyBase.ExceptionList.Add(New AbstractException(exNet.Message))
+            End If
+            dtoListPersonal = Nothing
         End Try
         Return dtoListPersonal
     End Function
