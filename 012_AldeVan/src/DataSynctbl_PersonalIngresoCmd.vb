@@ -51,17 +51,20 @@ Public Class DataSynctbl_PersonalIngresoCmd
         PROXY.Sincronizacion.EnvioInformacion.Instancia.UrlServer = strServer
 
         'Recupera la información que se va a sincronizar
-        GenerarListadoPersonalIngreso()
+        If Not GenerarListadoPersonalIngreso() Then
+            PROXY.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIngreso.Clear()
+        End If
 
         ' With no pending rows nothing is sent. The count record still goes out, carrying whatever
         ' iNumeroRegistrosCentral and bEstatus the caller put in dto.
         If PROXY.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIngreso.Count > 0 Then
             'Envia Información de Ingresos de Personal
             listAreas = EnviarPersonalIngreso()
-            ' This is the number of rows queued locally, not the number the service accepted. With
-            ' 12 rows queued and 3 rejected it still reports 12, and bEstatus is still True.
-            dto.iNumeroRegistrosCentral = PROXY.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIngreso.Count
-            dto.bEstatus = True
+            ActualizaStatusEnvioPersonalIngreso(listAreas)
+            ' This is the number of rows the central office marked as executed. bEstatus is True
+            ' only when every queued row was accepted.
+            dto.iNumeroRegistrosCentral = (From lis In listAreas Where lis.bEjecutado Select lis).Count()
+            dto.bEstatus = (dto.iNumeroRegistrosCentral = PROXY.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIngreso.Count)
         End If
 
         ' The count list is cleared and given exactly this one table's entry, so EnvioConteoTablas
@@ -125,7 +128,7 @@ Public Class DataSynctbl_PersonalIngresoCmd
         Catch ex As System.Exception
             ' The message joins the outer and inner exception text with the stack trace, so the
             ' log shows where the read failed. On this path the function returns False, and
-            ' PerformOperation does not check that result.
+            ' PerformOperation then clears the proxy list so nothing is sent.
             Dim message As String
             If ex.InnerException Is Nothing Then
                 message = "Mensage: " & ex.Message & Environment.NewLine
@@ -162,7 +165,12 @@ Public Class DataSynctbl_PersonalIngresoCmd
         Catch ex As Exception
             ' Connection failures are turned into a user-facing message based on the WebException
             ' status.
-            ObtieneError(CType(ex, WebException))
+            Dim exWeb As WebException = TryCast(ex, WebException)
+            If exWeb IsNot Nothing Then
+                ObtieneError(exWeb)
+            Else
+                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(ex.Message))
+            End If
         End Try
         ' If the call failed, the empty list created above is returned.
         Return listPersonalIngreso
