@@ -159,7 +159,6 @@ Public Class DataSynctbl_PersonalSalaCmd
             Else
                 sMsg = "Mensage: " & ex.Message & " | " & ex.InnerException.Message & Environment.NewLine
             End If
-            sMsg = "Mensage: " & ex.Message & Environment.NewLine
             sMsg = sMsg & "StackTrace: " & ex.StackTrace
             MyBase.ExceptionList.Add(New AbstractException(sMsg))
         End Try
@@ -193,8 +192,10 @@ Public Class DataSynctbl_PersonalSalaCmd
             End If
 
 
+        Catch ex As System.Net.WebException
+            ObtieneError(ex)
         Catch ex As Exception
-            ObtieneError(CType(ex, System.Net.WebException))
+            MyBase.ExceptionList.Add(New AbstractException(ex.Message))
         End Try
 
         Return objWSListPersonalSalaTempo
