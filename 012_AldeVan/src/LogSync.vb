@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Text
 
 Public Class LogSync
-    Public rutaCarpeta As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\BELDETORLogSync"
+    Public rutaCarpeta As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\BELDETORLogSync"
 
     Public ReadOnly Property PathCarpetaLogs As String
         Get
@@ -15,7 +15,7 @@ Public Class LogSync
         VerificaCarpeta()
         Dim objNewFile As StreamWriter = Nothing
         Try
-            objNewFile = New StreamWriter(PathCarpetaLogs, True, Encoding.ASCII)
+            objNewFile = New StreamWriter(PathCarpetaLogs, True, Encoding.UTF8)
             objNewFile.WriteLine("-->>" & "Entrada: " & DateTime.Now.ToShortTimeString() & "<<--.  " & mensaje.Replace(vbLf, " ").Replace(vbCr, " "))
         Catch Exc As Exception
             Throw New Exception("No fué posible escribir en archivo Log:  " & Exc.Message)
