@@ -18,8 +18,11 @@ Public Class DataGridColoredTextBoxColumn
 
     Dim abstract As New AbstractForm
     Private listException As ExceptionList = New ExceptionList
+    Private errorReported As Boolean = False
 
     Protected Overloads Overrides Sub Paint(ByVal g As System.Drawing.Graphics, ByVal bounds As System.Drawing.Rectangle, ByVal source As System.Windows.Forms.CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As System.Drawing.Brush, ByVal foreBrush As System.Drawing.Brush, ByVal alignToRight As Boolean)
+        Dim callerBack As System.Drawing.Brush = backBrush
+        Dim callerFore As System.Drawing.Brush = foreBrush
         Try
             Dim data As Object = Me.GetColumnValueAtRow(source, rowNum)
             Dim objNinoIngresoRango As SalaNinoDto = New SalaNinoDto
@@ -34,6 +37,8 @@ Public Class DataGridColoredTextBoxColumn
 
             ' Returning here skips only the shading, because Finally still draws the cell.
             If listException.Count > 0 Then
+                If errorReported Then Return
+                errorReported = True
 
                 If ErrorHandler.HasFatalErrors(listException) Then
                     listException.OrderBySeverity()
@@ -48,6 +53,7 @@ Public Class DataGridColoredTextBoxColumn
                 End If
             End If
 
+            errorReported = False
             objNinoIngresoRango = cmd.GetSalasNino13()
             objNinoIngresado = cmd.GetSalasNino
 
@@ -72,7 +78,7 @@ Public Class DataGridColoredTextBoxColumn
                 End If
 
                 ' Either lookup alone shades the cell, and both set identical brushes.
-                If Not IsNothing(views2) Then
+                If Not IsNothing(views2) AndAlso IsNothing(views) Then
 
                     backBrush = New LinearGradientBrush(bounds, Color.FromArgb(255, 200, 200), Color.FromArgb(128, 20, 20), LinearGradientMode.BackwardDiagonal)
                     foreBrush = New SolidBrush(Color.White)
@@ -86,6 +92,8 @@ Public Class DataGridColoredTextBoxColumn
         Finally
             ' Runs after every Return or exception, so the cell is always drawn.
             MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
+            If backBrush IsNot callerBack Then backBrush.Dispose()
+            If foreBrush IsNot callerFore Then foreBrush.Dispose()
 
         End Try
 
