@@ -144,25 +144,28 @@ Partial Public Class ExcelReport
     Protected Overridable Sub AditionalStep()
         ' Index 0 of each list is marked processed in the constructor, so the page found here
         ' is never the first one and the index minus one used below is at least 0.
-        Dim pageOut As ReportPageIndex = paginasMerienda.First(Function(pag) Not (pag.WasProcessed))
-        Dim pageComi As ReportPageIndex = paginasComida.First(Function(pag) Not (pag.WasProcessed))
-        Dim pageDesa As ReportPageIndex = paginasDesayuno.First(Function(pag) Not (pag.WasProcessed))
+        ' When every page of a section is processed none is found, and that section is only
+        ' cleared through its last page.
+        Dim pageOut As ReportPageIndex = paginasMerienda.FirstOrDefault(Function(pag) Not (pag.WasProcessed))
+        Dim pageComi As ReportPageIndex = paginasComida.FirstOrDefault(Function(pag) Not (pag.WasProcessed))
+        Dim pageDesa As ReportPageIndex = paginasDesayuno.FirstOrDefault(Function(pag) Not (pag.WasProcessed))
 
         Dim firstCollumn, secondColumn As Object
 
 
         ' Blanks everything from the row returned by DetalleIngredientesPlatillo through the
-        ' last row of the first unused page.
-        _hojaExcel.Rows(rowIndexDesayuno.ToString & ":" & pageDesa.IndiceFinal.ToString).Value = String.Empty
+        ' last row of the first unused page, or of the last page when every page is used.
+        _hojaExcel.Rows(rowIndexDesayuno.ToString & ":" & If(pageDesa, paginasDesayuno.Last).IndiceFinal.ToString).Value = String.Empty
 
-        _hojaExcel.Rows(rowIndexComida.ToString & ":" & pageComi.IndiceFinal.ToString).Value = String.Empty
+        _hojaExcel.Rows(rowIndexComida.ToString & ":" & If(pageComi, paginasComida.Last).IndiceFinal.ToString).Value = String.Empty
 
-        _hojaExcel.Rows(rowIndexMerienda.ToString & ":" & pageOut.IndiceFinal.ToString).Value = String.Empty
+        _hojaExcel.Rows(rowIndexMerienda.ToString & ":" & If(pageOut, paginasMerienda.Last).IndiceFinal.ToString).Value = String.Empty
 
 
         Dim p As Integer
 
         '----------------------------------------------------------------------------------------------------------------------
+        If pageOut IsNot Nothing Then
         p = paginasMerienda.IndexOf(pageOut) - 1
         firstCollumn = _hojaExcel.Cells(paginasMerienda(p).IndiceInicial, "B").Value
         secondColumn = _hojaExcel.Cells(paginasMerienda(p).IndiceInicial + 1, "B").Value
@@ -175,10 +178,12 @@ Partial Public Class ExcelReport
         Else
             _hojaExcel.Rows(pageOut.IndiceInicial - 15 & ":" & paginasMerienda.Last.IndiceFinal.ToString).Delete()
         End If
+        End If
 
 
         '------------------------------------------------------------------------------------------------------------------
         'Second Page
+        If pageComi IsNot Nothing Then
         p = paginasComida.IndexOf(pageComi) - 1
         firstCollumn = _hojaExcel.Cells(paginasComida(p).IndiceInicial, "B").Value
         secondColumn = _hojaExcel.Cells(paginasComida(p).IndiceInicial + 1, "B").Value
@@ -188,10 +193,12 @@ Partial Public Class ExcelReport
         Else
             _hojaExcel.Rows(pageComi.IndiceInicial - 15 & ":" & paginasComida.Last.IndiceFinal.ToString).Delete()
         End If
+        End If
 
 
         '------------------------------------------------------------------------------------------------------------------
         'First Page
+        If pageDesa IsNot Nothing Then
         p = paginasDesayuno.IndexOf(pageDesa) - 1
 
         firstCollumn = _hojaExcel.Cells(paginasDesayuno(p).IndiceInicial, "B").Value
@@ -201,6 +208,7 @@ Partial Public Class ExcelReport
             _hojaExcel.Rows(paginasDesayuno(p).IndiceInicial - 15 & ":" & paginasDesayuno.Last.IndiceFinal.ToString).Delete()
         Else
             _hojaExcel.Rows(pageDesa.IndiceInicial - 15 & ":" & paginasDesayuno.Last.IndiceFinal.ToString).Delete()
+        End If
         End If
 
     End Sub
@@ -313,7 +321,7 @@ Partial Public Class ExcelReport
         ' IndiceInicial and marks that page processed, which is what lets AditionalStep find
         ' the first unused page.
         Dim currentPageIntex As Integer = pageIndexCollection.FindIndex(Function(pag) pag.IndiceFinal = RowIndex)
-        If (currentPageIntex >= 0) Then
+        If (currentPageIntex >= 0 AndAlso currentPageIntex + 1 < pageIndexCollection.Count) Then
             Dim page As ReportPageIndex = pageIndexCollection(currentPageIntex + 1)
             page.WasProcessed = True
             Return page.IndiceInicial
