@@ -177,14 +177,13 @@ Partial Public Class frmReporteMinutaRDS
         End Function
 
         ''' <summary>
-        ''' Returns the row after RowIndex. If RowIndex is the start row of a page entry, it returns
-        ''' the next entry's start row instead and marks that entry processed.
+        ''' Returns the row after RowIndex. If RowIndex is the start row of a page entry other than the
+        ''' last, it returns the next entry's start row instead and marks that entry processed.
         ''' </summary>
         Private Function GetNextRowIndex(ByVal RowIndex As Integer, ByVal pageIndexCollection As List(Of ReportPageIndex)) As Integer
             Dim foundPage = pageIndexCollection.FindIndex(Function(x) x.IndiceInicial = RowIndex)
-            If foundPage >= 0 Then
-                ' Reaching the last entry's start row makes Item throw
-                ' ArgumentOutOfRangeException.
+            If foundPage >= 0 AndAlso foundPage + 1 < pageIndexCollection.Count Then
+                ' The last entry's start row has no next entry and simply advances by one.
                 Dim nextPage = pageIndexCollection.Item(foundPage + 1)
                 nextPage.WasProcessed = True 'ya se proceso esta pagina
                 Return nextPage.IndiceInicial
