@@ -149,6 +149,7 @@ Public Class frmAlarmaEncuestaBajas
             frmEncBajas.ShowDialog()
 
         End If
+        frmEncBajas.Dispose()
 
     End Sub
 
