@@ -46,6 +46,7 @@ Partial Public Class frmReportes
             ' opened.
             If lsReporteEstadisticoDto.Count = 0 Then
                 MsgBox("No hay información para generar el reporte estadistico ", MsgBoxStyle.Information)
+                Me.Cursor = Cursors.Default
                 Exit Function
             End If
 
@@ -74,6 +75,9 @@ Partial Public Class frmReportes
                 WBXL = APXL.Workbooks.Item(1)
             Catch ex As Exception
                 MsgBox("Si no puede ver el nuevo reporte de Informe Estadístico es porque la versión de Office instalada en su equipo es anterior a Office 2003. Por favor actualice su versión ya que el BELDETOR esta diseñado para trabajar con Office 2003 y en un futuro puede tener problemas con la generación de los demás reportes.")
+                If APXL IsNot Nothing Then APXL.Quit()
+                APXL = Nothing
+                Me.Cursor = Cursors.Default
                 Exit Function
             End Try
 
@@ -101,14 +105,17 @@ Partial Public Class frmReportes
                 End If
 
                 ' Excel is shown only after every sheet is filled. If filling throws, the message
-                ' is shown and Excel stays hidden.
+                ' is shown and the hidden Excel is quit.
                 WBXL.Application.Visible = True
             Catch ex As Exception
                 MsgBox("Reporte Estadístico : " & ex.Message, MsgBoxStyle.Exclamation)
+                APXL.DisplayAlerts = False
+                APXL.Quit()
+                Return False
             Finally
                 Me.Cursor = Cursors.Default
-                ' This only drops the references without calling Quit, so Excel keeps running for
-                ' the user.
+                ' After a report is shown only the references are dropped, so Excel keeps running
+                ' for the user.
                 WBXL = Nothing
                 APXL = Nothing
             End Try
@@ -117,6 +124,7 @@ Partial Public Class frmReportes
 
         End If
 
+        Me.Cursor = Cursors.Default
         Return resultado
     End Function
 
