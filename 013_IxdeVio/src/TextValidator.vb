@@ -176,7 +176,7 @@ Public Class TextValidator : Inherits System.Windows.Forms.TextBox
             Text = Replace(Text, "Ü", "U", 1, -1, CompareMethod.Text)
         End If
         'Mayúsculas de las letras alfanuméricas
-        Text = Text.ToUpper()
+        If mUpperCase Then Text = Text.ToUpper()
         ' Reassigning Text moves the caret, so it is put back at the end to let typing continue
         ' after the last character.
         Me.Select(Len(Text), 0)
@@ -300,11 +300,12 @@ Public Class TextValidator : Inherits System.Windows.Forms.TextBox
     Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
         Dim ch As Char = e.KeyChar
+        MyBase.OnKeyPress(e)
 
         numChars = Me.Text.Trim.Length
         'Si es un caracter que no está en la ISO solo mandamos mensaje
         'de error y salimos sin aplicar mascaras de validación específicas
-        If Char.ToLower(ch) = Char.ToUpper(ch) Then
+        If Char.IsControl(ch) Then
             ep.SetError(Me, Nothing)
             Exit Sub
         End If
@@ -428,7 +429,7 @@ Public Class TextValidator : Inherits System.Windows.Forms.TextBox
                 'Check for match
                 If Not vRevise.IsMatch(Me.Text) Then
                     'No Match
-                    ep.SetError(Me, "El formato de teléfono es xxxx-xxxx-xxxx" & CStr(Me.MaskSize))
+                    ep.SetError(Me, "El formato de teléfono es xxxx-xxxx-xxxx")
                 End If
             Case Types.Otro
                 ' Pattern must be set before validating a field of type Otro. A Nothing pattern
@@ -527,6 +528,7 @@ Public Class TextValidator : Inherits System.Windows.Forms.TextBox
         If mUpperCase Then
             Me.Text = Me.Text.ToUpper
         End If
+        MyBase.OnValidated(e)
     End Sub
 
     Public Sub NRPMask(ByVal c As Char)
