@@ -160,7 +160,7 @@ Partial Class frmAcciones
             ' returned.
             EstatusAsegurado = Me.Estado
             If Not asegurado Is Nothing Then
-                If Not IsDBNull(asegurado.siCveEstatus) Then
+                If asegurado.siCveEstatus.HasValue Then
                     EstatusAsegurado = asegurado.siCveEstatus.Value
                 End If
                 txtECveAdscripcion.Text = asegurado.siCveEstatus.ToString.Trim
@@ -240,7 +240,7 @@ Partial Class frmAcciones
                         txtACertificacionDerecho.Text = "TIPO DE MOVIMENTO DESCONOCIDO, EJECUTE NUEVAMENTE EL PROCESO DE CERTIFICACION DE VIGENCIA DE DERECHO"
                     End If
                 End If
-                If IsDBNull(asegurado.bAdaptacion) Then
+                If Not asegurado.bAdaptacion.HasValue Then
                     chkNPeriodoAdaptacion.Checked = False
                 Else
                     chkNPeriodoAdaptacion.Checked = asegurado.bAdaptacion.Value
