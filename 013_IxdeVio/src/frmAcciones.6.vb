@@ -211,7 +211,7 @@ Partial Public Class frmAcciones
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, Me.Text)
         End Try
 
     End Sub
@@ -344,9 +344,9 @@ Partial Public Class frmAcciones
 
                     ConsultaNino = fotoCmd.GetResultNino()
 
-                    If Not ninoCmd.btFoto Is Nothing Then
-                        If ninoCmd.btFoto.Length > 0 Then
-                            Dim ms As New MemoryStream(ninoCmd.btFoto)
+                    If Not ConsultaNino.btFoto Is Nothing Then
+                        If ConsultaNino.btFoto.Length > 0 Then
+                            Dim ms As New MemoryStream(ConsultaNino.btFoto)
                             Dim bm As Bitmap
                             bm = New Bitmap(ms)
                             picNino.Image = bm
