@@ -14,8 +14,8 @@ Partial Public Class frmAcciones
     ''' <returns>Cadena de aText.ToString()</returns>
     ''' <remarks></remarks>
     Public Function safeDBString(ByVal aText As Object) As String
-        ' Only DBNull becomes an empty string; any other value goes through its own ToString.
-        If Not TypeOf (aText) Is DBNull Then
+        ' Nothing and DBNull become an empty string; any other value goes through its own ToString.
+        If aText IsNot Nothing AndAlso Not TypeOf (aText) Is DBNull Then
             Return aText.ToString()
         Else
             Return ""
