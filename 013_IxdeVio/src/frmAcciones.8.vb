@@ -158,7 +158,7 @@ Partial Public Class frmAcciones
         If bModFotoNino Then
             Dim ms2 As New MemoryStream
             picNino.Image.Save(ms2, Drawing.Imaging.ImageFormat.Jpeg)
-            nino.btFoto = ms2.GetBuffer()
+            nino.btFoto = ms2.ToArray()
         End If
 
         Return nino
@@ -189,7 +189,7 @@ Partial Public Class frmAcciones
         If bModFotoNino Then
             Dim ms2 As New MemoryStream
             picNino.Image.Save(ms2, Drawing.Imaging.ImageFormat.Jpeg)
-            nino.btFoto = ms2.GetBuffer()
+            nino.btFoto = ms2.ToArray()
         End If
 
         Return nino
@@ -280,7 +280,7 @@ Partial Public Class frmAcciones
         If bModFotoAseg Then
             Dim ms2 As New MemoryStream
             picAsegurado.Image.Save(ms2, Drawing.Imaging.ImageFormat.Jpeg)
-            asegurado.btFoto = ms2.GetBuffer()
+            asegurado.btFoto = ms2.ToArray()
         End If
 
         Return asegurado
