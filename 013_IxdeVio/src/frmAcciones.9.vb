@@ -709,11 +709,10 @@ Partial Public Class frmAcciones
             Me.btnAceptarHuella.Tag = "Eliminar"
             bEsEliminar = True
 
-            If EliminarHuella() Then
-                ' The cancel handler is reused to reset the buttons only after a successful
-                ' delete.
-                btnCancelarHuella_Click(sender, e)
-            End If
+            EliminarHuella()
+            ' The cancel handler is reused to reset the buttons after the delete attempt,
+            ' whatever its outcome.
+            btnCancelarHuella_Click(sender, e)
 
         End If
     End Sub
