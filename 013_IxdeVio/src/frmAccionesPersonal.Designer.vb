@@ -414,9 +414,9 @@ Partial Class frmAccionesPersonal
         Me.txtCURP.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtCURP.Enabled = False
         Me.txtCURP.Location = New System.Drawing.Point(10, 20)
-        Me.txtCURP.MaskSize = 8
+        Me.txtCURP.MaskSize = 18
         Me.txtCURP.MaskType = IxdeVio.TextValidator.Types.Texto
-        Me.txtCURP.MaxLength = 8
+        Me.txtCURP.MaxLength = 18
         Me.txtCURP.Name = "txtCURP"
         Me.txtCURP.Pattern = Nothing
         Me.txtCURP.Requerido = False
