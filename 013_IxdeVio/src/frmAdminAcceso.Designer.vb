@@ -331,7 +331,7 @@ Partial Class frmAdminAcceso
         Me.txtEmailPersona.Location = New System.Drawing.Point(128, 136)
         Me.txtEmailPersona.MaskSize = 60
         Me.txtEmailPersona.MaskType = IxdeVio.TextValidator.Types.Email
-        Me.txtEmailPersona.MaxLength = 30
+        Me.txtEmailPersona.MaxLength = 60
         Me.txtEmailPersona.Name = "txtEmailPersona"
         Me.txtEmailPersona.Pattern = ""
         Me.txtEmailPersona.Requerido = false
