@@ -53,10 +53,10 @@ Partial Public Class frmAdministrarCenso
                     End If
                 ' N rows sum DT1, CM, CT2 and CV, plus CR and MT3 when enabled.
                 Case "N1"
-                    If String.IsNullOrEmpty(txtN1DT1.Text) _
-                    Or String.IsNullOrEmpty(txtN1CM.Text) _
-                    Or String.IsNullOrEmpty(txtN1CT2.Text) _
-                    Or String.IsNullOrEmpty(txtN1CV.Text) _
+                    If String.IsNullOrEmpty(txtN1DT1.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtN1CM.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtN1CT2.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtN1CV.Text.Trim) _
                     Or String.IsNullOrEmpty(IIf(txtN1CR.Enabled, txtN1CR.Text.Trim, "0")) _
                     Or String.IsNullOrEmpty(IIf(txtN1MT3.Enabled, txtN1MT3.Text.Trim, "0")) Then
 
@@ -73,8 +73,8 @@ Partial Public Class frmAdministrarCenso
                     End If
                 ' T rows sum DT1 and CT2, plus CR and MT3 when enabled.
                 Case "T2"
-                    If String.IsNullOrEmpty(txtT2DT1.Text) _
-                    Or String.IsNullOrEmpty(txtT2CT2.Text) _
+                    If String.IsNullOrEmpty(txtT2DT1.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtT2CT2.Text.Trim) _
                     Or String.IsNullOrEmpty(IIf(txtT2CR.Enabled, txtT2CR.Text.Trim, "0")) _
                     Or String.IsNullOrEmpty(IIf(txtT2MT3.Enabled, txtT2MT3.Text.Trim, "0")) Then
 
@@ -89,8 +89,8 @@ Partial Public Class frmAdministrarCenso
                         CInt(IIf(txtT2MT3.Enabled, txtT2MT3.Text.Trim, 0)))
                     End If
                 Case "T1"
-                    If String.IsNullOrEmpty(txtT1DT1.Text) _
-                    Or String.IsNullOrEmpty(txtT1CT2.Text) _
+                    If String.IsNullOrEmpty(txtT1DT1.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtT1CT2.Text.Trim) _
                     Or String.IsNullOrEmpty(IIf(txtT1CR.Enabled, txtT1CR.Text.Trim, "0")) _
                     Or String.IsNullOrEmpty(IIf(txtT1MT3.Enabled, txtT1MT3.Text.Trim, "0")) Then
 
@@ -106,8 +106,8 @@ Partial Public Class frmAdministrarCenso
                 ' C rows sum DT1 and CT2, plus MT3 and T4 when enabled. The row's CM, CV and CR
                 ' boxes are not part of this total.
                 Case "C3"
-                    If String.IsNullOrEmpty(txtC3DT1.Text) _
-                    Or String.IsNullOrEmpty(txtC3CT2.Text) _
+                    If String.IsNullOrEmpty(txtC3DT1.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtC3CT2.Text.Trim) _
                     Or String.IsNullOrEmpty(IIf(txtC3MT3.Enabled, txtC3MT3.Text.Trim, "0")) _
                     Or String.IsNullOrEmpty(IIf(txtC3T4.Enabled, txtC3T4.Text.Trim, "0")) Then
 
@@ -121,8 +121,8 @@ Partial Public Class frmAdministrarCenso
                         + CInt(IIf(txtC3T4.Enabled, txtC3T4.Text.Trim, 0)))
                     End If
                 Case "C2"
-                    If String.IsNullOrEmpty(txtC2DT1.Text) _
-                    Or String.IsNullOrEmpty(txtC2CT2.Text) _
+                    If String.IsNullOrEmpty(txtC2DT1.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtC2CT2.Text.Trim) _
                     Or String.IsNullOrEmpty(IIf(txtC2MT3.Enabled, txtC2MT3.Text.Trim, "0")) _
                     Or String.IsNullOrEmpty(IIf(txtC2T4.Enabled, txtC2T4.Text.Trim, "0")) Then
 
@@ -136,8 +136,8 @@ Partial Public Class frmAdministrarCenso
                         + CInt(IIf(txtC2T4.Enabled, txtC2T4.Text.Trim, 0)))
                     End If
                 Case "C1"
-                    If String.IsNullOrEmpty(txtC1DT1.Text) _
-                    Or String.IsNullOrEmpty(txtC1CT2.Text) _
+                    If String.IsNullOrEmpty(txtC1DT1.Text.Trim) _
+                    Or String.IsNullOrEmpty(txtC1CT2.Text.Trim) _
                     Or String.IsNullOrEmpty(IIf(txtC1MT3.Enabled, txtC1MT3.Text.Trim, "0")) _
                     Or String.IsNullOrEmpty(IIf(txtC1T4.Enabled, txtC1T4.Text.Trim, "0")) Then
 
