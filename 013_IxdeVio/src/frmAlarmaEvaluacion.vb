@@ -167,13 +167,13 @@ Public Class frmAlarmaEvaluacion
                 OOoTools.execDispatch(".uno:SetBorderStyle", arg2)
 
             Next
+            bReturn = True
 
         Catch oExcep As Exception
-
+            MsgBox("Alarma Evaluación del Desarrollo: " + oExcep.Message, MsgBoxStyle.Critical, "BELDETOR Reportes")
         Finally
             OOoTools.DisconnectOpenOffice(False)
             System.Windows.Forms.Cursor.Current = Cursors.Default
-            bReturn = True
         End Try
         Return bReturn
     End Function
