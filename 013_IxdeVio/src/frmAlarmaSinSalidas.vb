@@ -46,7 +46,7 @@ Partial Public Class frmAlarmaSinSalidas
             document.getTextTables.getByIndex(0).getCellByName("B3").String = Constants.gsCveEsquema + "-" + Constants.gsCveNumeroUnidad
 
             'Mes
-            document.getTextTables.getByIndex(0).getCellByName("B4").String = Format(DateTime.Now, "MMMM")
+            document.getTextTables.getByIndex(0).getCellByName("B4").String = Format(If(query = 2, New DateTime(year, mes, 1), DateTime.Now), "MMMM")
 
             iCont = 0
             Dim i As Integer = 2
@@ -69,8 +69,8 @@ Partial Public Class frmAlarmaSinSalidas
                 document.getTextTables.getByIndex(1).getCellByName("D" & i.ToString).String = listAlarmaSinSalidas.Item(iCont).sDescSala
 
 
-                ' A MinValue date means no date, so the Fecha cell is left blank.
-                If listAlarmaSinSalidas.Item(iCont).dFecha = DateTime.MinValue Then
+                ' An empty or MinValue date means no date, so the Fecha cell is left blank.
+                If Not listAlarmaSinSalidas.Item(iCont).dFecha.HasValue OrElse listAlarmaSinSalidas.Item(iCont).dFecha = DateTime.MinValue Then
                     document.getTextTables.getByIndex(1).getCellByName("E" & i.ToString).String = ""
                 Else
                     document.getTextTables.getByIndex(1).getCellByName("E" & i.ToString).String = listAlarmaSinSalidas.Item(iCont).dFecha.Value.ToShortDateString
@@ -109,7 +109,7 @@ Partial Public Class frmAlarmaSinSalidas
             oDoc.Tables(1).Cell(1, 2).Range.Text = sDescDelegacion
             oDoc.Tables(1).Cell(2, 2).Range.Text = sDescLocalidad
             oDoc.Tables(1).Cell(3, 2).Range.Text = Constants.gsCveEsquema + "-" + Constants.gsCveNumeroUnidad
-            oDoc.Tables(1).Cell(4, 2).Range.Text = Format(DateTime.Now, "MMMM")
+            oDoc.Tables(1).Cell(4, 2).Range.Text = Format(If(query = 2, New DateTime(year, mes, 1), DateTime.Now), "MMMM")
 
             Dim i As Integer = 2
             For iCont As Integer = 0 To listAlarmaSinSalidas.Count - 1
@@ -118,7 +118,7 @@ Partial Public Class frmAlarmaSinSalidas
                 oDoc.Tables(2).Cell(i, 2).Range.Text = listAlarmaSinSalidas.Item(iCont).sCURPNino
                 oDoc.Tables(2).Cell(i, 3).Range.Text = listAlarmaSinSalidas.Item(iCont).sNombreNino
                 oDoc.Tables(2).Cell(i, 4).Range.Text = listAlarmaSinSalidas.Item(iCont).sDescSala
-                If listAlarmaSinSalidas.Item(iCont).dFecha = DateTime.MinValue Then
+                If Not listAlarmaSinSalidas.Item(iCont).dFecha.HasValue OrElse listAlarmaSinSalidas.Item(iCont).dFecha = DateTime.MinValue Then
                     oDoc.Tables(2).Cell(i, 5).Range.Text = ""
                 Else
                     oDoc.Tables(2).Cell(i, 5).Range.Text = listAlarmaSinSalidas.Item(iCont).dFecha.Value.ToShortDateString
