@@ -91,6 +91,7 @@ Public Class frmAlarmaSolicitudesTramite
         Dim mCurrentCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
         ReporteSolicitudesTramite = False
+        Dim oExcel As Excel.Application = Nothing
 
         Try
 
@@ -106,7 +107,7 @@ Public Class frmAlarmaSolicitudesTramite
             ' we re-assign current culture. Good practice, just in case some other method creator expects System.Globalization.CultureInfo.CreateSpecificCulture
             Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.CreateSpecificCulture("en-US")
 
-            Dim oExcel As Excel.Application = Reports.GetExcelApplication(strURLArchivo)
+            oExcel = Reports.GetExcelApplication(strURLArchivo)
 
             Dim oBooks As Excel.Workbook
             Dim oSheet As Excel.Worksheet
@@ -118,6 +119,7 @@ Public Class frmAlarmaSolicitudesTramite
                 oBooks = oExcel.Workbooks.Item(1)
             Catch ex As Exception
                 MsgBox("Si no puede ver el nuevo reporte de solicitudes en trámite es porque la versión de Office instalada en su equipo es anterior a Office 2003. Por favor actualice su versión ya que el BELDETOR esta diseñado para trabajar con Office 2003 y en un futuro puede tener problemas con la generación de los demás reportes.")
+                If oExcel IsNot Nothing Then oExcel.Quit()
                 Exit Function
             End Try
             
@@ -218,6 +220,11 @@ Public Class frmAlarmaSolicitudesTramite
 
 
         Catch ex As Exception
+            ' With alerts off, Quit drops the half-filled book without a hidden save prompt.
+            If oExcel IsNot Nothing Then
+                oExcel.DisplayAlerts = False
+                oExcel.Quit()
+            End If
             Throw New Exception("Alarma Solicirudes con estaus en trámite: " + ex.ToString)
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = mCurrentCulture
