@@ -200,6 +200,7 @@ Public Class frmAutorizaDisponibilidadLugares
         Dim validar As TextBox
         ' Every grid column is a DataGridViewTextBoxColumn, so the editing control is a TextBox.
         validar = e.Control
+        RemoveHandler validar.KeyPress, AddressOf validar_Keypress
         AddHandler validar.KeyPress, AddressOf validar_Keypress
 
     End Sub
@@ -212,9 +213,9 @@ Public Class frmAutorizaDisponibilidadLugares
 
         columnaActual = dgvDisponibilidadSalas.CurrentCell.ColumnIndex
 
-        ' The filter runs only while the current cell is in column 6 or 9. In other columns every
+        ' The filter runs only while the current cell is in column 8 or 11. In other columns every
         ' key passes.
-        If columnaActual = 6 Or columnaActual = 9 Then
+        If columnaActual = 8 Or columnaActual = 11 Then
             caracterClave = e.KeyChar
             validador = CType(sender, TextBox)
 
