@@ -40,26 +40,30 @@ Public Class frmBackUpBD
             sVariableEntorno = rClave.GetValue("SQLPath", 0)
             sVariableEntorno &= "\Data"
             rClave.Close()
-            ' The old files are deleted first because File.Copy without overwrite throws when the
-            ' target exists.
-            If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
-                File.Delete(sVariableEntorno & "\bdsiag.ldf")
-            End If
+            If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) AndAlso File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
+                ' The old files are deleted first because File.Copy without overwrite throws when the
+                ' target exists.
+                If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
+                    File.Delete(sVariableEntorno & "\bdsiag.ldf")
+                End If
 
-            If File.Exists(sVariableEntorno & "\bdsiag.mdf") Then
-                File.Delete(sVariableEntorno & "\bdsiag.mdf")
-            End If
+                If File.Exists(sVariableEntorno & "\bdsiag.mdf") Then
+                    File.Delete(sVariableEntorno & "\bdsiag.mdf")
+                End If
 
-            ' Reads the copy that RespaldarBaseDatos writes to the root of C:.
-            File.Copy("C:\bdsiag.ldf", sVariableEntorno & "\bdsiag.ldf")
-            File.Copy("C:\bdsiag.mdf", sVariableEntorno & "\bdsiag.mdf")
+                ' Reads the copy that RespaldarBaseDatos writes to the root of C:.
+                File.Copy("C:\bdsiag.ldf", sVariableEntorno & "\bdsiag.ldf")
+                File.Copy("C:\bdsiag.mdf", sVariableEntorno & "\bdsiag.mdf")
+            Else
+                MsgBox("No se pudo realizar el BackUp de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
+            End If
 
         Else
             ' The service is left stopped on this path too.
             MsgBox("No se pudo realizar el BackUp de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
         End If
 
-        Me.Close()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         ' Drops pooled connections opened before the service stopped. The service is not restarted
         ' here.
         SqlConnection.ClearAllPools()
@@ -105,7 +109,7 @@ Public Class frmBackUpBD
             MsgBox("No se pudo realizar el BackUp de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
         End If
 
-        Me.Close()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         SqlConnection.ClearAllPools()
     End Sub
 #End Region
@@ -178,7 +182,7 @@ Public Class frmBackUpBD
             MsgBox("No se pudo realizar la reducción del LDF de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
         End If
 
-        Me.Close()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         SqlConnection.ClearAllPools()
     End Sub
 #End Region
@@ -186,7 +190,7 @@ Public Class frmBackUpBD
 #Region "Form"
     Private Sub frmBackUpBD_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim threadCrearBDSQLEXpress As Thread
-        ' Turned off so the worker threads can close this form without a cross-thread exception.
+        ' Turned off for the whole program; the worker threads close this form through BeginInvoke.
         Control.CheckForIllegalCrossThreadCalls = False
         ' iAccion must be set before the form loads: 1 restores, 2 saves a copy, 3 shrinks the
         ' log. Any other value starts no work and leaves the form open.
