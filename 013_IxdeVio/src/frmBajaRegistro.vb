@@ -200,6 +200,7 @@ Public Class frmBajaRegistro
     ''' </summary>
     Private Sub btnBuscar_Click(sender As System.Object, e As System.EventArgs) Handles btnBuscar.Click
         Dim frm As New frmBuscaNinoCurp
+        bLimpia = True
         limpiabaja()
         gbRegistroBajas.Enabled = False
 
@@ -301,6 +302,7 @@ Public Class frmBajaRegistro
             btnModificar.Enabled = True
             dgBajas.Enabled = True
             SeleccionaRegistro(fechaInscripcion)
+            bLimpia = False
         Else
             dgBajas.Enabled = False
             btnModificar.Enabled = False
@@ -407,9 +409,9 @@ Public Class frmBajaRegistro
                 End If
             End If
 
-            ' Short-date strings are compared, so the time is ignored and only the exact enrolment
+            ' Dates are compared without the time, so a withdrawal on or before the enrolment
             ' day is blocked.
-            If Date.Parse(ninoDtoBaja.dFechaInscripcion.ToString()).ToShortDateString() = dtBaja.Value.ToShortDateString() Then
+            If Date.Parse(ninoDtoBaja.dFechaInscripcion.ToString()).Date >= dtBaja.Value.Date Then
                 MsgBox("No se puede dar de baja al menor, ya que su fecha de inscripción es igual o posterior a la fecha de baja", MsgBoxStyle.Information, "BAJAS")
                 Exit Sub
             End If
@@ -436,13 +438,14 @@ Public Class frmBajaRegistro
             Dim oCmdDiaNoLaborable As BELDETOR.Command.Placa.DiasNoLaborables.PlacaVerificarDiaNoLaborableCmd
             oDiaNoLaborable.dFechaProgramada = dtBaja.Value
             oCmdDiaNoLaborable = New BELDETOR.Command.Placa.DiasNoLaborables.PlacaVerificarDiaNoLaborableCmd(oDiaNoLaborable)
-            ' Only fatal messages redirect here. GetResultEsDia alone decides whether the date is
-            ' refused.
+            ' Only fatal messages redirect here, and they stop the flow. Otherwise GetResultEsDia
+            ' decides whether the date is refused.
             dc = oCmdDiaNoLaborable.Execute()
             If dc.Count > 0 Then
                 If ErrorHandler.HasFatalErrors(dc) Then
                     dc.OrderBySeverity()
                     RedirectToErrorForm("Variables Unidad", "- Variables Unidad :", dc)
+                    Exit Sub
                 End If
             End If
 
@@ -539,7 +542,11 @@ Public Class frmBajaRegistro
             Dim oCmdMAC As BajasModificarBajaCmd
             Dim oBajaResult As Integer
             oBaja.StartNullDto()
-            ' Needs a selected row with a consecutive. A blank box makes Convert.ToInt32 throw.
+            ' Needs a selected row with a consecutive. A blank box stops here.
+            If txtConsecutivo.Text = "" Then
+                MsgBox("Necesitas seleccionar un registro", MsgBoxStyle.Information, "Registro de Bajas")
+                Exit Sub
+            End If
             oBaja.iConsecutivo = Convert.ToInt32(txtConsecutivo.Text.ToString)
             oBaja.dFechaBaja = dtBaja.Value
             oBaja.dFechaReingreso = dtReingreso.Value
@@ -558,6 +565,7 @@ Public Class frmBajaRegistro
                 If ErrorHandler.HasFatalErrors(dc) Then
                     dc.OrderBySeverity()
                     RedirectToErrorForm("Variables Unidad", "- Variables Unidad :", dc)
+                    Exit Sub
                 End If
             End If
 
