@@ -105,6 +105,12 @@ Public Class frmBajasEncuesta
         Dim ubicacionVertical As Integer = 5
         ' Obtencion de datos para el cuestionario de la directora.
         Dim cuestionario = ObtenerCuestionarioDirectora()
+        ' Without a questionnaire there is nothing to answer; Aceptar stays off so that an empty
+        ' survey is not marked as captured.
+        If cuestionario Is Nothing Then
+            btnAceptar.Enabled = False
+            Return
+        End If
 
         ' Obtenemos categorias (orden, nombre).
         Dim listaCategorias = (From c In cuestionario Order By c.EncBajaCatCategoria.Orden
@@ -258,8 +264,9 @@ Public Class frmBajasEncuesta
 
                 ''' Mandamos ejecutar la funcion que inserta toda la informacion.
                 banderaResultado = ResponderEncuestaDirectora(idEncBajaProgramacion, respuestas)
+                If Not banderaResultado Then Exit Sub
 
-                ' Owner must be a frmAlarmaEncuestaBajas. The owner is reloaded whether or not the
+                ' Owner must be a frmAlarmaEncuestaBajas. The owner is reloaded only when the
                 ' save returned True, and then this form closes.
                 Dim frmPadre As frmAlarmaEncuestaBajas = Owner
                 frmPadre.frmAlarmaEncuestaBajas_Load(sender, e)
