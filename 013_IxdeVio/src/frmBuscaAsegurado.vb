@@ -96,10 +96,10 @@ Public Class frmBuscaAsegurado
                 If dgvAsegurados.CurrentRow.Index >= 0 Then
                     ' Cells are read by collection index, not display position, so columns the
                     ' user drags keep returning the same fields.
-                    sNSS = dgvAsegurados(0, dgvAsegurados.CurrentRow.Index).Value
+                    sNSS = Convert.ToString(dgvAsegurados(0, dgvAsegurados.CurrentRow.Index).Value)
                     ' The full name is first name, then paternal, then maternal surname. For
                     ' example, JUAN, PEREZ, LOPEZ gives "JUAN PEREZ LOPEZ".
-                    sNombre = Trim(CStr(dgvAsegurados(3, dgvAsegurados.CurrentRow.Index).Value)) + " " + Trim(CStr(dgvAsegurados(1, dgvAsegurados.CurrentRow.Index).Value)) + " " + Trim(CStr(dgvAsegurados(2, dgvAsegurados.CurrentRow.Index).Value))
+                    sNombre = Trim(Convert.ToString(dgvAsegurados(3, dgvAsegurados.CurrentRow.Index).Value)) + " " + Trim(Convert.ToString(dgvAsegurados(1, dgvAsegurados.CurrentRow.Index).Value)) + " " + Trim(Convert.ToString(dgvAsegurados(2, dgvAsegurados.CurrentRow.Index).Value))
                 Else
                     sNSS = ""
                     sNombre = ""
