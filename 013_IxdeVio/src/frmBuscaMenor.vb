@@ -46,6 +46,8 @@ Public Class frmBuscaMenor
 
         dc = CType(error_bkp, BELDETOR.Command.AbstractCmd).Execute
         If dc.Count > 0 Then
+            listCredencialesDto = New List(Of CredencialExtendedDto)
+            cbResponsables.DataSource = Nothing
             If BELDETOR.Framework.Exceptions.ErrorHandler.HasFatalErrors(dc) Then
                 dc.OrderBySeverity()
                 RedirectToErrorForm("Búsqueda de Menor", "- Cargar Niños :", dc)
