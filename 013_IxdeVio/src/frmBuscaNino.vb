@@ -54,8 +54,9 @@ Public Class frmBuscaNino
     Private Sub Asigna(ByRef col As Control.ControlCollection, ByVal ctrlName As String, ByVal ctrlValue As String)
         Dim c As New Control
         ' The code only descends into controls with more than one child, or into TabPages. A
-        ' control nested under a single-child container is not reached. col must hold at least one
-        ' control.
+        ' control nested under a single-child container is not reached. An empty col assigns
+        ' nothing.
+        If col.Count = 0 Then Exit Sub
         If col.Count > 1 Or col.Item(0).Controls.Count > 1 Then
             For Each c In col
                 If c.Name = ctrlName Then
@@ -67,7 +68,6 @@ Public Class frmBuscaNino
             Next
         Else
             c = col.Item(0)
-            Me.Name = c.Name
             If c.Name = ctrlName Then
                 c.Text = ctrlValue
             End If
