@@ -92,21 +92,20 @@ Public Class frmBuscaPersona
 
     Private Sub Asigna(ByRef col As System.Windows.Forms.Control.ControlCollection, ByVal ctrlName As String, ByVal ctrlValue As String)
         Dim c1 As New Control
-        If col.Count > 1 Or col.Item(0).Controls.Count > 1 Then
+        If col.Count <> 1 OrElse col.Item(0).Controls.Count > 0 Then
             For Each c1 In col
                 ' Every control with this name is set, not only the first one found.
                 If c1.Name = ctrlName Then
                     c1.Text = ctrlValue
                 End If
-                ' Only containers with more than one child, or tab pages, are searched, so a field
-                ' inside a single-child panel is never reached.
-                If c1.Controls.Count > 1 Or c1.GetType().FullName = "System.Windows.Forms.TabPage" Then
+                ' Every container with children is searched, tab pages included, so a field
+                ' inside a single-child panel is also reached.
+                If c1.Controls.Count > 0 Or c1.GetType().FullName = "System.Windows.Forms.TabPage" Then
                     Asigna(c1.Controls, ctrlName, ctrlValue)
                 End If
             Next
         Else
             c1 = col.Item(0)
-            Me.Name = c1.Name
             If c1.Name = ctrlName Then
                 c1.Text = ctrlValue
             End If
