@@ -100,7 +100,7 @@ Public Class frmBuscaProveedorRFC
                                                                                        p.bEliminado = False).ToList
         If Not String.IsNullOrEmpty(giro) Then lstProveedor = lstProveedor.Where(Function(p) p.cGiro.Contains(giro) And
                                                                                        p.bEliminado = False).ToList
-        Return lstProveedor
+        Return lstProveedor.Where(Function(p) p.bEliminado = False).ToList
     End Function
 
     Private Sub LlenarDataGridViewProveedores(ByVal proveedores As List(Of Pca_CatProveedorDto))
