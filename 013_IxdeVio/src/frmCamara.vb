@@ -141,6 +141,9 @@ Public Class frmCamara : Inherits AbstractForm
             imgoriginal.Dispose()
         End Using
         ' picFoto gets its own copy of the cropped bitmap.
+        Dim imgAnterior As Image = picFoto.Image
         picFoto.Image = New Bitmap(imgrecortada)
+        If imgAnterior IsNot Nothing Then imgAnterior.Dispose()
+        imgrecortada.Dispose()
     End Sub
 End Class
