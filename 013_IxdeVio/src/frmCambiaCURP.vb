@@ -49,7 +49,9 @@ Public Class frmCambiaCURP
                             Exit Sub
                         Else
                             If (ExisteCURP(Me.txtCURPNuevo.Text.ToString) = True) Then
-                                MsgBox("El CURP ya está registrado a otro niño, no puede asignarse a dos niños diferentes", MsgBoxStyle.Information, "Modifica CURP")
+                                If Me.dc.Count = 0 Then
+                                    MsgBox("El CURP ya está registrado a otro niño, no puede asignarse a dos niños diferentes", MsgBoxStyle.Information, "Modifica CURP")
+                                End If
                                 Exit Sub
                             Else
                                 Dim NinoDto As New BELDETOR.Dto.Inscripcion.NinoExtendedDto
@@ -130,7 +132,8 @@ Public Class frmCambiaCURP
     End Sub
 
     ''' <summary>
-    ''' Returns True when the lookup finds a child with this CURP.
+    ''' Returns True when the lookup finds a child with this CURP, or when the lookup fails (its
+    ''' messages are then shown and left in dc).
     ''' </summary>
     Private Function ExisteCURP(ByVal curp As String) As Boolean
         Dim NinoDto As New BELDETOR.Dto.NinoDto
@@ -142,9 +145,11 @@ Public Class frmCambiaCURP
             If BELDETOR.Framework.Exceptions.ErrorHandler.HasFatalErrors(Me.dc) Then
                 Me.dc.OrderBySeverity()
                 Me.RedirectToErrorForm("Expediente", "- Cambiar CURP :", Me.dc)
+                ExisteCURP = True
                 Exit Function
             Else
                 Me.RedirectToValidationForm("Expediente", "- Cambiar CURP :", Me.dc)
+                ExisteCURP = True
                 Exit Function
             End If
         Else
