@@ -37,7 +37,9 @@ Public Class frmCambiaCurpPersonal
                 MsgBox("El CURP es el mismo a modificar, deben de ser diferentes los valores", vbInformation, "Modifica CURP Personal")
             Else
                 If ExisteCURP(txtCURPNuevo.Text.ToString) Then
-                    MsgBox("El CURP ya está registrado a otra persona, no puede asignarse a dos personas diferentes", vbInformation, "Modifica CURP Personal")
+                    If dc Is Nothing OrElse dc.Count = 0 Then
+                        MsgBox("El CURP ya está registrado a otra persona, no puede asignarse a dos personas diferentes", vbInformation, "Modifica CURP Personal")
+                    End If
                 Else
                     Me.Cursor = Cursors.WaitCursor
                     Dim PersonalDto As New BELDETOR.Dto.Personal.PersonalExtendedDto
@@ -60,6 +62,7 @@ Public Class frmCambiaCurpPersonal
                             'Redirect to Validation Form
                             RedirectToValidationForm("Modifica CURP Personal", "- Cambiar CURP Personal:", dc)
                         End If
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     Else
                         Me.Cursor = Cursors.Default
@@ -96,6 +99,7 @@ Public Class frmCambiaCurpPersonal
         Dim PersonalExisteCurpCmd As New BELDETOR.Command.Personal.PersonalExisteCURPCmd(PersonalDto)
         dc = PersonalExisteCurpCmd.Execute
         If dc.Count > 0 Then
+            ExisteCURP = True
             If ErrorHandler.HasFatalErrors(dc) Then
                 'Redirect to Error Form
                 dc.OrderBySeverity()
