@@ -310,7 +310,7 @@ Public Class frmCambioSalaArea
     End Sub
 
     Private Sub dgvNinos_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvNinos.CellContentClick
-        If e.ColumnIndex = 5 Then
+        If e.ColumnIndex = 5 AndAlso e.RowIndex >= 0 Then
             Dim valueCkIntegracion As Object
             Dim selectedSalaValue As String
             ' CellContentClick fires before the checkbox commits its new state. EndEdit is needed
@@ -320,10 +320,10 @@ Public Class frmCambioSalaArea
             If valueCkIntegracion Then
                 Dim fechaNacimiento As Date = Convert.ToDateTime(dgvNinos.Rows(e.RowIndex).Cells(2).Value)
                 ' Day 0 of the next month rolls back to the last day of this month, and month 13
-                ' rolls into January. For example, in March 2024, DateSerial(2024, 4, 0) gives 31
+                ' rolls into January. For example, for March 2024, DateSerial(2024, 4, 0) gives 31
                 ' Mar 2024, and the AddDays(1) below turns it into 1 Apr 2024. The date comes from
-                ' the clock, not from dtpMesAño.
-                Dim fechaReferencia As Date = DateSerial(Year(DateTime.Now), Month(DateTime.Now) + 1, 0)
+                ' dtpMesAño, matching the month that btnGuardar_Click saves.
+                Dim fechaReferencia As Date = DateSerial(Year(dtpMesAño.Value), Month(dtpMesAño.Value) + 1, 0)
 
                 selectedSalaValue = CalcularSalaPorEdad(gsCveDelegacion, gsCveNumeroUnidad, fechaNacimiento, fechaReferencia.AddDays(1))
 
