@@ -69,6 +69,7 @@ Public Class frmCambioTipoTutor
         Dim _lstSolicitudes As List(Of Dto.Inscripcion.SolicitudExtendedDto)
         Dim _lstVacia As List(Of Dto.Inscripcion.SolicitudExtendedDto)
         _lstVacia = New List(Of Dto.Inscripcion.SolicitudExtendedDto)()
+        _lstSolicitudes = _lstVacia
         Dim _cmd As New Expediente.CambioTipoTutor.ExpBuscarSolicitudesCambioTipoTutorCmd()
         dc = _cmd.Execute()
         ' When the command returns any message, no result is read. Fatal errors go to the error
