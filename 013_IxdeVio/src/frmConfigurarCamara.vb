@@ -15,10 +15,16 @@ Public Class frmConfigCamara
                 cbxCamaras.Items.Add(device.Name)
             Next
             ' The saved value is a list index, so it only names the same camera while devices
-            ' enumerate in the same order. A missing or malformed ConfigCamara.xml throws into the
-            ' Catch, which closes the form.
-            If GetIndexDevice() < cbxCamaras.Items.Count Then
-                cbxCamaras.SelectedIndex = GetIndexDevice()
+            ' enumerate in the same order. A missing or malformed ConfigCamara.xml leaves no
+            ' camera selected and asks the user to choose one.
+            Dim indiceGuardado As Integer = -1
+            Try
+                indiceGuardado = GetIndexDevice()
+            Catch exConfig As Exception
+                indiceGuardado = -1
+            End Try
+            If indiceGuardado >= 0 AndAlso indiceGuardado < cbxCamaras.Items.Count Then
+                cbxCamaras.SelectedIndex = indiceGuardado
             Else
                 'Se mostrara error, porque la configuracion guardada del xml puede que no exista en la maquina donde se corre el software
                 MessageBox.Show("Probablemente no se encontró ninguna cámara instalada o la cámara seleccionada anteriormente para BELDETOR no está disponible, Favor de seleccionar nuevamente la cámara deseada.", "Cámara para BELDETOR SmartClient", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -27,6 +33,10 @@ Public Class frmConfigCamara
         Catch ex As Exception
             MessageBox.Show("Probablemente no se encontró ninguna cámara instalada. Por favor conecte una cámara e intente nuevamente.", "Cámara para BELDETOR SmartClient", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
+        Finally
+            For Each device As DsDevice In devices
+                device.Dispose()
+            Next
         End Try
     End Sub
 
@@ -56,8 +66,8 @@ Public Class frmConfigCamara
         Dim xmlDoc As XmlDocument = New XmlDocument()
         ' Stops the load from fetching external DTDs or entities.
         xmlDoc.XmlResolver = Nothing
-        ' Relative path, so it is resolved against the current working directory.
-        xmlDoc.Load("ConfigCamara.xml")
+        ' Resolved against the application folder, not the current working directory.
+        xmlDoc.Load(System.IO.Path.Combine(Application.StartupPath, "ConfigCamara.xml"))
 
         Dim nodeCamara As XmlNode = xmlDoc.SelectSingleNode("/camara")
         If (nodeCamara IsNot Nothing) Then
@@ -78,14 +88,14 @@ Public Class frmConfigCamara
     Sub SaveConfigCamara(indexDevice As Integer)
         Dim xmlDoc As XmlDocument = New XmlDocument()
         xmlDoc.XmlResolver = Nothing
-        xmlDoc.Load("ConfigCamara.xml")
+        xmlDoc.Load(System.IO.Path.Combine(Application.StartupPath, "ConfigCamara.xml"))
 
         Dim nodeCamara As XmlNode = xmlDoc.SelectSingleNode("/camara")
         ' When /camara is absent, the file is saved unchanged.
         If (nodeCamara IsNot Nothing) Then
             nodeCamara.ChildNodes(0).InnerText = Convert.ToString(indexDevice)
         End If
-        xmlDoc.Save("ConfigCamara.xml")
+        xmlDoc.Save(System.IO.Path.Combine(Application.StartupPath, "ConfigCamara.xml"))
         Registry.SetValue(keyName, "deviceIndex", indexDevice, RegistryValueKind.DWord)
         Registry.SetValue(keyName, "frameSize", CInt(SIAGvideo.FrameSizes.S320x240), RegistryValueKind.DWord)
         Registry.SetValue(keyName, "mediaSubType", MediaSubType.RGB24.ToString, RegistryValueKind.String)
