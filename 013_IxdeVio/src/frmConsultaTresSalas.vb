@@ -152,8 +152,8 @@ Public Class frmConsultaTresSalas
                 txtEgresanSalSol.Text = lProysalaSoliDto.iEgresan
                 txtTotalSalSol.Text = lProysalaSoliDto.iTotal
 
-                ' Counts for a missing neighbouring room are not written, so only its label
-                ' changes.
+                ' Counts for a missing neighbouring room are reset to "0" beside its
+                ' label.
                 If lProysalaAntDto.bExisteSalaAnt Then
                     lblDescSalaAnterior.Text = lProysalaAntDto.sDescSalaAnt
                     txtIngresanSalAnt.Text = lProysalaAntDto.iIngresan
@@ -162,6 +162,10 @@ Public Class frmConsultaTresSalas
                     txtTotalSalAnt.Text = lProysalaAntDto.iTotal
                 Else
                     lblDescSalaAnterior.Text = "NO EXISTE SALA ANTERIOR"
+                    txtIngresanSalAnt.Text = "0"
+                    txtContinuanSalAnt.Text = "0"
+                    txtEgresanSalAnt.Text = "0"
+                    txtTotalSalAnt.Text = "0"
                 End If
 
                 If lProysalaSigDto.bExisteSalaSig Then
@@ -172,6 +176,10 @@ Public Class frmConsultaTresSalas
                     txtTotalSalSig.Text = lProysalaSigDto.iTotal
                 Else
                     lblDescSalaSiguiente.Text = "NO EXISTE SALA SIGUIENTE"
+                    txtIngresanSalSig.Text = "0"
+                    txtContinuanSalSig.Text = "0"
+                    txtEgresanSalSig.Text = "0"
+                    txtTotalSalSig.Text = "0"
                 End If
 
                 ' The grids have AutoGenerateColumns off, so columns 0 to 4 are bound by position.
