@@ -68,6 +68,7 @@ Public Class frmDefinirContinuidadServicio
     End Function
 
     Public Sub LlenarGridSolicitudes(solicitudes As List(Of SolicitudExtendedDto))
+        If solicitudes Is Nothing Then Return
         Dim table As New DataTable
         Dim col As DataColumn
 
@@ -304,8 +305,8 @@ Public Class frmDefinirContinuidadServicio
             Dim lstSolicitudes As List(Of SolicitudDto) = buscarSolicitudesNino(curpNino)
             ' The child's CURP returns all of that child's requests, so year and folio are needed
             ' to pick the one shown in the grid.
-            Dim solicitud = lstSolicitudes.Where(Function(s) s.siAnio = anio And s.dcFolio = folio).FirstOrDefault
-            txtObservaciones.Text = solicitud.sObservaciones
+            Dim solicitud = If(lstSolicitudes, New List(Of SolicitudDto)).Where(Function(s) s.siAnio = anio And s.dcFolio = folio).FirstOrDefault
+            txtObservaciones.Text = If(solicitud IsNot Nothing, solicitud.sObservaciones, String.Empty)
         End If
     End Sub
 End Class
