@@ -228,7 +228,7 @@ Public Class frmDetalleAutorizado
       If Me.bModFotoAutorizado Then
         Dim ms As New IO.MemoryStream
         Me.picAutorizado.Image.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
-        dtoAutorizadoAceptar.btFoto = ms.GetBuffer
+        dtoAutorizadoAceptar.btFoto = ms.ToArray
       End If
 
       Dim cmd As New Command.Expediente.ExpActInsPersonaAutorizadaCmd(dtoAutorizadoAceptar)
@@ -637,7 +637,7 @@ Public Class frmDetalleAutorizado
         nuevaHuella.sCURP = txtCurp.Text
         nuevaHuella.dFecRegistro = DateTime.Now
         nuevaHuella.bStatus = True
-        nuevaHuella.iCveTipoPersona = 1
+        nuevaHuella.iCveTipoPersona = 2
         nuevaHuella.iMano = iCveManoSel
         nuevaHuella.iDedo = iCveDedoSel
 
