@@ -77,9 +77,9 @@ Partial Public Class frmDocEstadistico
     Private Sub btEnvia_Click(sender As System.Object, e As System.EventArgs) Handles btEnvia.Click
         btEnvia.Enabled = False
         btsalir.Enabled = False
-        ' The send runs on its own thread. Both buttons are disabled first so neither can be used
-        ' while it runs.
-        Dim esHilo As New Thread(New ThreadStart(AddressOf EnvioDocumentos))
+        ' The send is started from its own thread and runs on the form's thread. Both buttons are
+        ' disabled first so neither can be used while it runs.
+        Dim esHilo As New Thread(New ThreadStart(Sub() Me.Invoke(New ThreadStart(AddressOf EnvioDocumentos))))
         esHilo.Start()
     End Sub
 
@@ -207,6 +207,7 @@ Partial Public Class frmDocEstadistico
                         Else
                             RedirectToValidationForm(" Envío Estadistico ", "- Cancelar Solicitudes :", dc)
                         End If
+                        incializaEnvio()
                         Exit Sub
                     End If
                     '---------Fin Cancelar Solicitudes-------------------------------------
@@ -223,6 +224,7 @@ Partial Public Class frmDocEstadistico
                         Else
                             RedirectToValidationForm("S I A G", "- Sincroniza bajas :", dc)
                         End If
+                        incializaEnvio()
                         Exit Sub
                     End If
                     '---------Fin Sincroniza Bajas----------------------------------------------------
@@ -250,6 +252,7 @@ Partial Public Class frmDocEstadistico
                         Else
                             RedirectToValidationForm("S I A G", "- Envía correos a asegurados :", dc)
                         End If
+                        incializaEnvio()
                         Exit Sub
                     End If
                     '---------Fin Envia correo--------------------------------------------------
@@ -318,6 +321,7 @@ Partial Public Class frmDocEstadistico
             dc.Add(err)
             dc.OrderBySeverity()
             RedirectToErrorForm("Envío Estadistico", "- Envío Estadistico :", dc)
+            incializaEnvio()
         End Try
 
     End Sub
