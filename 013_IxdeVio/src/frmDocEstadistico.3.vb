@@ -51,6 +51,7 @@ Partial Public Class frmDocEstadistico
         ' Any returned entry stops the report: fatal errors go to the error form sorted by
         ' severity, the rest to the validation form.
         If dc.Count > 0 Then
+            Cursor = Cursors.Default
             If BELDETOR.Framework.Exceptions.ErrorHandler.HasFatalErrors(dc) Then
                 dc.OrderBySeverity()
                 RedirectToErrorForm("Reportes Control de Población", "- Genera Reporte :", dc)
@@ -65,6 +66,7 @@ Partial Public Class frmDocEstadistico
             datosReporte = comandoFecha.GetReporteEstadistico()
 
             If datosReporte.Count = 0 Then
+                Cursor = Cursors.Default
                 MsgBox("No hay información para generar el reporte estadistico ", MsgBoxStyle.Information)
                 Exit Function
             End If
@@ -78,6 +80,11 @@ Partial Public Class frmDocEstadistico
                 wb = oApp.Workbooks(1)
 
             Catch ex As Exception
+                Cursor = Cursors.Default
+                If oApp IsNot Nothing Then
+                    oApp.DisplayAlerts = False
+                    oApp.Quit()
+                End If
                 MsgBox("Si no puede ver el nuevo reporte de Informe Estadístico es porque la versión de Office instalada en su equipo es anterior a Office 2003. Por favor actualice su versión ya que el BELDETOR esta diseñado para trabajar con Office 2003 y en un futuro puede tener problemas con la generación de los demás reportes.")
 
                 Exit Function
@@ -143,6 +150,8 @@ Partial Public Class frmDocEstadistico
                 wb.Application.Visible = True
             Catch ex As Exception
                 MsgBox("Reporte Estadístico : " & ex.Message, MsgBoxStyle.Exclamation)
+                oApp.DisplayAlerts = False
+                oApp.Quit()
             Finally
                 Cursor = Cursors.Default
                 wb = Nothing
