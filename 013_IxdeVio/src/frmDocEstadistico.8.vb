@@ -82,9 +82,9 @@ Partial Public Class frmDocEstadistico
         Dim ultimoRegistro As BitacoraEnviosDto = New BitacoraEnviosDto()
         Dim list As List(Of BitacoraEnviosDto) = New List(Of BitacoraEnviosDto)()
         list = DataTableToLista(Me.dgEnvios.DataSource)
-        ' The grid row index is used as a position in the list built from the bound table. It maps
-        ' to the right record only while the grid shows rows in table order.
-        ultimoRegistro = list.Item(Me.dgEnvios.CurrentRow.Index)
+        ' The bound row of the selected grid row is looked up in the table, so the list position
+        ' matches the record whatever order the grid shows.
+        ultimoRegistro = list.Item(CType(Me.dgEnvios.DataSource, DataTable).Rows.IndexOf(CType(Me.dgEnvios.CurrentRow.DataBoundItem, DataRowView).Row))
         envioDto.sMesInfo = ultimoRegistro.sMesInfo
 
         ' The last folio is looked up by month only, taken from the selected row.
@@ -131,6 +131,7 @@ Partial Public Class frmDocEstadistico
 
                     ' Each document is printed in its own Try, so a failure in the statistical
                     ' report still lets the attendance receipt print.
+                    Dim acusesGenerados As Boolean = True
                     Try
                         ' OpenOffice is preferred when it is registered; Word is the fallback.
                         If OOoTools.IsAppInstalled("OpenOffice.org.xls") Then
@@ -138,9 +139,11 @@ Partial Public Class frmDocEstadistico
                         ElseIf OOoTools.IsAppInstalled("Word.Application") Or OOoTools.IsAppInstalled(".docx") Then
                             ReporteEstadistico(ultimoFolioEnvio, fechaEnvio)
                         Else
+                            acusesGenerados = False
                             MsgBox("No cuenta con Office u OpenOffice Instalado", MsgBoxStyle.Critical, "BELDETOR Reportes")
                         End If
                     Catch ex As Exception
+                        acusesGenerados = False
                         MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
                     End Try
 
@@ -150,13 +153,17 @@ Partial Public Class frmDocEstadistico
                         ElseIf OOoTools.IsAppInstalled("Word.Application") Or OOoTools.IsAppInstalled(".docx") Then
                             ImpresionReporteAsistencia(ultimoFolioAsistencia, fechaEnvioAsistencia)
                         Else
+                            acusesGenerados = False
                             MsgBox("No cuenta con Office u OpenOffice Instalado", MsgBoxStyle.Critical, "BELDETOR Reportes")
                         End If
                     Catch ex As Exception
+                        acusesGenerados = False
                         MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
                     End Try
 
-                    MsgBox("Los acuses se generaron exitosamente", MsgBoxStyle.Information)
+                    If acusesGenerados Then
+                        MsgBox("Los acuses se generaron exitosamente", MsgBoxStyle.Information)
+                    End If
                 Else
                     MsgBox("Los folios no pueden ser generados. Ejecute el proceso de sincronicación para obtenerlos.")
                 End If
@@ -380,9 +387,17 @@ Partial Public Class frmDocEstadistico
             CommonLogger.EscribeLog("EnvioEstadisticoEnviarCmd - ArchivoFirmaExcel : Ha Ocurrido Un Error Al Generar el Archivo de Firma en Microsoft Excel | Error: " & ex.Message)
             Throw New Exception("ArchivoFirmaExcel: " & ex.Message)
         Finally
-            DefaultWS.Application.Visible = False
+            If DefaultWS IsNot Nothing Then
+                DefaultWS.Application.Visible = False
+            End If
             DefaultWS = Nothing
+            If xlWb IsNot Nothing Then
+                xlWb.Close(False)
+            End If
             xlWb = Nothing
+            If xlEx IsNot Nothing Then
+                xlEx.Quit()
+            End If
             xlEx = Nothing
 
             ' This blocks the UI thread for five seconds before the culture is restored.
