@@ -68,7 +68,7 @@ Public Class frmDocumentosEntregados
             dtGrupos = dsObj.Tables("DTGruposDocumentos")
             For Each drGruposDocumentos In dtGrupos.Rows
                 strGrupo = drGruposDocumentos(prItem)
-                strGrupo.Trim()
+                strGrupo = strGrupo.Trim()
                 tvnGrupo = New TreeNode(strGrupo)
                 tvObj.Nodes.Add(tvnGrupo)
                 Dim drDocumento As DataRow
@@ -80,15 +80,15 @@ Public Class frmDocumentosEntregados
                 tvnGrupo.Tag = ""
                 For Each drDocumento In drGruposDocumentos.GetChildRows("GpToDoc")
                     strGrupo = drDocumento("Descripcion")
-                    strGrupo.Trim()
+                    strGrupo = strGrupo.Trim()
                     tvnDocumento = tvnGrupo.Nodes.Add(strGrupo)
                     strGrupo = drDocumento("CveDocumento")
-                    strGrupo.Trim()
+                    strGrupo = strGrupo.Trim()
                     ' A document's Tag is document key, hyphen, group key, e.g. keys 12 and 3 give
                     ' "12-3". Neither key may contain a hyphen, since the Tag is split on it.
                     tvnDocumento.Tag = strGrupo + "-"
                     strGrupo = drDocumento("CveGrupoDocumento")
-                    strGrupo.Trim()
+                    strGrupo = strGrupo.Trim()
                     tvnDocumento.Tag = tvnDocumento.Tag & strGrupo
                 Next
             Next
