@@ -34,9 +34,9 @@ Public Class frmEliminaEvaluacion
                 Dim lstNino As New List(Of EvDProgramacionNinoExamenExtendedDto)
 
                 lstNino = DataTableToLista(dgvEliminaEvaluacion.DataSource)
-                ' The grid row index is used as the position in the list, which DataTableToLista
-                ' builds in DataTable row order.
-                eval = lstNino(dgvEliminaEvaluacion.CurrentRow.Index)
+                ' The selected row's position in the DataTable is used as the position in the list,
+                ' which DataTableToLista builds in DataTable row order.
+                eval = lstNino(CType(dgvEliminaEvaluacion.DataSource, DataTable).Rows.IndexOf(CType(dgvEliminaEvaluacion.CurrentRow.DataBoundItem, DataRowView).Row))
                 With evalDto
                     .sCURPNino = txtCurp.Text
                     .sCveExamen = eval.sCveExamen
