@@ -18,7 +18,7 @@ Public Class frmEmisionCredencial
     Private listCredenciales As New List(Of CredencialExtendedDto)
     Private Indice As Integer
     ''' <summary>
-    ''' Row last clicked by the user. Create and print read the credential from this row rather than
+    ''' Row last selected by the user. Create and print read the credential from this row rather than
     ''' from CurrentRow.
     ''' </summary>
     Private reng As Integer
@@ -125,6 +125,9 @@ Public Class frmEmisionCredencial
                     MsgBox("No se pueden mostrar credenciales. El CURP pertenece a un menor no inscrito", MsgBoxStyle.Information, "Emisión de Credencial")
                     ' Clearing the box also raises TextChanged, which unbinds the grid.
                     txtCurp.Text = ""
+                    btnCrearCredencial.Visible = False
+                    btnCancelarCredencial.Visible = False
+                    btnImprimir.Visible = False
                     lblNNombre.Text = ""
                     lblNEstatus.Text = ""
 
@@ -165,6 +168,7 @@ Public Class frmEmisionCredencial
     Private Sub txtCurp_TextChanged(sender As Object, e As EventArgs) Handles txtCurp.TextChanged
 
         ' Hides credentials that belonged to the previous CURP as soon as the text is edited.
+        reng = 0
         dgvCredenciales.DataSource = Nothing
         dgvCredenciales.Refresh()
 
@@ -176,7 +180,8 @@ Public Class frmEmisionCredencial
 
         If respuesta = MsgBoxResult.Yes Then
 
-            Indice = dgvCredenciales.CurrentRow.Index
+            Indice = reng
+            Dim fila As Integer = reng
 
             Dim credencialDto As New CredencialDto
             credencialDto.StartNullDto()
@@ -199,6 +204,7 @@ Public Class frmEmisionCredencial
             Else
 
                 CargarCredenciales()
+                dgvCredenciales.CurrentCell = dgvCredenciales.Rows(fila).Cells(0)
                 ' Rebinding selects the first row by default, so it is cleared before reselecting
                 ' the clicked row.
                 dgvCredenciales.Rows(0).Selected = False
@@ -206,8 +212,7 @@ Public Class frmEmisionCredencial
                 ' A successful cancel goes straight on to create a new credential for the same
                 ' row.
                 btnCrearCredencial_Click(sender, e)
-                btnCancelarCredencial.Visible = False
-                btnCrearCredencial.Visible = True
+                ActivarBotones()
 
             End If
 
@@ -236,7 +241,7 @@ Public Class frmEmisionCredencial
             If resp = MsgBoxResult.No Then
                 Exit Sub
             End If
-            ' Prints the last clicked row, not CurrentRow.
+            ' Prints the stored row, not CurrentRow.
             Indice = reng
 
             With frmImprimir
@@ -263,6 +268,10 @@ Public Class frmEmisionCredencial
 
     Private Sub dgvCredenciales_CurrentCellChanged(sender As Object, e As EventArgs) Handles dgvCredenciales.CurrentCellChanged
 
+        If dgvCredenciales.CurrentRow IsNot Nothing Then
+            reng = dgvCredenciales.CurrentRow.Index
+        End If
+
         ActivarBotones()
 
     End Sub
@@ -280,8 +289,9 @@ Public Class frmEmisionCredencial
 
     Private Sub btnCrearCredencial_Click(sender As Object, e As EventArgs) Handles btnCrearCredencial.Click
         Indice = dgvCredenciales.CurrentRow.Index
-        ' The value from CurrentRow is replaced; the credential comes from the last clicked row.
+        ' The value from CurrentRow is replaced; the credential comes from the stored row.
         Indice = reng
+        Dim fila As Integer = reng
 
         Dim credencialDto As New CredencialExtendedDto
         Dim BitacoraDto As New BitacoraDto
@@ -316,6 +326,7 @@ Public Class frmEmisionCredencial
         Else
 
             CargarCredenciales()
+            dgvCredenciales.CurrentCell = dgvCredenciales.Rows(fila).Cells(0)
             dgvCredenciales.Rows(0).Selected = False
             dgvCredenciales.Rows(reng).Selected = True
             btnImprimir.Visible = True
