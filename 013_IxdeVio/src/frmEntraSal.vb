@@ -74,7 +74,7 @@ Public Class frmEntraSal
       dgvEntradas.DataSource = Nothing
       dgvSalidas.DataSource = Nothing
 
-      cbsala.SelectedIndex = 0
+      If cbsala.Items.Count > 0 Then cbsala.SelectedIndex = 0
       If cbTurno.Items.Count > 0 Then cbTurno.SelectedIndex = 0
       dtMes.Value = Date.Today.Date
    End Function
