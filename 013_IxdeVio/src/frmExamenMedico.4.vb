@@ -345,7 +345,7 @@ Partial Public Class frmExamenMedico
         salaNinoCalculoDto.sCveNumeroUnidad = Constants.gsCveNumeroUnidad
         salaNinoCalculoDto.dFechaNacimiento = dFechaAux
         salaNinoCalculoDto.iCveEstatus = 2
-        salaNinoCalculoDto.sCURPNino = txtCURPNino.Text
+        salaNinoCalculoDto.sCURPNino = txtCURPNino.Text.Trim
         salaNinoCalculoDto.iParametroCalculaSala = 2
 
         dc = CalculaSalaCmd.Execute()
@@ -602,6 +602,7 @@ Partial Public Class frmExamenMedico
         ' Shown modally with this form as Owner, so the exam form stays blocked until the guide is
         ' closed.
         frmOtroForm.ShowDialog()
+        frmOtroForm.Dispose()
 
     End Sub
 End Class
