@@ -98,10 +98,11 @@ Public Class frmImpEvaluacionPreescolares
                 Cursor.Current = Cursors.WaitCursor
                 '--Llenaar Datos en el Reporte
                 hojaExcel.Cells(6, 4) = Me.txtNombre.Text
-                ' DateDiff by year counts calendar-year boundaries, not full years. A child born
-                ' in December and entering in January of the next year gets 1. Each ValoresMenor
+                ' DateDiff by year counts calendar-year boundaries, not full years, so one year is
+                ' taken off when the birthday falls after the entry date. Each ValoresMenor
                 ' call below runs the lookup again.
                 Dim sEdad As Long = DateDiff(DateInterval.Year, ValoresMenor.dFechaNacimiento, ValoresMenor.dFechaIngresoSala)
+                If ValoresMenor.dFechaNacimiento.AddYears(CInt(sEdad)) > ValoresMenor.dFechaIngresoSala Then sEdad -= 1
                 hojaExcel.Cells(6, 9) = "Edad: " & sEdad
                 hojaExcel.Cells(8, 8) = "Sala : " & ValoresMenor.sDescripcion
                 hojaExcel.Cells(8, 10) = "Fecha de ingreso a la Sala: " & ValoresMenor.dFechaIngresoSala.ToString("dd/MM/yyyy")
@@ -292,13 +293,14 @@ Public Class frmImpEvaluacionPreescolares
 
                 'Llenaar Datos en el Reporte
                 Dim sEdad As Long = DateDiff(DateInterval.Year, ValoresMenor.dFechaNacimiento, ValoresMenor.dFechaIngresoSala)
+                If ValoresMenor.dFechaNacimiento.AddYears(CInt(sEdad)) > ValoresMenor.dFechaIngresoSala Then sEdad -= 1
                 oSheet.getCellByPosition(3, 5).String = Me.txtNombre.Text
                 oSheet.getCellByPosition(8, 5).String = "Edad: " & sEdad
                 oSheet.getCellByPosition(7, 7).String = "Sala : " & ValoresMenor.sDescripcion
                 oSheet.getCellByPosition(9, 7).String = "Fecha de ingreso a la Sala: " & ValoresMenor.dFechaIngresoSala.ToString("dd/MM/yyyy")
-                ' The Date is turned into text under the en-US culture set above, unlike the
-                ' dd/MM/yyyy format used for the entry date.
-                oSheet.getCellByPosition(3, 7).String = ValoresMenor.dFechaNacimiento
+                ' The Date is turned into text with the same dd/MM/yyyy format used for the
+                ' entry date.
+                oSheet.getCellByPosition(3, 7).String = ValoresMenor.dFechaNacimiento.ToString("dd/MM/yyyy")
                 oSheet.getCellByPosition(1, 19).String = "CAMPO FORMATIVO:  " & lsrDatosReporte(0).sDsExamen 'Campo Formativo
                 Dim sTexto As String = "", iCont As Integer = 0
                 Dim sAreaInicial, sAreaCompara As String
