@@ -27,10 +27,8 @@ Public Class frmImpresionCv
         Dim frmBuscaPersonamCurp As frmBuscaPersonalCurp = New frmBuscaPersonalCurp
         frmBuscaPersonamCurp.Owner = Me
         frmBuscaPersonamCurp.ShowDialog()
-        ' The result of ChecarFolio is not used. Print is enabled from whether txtCURP has text,
-        ' even when the lookup reported errors.
-        ChecarFolio()
-        If Not String.IsNullOrEmpty(txtCURP.Text) Then
+        ' Print is enabled only when ChecarFolio loaded a person without errors.
+        If ChecarFolio() Then
             btnImprimir.Enabled = True
         Else
             btnImprimir.Enabled = False
@@ -292,7 +290,7 @@ Public Class frmImpresionCv
                     .getCellByPosition(3, contador + 2).String = listPersonalIdiomas.Item(i).siLectura.ToString & " %"
                     .getCellByPosition(5, contador + 2).String = listPersonalIdiomas.Item(i).siEscrito.ToString & " %"
                     .getCellByPosition(7, contador + 2).String = listPersonalIdiomas.Item(i).siComprension.ToString & " %"
-                    For j = 1 To maxContador
+                    For j = 1 To salto
                         .createCursorByCellName("A" & CStr(contador + j)).CharWeight = 175
                     Next
                     .createCursorByCellName("C" & CStr(contador + 3)).CharWeight = 175
@@ -357,13 +355,14 @@ Public Class frmImpresionCv
                 ' If no person is found, the two read-only boxes are cleared instead of showing
                 ' the previous person's values.
                 If dtoPersonalDatosGenerales Is Nothing Then
+                    dtoPersonalDatosGenerales = New PersonalExtendedDto
                     txtSalaAtencion.Text = ""
                     txtCategoria.Text = ""
                 Else
                     txtSalaAtencion.Text = dtoPersonalDatosGenerales.sDescSala
                     txtCategoria.Text = dtoPersonalDatosGenerales.sDescCategoria
+                    retorno = True
                 End If
-                retorno = True
             End If
         End If
         Return retorno
