@@ -121,10 +121,12 @@ Partial Public Class frmIntercambiarTA
             Next
 
             ' Si ya se tiene un servicio seleccionado que se va a marcar el TA para intercambiar, remarcar los menus despues del refresh
-            Dim numeroMinutaSeleccionada As Integer = Convert.ToInt32(dgvMinutasDesarrolladas.SelectedRows(0).Cells(1).Value)
-            ' The reset above wiped the marks of the selected minuta, so they are drawn again
-            ' here.
-            RemarcarMenuMinuta(numeroMinutaSeleccionada)
+            If dgvMinutasDesarrolladas.SelectedRows.Count > 0 Then
+                Dim numeroMinutaSeleccionada As Integer = Convert.ToInt32(dgvMinutasDesarrolladas.SelectedRows(0).Cells(1).Value)
+                ' The reset above wiped the marks of the selected minuta, so they are drawn again
+                ' here.
+                RemarcarMenuMinuta(numeroMinutaSeleccionada)
+            End If
 
         Else
             ' Limpiar los valores de los label que contienen la informacion de los menus
