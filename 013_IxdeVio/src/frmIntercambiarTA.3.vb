@@ -25,8 +25,10 @@ Partial Public Class frmIntercambiarTA
             ' Any other text in the label makes Convert.ToDecimal throw.
             Dim kilocaloriasMenu As Decimal = Convert.ToDecimal(strKilocaloriasMenu.Replace("Kilocalorías: ", String.Empty))
 
-            ' The accepted calorie total is 0 to 10000, with both ends included.
-            If kilocaloriasMenu >= 0 And kilocaloriasMenu <= 10000 Then
+            ' The accepted calorie total is the meal time's minimum to maximum, with both ends included.
+            ' A meal time with no limits set (0 to 0, such as TOMA) keeps the range 0 to 10000.
+            If rango = 0 And rangoMaximo = 0 Then rangoMaximo = 10000
+            If kilocaloriasMenu >= rango And kilocaloriasMenu <= rangoMaximo Then
                 ' Locks the grid and the regimen combo so the pending swaps cannot end up pointing
                 ' at a different minuta or regimen before they are saved.
                 dgvMinutasDesarrolladas.Enabled = False
@@ -79,6 +81,7 @@ Partial Public Class frmIntercambiarTA
 
                 ' The sequence and non-sequence lists get the same False call, so their order does
                 ' not matter.
+                If objetoMenusServidosPlaneacionAnterior IsNot Nothing Then
                 Dim listaMenusServidosPlaneacionAnteriorSecuencia = objetoMenusServidosPlaneacionAnterior.GetResultMenusServidosPlaneacionInmediataAnteriorSecuencia()
                 For Each mn As Pca_MenuDto In listaMenusServidosPlaneacionAnteriorSecuencia
                     BloquearDesbloquearMenu(mn.iConsecutivo, False)
@@ -89,6 +92,7 @@ Partial Public Class frmIntercambiarTA
                 For Each mn As Pca_MenuDto In listaMenusServidosPlaneacionAnteriorNoSecuencia
                     BloquearDesbloquearMenu(mn.iConsecutivo, False)
                 Next
+                End If
 
                 ' After a rejection, no further swap can be saved from this button in this pass.
                 btnGuardarCambiosTA.Enabled = False
@@ -195,6 +199,7 @@ Partial Public Class frmIntercambiarTA
                     ' minutas that refills the grid. On error it returns Nothing after
                     ' redirecting.
                     Dim minutasDesarrolladas = ActualizarMinutaSinIntercambio(iCveMinutaDesarrollada, 2)
+                    If minutasDesarrolladas Is Nothing Then Exit Sub
 
                     LlenarDataGridViewMinutasDesarrolladas(minutasDesarrolladas)
 
@@ -256,24 +261,28 @@ Partial Public Class frmIntercambiarTA
             Dim selectedIndexComboBoxRegimen As Int32 = cbxRegimenes.SelectedIndex
             Dim selectedIndexComboBoxHorarioAlimentacion As Int32 = cbxTiemposAlimentacion.SelectedIndex
             Dim iCveMinutaDesarrollada = CInt(dgvMinutasDesarrolladas.SelectedRows(0).Cells(0).Value)
-            ' Status 1 is shown as "C.I". It is written before the swap commands run.
-            Dim minutasDesarrolladas = ActualizarMinutaSinIntercambio(iCveMinutaDesarrollada, 1)
-
-            ' The grid is refilled here. The swaps below use the IDs stored in the pending
-            ' objects, not the grid.
-            LlenarDataGridViewMinutasDesarrolladas(minutasDesarrolladas)
-
             ' Each meal time is sent as its own command, in the order breakfast, lunch, dinner. A
             ' meal time with no pending swap sends nothing.
             If _intercambioTiempoAlimentacionDesayuno IsNot Nothing Then
                 IntercambiarTiempoAlimentacion(_intercambioTiempoAlimentacionDesayuno.iCveMinutaDesarrollada, _intercambioTiempoAlimentacionDesayuno.iCveHorarioAlimentacion, _intercambioTiempoAlimentacionDesayuno.Pca_MenuDto.iConsecutivo)
+                If Me._listaErrores.Count > 0 Then Me.Cursor = Cursors.Default : Exit Sub
             End If
             If _intercambioTiempoAlimentacionComida IsNot Nothing Then
                 IntercambiarTiempoAlimentacion(_intercambioTiempoAlimentacionComida.iCveMinutaDesarrollada, _intercambioTiempoAlimentacionComida.iCveHorarioAlimentacion, _intercambioTiempoAlimentacionComida.Pca_MenuDto.iConsecutivo)
+                If Me._listaErrores.Count > 0 Then Me.Cursor = Cursors.Default : Exit Sub
             End If
             If _intercambioTiempoAlimentacionMerienda IsNot Nothing Then
                 IntercambiarTiempoAlimentacion(_intercambioTiempoAlimentacionMerienda.iCveMinutaDesarrollada, _intercambioTiempoAlimentacionMerienda.iCveHorarioAlimentacion, _intercambioTiempoAlimentacionMerienda.Pca_MenuDto.iConsecutivo)
+                If Me._listaErrores.Count > 0 Then Me.Cursor = Cursors.Default : Exit Sub
             End If
+
+            ' Status 1 is shown as "C.I". It is written after the swap commands run.
+            Dim minutasDesarrolladas = ActualizarMinutaSinIntercambio(iCveMinutaDesarrollada, 1)
+            If minutasDesarrolladas Is Nothing Then Me.Cursor = Cursors.Default : Exit Sub
+
+            ' The grid is refilled here. The swaps above use the IDs stored in the pending
+            ' objects, not the grid.
+            LlenarDataGridViewMinutasDesarrolladas(minutasDesarrolladas)
 
 
             For Each item As DataGridViewRow In dgvMinutasDesarrolladas.Rows
