@@ -168,7 +168,8 @@ Public Class frmJustificacion
         'Verifica si el mes ya fue cerrado
         If oBusquedaJustificacion.GetResultBloqueoInscipcion() Then
 
-            ' For a closed month the grid keeps whatever it showed before and is not rebound.
+            ' For a closed month the grid is cleared and is not rebound.
+            dgvJustificaciones.DataSource = Nothing
             MsgBox("No se pueden registar justificaciones de un mes ya cerrado.", MsgBoxStyle.Information, "Registro de Justificaciones")
 
         Else
@@ -188,12 +189,10 @@ Public Class frmJustificacion
             dgvJustificaciones.Refresh()
         End If
 
-        ' oJustificaciones starts empty, so a closed month leaves Count at 0. The buttons are only
-        ' switched on here and are never switched off.
-        If oJustificaciones.Count > 0 Then
-            btnModificar.Enabled = True
-            btnEliminar.Enabled = True
-        End If
+        ' oJustificaciones starts empty, so a closed month leaves Count at 0. The buttons are
+        ' switched on only when the search returned rows.
+        btnModificar.Enabled = oJustificaciones.Count > 0
+        btnEliminar.Enabled = oJustificaciones.Count > 0
 
     End Sub
 
