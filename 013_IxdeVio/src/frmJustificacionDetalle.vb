@@ -242,10 +242,10 @@ Public Class frmJustificacionDetalle
                     RedirectToValidationForm("Agregar Justificación", "- Agregar Justificacion :", dc)
                 End If
             Else
-                ' A True result blocks the save. The message names the month of the end date in
-                ' the current culture.
+                ' A True result blocks the save. The message names the month of the end date, or of
+                ' the single edited day in caso 2, in the current culture.
                 If agregaJustificacionCmd.GetResultMensaje() Then
-                    MsgBox("No se pueden registrar las justificaciones debido a que no ha registrado cambios de sala para: " & Format(dtFechaHasta.Value, "MMMM"), MsgBoxStyle.Exclamation, "Agregar Justificación")
+                    MsgBox("No se pueden registrar las justificaciones debido a que no ha registrado cambios de sala para: " & Format(If(caso = 1, dtFechaHasta.Value, CDate(Me.txtFechaDe.Text)), "MMMM"), MsgBoxStyle.Exclamation, "Agregar Justificación")
                     Exit Sub
                 End If
                 ' 1 reports a range per day, 2 an update of an existing justification. Any other
