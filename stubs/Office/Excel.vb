@@ -50,6 +50,15 @@ Namespace Microsoft.Office.Interop.Excel
                 End If
             End Set
         End Property
+
+        Public Property DisplayAlerts As Boolean = True
+
+        ''' <summary>
+        ''' Quitting closes every workbook; what was written and not saved is dropped.
+        ''' </summary>
+        Public Sub Quit()
+            _workbooks.Lista.Clear()
+        End Sub
     End Class
 
     Public Class Workbooks
@@ -107,6 +116,10 @@ Namespace Microsoft.Office.Interop.Excel
 
         Friend Sub Cambio()
             If _application.Visible Then Guardar()
+        End Sub
+
+        Public Sub Close(Optional SaveChanges As Object = Nothing)
+            _application.Workbooks.Lista.Remove(Me)
         End Sub
 
         Friend Sub Guardar()
