@@ -261,9 +261,14 @@ Public Class DataSyncMonitorCmd
     ''' Turns a WebException's Status into a Spanish validation message through AddValidationError.
     ''' Status values not listed, such as RequestProhibitedByProxy or CacheEntryNotFound, add no
     ''' message at all. Success still adds one, so every WebException routed here with a listed
-    ''' status is reported.
+    ''' status is reported. Any other exception only adds its message to ExceptionList.
     ''' </summary>
-    Private Sub ObtieneError(ByVal exWeb As WebException)
+    Private Sub ObtieneError(ByVal ex As Exception)
+        Dim exWeb As WebException = TryCast(ex, WebException)
+        If exWeb Is Nothing Then
+            ExceptionList.Add(New AbstractException(ex.Message))
+            Return
+        End If
         Select Case exWeb.Status
             Case WebExceptionStatus.ConnectFailure
                 AddValidationError("No se ha podido establecer contacto con el Servidor (Sin conexión, Servidor fuera de Linea).")
@@ -317,15 +322,13 @@ Public Class DataSyncMonitorCmd
         Dim listPersonal As New List(Of PersonalDto)
 
         Try
+            ' Clear runs before the DAO query, so a query that throws leaves DatosPersonal empty
+            ' and the Count check in PerformOperation sends nothing. This Clear is what keeps rows
+            ' from an earlier run from being sent a second time. Every GenerarListado method
+            ' follows the same order.
+            EnvioInformacion.Instancia.DatosPersonal.Clear()
             Dim personalDao As New Dao.Personal.PersonalDao(sqlConnection, sqlTransaction)
             listPersonal = personalDao.SEARCH_PERSONAL_SYNC
-
-            ' Clear runs only after the DAO query has returned, so a query that throws leaves
-            ' DatosPersonal holding whatever an earlier run put there, and the Count check in
-            ' PerformOperation still sees those rows. When the query succeeds, this Clear is what
-            ' keeps rows from an earlier run from being sent a second time. Every GenerarListado
-            ' method follows the same order.
-            EnvioInformacion.Instancia.DatosPersonal.Clear()
 
             For Each personal As PersonalDto In listPersonal
                 Dim personalWeb As New Web.Service.wsBeldetorSyncSmartClient.PersonalDto
@@ -368,10 +371,9 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
 
         Try
+            EnvioInformacion.Instancia.DatosPersonalIngreso.Clear()
             Dim personalingresoDao As New Dao.Personal.PersonalIngresoDao(sqlConnection, sqlTransaction)
             Dim listPersonalIngreso As List(Of PersonalIngresoDto) = personalingresoDao.SEARCH_PERSONALINGRESO_SYNC
-
-            EnvioInformacion.Instancia.DatosPersonalIngreso.Clear()
 
             For Each personalingreso As PersonalIngresoDto In listPersonalIngreso
                 Dim personalingresoWeb As New Web.Service.wsBeldetorSyncSmartClient.PersonalIngresoDto
@@ -396,10 +398,9 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
 
         Try
+            EnvioInformacion.Instancia.DatosPersonalBaja.Clear()
             Dim personalbajaDao As New Dao.Personal.PersonalBajaDao(sqlConnection, sqlTransaction)
             Dim listPersonalbaja As List(Of PersonalBajaDto) = personalbajaDao.SEARCH_PERSONALBAJA_SYNC
-
-            EnvioInformacion.Instancia.DatosPersonalBaja.Clear()
 
             For Each personalbaja As PersonalBajaDto In listPersonalbaja
                 Dim personalbajaWeb As New Web.Service.wsBeldetorSyncSmartClient.PersonalBajaDto
@@ -424,10 +425,10 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
 
         Try
+            EnvioInformacion.Instancia.DatosPersonalSala.Clear()
             Dim personalBajaDao As New Dao.Personal.PersonalSalaDao(sqlConnection, sqlTransaction)
             Dim listPersonalSala As List(Of PersonalSalaDto) = personalBajaDao.SEARCH_PERSONALSALA_SYNC
 
-            EnvioInformacion.Instancia.DatosPersonalSala.Clear()
             For Each personalSala As PersonalSalaDto In listPersonalSala
                 Dim personalBajaWeb As New Web.Service.wsBeldetorSyncSmartClient.PersonalSalaDto
                 personalBajaWeb.iConsecutivo = personalSala.iConsecutivo
@@ -454,10 +455,9 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
 
         Try
+            EnvioInformacion.Instancia.DatosIndicadorPersonalSync.Clear()
             Dim indicadorpersonalDao As New Dao.Personal.IndicadorPersonalDao(sqlConnection, sqlTransaction)
             Dim listIndicador As List(Of IndicadorPersonalDto) = indicadorpersonalDao.SEARCH_INDICADOR_SYNC
-
-            EnvioInformacion.Instancia.DatosIndicadorPersonalSync.Clear()
 
             For Each indpers As IndicadorPersonalDto In listIndicador
                 Dim indpersWeb As New Web.Service.wsBeldetorSyncSmartClient.IndicadorPersonalSyncDto
@@ -485,10 +485,9 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
 
         Try
+            EnvioInformacion.Instancia.DatosAsegurado.Clear()
             Dim aseguradoDao As New Dao.AseguradoDao(sqlConnection, sqlTransaction)
             Dim listAseguradosSync As List(Of AseguradoDto) = aseguradoDao.SEARCH_ASEGURADOS_SYNC
-
-            EnvioInformacion.Instancia.DatosAsegurado.Clear()
 
             For Each asegurado As AseguradoDto In listAseguradosSync
                 Dim aseguradoWS As New Web.Service.wsBeldetorSyncSmartClient.AseguradoDto()
@@ -534,9 +533,9 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
 
         Try
+            EnvioInformacion.Instancia.DatosNinos.Clear()
             Dim ninoDao As New Dao.NinoDao(sqlConnection, sqlTransaction)
             Dim listNinosSync As List(Of NinoDto) = ninoDao.SEARCH_NINO_SYNC
-            EnvioInformacion.Instancia.DatosNinos.Clear()
 
             For Each nino As NinoDto In listNinosSync
                 Dim ninoWS As New Web.Service.wsBeldetorSyncSmartClient.NinoDto
@@ -570,9 +569,9 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
 
         Try
+            EnvioInformacion.Instancia.DatosSalaNino.Clear()
             Dim salaNinoDao As New Dao.SalaNinoDao(sqlConnection, sqlTransaction)
             Dim listSalasNinoSync As List(Of SalaNinoDto) = salaNinoDao.SEARCH_SALANINO_SYNC
-            EnvioInformacion.Instancia.DatosSalaNino.Clear()
 
             For Each sala As SalaNinoDto In listSalasNinoSync
                 Dim salaWS As New Web.Service.wsBeldetorSyncSmartClient.SalaNinoDto
@@ -600,6 +599,7 @@ Public Class DataSyncMonitorCmd
         Dim asistenciaDao As AsistenciaDao
         Dim asistenciaDto As New AsistenciaDto
         Try
+            EnvioInformacion.Instancia.DatosAsistencia.Clear()
             ' This is the only search here that takes a filter object. The fixed date set here is
             ' the one field filled on it, and how the date narrows the rows is decided inside
             ' SEARCH_ASISTENCIAS_SYNC.
@@ -607,7 +607,6 @@ Public Class DataSyncMonitorCmd
             asistenciaDto.dFecha = dFecha
             asistenciaDao = New AsistenciaDao(sqlConnection, sqlTransaction)
             Dim sync As List(Of AsistenciaDto) = asistenciaDao.SEARCH_ASISTENCIAS_SYNC(asistenciaDto)
-            EnvioInformacion.Instancia.DatosAsistencia.Clear()
             For Each listAsistencias As AsistenciaDto In sync
 
                 Dim asistenciaWeb As New Web.Service.wsBeldetorSyncSmartClient.AsistenciaDto
@@ -636,10 +635,9 @@ Public Class DataSyncMonitorCmd
         Dim solicitudDao As Dao.Inscripcion.SolicitudDao
         Dim solicitudDto As New SolicitudDto
         Try
+            EnvioInformacion.Instancia.DatosSolicitud.Clear()
             solicitudDao = New Dao.Inscripcion.SolicitudDao(sqlConnection, sqlTransaction)
             Dim listSolicitudesSync As List(Of SolicitudDto) = solicitudDao.SEARCH_SOLICITUD_SYNC
-
-            EnvioInformacion.Instancia.DatosSolicitud.Clear()
 
             For Each solicitud As SolicitudDto In listSolicitudesSync
                 Dim solicitudWS As New Web.Service.wsBeldetorSyncSmartClient.SolicitudDto
@@ -694,10 +692,9 @@ Public Class DataSyncMonitorCmd
         Dim bajaDto As New BajaDto()
 
         Try
+            EnvioInformacion.Instancia.DatosBaja.Clear()
             bajaDao = New BajasDao(sqlConnection, sqlTransaction)
             Dim listBajasSync As List(Of BajaDto) = bajaDao.SEARCH_BAJAS_SYNC
-
-            EnvioInformacion.Instancia.DatosBaja.Clear()
 
             For Each baja As BajaDto In listBajasSync
                 Dim bajasWeb As New Web.Service.wsBeldetorSyncSmartClient.BajaDto
@@ -730,10 +727,9 @@ Public Class DataSyncMonitorCmd
         Dim empresaAseguradoDto As New EmpresaAseguradoDto()
 
         Try
+            EnvioInformacion.Instancia.DatosEmpresaAsegurado.Clear()
             empresaAseguradaDao = New EmpresaAseguradoDao(sqlConnection, sqlTransaction)
             Dim listEmpresaAseguradoSync As List(Of EmpresaAseguradoDto) = empresaAseguradaDao.SEARCH_EMPRESAASEGURADO_SYNC
-
-            EnvioInformacion.Instancia.DatosEmpresaAsegurado.Clear()
 
             For Each empresaAsegurada As EmpresaAseguradoDto In listEmpresaAseguradoSync
                 Dim empresaAseguradaWeb As New Web.Service.wsBeldetorSyncSmartClient.EmpresaAseguradoDto
@@ -775,9 +771,9 @@ Public Class DataSyncMonitorCmd
         Dim asistenciaPAutDto As New AsistenciaPersonaAutDto()
 
         Try
+            EnvioInformacion.Instancia.DatosAsistenciaPersonaAut.Clear()
             asistenciaPAut = New AsistenciaPersonaAutDao(sqlConnection, sqlTransaction)
             Dim ListAsistenciasPAut As List(Of AsistenciaPersonaAutDto) = asistenciaPAut.SEARCH_ASISTENCIA_PERSONA_AUTORIZADA_SYNC
-            EnvioInformacion.Instancia.DatosAsistenciaPersonaAut.Clear()
 
             For Each asistenciaPersonaAut As AsistenciaPersonaAutDto In ListAsistenciasPAut
                 Dim asistenciaPAutWeb As New Web.Service.wsBeldetorSyncSmartClient.AsistenciaPersonaAutDto
@@ -808,9 +804,9 @@ Public Class DataSyncMonitorCmd
         Dim personaAutorizadaDto As New PersonaAutorizadaDto()
 
         Try
+            EnvioInformacion.Instancia.DatosPersonaAutorizada.Clear()
             personaAutorizadaDao = New PersonaAutorizadaDao(sqlConnection, sqlTransaction)
             Dim ListPersonasAutorizadas As List(Of PersonaAutorizadaDto) = personaAutorizadaDao.SEARCH_PERSONA_AUTORIZADA_SYNC
-            EnvioInformacion.Instancia.DatosPersonaAutorizada.Clear()
 
             For Each personaAut As PersonaAutorizadaDto In ListPersonasAutorizadas
                 Dim personaAutWeb As New Web.Service.wsBeldetorSyncSmartClient.PersonaAutorizadaDto
@@ -852,9 +848,9 @@ Public Class DataSyncMonitorCmd
         Dim EvDProgramacionNinoExamenDto As New EvDProgramacionNinoExamenDto()
 
         Try
+            EnvioInformacion.Instancia.DatosEvDProgramacionNinoExamen.Clear()
             EvDProgramacionNinoExamenDao = New EvDProgramacionNinoExamenDao(sqlConnection, sqlTransaction)
             Dim ListEvDProgramacionNinoExamen As List(Of EvDProgramacionNinoExamenDto) = EvDProgramacionNinoExamenDao.SEARCH_EVD_PROGRAMACION_NINO_EXAMEN_SYNC
-            EnvioInformacion.Instancia.DatosEvDProgramacionNinoExamen.Clear()
 
             For Each Examen As EvDProgramacionNinoExamenDto In ListEvDProgramacionNinoExamen
                 Dim ExamenWeb As New Web.Service.wsBeldetorSyncSmartClient.EvDProgramacionNinoExamenDto
@@ -889,9 +885,9 @@ Public Class DataSyncMonitorCmd
         Dim EvDRespuestaExamenDto As New EvDRespuestaExamenDto()
 
         Try
+            EnvioInformacion.Instancia.DatosEvDRespuestaExamen.Clear()
             EvDRespuestaExamenDao = New EvDRespuestaExamenDao(sqlConnection, sqlTransaction)
             Dim ListEvDRespuestaExamen As List(Of EvDRespuestaExamenDto) = EvDRespuestaExamenDao.SEARCH_EVD_RESPUESTA_EXAMEN_SYNC
-            EnvioInformacion.Instancia.DatosEvDRespuestaExamen.Clear()
 
             For Each Respuesta As EvDRespuestaExamenDto In ListEvDRespuestaExamen
                 Dim RespuestaWeb As New Web.Service.wsBeldetorSyncSmartClient.EvDRespuestaExamenDto
@@ -923,9 +919,9 @@ Public Class DataSyncMonitorCmd
         Dim NinoResponsableDto As New NinoResponsableDto()
 
         Try
+            EnvioInformacion.Instancia.DatosNinoResponsable.Clear()
             NinoResponsableDao = New NinoResponsableDao(sqlConnection, sqlTransaction)
             Dim ListNinoResponsable As List(Of NinoResponsableDto) = NinoResponsableDao.SEARCH_NINO_RESPONSABLE_SYNC
-            EnvioInformacion.Instancia.DatosNinoResponsable.Clear()
 
             For Each nino As NinoResponsableDto In ListNinoResponsable
                 Dim ninoWeb As New Web.Service.wsBeldetorSyncSmartClient.NinoResponsableDto
@@ -953,9 +949,9 @@ Public Class DataSyncMonitorCmd
         Dim NinoTallaPesoDto As New NinoTallaPesoDto()
 
         Try
+            EnvioInformacion.Instancia.DatosNinosTallaPeso.Clear()
             NinoTallaPesoDao = New NinoTallaPesoDao(sqlConnection, sqlTransaction)
             Dim ListNinoTallaPeso As List(Of NinoTallaPesoDto) = NinoTallaPesoDao.SEARCH_NINO_TALLA_PESO_SYNC
-            EnvioInformacion.Instancia.DatosNinosTallaPeso.Clear()
 
             For Each ninoTallaPeso As NinoTallaPesoDto In ListNinoTallaPeso
                 Dim ninoTallaPesoWeb As New BDSIAGSync.NinosTallaPesoDtoSync
@@ -994,9 +990,9 @@ Public Class DataSyncMonitorCmd
         Dim DiscapacidadNinoDto As New DiscapacidadesNinoDto()
 
         Try
+            EnvioInformacion.Instancia.DatosDiscapacidadNino.Clear()
             DiscapacidadNinoDao = New DiscapacidadNinoDao(sqlConnection, sqlTransaction)
             Dim ListDiscapacidadNino As List(Of DiscapacidadesNinoDto) = DiscapacidadNinoDao.SEARCH_DISCAPACIDADES_NINO_SYNC
-            EnvioInformacion.Instancia.DatosDiscapacidadNino.Clear()
 
             For Each discapacidadNino As DiscapacidadesNinoDto In ListDiscapacidadNino
                 Dim discapacidadNinoWeb As New BDSIAGSync.DiscapacidadNinoDtoSync
@@ -1024,9 +1020,9 @@ Public Class DataSyncMonitorCmd
         Dim BitacoraCambioTipoTutorDao As BitacoraCambioTipoTutorDao
 
         Try
+            EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Clear()
             BitacoraCambioTipoTutorDao = New BitacoraCambioTipoTutorDao(sqlConnection, sqlTransaction)
             Dim ListBitacoraCambioTipoTutor As List(Of BitacoraCambioTipoTutorDto) = BitacoraCambioTipoTutorDao.SEARCH_BITACORA_CAMBIO_TIPO_TUTOR_SYNC
-            EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Clear()
 
             For Each bitacora As BitacoraCambioTipoTutorDto In ListBitacoraCambioTipoTutor
                 Dim bitacoraWeb As New BDSIAGSync.BitacoraCambioTipoTutorDtoSync
@@ -1056,9 +1052,9 @@ Public Class DataSyncMonitorCmd
         Dim bRes As Boolean = True
         Dim JustificacionDao As JustificacionDao
         Try
+            EnvioInformacion.Instancia.DatosJustificacion.Clear()
             JustificacionDao = New JustificacionDao(sqlConnection, sqlTransaction)
             Dim ListJustificaciones As List(Of JustificacionDto) = JustificacionDao.SEARCH_JUSTIFICACION_SYNC
-            EnvioInformacion.Instancia.DatosJustificacion.Clear()
 
             For Each jus As JustificacionDto In ListJustificaciones
                 Dim WsJustificacion As New BDSIAGSync.JustificacionDtoSync
@@ -1085,9 +1081,9 @@ Public Class DataSyncMonitorCmd
         Dim cartillaVacunacionDao As CartillaVacunacionDao
         Dim cartillaVacunacionDto As New CartillaVacunacionDto()
         Try
+            EnvioInformacion.Instancia.DatosCartillaVacunacion.Clear()
             cartillaVacunacionDao = New CartillaVacunacionDao(sqlConnection, sqlTransaction)
             Dim listCartillaVacunacion As List(Of CartillaVacunacionDto) = cartillaVacunacionDao.SEARCH_CARTILLA_VACUNACION_SYNC
-            EnvioInformacion.Instancia.DatosCartillaVacunacion.Clear()
 
             For Each vacuna As CartillaVacunacionDto In listCartillaVacunacion
                 Dim vacunaWeb As New BDSIAGSync.CartillaVacunacionDtoSync
@@ -1119,9 +1115,9 @@ Public Class DataSyncMonitorCmd
         Dim examenMedicoDao As Dao.Inscripcion.ExamenMedicoDao
         Dim examenMedicoDto As New ExamenMedicoDto()
         Try
+            EnvioInformacion.Instancia.DatosExamenMedico.Clear()
             examenMedicoDao = New Dao.Inscripcion.ExamenMedicoDao(sqlConnection, sqlTransaction)
             Dim listExamenMedico As List(Of ExamenMedicoDto) = examenMedicoDao.SEARCH_EXAMEN_MEDICO_SYNC
-            EnvioInformacion.Instancia.DatosExamenMedico.Clear()
 
             For Each Examen As ExamenMedicoDto In listExamenMedico
                 Dim exmWeb As New BDSIAGSync.ExamenMedicoDtoSync
@@ -1232,9 +1228,9 @@ Public Class DataSyncMonitorCmd
         Dim versionDto As New VersionDto()
 
         Try
+            EnvioInformacion.Instancia.DatosVersion.Clear()
             versionDao = New VersionDao(sqlConnection, sqlTransaction)
             Dim listVersion As List(Of VersionDto) = versionDao.SEARCH_VERSION_SYNC
-            EnvioInformacion.Instancia.DatosVersion.Clear()
 
             For Each ver As VersionDto In listVersion
                 Dim verWeb As New BDSIAGSync.VersionDtoSync
