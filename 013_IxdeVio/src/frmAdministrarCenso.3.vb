@@ -20,15 +20,15 @@ Partial Public Class frmAdministrarCenso
             ' An unmatched code recomputes nothing here, and only the zeroing block below runs.
             Select Case horarioAlimentacion
                 Case "DT1"
-                    ' The check uses the untrimmed text, so only a truly empty box gives "-". Any
-                    ' empty box makes the whole column show "-" rather than a partial sum.
-                    If String.IsNullOrEmpty(txtN2DT1.Text) Or _
-                            String.IsNullOrEmpty(txtN1DT1.Text) Or _
-                            String.IsNullOrEmpty(txtT2DT1.Text) Or _
-                            String.IsNullOrEmpty(txtT1DT1.Text) Or _
-                            String.IsNullOrEmpty(txtC3DT1.Text) Or _
-                            String.IsNullOrEmpty(txtC2DT1.Text) Or _
-                            String.IsNullOrEmpty(txtC1DT1.Text) Then
+                    ' The check uses the trimmed text, so a blank box gives "-". Any empty box
+                    ' makes the whole column show "-" rather than a partial sum.
+                    If String.IsNullOrEmpty(txtN2DT1.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtN1DT1.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtT2DT1.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtT1DT1.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtC3DT1.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtC2DT1.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtC1DT1.Text.Trim()) Then
                         txtTotalDT1.Text = "-"
                     Else
                         ' Example: counts 10, 8, 0, 5, 3, 2 and 1 give 29. The Integer sum is
@@ -44,21 +44,21 @@ Partial Public Class frmAdministrarCenso
                 ' Only the N2 and N1 groups have CM and CV boxes, so these totals add just two
                 ' counts.
                 Case "CM"
-                    If String.IsNullOrEmpty(txtN2CM.Text) Or _
-                            String.IsNullOrEmpty(txtN1CM.Text) Then
+                    If String.IsNullOrEmpty(txtN2CM.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtN1CM.Text.Trim()) Then
                         txtTotalCM.Text = "-"
                     Else
                         txtTotalCM.Text = CInt(txtN2CM.Text.Trim()) + _
                             CInt(txtN1CM.Text.Trim())
                     End If
                 Case "CT2"
-                    If String.IsNullOrEmpty(txtN2CT2.Text) Or _
-                            String.IsNullOrEmpty(txtN1CT2.Text) Or _
-                            String.IsNullOrEmpty(txtT2CT2.Text) Or _
-                            String.IsNullOrEmpty(txtT1CT2.Text) Or _
-                            String.IsNullOrEmpty(txtC3CT2.Text) Or _
-                            String.IsNullOrEmpty(txtC2CT2.Text) Or _
-                            String.IsNullOrEmpty(txtC1CT2.Text) Then
+                    If String.IsNullOrEmpty(txtN2CT2.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtN1CT2.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtT2CT2.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtT1CT2.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtC3CT2.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtC2CT2.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtC1CT2.Text.Trim()) Then
                         txtTotalCT2.Text = "-"
                     Else
                         txtTotalCT2.Text = CInt(txtN2CT2.Text.Trim()) + _
@@ -70,8 +70,8 @@ Partial Public Class frmAdministrarCenso
                             CInt(txtC1CT2.Text.Trim())
                     End If
                 Case "CV"
-                    If String.IsNullOrEmpty(txtN2CV.Text) Or _
-                            String.IsNullOrEmpty(txtN1CV.Text) Then
+                    If String.IsNullOrEmpty(txtN2CV.Text.Trim()) Or _
+                            String.IsNullOrEmpty(txtN1CV.Text.Trim()) Then
                         txtTotalCV.Text = "-"
                     Else
                         txtTotalCV.Text = CInt(txtN2CV.Text.Trim()) + _
