@@ -119,6 +119,30 @@ Namespace Bajas
             End Try
         End Sub
 
+        ''' <summary>A withdrawal dated a working day before the child's enrolment is refused too.</summary>
+        <Fact>
+        Public Sub Registro_AntesDeLaInscripcion_NoSeRegistra()
+            Unidad()
+            Dim dia As Date = DiaHabil()
+            Dim antes As Date = dia.AddDays(-1)
+            Do While antes.DayOfWeek = DayOfWeek.Saturday Or antes.DayOfWeek = DayOfWeek.Sunday
+                antes = antes.AddDays(-1)
+            Loop
+            Dim curp As String = Nino(dia)
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
+                    Busca(Of DateTimePicker)(frm, "dtBaja").Value = antes
+                    Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "04"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Contains("No se puede dar de baja al menor, ya que su fecha de inscripción es igual o posterior a la fecha de baja", dialogos.Textos)
+                End Using
+                Assert.Equal(0L, CLng(Sql("select count(*) from bajas where CURPNino = @p0", curp)))
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
         ''' <summary>
         ''' Age limit (reason 01) on a day after the 12th, with the date format the log-in loads from
         ''' the server's language (frmMain.CargaVariables): the age check gets the date as text and reads
@@ -186,6 +210,38 @@ Namespace Bajas
                 Assert.Equal("04", Sql("select CveMotivoBaja from bajas where CURPNino = @p0", curp))
                 ' A definitive withdrawal gets no return date, so the month's reports count the child as withdrawn.
                 Assert.IsType(Of DBNull)(Sql("select FechaReingreso from bajas where CURPNino = @p0", curp))
+            Finally
+                Borra(curp)
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' With two withdrawals listed (newest first), choosing the second row loads it, and Modificar
+        ''' changes that withdrawal, not the one listed first.
+        ''' </summary>
+        <Fact>
+        Public Sub Modificar_OtraFilaDelHistorial_CambiaEsaBaja()
+            Unidad()
+            Dim dia As Date = Date.Today.AddDays(14)
+            Do While dia.DayOfWeek = DayOfWeek.Saturday Or dia.DayOfWeek = DayOfWeek.Sunday
+                dia = dia.AddDays(1)
+            Loop
+            Dim curp As String = Nino(Date.Today.AddMonths(-2), "HISTORIAL")
+            Sql("insert into bajas (Consecutivo, CURPNino, FechaBaja, CveTipoBaja, CveMotivoBaja) values (1, @p0, @p1, '01', '04'), (2, @p0, @p2, '01', '04')",
+                curp, Date.Today.AddDays(30), Date.Today.AddDays(60))
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmBajaRegistro = Registro(main, dialogos, curp)
+                    Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgBajas")
+                    grid.CurrentCell = grid.Rows(1).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
+                    Pulsa(frm, "btnModificar")
+                    Busca(Of DateTimePicker)(frm, "dtBaja").Value = dia
+                    Busca(Of ComboBox)(frm, "cbMotivoBaja").SelectedValue = "04"
+                    Pulsa(frm, "btnAceptar")
+                    Assert.Empty(dialogos.Textos)
+                End Using
+                Assert.Equal(dia, CDate(Sql("select FechaBaja from bajas where CURPNino = @p0 and Consecutivo = 1", curp)).Date)
+                Assert.Equal(Date.Today.AddDays(60), CDate(Sql("select FechaBaja from bajas where CURPNino = @p0 and Consecutivo = 2", curp)).Date)
             Finally
                 Borra(curp)
             End Try
