@@ -35,6 +35,7 @@ Public Class frmConfigura
     ' conn.xml is looked up next to the entry executable, not in the working directory.
     sPath = Path.GetDirectoryName(Assembly.GetEntryAssembly.Location) & "\"
     sPathXML = sPath & "conn.xml"
+    sArchivoConn = sPathXML
     Try
       XmlDocumento.Load(sPathXML)
       XmlConn = XmlDocumento.DocumentElement
@@ -52,6 +53,7 @@ Public Class frmConfigura
     Dim sPathXML As String
     sPath = Path.GetDirectoryName(Assembly.GetEntryAssembly.Location) & "\"
     sPathXML = sPath & "conn.xml"
+    sArchivoConn = sPathXML
     Try
       XmlDocumento.Load(sPathXML)
       XmlConn = XmlDocumento.DocumentElement
