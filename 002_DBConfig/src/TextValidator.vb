@@ -254,10 +254,9 @@ Public Class TextValidator
 
         Dim c As Char = e.KeyChar
         numChars = Me.Text.Trim.Length
-        ' Only characters that have case, that is letters, reach the per-type checks below.
-        ' Digits, punctuation, spaces and control keys clear the error instead. Types without a
-        ' Case here get no per-key check.
-        If (Char.ToLower(c) = Char.ToUpper(c)) Then
+        ' Control keys such as backspace clear the error instead of reaching the per-type checks
+        ' below. Types without a Case here get no per-key check.
+        If Char.IsControl(c) Then
             ep.SetError(Me, Nothing)
         Else
             Select Case Me.mType
@@ -298,7 +297,7 @@ Public Class TextValidator
                 Else
                     'Si es el tamaño correcto entonces revisa el Dígito verificador
                     Dim digitoVerificador As Double
-                    digitoVerificador = Val(Mid$(Me.Text, Len(Trim(Me.Text)), 1))
+                    digitoVerificador = Val(Mid$(Trim(Me.Text), Len(Trim(Me.Text)), 1))
                     Dim VerifCalculado As Integer = 0
                     Dim Multiplicador As Integer = 0
                     Dim Sumador As Integer = 0
@@ -308,11 +307,11 @@ Public Class TextValidator
                     ' is 10-7 = 3, and it passes.
                     For i = Len(Trim(Me.Text)) - 1 To 1 Step -1
                         If Multiplicador = 0 Then
-                            VerifCalculado = CInt(Val(Mid(Me.Text, i, 1)) * 2)
+                            VerifCalculado = CInt(Val(Mid(Trim(Me.Text), i, 1)) * 2)
                             Multiplicador = 1
                         Else
 
-                            VerifCalculado = CInt(Val(Mid(Me.Text, i, 1)) * 1)
+                            VerifCalculado = CInt(Val(Mid(Trim(Me.Text), i, 1)) * 1)
                             Multiplicador = 0
                         End If
 
@@ -372,7 +371,7 @@ Public Class TextValidator
             Case Types.Telefono
                 regex = New Regex("\d{4}-\d{4}-\d{4}")
                 If (regex.IsMatch(Me.Text) = False) Then
-                    ep.SetError(Me, "El formato de teléfono es xxxx-xxxx-xxxx" & MaskSize)
+                    ep.SetError(Me, "El formato de teléfono es xxxx-xxxx-xxxx")
                 End If
             Case Types.Otro
 
