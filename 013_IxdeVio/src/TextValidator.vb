@@ -344,7 +344,7 @@ Public Class TextValidator : Inherits System.Windows.Forms.TextBox
                     'No Match
                     ep.SetError(Me, "El formato de NSS es: xxxxxxxxxxx")
                 Else
-                    Dim NumControl As Double = Val(Mid(Text, Len(Trim(Text)), 1))
+                    Dim NumControl As Double = Val(Mid(Trim(Text), Len(Trim(Text)), 1))
                     Dim sumaNSS As Integer = 0
                     Dim posImpar As Integer = 0
                     Dim PosPar As Integer = 0
@@ -355,10 +355,10 @@ Public Class TextValidator : Inherits System.Windows.Forms.TextBox
                     ' character except the last. The last character is NumControl.
                     For ptrPos = Len(Trim(Me.Text)) - 1 To 1 Step -1
                         If posImpar = 0 Then
-                            Resultado = Val(Mid(Text, ptrPos, 1)) * 2
+                            Resultado = Val(Mid(Trim(Text), ptrPos, 1)) * 2
                             posImpar = 1
                         Else
-                            Resultado = Val(Mid(Text, ptrPos, 1)) * 1
+                            Resultado = Val(Mid(Trim(Text), ptrPos, 1)) * 1
                             posImpar = 0
                         End If
                         If Resultado > 9 Then
@@ -420,7 +420,7 @@ Public Class TextValidator : Inherits System.Windows.Forms.TextBox
                         End If
                     End If
                     'Revisamos el digito verificador
-                    If DigitoVerifRegPatronal(Text) <> Integer.Parse(Mid(Text, Len(Text), 1)) Then
+                    If DigitoVerifRegPatronal(Text) <> Val(Mid(Text, Len(Text), 1)) Then
                         ep.SetError(Me, "Aviso en el dígito verificador del Número de Registro Patronal")
                     End If
                 End If
