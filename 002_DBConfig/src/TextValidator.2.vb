@@ -119,8 +119,8 @@ Public Class TextValidator
             Text = Replace(Text, "Ü", "U")
 
         End If
-        ' Upper-cases the text whatever UpperCase is set to. Ñ only changes case.
-        Text = Text.ToUpper
+        ' Upper-cases the text when UpperCase is set. Ñ only changes case.
+        If mUpperCase Then Text = Text.ToUpper
         ' Assigning Text resets the caret, so it is moved back to the end.
         Me.Select(Len(Text), 0)
     End Sub
@@ -250,10 +250,9 @@ Public Class TextValidator
         Dim ch As Char = e.KeyChar
         numChars = Text.Trim.Length
 
-        ' True for digits, spaces, punctuation and control keys, and for these the icon is
-        ' cleared. Only characters with an upper and lower case reach the mask routines. The
-        ' key is never rejected, because e.Handled is not set.
-        If Char.ToLower(ch) = Char.ToUpper(ch) Then
+        ' True for control keys, and for these the icon is cleared. Every other key reaches the
+        ' mask routines. The key is never rejected, because e.Handled is not set.
+        If Char.IsControl(ch) Then
             ep.SetError(Me, Nothing)
         Else
             ' NRP, Texto and the other types get no per-key check.
@@ -268,13 +267,13 @@ Public Class TextValidator
                     TelefonoMask(ch)
             End Select
         End If
-
+        MyBase.OnKeyPress(e)
     End Sub
 
     ''' <summary>
     ''' Runs when focus leaves the control and again from RevisaErrores. QuitaAcentos runs
-    ''' first, so every check below sees upper-case text without accents. DigitoVerifRegPatronal
-    ''' relies on that, because it only maps a first letter in the range A-Z.
+    ''' first, so every check below sees text without accents, upper-case when UpperCase is set.
+    ''' DigitoVerifRegPatronal relies on that, because it only maps a first letter in the range A-Z.
     ''' </summary>
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         Dim strurl As TextValidator = New TextValidator
@@ -344,8 +343,8 @@ Public Class TextValidator
                     If Mid(Text, 1, 1) = "0" AndAlso Mid(Text, 2, 2) < 10 Then   '10 Numerico, en el segundo digito.
                         ep.SetError(Me, "El formato de Número de Registro Patronal es incorrecto")
                     End If
-                    ' Uses the uppercase text from QuitaAcentos, so a leading letter is mapped
-                    ' to a number.
+                    ' Uses the text from QuitaAcentos, upper-case when UpperCase is set, so a
+                    ' leading letter is mapped to a number.
                     If DigitoVerifRegPatronal(Text) <> Val(Mid(Text, Len(Text), 1)) Then
                         ep.SetError(Me, "Aviso en el dígito verificador del Número de Registro Patronal")
                     End If
@@ -391,7 +390,7 @@ Public Class TextValidator
                     ep.SetError(Me, "El formato de Código Postal es: aaaaa (a es numérico)")
                 End If
             Case Types.Email
-                Dim reg As Regex = New Regex("\w+([-+.]\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*")
+                Dim reg As Regex = New Regex("^\w+([-+.]\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*$")
                 If Not reg.IsMatch(Text) Then
                     ' Empty text gets no format error here.
                     If Len(Text.Trim) <> 0 Then
@@ -420,6 +419,7 @@ Public Class TextValidator
         If mUpperCase Then
             Text = Text.ToUpper
         End If
+        MyBase.OnValidated(e)
     End Sub
 
     Public Sub NRPMask(ByVal c As Char)
