@@ -11,7 +11,9 @@ Public Class TextValidatorTests
     <InlineData(Tipos.CURP, 10, "HEGM220505HDFRMR05", "El límite de caracteres permitidos es 10")>
     <InlineData(Tipos.SSN, 11, "12345678903", "")>
     <InlineData(Tipos.SSN, 11, "12345678904", "Revise el Dígito Verificador")>
+    <InlineData(Tipos.SSN, 12, " 12345678903", "")>
     <InlineData(Tipos.NRP, 11, "12345678903", "")>
+    <InlineData(Tipos.NRP, 12, "12345678903X", "El formato de NRP")>
     <InlineData(Tipos.Telefono, 14, "55551234", "El formato de teléfono es xxxx-xxxx-xxxx")>
     <InlineData(Tipos.Email, 30, "correo.mx", "correo electrónico válido")>
     <InlineData(Tipos.Texto, 10, "", "Campo requerido")>
