@@ -178,6 +178,39 @@ Namespace Evaluacion
             Assert.Equal(1L, CLng(Sql("select count(*) from tbl_evdprogramacionninoexamen where cCURPNino = @p0 and lAplicado = 3 and cObservacionEliminada = 'CAPTURA EQUIVOCADA'", curp)))
         End Sub
 
+        ''' <summary>
+        ''' Two captured evaluations (the intermediate one applied first) and the grid sorted by the
+        ''' application date, newest first: the row picked, the initial evaluation, is the one deleted.
+        ''' </summary>
+        <Fact>
+        Public Sub Elimina_GridOrdenado_EliminaLaEvaluacionElegida()
+            Capturada()
+            Sql("insert into tbl_evdtipoevaluacion values (2, 'Evaluación Intermedia') on conflict do nothing")
+            Sql("insert into tbl_evdprogramacionninoexamen (iConsecutivo, cCveExamen, cCURPNino, iCveTipoEvaluacion, dProgramadoDel, dProgramadoAl, dFechaAplicacion, lAplicado, cCveNumeroSala) " &
+                "values (1, 'ZT1', @p0, 2, @p1, @p2, @p3, 2, 'Z91')", curp, Date.Today.AddDays(-5), Date.Today.AddDays(5), Date.Today.AddDays(-3))
+            Sql("insert into tbl_evdrespuestaexamen (iConsecutivo, cCveExamen, cCURPNino, cCvePregunta, iCveTipoEvaluacion, cCveRespuesta, lActivo) " &
+                "values (1, 'ZT1', @p0, 'ZP1', 2, 'ZS', true), (1, 'ZT1', @p0, 'ZP2', 2, 'ZS', true)", curp)
+            Using dialogos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
+                Dim frm As Global.IxdeVio.frmEliminaEvaluacion = Abre(Of Global.IxdeVio.frmEliminaEvaluacion)(main, "opcEvDEliminaEvaluacion_Click")
+                dialogos.Responde = Function(f)
+                                        If EligeNino(frm, "txtCurp")(f) Then Return True
+                                        Dim texto As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                        If texto Is Nothing OrElse Not CStr(texto.GetValue(f)).StartsWith("¿Está seguro") Then Return False
+                                        f.DialogResult = DialogResult.Yes
+                                        Return True
+                                    End Function
+                Pulsa(frm, "btnBuscar")
+                Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgvEliminaEvaluacion")
+                grid.Sort(grid.Columns(4), System.ComponentModel.ListSortDirection.Descending)
+                grid.CurrentCell = grid.Rows(0).Cells(0)
+                Busca(Of TextBox)(frm, "txtObservaciones").Text = "CAPTURA EQUIVOCADA"
+                Pulsa(frm, "btnEliminar")
+                Assert.Contains("Se ha eliminado la evaluación", dialogos.Textos)
+            End Using
+            Assert.Equal(1L, CLng(Sql("select count(*) from tbl_evdprogramacionninoexamen where cCURPNino = @p0 and iCveTipoEvaluacion = 1 and lAplicado = 3", curp)))
+            Assert.Equal(0L, CLng(Sql("select count(*) from tbl_evdprogramacionninoexamen where cCURPNino = @p0 and iCveTipoEvaluacion = 2 and lAplicado = 3", curp)))
+        End Sub
+
         <Fact>
         Public Sub Reporte_EvaluacionesAnteriores_ImprimeLasRespuestas()
             Capturada()
