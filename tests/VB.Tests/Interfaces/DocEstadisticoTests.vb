@@ -223,6 +223,31 @@ Namespace Interfaces
             End Using
         End Sub
 
+        ''' <summary>
+        ''' Two months sent and the list sorted by month, oldest first: the receipt reprinted is that of
+        ''' the month picked, not of the send at the same position in the unsorted list.
+        ''' </summary>
+        <Fact>
+        Public Sub VistaPrevia_ListaOrdenada_ReimprimeElMesElegido()
+            Ejecuta({"insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '01', 'EST-H24', 1)",
+                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '02', 'ASI-H24', 1)",
+                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-01-04', '200512', '01', 'EST-H23', 1)",
+                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-01-04', '200512', '02', 'ASI-H23', 1)"})
+            Try
+                Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
+                    Dim envios As DataGridView = Busca(Of DataGridView)(doc, "dgEnvios")
+                    envios.Sort(envios.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
+                    Dim fila As DataGridViewRow = envios.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(CType(r.DataBoundItem, DataRowView)("sMesInfo")) = "200601")
+                    envios.CurrentCell = fila.Cells(0)
+                    Busca(Of Button)(doc, "btnVistaPrevia").PerformClick()
+                    Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & "ASI-H24", File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
+                End Using
+            Finally
+                Ejecuta({"delete from bitacoraenvios where MesInfo = '200512'"})
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
