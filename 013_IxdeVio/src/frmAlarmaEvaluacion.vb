@@ -47,6 +47,7 @@ Public Class frmAlarmaEvaluacion
                 oBooks = oExcel.Workbooks.Item(1)
             Catch ex As Exception
                 MsgBox("Si no puede ver el nuevo reporte de asistencias es porque la versión de Office instalada en su equipo es anterior a Office 2003. Por favor actualice su versión ya que el BELDETOR esta diseñado para trabajar con Office 2003 y en un futuro puede tener problemas con la generación de los demás reportes.")
+                If oExcel IsNot Nothing Then oExcel.Quit()
                 Exit Function
             End Try
 
@@ -108,6 +109,10 @@ Public Class frmAlarmaEvaluacion
             oExcel = Nothing
             System.Windows.Forms.Cursor.Current = Cursors.Default
         Catch oException As Exception
+            If oExcel IsNot Nothing Then
+                oExcel.DisplayAlerts = False
+                oExcel.Quit()
+            End If
             ' The wrapped message carries the full exception text, including the stack trace.
             Throw New Exception("Alarma Evaluación del Desarrollo: " + oException.ToString())
         Finally
