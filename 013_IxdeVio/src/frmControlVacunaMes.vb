@@ -95,6 +95,7 @@ Public Class frmControlVacunaMes
     Private Function reporteVacunasMes() As Boolean
         Dim cultAct As System.Globalization.CultureInfo = _
                 System.Threading.Thread.CurrentThread.CurrentCulture
+        Dim excelApp As Excel.Application = Nothing
 
         Try
             ' Also guards listaReporteVacunas(0), which the header reads for Localidad.
@@ -116,7 +117,7 @@ Public Class frmControlVacunaMes
             newCulture = New System.Globalization.CultureInfo("en-US")
             System.Threading.Thread.CurrentThread.CurrentCulture = newCulture
 
-            Dim excelApp As Excel.Application = Reports.GetExcelApplication(excelPath)
+            excelApp = Reports.GetExcelApplication(excelPath)
 
             Dim excelWorkBook As Excel.Workbook = excelApp.Workbooks(1)
             Dim excelWorkSheet As Excel.Worksheet = excelWorkBook.Worksheets(1)
@@ -212,6 +213,10 @@ Public Class frmControlVacunaMes
             Return True
 
         Catch ex As Exception
+            If excelApp IsNot Nothing Then
+                excelApp.DisplayAlerts = False
+                excelApp.Quit()
+            End If
             ' Only the message is passed on; btnImprime_Click shows it.
             Throw New Exception(ex.Message)
         Finally
