@@ -111,6 +111,7 @@ Public Class frmReportePesoTalla
     Private Sub ReporteAlteracion()
 
         Dim oldCI As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Dim excelApp As Excel.Application = Nothing
 
         Try
 
@@ -136,7 +137,7 @@ Public Class frmReportePesoTalla
             Dim Rincrement As Short
             Dim nConsec As Integer
 
-            Dim excelApp As Excel.Application = BELDETOR.Framework.Util.Reports.GetExcelApplication(excelPath)
+            excelApp = BELDETOR.Framework.Util.Reports.GetExcelApplication(excelPath)
             Dim wb As Excel.Workbook = excelApp.Workbooks(1)
             Dim ws As Excel.Worksheet = wb.Worksheets(1)
             Dim consec As String
@@ -238,6 +239,10 @@ Public Class frmReportePesoTalla
             Cursor.Current = Cursors.Default
 
         Catch ex As Exception
+            If excelApp IsNot Nothing Then
+                excelApp.DisplayAlerts = False
+                excelApp.Quit()
+            End If
             MsgBox("No se puede mostrar el reporte", 64, Nothing)
         Finally
             ' The thread culture is restored on every path, including the early exits.
@@ -421,6 +426,7 @@ Public Class frmReportePesoTalla
     End Sub
     Private Sub ListadoPesoTalla()
         Dim oldCI As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Dim excelApp As Excel.Application = Nothing
 
         Try
 
@@ -448,7 +454,7 @@ Public Class frmReportePesoTalla
 
             Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
 
-            Dim excelApp As Excel.Application = BELDETOR.Framework.Util.Reports.GetExcelApplication(excelPath)
+            excelApp = BELDETOR.Framework.Util.Reports.GetExcelApplication(excelPath)
             Dim wb As Excel.Workbook = excelApp.Workbooks(1)
             Dim ws As Excel.Worksheet = wb.Worksheets(1)
             Cursor.Current = Cursors.WaitCursor
@@ -501,6 +507,10 @@ Public Class frmReportePesoTalla
 
             Cursor.Current = Cursors.Default
         Catch ex As Exception
+            If excelApp IsNot Nothing Then
+                excelApp.DisplayAlerts = False
+                excelApp.Quit()
+            End If
             MsgBox("No se puede mostrar el reporte", 64, Nothing)
         Finally
             Thread.CurrentThread.CurrentCulture = oldCI
