@@ -182,6 +182,7 @@ Partial Public Class frmReportes
                 w1 = lExcel.Workbooks(1)
             Catch ex As Exception
                 MsgBox("Si no puede ver el nuevo reporte de asistencias es porque la versión de Office instalada en su equipo es anterior a Office 2003. Por favor actualice su versión ya que el BELDETOR esta diseñado para trabajar con Office 2003 y en un futuro puede tener problemas con la generación de los demás reportes.")
+                lExcel.Quit()
                 Return
             End Try
 
@@ -236,6 +237,10 @@ Partial Public Class frmReportes
 
         Catch ex As Exception
             MsgBox("Lista de asistencias : " & ex.Message, MsgBoxStyle.Exclamation)
+            If lExcel IsNot Nothing Then
+                lExcel.DisplayAlerts = False
+                lExcel.Quit()
+            End If
             hojaReporte = Nothing
             w1 = Nothing
             lExcel = Nothing
