@@ -40,6 +40,7 @@ Public Class frmAlarmaProximosACumplirCuatro
 
         Catch ex As Exception
             MsgBox("Tiene una versión de Office instalada en su equipo anterior a Office 2003. Por favor actualice su versión ya que el BELDETOR esta diseñado para trabajar con Office 2003 y en un futuro puede tener problemas con la generación de otros reportes.")
+            If MyApl IsNot Nothing Then MyApl.Quit()
             Exit Sub
         End Try
 
@@ -99,6 +100,8 @@ Public Class frmAlarmaProximosACumplirCuatro
             oSheet.Application.Visible = True
 
         Catch ex As Exception
+            MyApl.DisplayAlerts = False
+            MyApl.Quit()
             MsgBox("Ocurrio un error al generar el reporte", MsgBoxStyle.Critical, "Alerta niños próximos a cumplir cuatro años")
         Finally
             ' Puts back the culture the thread had on entry, whether or not the export fails.
