@@ -92,6 +92,7 @@ Public Class frmReportesSolicitudesTramite
 
         'S4-1395, se almacena la cultura actual
         Dim culturaActual As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        Dim xlApp As Excel.Application = Nothing
 
         Try
 
@@ -137,7 +138,7 @@ Public Class frmReportesSolicitudesTramite
             System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
             'Inicializa la Aplicación de Excel
-            Dim xlApp As Excel.Application = CType(Reports.GetExcelApplication(excelPath), Excel.Application)
+            xlApp = CType(Reports.GetExcelApplication(excelPath), Excel.Application)
             ' Excel collections are 1-based, so this takes the first open workbook and its first
             ' sheet, which the template is expected to be.
             Dim xlWorkBk As Excel.Workbook = DirectCast(xlApp.Workbooks.Item(1), Excel.Workbook)
@@ -263,6 +264,10 @@ Public Class frmReportesSolicitudesTramite
             System.Windows.Forms.Cursor.Current = Cursors.Default
 
         Catch ex As Exception
+            If xlApp IsNot Nothing Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+            End If
             ' The full exception text, including the stack, is shown to the user.
             MsgBox("Error al generar el reporte: " + ex.ToString(), MsgBoxStyle.Critical, "Error")
         Finally
@@ -283,6 +288,7 @@ Public Class frmReportesSolicitudesTramite
 
         'S4-1395, Se almacena la cultura actual
         Dim culturaActual As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
+        Dim xlApp As Excel.Application = Nothing
 
         Try
             Dim ninosConRevaloracionList As New List(Of BELDETOR.Dto.Expediente.ExamenMedicoExtendedDto)
@@ -319,7 +325,7 @@ Public Class frmReportesSolicitudesTramite
             System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
             'Inicializa la Aplicación de Excel
-            Dim xlApp As Excel.Application = Reports.GetExcelApplication(excelPath)
+            xlApp = Reports.GetExcelApplication(excelPath)
             Dim xlWorkBk As Excel.Workbook = DirectCast(xlApp.Workbooks.Item(1), Excel.Workbook)
             Dim xlWorkSht As Excel.Worksheet = DirectCast(xlWorkBk.Worksheets.Item(1), Excel.Worksheet)
 
@@ -409,6 +415,10 @@ Public Class frmReportesSolicitudesTramite
             xlApp = Nothing
 
         Catch ex As Exception
+            If xlApp IsNot Nothing Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+            End If
             MsgBox("Error al generar el reporte: " + ex.ToString(), MsgBoxStyle.Critical, "Error")
         Finally
             'S4-1395
