@@ -19,6 +19,7 @@ Partial Public Class frmReporteEvaluacion
         ' Keep the caller's culture so Finally can restore it after the switch to en-US. Finally
         ' also runs on each Exit Sub inside the Try.
         Dim sCultureInvariante As System.Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Dim xlApp As Microsoft.Office.Interop.Excel.Application = Nothing
         Try
             Dim objDto As CargaCapturaEvaluacionDto = New CargaCapturaEvaluacionDto
             Dim listdto As New List(Of ReporteCapturaEvaluacionDto)
@@ -55,7 +56,7 @@ Partial Public Class frmReporteEvaluacion
             End If
             ' The thread stays en-US while the workbook is filled.
             Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
-            Dim xlApp As Microsoft.Office.Interop.Excel.Application = Reports.GetExcelApplication(excelPath)
+            xlApp = Reports.GetExcelApplication(excelPath)
             Dim xlWorkBook As Microsoft.Office.Interop.Excel.Workbook = CType(xlApp.Workbooks.Item(1), Microsoft.Office.Interop.Excel.Workbook)
             Dim xlapplication As Microsoft.Office.Interop.Excel.Worksheet = xlWorkBook.Worksheets.Item(1)
             Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
@@ -330,6 +331,10 @@ Partial Public Class frmReporteEvaluacion
             xlApp = Nothing
             Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
         Catch ex As Exception
+            If xlApp IsNot Nothing Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+            End If
             ' The message shows the full exception text, including the stack trace.
             MsgBox("Error al generar el reporte: " & ex.ToString, MsgBoxStyle.Critical, "Error")
         Finally
