@@ -183,6 +183,7 @@ Public Class frmReportesPersonal
                     xlhoja = xlAplicacion.Workbooks.Item(1)
                 Catch ex As Exception
                     MsgBox("Si no puede ver el nuevo reporte de Indicadores de Personal es porque la versión de Office instalada en su equipo es anterior a Office 2003. Por favor actualice su versión ya que el BELDETOR esta diseñado para trabajar con Office 2003 y en un futuro puede tener problemas con la generación de los demás reportes.", MsgBoxStyle.Information, "Reportes de Personal")
+                    xlAplicacion.Quit()
                     Return success
                 End Try
 
@@ -434,6 +435,10 @@ Public Class frmReportesPersonal
         Catch exc As Exception
             ' Any error, including a record with no day, ends here with a message and False.
             MsgBox("Lista de Indicadores de Personal : " & exc.Message, MsgBoxStyle.Exclamation, "Reportes de Personal")
+            If xlAplicacion IsNot Nothing Then
+                xlAplicacion.DisplayAlerts = False
+                xlAplicacion.Quit()
+            End If
             hoja = Nothing
             xlhoja = Nothing
             xlAplicacion = Nothing
