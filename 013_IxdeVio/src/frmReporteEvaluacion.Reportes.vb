@@ -140,9 +140,10 @@ Partial Public Class frmReporteEvaluacion
     End Sub
 
     Private Sub ImprimeListado(ByVal plantilla As String, ByVal titulo As String, ByVal encabezados As String(), ByVal filas As List(Of String()))
+        Dim xlApp As Microsoft.Office.Interop.Excel.Application = Nothing
         Try
             Cursor.Current = Cursors.WaitCursor
-            Dim xlApp As Microsoft.Office.Interop.Excel.Application = Reports.GetExcelApplication(gsAppPath & plantilla)
+            xlApp = Reports.GetExcelApplication(gsAppPath & plantilla)
             Dim xlWorkBook As Microsoft.Office.Interop.Excel.Workbook = CType(xlApp.Workbooks.Item(1), Microsoft.Office.Interop.Excel.Workbook)
             Dim xlSheet As Microsoft.Office.Interop.Excel.Worksheet = xlWorkBook.Worksheets.Item(1)
             xlSheet.Cells(1, 2) = titulo
@@ -159,6 +160,10 @@ Partial Public Class frmReporteEvaluacion
             Next
             xlApp.Visible = True
         Catch ex As Exception
+            If xlApp IsNot Nothing Then
+                xlApp.DisplayAlerts = False
+                xlApp.Quit()
+            End If
             Throw New Exception("Error al generar el Reporte de Evaluación en Excel, Descripción del Error: " & ex.Message)
         Finally
             Cursor.Current = Cursors.Default
