@@ -30,22 +30,15 @@ Friend Module AyudaCamara
         Environment.SetEnvironmentVariable("DSHOW_STANDIN_IMAGE", imagen)
     End Sub
 
-    ''' <summary>Chooses the first camera in frmConfigCamara, run in carpeta (it keeps ConfigCamara.xml
-    ''' in the working folder).</summary>
-    Public Sub EligeCamara(ByVal carpeta As String)
-        Directory.CreateDirectory(carpeta)
-        File.WriteAllText(Path.Combine(carpeta, "ConfigCamara.xml"), "<camara><indice>0</indice></camara>")
-        Dim anterior As String = Environment.CurrentDirectory
-        Environment.CurrentDirectory = carpeta
-        Try
-            Using frm As New Global.IxdeVio.frmConfigCamara()
-                frm.Show()
-                Busca(Of ComboBox)(frm, "cbxCamaras").SelectedIndex = 0
-                Pulsa(frm, "btnSeleccionarCamara")
-            End Using
-        Finally
-            Environment.CurrentDirectory = anterior
-        End Try
+    ''' <summary>Chooses the first camera in frmConfigCamara (it keeps ConfigCamara.xml in the
+    ''' application folder).</summary>
+    Public Sub EligeCamara()
+        File.WriteAllText(Path.Combine(Application.StartupPath, "ConfigCamara.xml"), "<camara><indice>0</indice></camara>")
+        Using frm As New Global.IxdeVio.frmConfigCamara()
+            frm.Show()
+            Busca(Of ComboBox)(frm, "cbxCamaras").SelectedIndex = 0
+            Pulsa(frm, "btnSeleccionarCamara")
+        End Using
     End Sub
 
     ''' <summary>A camera form by name: frmCamara, frmImpresionCredencial and frmDetalleAutorizado

@@ -15,13 +15,12 @@ Namespace Camara
         <Fact>
         Public Sub ConfigCamara_GuardaLaCamaraQueAbreFrmCamara()
             PreparaCamara()
-            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "vbtests_configcamara")
             Registry.SetValue(LlaveCamara, "deviceIndex", 5, RegistryValueKind.DWord)
             Using dialogos As New Dialogos()
-                EligeCamara(carpeta)
+                EligeCamara()
                 Assert.Contains("La cámara y su configuración para BELDETOR SmartClient se guardó correctamente.", dialogos.Textos)
             End Using
-            Assert.Contains("<indice>0</indice>", File.ReadAllText(Path.Combine(carpeta, "ConfigCamara.xml")))
+            Assert.Contains("<indice>0</indice>", File.ReadAllText(Path.Combine(Application.StartupPath, "ConfigCamara.xml")))
             Assert.Equal(0, Registry.GetValue(LlaveCamara, "deviceIndex", Nothing))
             Assert.Equal(CInt(Global.IxdeVio.SIAGvideo.FrameSizes.S320x240), Registry.GetValue(LlaveCamara, "frameSize", Nothing))
         End Sub
@@ -41,7 +40,7 @@ Namespace Camara
             Next
             Try
             Using dialogos As New Dialogos()
-                EligeCamara(Path.Combine(Path.GetTempPath(), "vbtests_configcamara"))
+                EligeCamara()
                 Dim impresion As Object = Forma("frmImpresionCredencial")
                 impresion.Curp = curp
                 impresion.CveTipoPersona = 1
@@ -90,7 +89,7 @@ Namespace Camara
             Next
             Try
             Using dialogos As New Dialogos()
-                EligeCamara(Path.Combine(Path.GetTempPath(), "vbtests_configcamara"))
+                EligeCamara()
                 Dim detalle As Object = Forma("frmDetalleAutorizado")
                 detalle.sCvePersonaAutorizada = clave
                 detalle.Show()
