@@ -16,13 +16,7 @@ Partial Public Class frmListaSolicitud
         End If
 
         Dim xlApp As Excel.Application = CType(Reports.GetExcelApplication(BELDETOR.Framework.Util.Constants.gsAppPath & "rptListadoSolicitudes.xls"), Excel.Application)
-        Dim xlWorkBk As Excel.Workbook
-        Try
-            xlWorkBk = DirectCast(xlApp.Workbooks.Item(1), Excel.Workbook)
-        Catch
-            xlApp.Quit()
-            Throw
-        End Try
+        Dim xlWorkBk As Excel.Workbook = DirectCast(xlApp.Workbooks.Item(1), Excel.Workbook)
         Dim xlWorkSht As Excel.Worksheet = DirectCast(xlWorkBk.Worksheets.Item(1), Excel.Worksheet)
 
         If tipo = 1 Then

@@ -75,13 +75,7 @@ Public Class frmReportConcentadoCenso
     ''' <summary>One row per census (day), the attendance of each meal time in its own column.</summary>
     Private Sub Reporte(ByVal titulo As String, ByVal censos As List(Of Pca_CensoExtendedDto))
         Dim oExcel As Excel.Application = Reports.GetExcelApplication(Constants.gsAppPath & "rptConcentradoCenso.xls")
-        Dim oSheet As Excel.Worksheet
-        Try
-            oSheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
-        Catch
-            oExcel.Quit()
-            Throw
-        End Try
+        Dim oSheet As Excel.Worksheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
         oSheet.Cells(1, 1) = "Guardería: " & Constants.gsCveEsquema & "-" & Trim$(Constants.gsCveNumeroUnidad) & " " & Trim$(Constants.gsDescUnidad)
         oSheet.Cells(2, 1) = titulo
         Dim horarios As List(Of Integer) = censos.Where(Function(c) c.Lista_Pca_Censo_Detalle IsNot Nothing).SelectMany(Function(c) c.Lista_Pca_Censo_Detalle).Select(Function(d) d.iCveHorarioAlimentacion).Distinct().OrderBy(Function(h) h).ToList()

@@ -55,13 +55,7 @@ Public Class frmReporteConcentradoMensual
         End If
 
         Dim oExcel As Excel.Application = Reports.GetExcelApplication(Constants.gsAppPath & "rptConcentradoMensual.xls")
-        Dim oSheet As Excel.Worksheet
-        Try
-            oSheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
-        Catch
-            oExcel.Quit()
-            Throw
-        End Try
+        Dim oSheet As Excel.Worksheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
         oSheet.Cells(1, 1) = "Guardería: " & Constants.gsCveEsquema & "-" & Trim$(Constants.gsCveNumeroUnidad) & " " & Trim$(Constants.gsDescUnidad)
         oSheet.Cells(2, 1) = "Concentrado de raciones servidas: " & inicio.ToString("MM/yyyy")
         ' The ration columns are the DTO's decimal properties, in their declared order.

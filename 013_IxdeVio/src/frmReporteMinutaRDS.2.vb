@@ -87,13 +87,7 @@ Partial Public Class frmReporteMinutaRDS
         End If
 
         Dim oExcel As Excel.Application = Reports.GetExcelApplication(Constants.gsAppPath & "rptMinutaRDS.xls")
-        Dim oSheet As Excel.Worksheet
-        Try
-            oSheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
-        Catch
-            oExcel.Quit()
-            Throw
-        End Try
+        Dim oSheet As Excel.Worksheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
         oSheet.Cells(1, 2) = Constants.gsCveEsquema & " - " & Trim$(Constants.gsCveNumeroUnidad) & " " & Trim$(Constants.gsDescUnidad)
         oSheet.Cells(2, 2) = If(rdbMinutaSustituida.Checked, "Minuta desarrollada sustituida", "Minuta desarrollada original")
         Dim reporte As New ExcelReport(oSheet)

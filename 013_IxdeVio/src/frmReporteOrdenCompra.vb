@@ -67,13 +67,7 @@ Public Class frmReporteOrdenCompra
 
     Private Sub ReporteOrdenCompra(ByVal detalles As List(Of Pca_OrdenCompra_DetalleExtendedDto))
         Dim oExcel As Excel.Application = Reports.GetExcelApplication(Constants.gsAppPath & "rptOrdenCompra.xls")
-        Dim oSheet As Excel.Worksheet
-        Try
-            oSheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
-        Catch
-            oExcel.Quit()
-            Throw
-        End Try
+        Dim oSheet As Excel.Worksheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
         Dim primero As Pca_OrdenCompra_DetalleExtendedDto = detalles(0)
         oSheet.Cells(1, 1) = "Guardería: " & Constants.gsCveEsquema & "-" & Trim$(Constants.gsCveNumeroUnidad) & " " & Trim$(Constants.gsDescUnidad)
         oSheet.Cells(2, 1) = "Orden de Compra: " & primero.cFolioOrdenCompra

@@ -38,13 +38,7 @@ Public Class frmReporteStockAlimentos
 
     Private Sub ReporteStock(ByVal lista As List(Of Pca_StockAlimentos_DetalleExtendedDto))
         Dim oExcel As Excel.Application = Reports.GetExcelApplication(Constants.gsAppPath & "rptStockAlimentos.xls")
-        Dim oSheet As Excel.Worksheet
-        Try
-            oSheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
-        Catch
-            oExcel.Quit()
-            Throw
-        End Try
+        Dim oSheet As Excel.Worksheet = oExcel.Workbooks.Item(1).Worksheets.Item(1)
         oSheet.Cells(1, 1) = "Guardería: " & Constants.gsCveEsquema & "-" & Trim$(Constants.gsCveNumeroUnidad) & " " & Trim$(Constants.gsDescUnidad)
         oSheet.Cells(2, 1) = IIf(rdbAlarma.Checked, "Alarma de Stock", "Reporte de Stock")
         oSheet.Cells(3, 1) = "Fecha de Impresión: " & Date.Now.ToString("dd/MM/yyyy")

@@ -738,13 +738,7 @@ Partial Public Class frmReportes
 
         oDoc = Reports.GetExcelApplication(sArchPath)
 
-        Dim objWorkSheet As Microsoft.Office.Interop.Excel.Worksheet
-        Try
-            objWorkSheet = oDoc.Workbooks(1).Worksheets(1)
-        Catch
-            oDoc.Quit()
-            Throw
-        End Try
+        Dim objWorkSheet As Microsoft.Office.Interop.Excel.Worksheet = oDoc.Workbooks(1).Worksheets(1)
 
 
         objWorkSheet.Cells(6 + 1, 3) = Trim(Constants.gsCveDelegacion) & " " & Trim(deleg)
@@ -966,13 +960,7 @@ Partial Public Class frmReportes
         If lista Is Nothing Then Return False
         Cursor.Current = Cursors.WaitCursor
         Dim oExcel As Microsoft.Office.Interop.Excel.Application = Reports.GetExcelApplication(Constants.gsAppPath & "rptNutricion.xls")
-        Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet
-        Try
-            oSheet = oExcel.Workbooks(1).Worksheets(1)
-        Catch
-            oExcel.Quit()
-            Throw
-        End Try
+        Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet = oExcel.Workbooks(1).Worksheets(1)
         oSheet.Cells(6, 2) = Constants.gsCveEsquema & "-" & Trim(Constants.gsCveNumeroUnidad) & " " & Trim(uni)
         oSheet.Cells(7, 2) = Date.Today.ToShortDateString()
         Dim fila As Integer = 10

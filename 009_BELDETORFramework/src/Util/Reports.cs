@@ -56,10 +56,19 @@ namespace BELDETOR.Framework.Util
         {
             Excel.Application oExcel = new Excel.Application();
 
-            oExcel.Application.Workbooks.Open(templateFilePath,
+            // A template that can't be opened leaves no instance behind: the caller never gets it to quit.
+            try
+            {
+                oExcel.Application.Workbooks.Open(templateFilePath,
                         null,
                         true         // Indicates to open as read-only
                         );
+            }
+            catch
+            {
+                oExcel.Quit();
+                throw;
+            }
             return oExcel;
         }
     }
