@@ -126,7 +126,8 @@ Partial Public Class frmMain
             frmToLoad.pbTipoAviso.Image = System.Drawing.Image.FromFile(System.IO.Path.GetFullPath("Restore.gif"))
             frmToLoad.ShowDialog()
         Catch ex As Exception
-            ' A failure while preparing or showing the notice only closes it; no message is shown.
+            ' A failure while preparing or showing the notice is shown to the user, then the notice closes.
+            MessageBox.Show(ex.Message)
             frmToLoad.Close()
         End Try
     End Sub
@@ -145,6 +146,7 @@ Partial Public Class frmMain
             frmToLoad.pbTipoAviso.Image = System.Drawing.Image.FromFile(System.IO.Path.GetFullPath("BackUp.gif"))
             frmToLoad.ShowDialog()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
             frmToLoad.Close()
         Finally
             MainTimer.Enabled = statusTimer
