@@ -294,6 +294,7 @@ Public Class frmNuevoCambioSala
 
         Catch ex As Exception
             MsgBox("Error: " & ex.ToString)
+            Exit Sub
         End Try
 
 
