@@ -152,8 +152,8 @@ Partial Public Class frmOrdenCompra
     End Sub
 
     Private Sub dtpBuscarOrdenesCompra_CloseUp(sender As Object, e As EventArgs) Handles dtpFechaInicioOC.CloseUp, dtpFechaFinOC.CloseUp
-        ' This compares the full values with time of day, but the query uses only .Date.
-        If dtpFechaInicioOC.Value > dtpFechaFinOC.Value Then
+        ' This compares only the dates, as the query uses only .Date.
+        If dtpFechaInicioOC.Value.Date > dtpFechaFinOC.Value.Date Then
             MsgBox("La fecha de inicio no puede ser mayor a la fecha final", MsgBoxStyle.Exclamation, "BELDETOR - Validación")
             dgvOrdenesCompra.DataSource = Nothing
             dgvGruposAlimenticios.DataSource = Nothing
@@ -280,6 +280,7 @@ Partial Public Class frmOrdenCompra
         ' that its keystrokes can be filtered.
         If dgvDetalleOrdenCompra.Columns(columna).Name <> "ProveedorColumn" Then
             Dim txt As TextBox = e.Control
+            RemoveHandler txt.KeyPress, AddressOf validar_Keypress
             AddHandler txt.KeyPress, AddressOf validar_Keypress
         End If
     End Sub
