@@ -105,7 +105,7 @@ Partial Public Class frmOrdenCompra
         Next
     End Sub
 
-    Private Sub dtpBuscarMinutasDesarrolladas_CloseUp(sender As Object, e As EventArgs) Handles dtpFechaInicioMinutas.CloseUp, dtpFechaFinMinutas.CloseUp
+    Private Sub dtpBuscarMinutasDesarrolladas_CloseUp(sender As Object, e As EventArgs) Handles dtpFechaInicioMinutas.CloseUp, dtpFechaFinMinutas.CloseUp, dtpFechaInicioMinutas.KeyUp, dtpFechaFinMinutas.KeyUp
         If dtpFechaInicioMinutas.Value > dtpFechaFinMinutas.Value Then
             MsgBox("La fecha de inicio no puede ser mayor a la fecha final", vbExclamation, "BELDETOR - Validación")
             ' An invalid range clears the grid instead of leaving rows from the previous range.
@@ -120,8 +120,8 @@ Partial Public Class frmOrdenCompra
 
     Private Sub dtpBuscadorMinutasDesarrolladas_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dtpFechaInicioMinutas.KeyPress, dtpFechaFinMinutas.KeyPress
         ' Every typed character is swapped for Chr(3), a non-printing control character, so typing
-        ' cannot set the dates. The grid reloads only on CloseUp, so a typed change would leave it
-        ' showing the old range.
+        ' cannot set the dates. The grid reloads on CloseUp and on KeyUp, since arrow keys change
+        ' the date without going through KeyPress.
         e.KeyChar = Chr(3)
     End Sub
 
