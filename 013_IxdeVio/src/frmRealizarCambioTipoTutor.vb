@@ -19,6 +19,9 @@ Public Class frmRealizarCambioTipoTutor
 
         'Buscar la Solicitud
         Dim solicitud As SolicitudExtendedDto = ObtenerSolicitud(anio, numFolio)
+        If solicitud Is Nothing Then
+            Return
+        End If
 
         MostrarDatosSolicitud(solicitud)
 
@@ -60,10 +63,12 @@ Public Class frmRealizarCambioTipoTutor
 
             'Buscar si ya existe el NSS en otro asegurado
             Dim existeNss As Boolean = VerificarExisteNssAseguradoGuarderia(nvoNssTutor)
+            If dc.Count > 0 Then
+                Return
+            End If
 
             ' The new NSS must not already belong to another tutor in the guardería. If the check
-            ' reports messages instead, the result stays False and the flow continues to the
-            ' confirmation.
+            ' reports messages instead, the change stops before the confirmation.
             If existeNss = False Then
 
                 Dim result As DialogResult = MessageBox.Show("¿Desea cambiar a Asegurado?", "Cambio de Asegurado a Becario DRARONO", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -109,9 +114,12 @@ Public Class frmRealizarCambioTipoTutor
 
                 'Buscar si ya existe una matricula 
                 Dim existeMatricula As Boolean = VerificarExisteMatriculaBecarioGuarderia(nvaMatricula)
+                If dc.Count > 0 Then
+                    Return
+                End If
 
                 ' A matricula already held by another tutor stops the change. As with the NSS
-                ' check, messages from the service leave this False.
+                ' check, messages from the service also stop it.
                 If existeMatricula = False Then
 
                     Dim result As DialogResult = MessageBox.Show("¿Desea cambiar a Becario DRARONO?", "Cambio de Asegurado a Becario DRARONO", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
