@@ -391,6 +391,7 @@ Public Class frmReportePesoTalla
         dc = cmdResult.Execute
 
         If dc.Count > 0 Then
+            listResultDto = Nothing
             If ErrorHandler.HasFatalErrors(dc) Then
                 dc.OrderBySeverity()
                 RedirectToErrorForm("Control de Peso y Talla", "- Obtener Reporte Alteración :", dc)
@@ -399,7 +400,7 @@ Public Class frmReportePesoTalla
             End If
         Else
             ' listResultDto is replaced only when the query returns no messages. Otherwise it
-            ' keeps the previous result and the previous dates already overwritten above.
+            ' is cleared, so no report is built from a previous result.
             listResultDto = cmdResult.GetResultRelacionS
         End If
 
@@ -583,7 +584,7 @@ Public Class frmReportePesoTalla
                 objSheet.getCellByPosition(6, LineaInicial).String = IIf(datosDelListado(Rincrement).dFechaMedicion = Nothing, "", datosDelListado(Rincrement).dFechaMedicion.ToString("dd/MM/yyyy"))
                 objSheet.getCellByPosition(7, LineaInicial).String = IIf(datosDelListado(Rincrement).nPeso = -1, "", datosDelListado(Rincrement).nPeso)
                 objSheet.getCellByPosition(8, LineaInicial).String = IIf(datosDelListado(Rincrement).nTalla = -1, "", datosDelListado(Rincrement).nTalla)
-                objSheet.getCellByPosition(9, LineaInicial).String = IIf(datosDelListado(Rincrement).nImc = -1, "", datosDelListado(Rincrement).nImc)
+                objSheet.getCellByPosition(9, LineaInicial).String = IIf(datosDelListado(Rincrement).nPC <= 0, "", datosDelListado(Rincrement).nPC)
 
                 Rincrement = Rincrement + 1
                 LineaInicial = LineaInicial + 1
