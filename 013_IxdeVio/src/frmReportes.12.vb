@@ -48,6 +48,7 @@ Partial Public Class frmReportes
             gbOpciones.BringToFront()
             gbOpciones.Enabled = True
             gbPeriodo.Enabled = True
+            gbPeriodo.Visible = True
             dtMes.Visible = True
             dtMes.Enabled = True
             lblDiaSemana.Visible = False
@@ -122,6 +123,7 @@ Partial Public Class frmReportes
             gbOpciones.Enabled = True
             gbSala.Enabled = True
             gbPeriodo.Enabled = True
+            gbPeriodo.Visible = True
             rbIndicadores.Checked = False
             rbMadresDRARONO.Checked = False
             rbAsistencia.Checked = False
@@ -148,6 +150,7 @@ Partial Public Class frmReportes
         If rbIndicadores.Checked = True Then
             gbOpciones.Enabled = True
             gbPeriodo.Enabled = True
+            gbPeriodo.Visible = True
             gbSala.Enabled = False
             dtMes.Visible = True
             dtMes.Enabled = True
