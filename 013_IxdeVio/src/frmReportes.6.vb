@@ -189,7 +189,7 @@ Partial Public Class frmReportes
         hojaExcel.Cells(42, "D") = DateTime.Now.ToLongDateString & " " & DateTime.Now.ToShortTimeString
 
         '' Estabekce l rango del numero de ninosycendo en base a los niveles existentes
-        hojaExcel.Rows(row.ToString & ":37").Delete()
+        If row <= 37 Then hojaExcel.Rows(row.ToString & ":37").Delete()
     End Sub
 
 
