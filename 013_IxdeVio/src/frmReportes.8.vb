@@ -155,6 +155,7 @@ Partial Public Class frmReportes
 
                 Dim doc, st
                 doc = OpenDocumentOpenOffice(nombrearchivo)
+                Try
                 ' UNO cell positions are zero-based (column, row) on the first sheet of the
                 ' template.
                 st = doc.Sheets.getByIndex(0)
@@ -293,14 +294,15 @@ Partial Public Class frmReportes
                 ' worked days. The result is read back by the same room index.
                 iMediaAsistencia = My.Forms.Main.Promedio_Diario_de_Asistencia(asistenciasfila(0), asistenciasfila(1), asistenciasfila(2), asistenciasfila(3), asistenciasfila(4), asistenciasfila(5), asistenciasfila(6), asistenciasfila(7), asistenciasfila(8), asistenciasfila(9), asistenciasfila(10), losreportes(0).iDiasLaborados)
 
-                ' The second pass writes the computed average into column 17 of each room row,
+                ' The second pass writes the computed average into column 16 of each room row,
                 ' replacing what the first pass put there.
                 positionrow = 18
                 cantidadR = 0
                 indice = 0
                 cantidadR = losreportes.Count
+                lPromedioDiario = 0
                 While (indice < cantidadR)
-                    st.getCellByPosition(17, positionrow).String = Trim(iMediaAsistencia(indice))
+                    st.getCellByPosition(16, positionrow).String = Trim(iMediaAsistencia(indice))
                     lPromedioDiario = lPromedioDiario + Val(iMediaAsistencia(indice))
                     indice = indice + 1
                     positionrow = positionrow + 1
@@ -345,10 +347,12 @@ Partial Public Class frmReportes
 
                 '- Quitar renglones sobrantes
                 st.Rows.removeByIndex(positionrow, 38 - positionrow)
+                Finally
                 Cursor.Current = System.Windows.Forms.Cursors.Default
                 st = Nothing
                 ' The sheet reference is dropped before disconnecting from the office process.
                 DisconnectOpenOffice(False)
+                End Try
 
                 ' Returns 2 if any room had a code other than "00", otherwise 0.
                 Return ReporteEstadisticoCierre_OO
