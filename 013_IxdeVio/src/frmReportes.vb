@@ -330,7 +330,7 @@ Partial Public Class frmReportes
         Me.Name = "frmReportes"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Reportes"
-        Me.TransparencyKey = System.Drawing.SystemColors.Window
+        Me.TransparencyKey = System.Drawing.Color.Empty
         Me.gbPeriodo.ResumeLayout(False)
         Me.gbPeriodo.PerformLayout()
         Me.gbSala.ResumeLayout(False)
