@@ -459,7 +459,7 @@ Public Class frmReportesPersonal
     Private Function ReporteIndicadoresPersonal_OO() As Boolean
 
         ' Same grid written through OpenOffice. Cell positions are zero-based (column, row), so
-        ' (29, 7) here is row 8, column 30 in the Excel report. Only types 1 to 6 are counted; any
+        ' (29, 7) here is row 8, column 30 in the Excel report. Types 1 to 7 are counted; any
         ' other code writes a blank.
         Dim success As Boolean = False
 
@@ -637,6 +637,15 @@ Public Class frmReportesPersonal
                                 NumFaltasApoyo = NumFaltasApoyo + 1
                                 LNumAbogado(listIndicadores.Item(regsInd).dDia.Value.Day - 1) = LNumAbogado(listIndicadores.Item(regsInd).dDia.Value.Day - 1) + 1
                                 NumAbogado = NumAbogado + 1
+
+                            Case "7" 'ASISTENCIA DE APOYOS ADICIONAL
+
+                                valorCelda = "I"
+                                actFlag = True
+                                EsTrabajadoraDiaSabado = True
+                                NumMen = NumMen + 1
+                                LNumVig(listIndicadores.Item(regsInd).dDia.Value.Day - 1) = LNumVig(listIndicadores.Item(regsInd).dDia.Value.Day - 1) + 1
+                                NumVig = NumVig + 1
 
                             Case Else
 
@@ -941,7 +950,7 @@ Public Class frmReportesPersonal
         btnAceptar.Text = "&Vista Previa"
         gbPeriodo.Enabled = True
         gbSala.Enabled = True
-        cbSala.SelectedIndex = 0
+        If cbSala.Items.Count > 0 Then cbSala.SelectedIndex = 0
         gbTurno.Enabled = False
     End Sub
 
@@ -959,7 +968,7 @@ Public Class frmReportesPersonal
         gbSala.Enabled = False
         gbTurno.Enabled = True
         ' The room goes back to the whole-daycare entry even though its group stays disabled.
-        cbSala.SelectedIndex = 0
+        If cbSala.Items.Count > 0 Then cbSala.SelectedIndex = 0
     End Sub
 
     '#End Region
