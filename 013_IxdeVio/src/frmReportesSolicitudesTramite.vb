@@ -360,16 +360,15 @@ Public Class frmReportesSolicitudesTramite
                 ''Columna No. 3 Fecha Tramite
                 rngCelda = xlWorkSht.Range("C" + (14 + lngIndex).ToString)
                 Celda = rngCelda.Value
-                ' The explicit dd/MM/yyyy under en-US gives 04/09/2015 for 4 September. The header
-                ' dates from ToShortDateString give 9/4/2015, so the header and the body show
-                ' different day/month orders.
-                Celda = ninosConRevaloracionList(lngIndex).FechaTramiteSolicitud.ToString("dd/MM/yyyy")
+                ' ToShortDateString under en-US gives 9/4/2015 for 4 September, the same order as
+                ' the header dates, so the header and the body show the same day/month order.
+                Celda = ninosConRevaloracionList(lngIndex).FechaTramiteSolicitud.ToShortDateString
                 xlWorkSht.Cells(14 + lngIndex, 3) = Celda
 
                 ''Columna No. 4 Fecha Proxima Revaloracion
                 rngCelda = xlWorkSht.Range("D" + (14 + lngIndex).ToString)
                 Celda = rngCelda.Value
-                Celda = ninosConRevaloracionList(lngIndex).dFechaProximaRevaloracion.Value.ToString("dd/MM/yyyy")
+                Celda = ninosConRevaloracionList(lngIndex).dFechaProximaRevaloracion.Value.ToShortDateString
                 'S4-1353 - Se edita el disenno.
                 xlWorkSht.Cells(14 + lngIndex, 4) = Celda
 
@@ -394,7 +393,7 @@ Public Class frmReportesSolicitudesTramite
                 Celda = rngCelda.Value
                 ' The due date counts from the request date, not from the next re-evaluation date
                 ' used in the two columns before it.
-                Celda = CalcularFechaDeVencimiento(ninosConRevaloracionList(lngIndex).FechaTramiteSolicitud).ToString("dd/MM/yyyy")
+                Celda = CalcularFechaDeVencimiento(ninosConRevaloracionList(lngIndex).FechaTramiteSolicitud).ToShortDateString
 
                 xlWorkSht.Cells(14 + lngIndex, 6) = Celda
 
