@@ -36,6 +36,7 @@ Public Class frmSrvWindows
             btnGuardar.Enabled = False
             MessageBox.Show("No ha sido posible obtener los valores de configuración", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
+            Exit Sub
         End Try
         AsignaValores()
     End Sub
@@ -95,7 +96,7 @@ Public Class frmSrvWindows
             MessageBox.Show("No se tienen permisos suficientes para monitorear el Servicio", _
                             "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             txtEstadoServicio.Text = "Desconocido"
-            Return True
+            Return False
         End Try
 
         txtEstadoServicio.Text = "Desconocido"
@@ -114,6 +115,7 @@ Public Class frmSrvWindows
                 Catch ex As Exception
                     MessageBox.Show("No se tienen permisos para escribir el archivo", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Hand)
                     Me.Close()
+                    Exit Sub
                 End Try
                 If estado Then
                     Dim anterior As Cursor = Cursor.Current
@@ -166,20 +168,28 @@ Public Class frmSrvWindows
         System.IO.File.Copy(direccion & "\conn.xml", "C:\BeldetorSyncSrvW\conn.xml", True)
         System.IO.File.Copy(direccion & "\Servers.xml", "C:\BeldetorSyncSrvW\Servers.xml", True)
         ' A running service is left as it is; only the form is refreshed.
-        If servicioWindows.Status = System.ServiceProcess.ServiceControllerStatus.Stopped Then
-            servicioWindows.Start()
-            servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(10))
-        ElseIf servicioWindows.Status = System.ServiceProcess.ServiceControllerStatus.Paused Then
-            servicioWindows.Continue()
-            servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(10))
-        End If
+        Try
+            If servicioWindows.Status = System.ServiceProcess.ServiceControllerStatus.Stopped Then
+                servicioWindows.Start()
+                servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(10))
+            ElseIf servicioWindows.Status = System.ServiceProcess.ServiceControllerStatus.Paused Then
+                servicioWindows.Continue()
+                servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(10))
+            End If
+        Catch ex As System.ServiceProcess.TimeoutException
+            MessageBox.Show("El Servicio no respondió en el tiempo esperado", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
         InicializaForma()
     End Sub
 
     Private Sub btnPausar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPausar.Click
         If servicioWindows.Status = System.ServiceProcess.ServiceControllerStatus.Running Then
             servicioWindows.Pause()
-            servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Paused, TimeSpan.FromSeconds(10))
+            Try
+                servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Paused, TimeSpan.FromSeconds(10))
+            Catch ex As System.ServiceProcess.TimeoutException
+                MessageBox.Show("El Servicio no respondió en el tiempo esperado", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End Try
         End If
         InicializaForma()
     End Sub
@@ -187,7 +197,11 @@ Public Class frmSrvWindows
     Private Sub btnDetener_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDetener.Click
         If servicioWindows.Status = System.ServiceProcess.ServiceControllerStatus.Running Or servicioWindows.Status = System.ServiceProcess.ServiceControllerStatus.Paused Then
             servicioWindows.Stop()
-            servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(10))
+            Try
+                servicioWindows.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(10))
+            Catch ex As System.ServiceProcess.TimeoutException
+                MessageBox.Show("El Servicio no respondió en el tiempo esperado", "Atención", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End Try
         End If
         InicializaForma()
     End Sub
