@@ -106,7 +106,7 @@ Partial Public Class frmOrdenCompra
     End Sub
 
     Private Sub dtpBuscarMinutasDesarrolladas_CloseUp(sender As Object, e As EventArgs) Handles dtpFechaInicioMinutas.CloseUp, dtpFechaFinMinutas.CloseUp, dtpFechaInicioMinutas.KeyUp, dtpFechaFinMinutas.KeyUp
-        If dtpFechaInicioMinutas.Value > dtpFechaFinMinutas.Value Then
+        If dtpFechaInicioMinutas.Value.Date > dtpFechaFinMinutas.Value.Date Then
             MsgBox("La fecha de inicio no puede ser mayor a la fecha final", vbExclamation, "BELDETOR - Validación")
             ' An invalid range clears the grid instead of leaving rows from the previous range.
             dgvMinutasDesarrolladas.DataSource = Nothing
