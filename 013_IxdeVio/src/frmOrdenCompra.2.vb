@@ -151,7 +151,7 @@ Partial Public Class frmOrdenCompra
         End If
     End Sub
 
-    Private Sub dtpBuscarOrdenesCompra_CloseUp(sender As Object, e As EventArgs) Handles dtpFechaInicioOC.CloseUp, dtpFechaFinOC.CloseUp
+    Private Sub dtpBuscarOrdenesCompra_CloseUp(sender As Object, e As EventArgs) Handles dtpFechaInicioOC.CloseUp, dtpFechaFinOC.CloseUp, dtpFechaInicioOC.KeyUp, dtpFechaFinOC.KeyUp
         ' This compares only the dates, as the query uses only .Date.
         If dtpFechaInicioOC.Value.Date > dtpFechaFinOC.Value.Date Then
             MsgBox("La fecha de inicio no puede ser mayor a la fecha final", MsgBoxStyle.Exclamation, "BELDETOR - Validación")
