@@ -178,7 +178,7 @@ Partial Class frmReportesPersonal
         Me.Name = "frmReportesPersonal"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Indicadores de Personal"
-        Me.TransparencyKey = System.Drawing.SystemColors.Window
+        Me.TransparencyKey = System.Drawing.Color.Empty
         Me.gbOpciones.ResumeLayout(False)
         Me.gbPeriodo.ResumeLayout(False)
         Me.gbSala.ResumeLayout(False)
