@@ -184,7 +184,7 @@ Partial Class frmImpresionCv
         Me.Name = "frmImpresionCv"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Imprimir Curriculum de Personal"
-        Me.TransparencyKey = System.Drawing.SystemColors.Window
+        Me.TransparencyKey = System.Drawing.Color.Empty
         Me.gbPersonal.ResumeLayout(False)
         Me.gbPersonal.PerformLayout()
         Me.ResumeLayout(False)
