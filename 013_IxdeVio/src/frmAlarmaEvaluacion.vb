@@ -78,9 +78,9 @@ Public Class frmAlarmaEvaluacion
                 If listAlarmaEvaluacion(Cont).dProgarmadoDel.GetValueOrDefault() = Nothing Then
                     sValor = ""
                 Else
-                    ' Dates are written as text in a fixed dd/MM/yyyy pattern, independent of the
-                    ' thread culture.
-                    sValor = listAlarmaEvaluacion(Cont).dProgarmadoDel.Value.ToString("dd/MM/yyyy")
+                    ' Dates are written month-first, as the en-US thread culture gives them, so Excel
+                    ' reads the day and month the right way round.
+                    sValor = listAlarmaEvaluacion(Cont).dProgarmadoDel.Value.ToShortDateString
                 End If
                 oSheet.Cells(11 + Cont, 5) = sValor
 
@@ -89,7 +89,7 @@ Public Class frmAlarmaEvaluacion
                 If listAlarmaEvaluacion(Cont).dProgramadoAl.GetValueOrDefault() = Nothing Then
                     sValor = ""
                 Else
-                    sValor = listAlarmaEvaluacion(Cont).dProgramadoAl.Value.ToString("dd/MM/yyyy")
+                    sValor = listAlarmaEvaluacion(Cont).dProgramadoAl.Value.ToShortDateString
                 End If
                 oSheet.Cells(11 + Cont, 6) = sValor
 
