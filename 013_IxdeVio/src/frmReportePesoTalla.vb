@@ -483,8 +483,8 @@ Public Class frmReportePesoTalla
                 ws.Cells(nConsec, "D") = datosDelListado(Rincrement).sSala
                 ' An unset date (Nothing) and a value of -1, or a PC of zero or less, leave the
                 ' cell empty instead of writing a placeholder.
-                ws.Cells(nConsec, "E") = IIf(datosDelListado(Rincrement).dFechaProgramada = Nothing, "", datosDelListado(Rincrement).dFechaProgramada.ToString("dd/MM/yyyy"))
-                ws.Cells(nConsec, "G") = IIf(datosDelListado(Rincrement).dFechaMedicion = Nothing, "", datosDelListado(Rincrement).dFechaMedicion.ToString("dd/MM/yyyy"))
+                ws.Cells(nConsec, "E") = IIf(datosDelListado(Rincrement).dFechaProgramada = Nothing, "", datosDelListado(Rincrement).dFechaProgramada.ToShortDateString)
+                ws.Cells(nConsec, "G") = IIf(datosDelListado(Rincrement).dFechaMedicion = Nothing, "", datosDelListado(Rincrement).dFechaMedicion.ToShortDateString)
                 ws.Cells(nConsec, "H") = IIf(datosDelListado(Rincrement).nPeso = -1, "", datosDelListado(Rincrement).nPeso)
                 ws.Cells(nConsec, "I") = IIf(datosDelListado(Rincrement).nTalla = -1, "", datosDelListado(Rincrement).nTalla)
                 ws.Cells(nConsec, "J") = IIf(datosDelListado(Rincrement).nPC <= 0, "", datosDelListado(Rincrement).nPC)
