@@ -190,7 +190,7 @@ Partial Public Class frmReportes
         ' renglon now points one past the last room row. For 5 rooms, rows 18 to 22 are filled,
         ' renglon is 23, and rows 23 to 37 are deleted. This runs after the totals and timestamp
         ' are written because deleting shifts rows 39 and 42 upward.
-        hojaExcel.Rows(renglon.ToString & ":37").Delete()
+        If renglon <= 37 Then hojaExcel.Rows(renglon.ToString & ":37").Delete()
 
 
     End Sub
