@@ -232,7 +232,7 @@ Partial Public Class frmDocEstadistico
         ' Runs last because every cell above is addressed by a fixed row number. After the loop, y
         ' is the first unused room row: with 5 rooms, y = 23, rows 23:37 are deleted, and the
         ' totals row moves up from 39 to 24.
-        hojaExcel.Rows(y.ToString + ":37").Delete()
+        If y <= 37 Then hojaExcel.Rows(y.ToString + ":37").Delete()
 
     End Sub
 
