@@ -210,7 +210,7 @@ Partial Public Class frmDocEstadistico
         hojaExcel.Cells(43, "C") = Trim(reciboEstadistico)
         ' This deletes the template rows from the first unused one through row 37. The totals in
         ' row 39 and the footer are written first, so they move up with the deletion.
-        hojaExcel.Rows((inicioEscritura).ToString + ":" + "37").Delete
+        If inicioEscritura <= 37 Then hojaExcel.Rows((inicioEscritura).ToString + ":" + "37").Delete
 
     End Sub
 
