@@ -162,7 +162,7 @@ Partial Public Class frmDocEstadistico
         ' Room rows start at 18 and run no lower than 37. The loop leaves renglon one past the
         ' last room, so 5 rooms delete rows 23:37. This step comes last because deleting rows
         ' shifts the totals at row 39 and the footer rows 42–44 upward.
-        hojaExcel.Rows(renglon.ToString() & ":" & "37", Type.Missing).Delete()
+        If renglon <= 37 Then hojaExcel.Rows(renglon.ToString() & ":" & "37", Type.Missing).Delete()
 
     End Sub
 
