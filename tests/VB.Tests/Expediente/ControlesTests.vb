@@ -70,6 +70,30 @@ Namespace Expediente
             End Try
         End Sub
 
+        ''' <summary>The month's listing (Calc): a child's last measurement, its head circumference in column J.</summary>
+        <Fact>
+        Public Sub PesoYTalla_ListadoDelMes_ImprimeElPerimetroCefalico()
+            Unidad()
+            Dim unidadNueva As Boolean = FilaUnidad("Z999", "99")
+            Dim salida As String = Path.Combine(Path.GetTempPath(), "vbtests_expediente_oo")
+            Environment.SetEnvironmentVariable("OPENOFFICE_OUTPUT_DIR", salida)
+            Dim curp As String = Nino(Date.Today.AddMonths(-4), "MEDIDO")
+            Sql("insert into ninostallapeso (CURPNino, FechaMedicion, Peso, Talla, TipoPeso, TipoTalla, PC) values (@p0, @p1, 8.5, 80, 1, 4, 45.5)", curp, Date.Today)
+            Try
+                Using dialogos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Pulsa(AbreDesdeMenu(Of Global.IxdeVio.frmReportePesoTalla)(main, "opcExpCtrlPesoYTalla_Click"), "btnTomaPesoTalla")
+                    Assert.Empty(dialogos.Textos)
+                End Using
+                Dim lineas As String() = File.ReadAllLines(Path.Combine(salida, "rptListadoNinosCorrespondenTomaPesoTalla2_OO.xls.txt"))
+                Dim fila As String = lineas.First(Function(l) l.StartsWith("C") AndAlso l.Contains("MEDIDO")).Split(CChar(vbTab))(0).Substring(1)
+                Assert.Contains("J" & fila & vbTab & "45.50", lineas)
+            Finally
+                Sql("delete from ninostallapeso where CURPNino = @p0", curp)
+                Borra(curp)
+                If unidadNueva Then Sql("delete from unidad")
+            End Try
+        End Sub
+
         <Fact>
         Public Sub TablasOMS_SeAbrenDesdeLaConsultaDePesoYTalla()
             ConexionBd()
