@@ -112,6 +112,10 @@ Namespace Reportes
                 Assert.True(CBool(Invoca(reportes, "ReporteRecogenNinos")))
                 Assert.Contains(CURP, Salida("rptRecogenNinos.doc"))
                 Assert.Empty(dialogos.Textos)
+
+                ' Pick-ups hide the period; attendance, picked next, shows its month again.
+                Busca(Of RadioButton)(reportes, "rbAsistencia").Checked = True
+                Assert.True(Busca(Of GroupBox)(reportes, "gbPeriodo").Visible)
             End Using
         End Sub
 
