@@ -9,7 +9,7 @@ Imports IxdeVio.Web.Service
 ''' <summary>
 ''' Aceptar, the change of status and the tutor's rights validity. btnAgregar, btnModificar,
 ''' btnEliminar and btnCambioEstado only arm btnAceptar (its Tag); Aceptar saves through the
-''' enrolment commands with the DTOs of frmAcciones.8: "Agregar" registers the request, its child,
+''' enrolment commands with the DTOs of frmAcciones.Dtos: "Agregar" registers the request, its child,
 ''' tutor and employer; "Modificar" saves the changes; "Cancelar" cancels the request (status 4,
 ''' BAJA) with the chosen reason; "CambioEstado" moves it on: pending (1) to in process (2), in
 ''' process (2) to enrolled (3).
