@@ -11,7 +11,7 @@ Partial Public Class frmIntercambiarTA
 
     'Requerido por el Diseñador de Windows Forms
     Private components As System.ComponentModel.IContainer
-    ' Result list of the commands this form runs (Me._listaErrores in frmIntercambiarTA.3).
+    ' Result list of the commands this form runs (Me._listaErrores in frmIntercambiarTA.Intercambio).
     Private _listaErrores As BELDETOR.Framework.Exceptions.ExceptionList
 
     Friend WithEvents tlpMenu22 As TableLayoutPanel
