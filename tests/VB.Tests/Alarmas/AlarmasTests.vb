@@ -99,7 +99,7 @@ Namespace Alarmas
         End Sub
 
         ''' <summary>
-        ''' The requests in process (opened by frmMain.4's picAlarmaSolicitudesTramite_Click, as here):
+        ''' The requests in process (opened by frmMain.Menus's picAlarmaSolicitudesTramite_Click, as here):
         ''' listed and printed on Excel.
         ''' </summary>
         <Fact>

@@ -56,7 +56,7 @@ Friend Module DatosExpediente
             "('01', 'PADRE', true, true), ('02', 'MADRE', true, true), ('03', 'ABUELO(A)', false, true) on conflict do nothing")
     End Sub
 
-    ''' <summary>frmMain's handler when it is built (frmMain.4.vb may still be out), else the same steps.</summary>
+    ''' <summary>frmMain's handler when it is built (frmMain.Menus.vb may still be out), else the same steps.</summary>
     Public Function AbreMenu(Of T As {Form, New})(ByVal main As Global.IxdeVio.frmMain, ByVal handler As String) As T
         If main.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance) IsNot Nothing Then Return AbreDesdeMenu(Of T)(main, handler)
         If Not main.Visible Then main.Show()

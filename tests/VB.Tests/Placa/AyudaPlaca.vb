@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' What the PlaCA tests share: a form opened by frmMain's menu handler (frmMain.4.vb, while it is
+''' What the PlaCA tests share: a form opened by frmMain's menu handler (frmMain.Menus.vb, while it is
 ''' out of the build: created as that handler creates it, a child of frmMain), and the text the
 ''' Excel stand-in saves for a report template.
 ''' </summary>

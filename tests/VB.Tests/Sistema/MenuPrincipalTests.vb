@@ -7,7 +7,7 @@ Imports Xunit
 Namespace Sistema
 
     ''' <summary>
-    ''' The Sistema menu of frmMain as the program joins it (frmMain.4's handlers): the forms each
+    ''' The Sistema menu of frmMain as the program joins it (frmMain.Menus's handlers): the forms each
     ''' option opens, sync without central, the sync log files, the backup notice.
     ''' </summary>
     Public Class MenuPrincipalTests
