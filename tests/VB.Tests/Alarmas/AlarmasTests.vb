@@ -16,7 +16,7 @@ Namespace Alarmas
 
         Private Const NSS As String = "99887766554"
         Private Const CURP As String = "PRUA200101HDFRRL09"
-        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "h24_alarmas_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "vbtests_alarmas_" & Guid.NewGuid().ToString("N"))
 
         Public Sub New()
             ConexionBd()

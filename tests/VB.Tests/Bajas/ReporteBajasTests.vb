@@ -10,7 +10,7 @@ Namespace Bajas
         <Fact>
         Public Sub Reporte_ListaLasBajasDefinitivasDelPeriodo()
             Unidad()
-            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "h25_office_" & Guid.NewGuid().ToString("N"))
+            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "vbtests_office_" & Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(carpeta)
             Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", carpeta)
             Environment.SetEnvironmentVariable("OPENOFFICE_OUTPUT_DIR", carpeta)

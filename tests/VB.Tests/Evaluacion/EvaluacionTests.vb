@@ -14,7 +14,7 @@ Namespace Evaluacion
         Implements IDisposable
 
         Private ReadOnly curp As String
-        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "h27_evaluacion_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "vbtests_evaluacion_" & Guid.NewGuid().ToString("N"))
 
         Public Sub New()
             Unidad()

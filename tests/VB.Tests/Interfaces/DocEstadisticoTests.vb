@@ -16,7 +16,7 @@ Namespace Interfaces
     Public Class DocEstadisticoTests
         Implements IDisposable
 
-        Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "h24_interfaces_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "vbtests_interfaces_" & Guid.NewGuid().ToString("N"))
         Private Shared ReadOnly limpia As String() = {"delete from bitacoraenvios where MesInfo = '200601'"}
 
         Public Sub New()

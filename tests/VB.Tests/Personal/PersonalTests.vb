@@ -14,7 +14,7 @@ Namespace Personal
         Implements IDisposable
 
         Private ReadOnly curp As String = NuevaCurp()
-        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "h27_personal_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "vbtests_personal_" & Guid.NewGuid().ToString("N"))
 
         ''' <summary>A CURP of the form TextValidator checks (4 letters, a birth date, sex, 5 letters, 2 more).</summary>
         Private Shared Function NuevaCurp() As String

@@ -140,7 +140,7 @@ Namespace Placa
             ' A child present on Monday 3 March 2025: the period's report ends with the week's average.
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH54CENSO000000001', 'MATERNAL', '2022-12-01', 3)")
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH54CENSO000000001')")
-            Dim salida As String = Path.Combine(Path.GetTempPath(), "h54_censo_" & Guid.NewGuid().ToString("N"))
+            Dim salida As String = Path.Combine(Path.GetTempPath(), "vbtests_censo_" & Guid.NewGuid().ToString("N"))
             Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", salida)
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
@@ -195,7 +195,7 @@ Namespace Placa
                     Assert.Equal(0L, CLng(Sql("select count(*) " & fechas & " and dFechaAplicacion::date = @p0", feriado)))
 
                     ' Its census report is dated by the period.
-                    Dim salida As String = Path.Combine(Path.GetTempPath(), "h8_censo_" & Guid.NewGuid().ToString("N"))
+                    Dim salida As String = Path.Combine(Path.GetTempPath(), "vbtests_censo_" & Guid.NewGuid().ToString("N"))
                     Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", salida)
                     Dim reporte = AbrePlaca(Of Global.IxdeVio.frmReportConcentadoCenso)(main, "opcPcaRptConcentradoYCenso_Click")
                     Dim concentrados = Busca(Of DataGridView)(reporte, "dgvConcentrados")

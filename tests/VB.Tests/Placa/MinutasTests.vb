@@ -12,7 +12,7 @@ Namespace Placa
     Public Class MinutasTests
         Implements IDisposable
 
-        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "h29_minutas_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "vbtests_minutas_" & Guid.NewGuid().ToString("N"))
         Private ReadOnly concentradoPrevio As Integer
         Private ReadOnly concentrado As Integer
 

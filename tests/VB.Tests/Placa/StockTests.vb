@@ -11,7 +11,7 @@ Namespace Placa
     Public Class StockTests
         Implements IDisposable
 
-        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "h29_placa_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "vbtests_placa_" & Guid.NewGuid().ToString("N"))
 
         Public Sub New()
             ConexionBd()

@@ -20,7 +20,7 @@ Namespace Reportes
         Private Const CURP3 As String = "PRRE200101MDFRRL02"
         Private Const NSS2 As String = "99887766561"
         Private Const NSS3 As String = "99887766562"
-        Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "h24_reportes_" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "vbtests_reportes_" & Guid.NewGuid().ToString("N"))
 
         Public Sub New()
             ConexionBd()

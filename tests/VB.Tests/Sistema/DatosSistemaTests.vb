@@ -77,7 +77,7 @@ Namespace Sistema
         <Fact>
         Public Sub Lector_ListaElLectorConectado_YSinLectorLoAvisa()
             Dim anterior As String = Environment.GetEnvironmentVariable("FPScannerImages")
-            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "h31_lector")
+            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "vbtests_lector")
             Directory.CreateDirectory(carpeta)
             Try
                 Environment.SetEnvironmentVariable("FPScannerImages", Nothing)

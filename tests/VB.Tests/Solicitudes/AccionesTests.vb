@@ -168,7 +168,7 @@ Namespace Solicitudes
         <Fact>
         Public Sub Registro_ConCentral_DescargaLasSolicitudesEnLineaYMuestraLasProcesadas()
             Catalogos()
-            Dim tienda As String = Path.Combine(Path.GetTempPath(), "h22_central_" & Guid.NewGuid().ToString("N"))
+            Dim tienda As String = Path.Combine(Path.GetTempPath(), "vbtests_central_" & Guid.NewGuid().ToString("N"))
             Dim puerto As Integer
             Dim proceso As Process = CentralPropia(tienda, puerto)
             Dim servidores As String() = {Constants.gsServerInscripcion, Constants.gsServerBELDETORSync}
@@ -422,7 +422,7 @@ Namespace Solicitudes
         <Fact>
         Public Sub Requisitos_SeImprimenConLosDatosDeLaSolicitud()
             Catalogos()
-            Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "h22_req_" & Guid.NewGuid().ToString("N"))
+            Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "vbtests_req_" & Guid.NewGuid().ToString("N"))
             IO.Directory.CreateDirectory(carpeta)
             Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", carpeta)
             Environment.SetEnvironmentVariable("OPENOFFICE_OUTPUT_DIR", carpeta)

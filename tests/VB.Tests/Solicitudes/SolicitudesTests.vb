@@ -15,7 +15,7 @@ Namespace Solicitudes
 
         ''' <summary>The Office and OpenOffice stand-ins' output folder, fresh for the test.</summary>
         Private Shared Function CarpetaOffice() As String
-            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "h22_office_" & Guid.NewGuid().ToString("N"))
+            Dim carpeta As String = Path.Combine(Path.GetTempPath(), "vbtests_office_" & Guid.NewGuid().ToString("N"))
             Directory.CreateDirectory(carpeta)
             Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", carpeta)
             Environment.SetEnvironmentVariable("OPENOFFICE_OUTPUT_DIR", carpeta)
@@ -107,7 +107,7 @@ Namespace Solicitudes
         <Fact>
         Public Sub DisponibilidadDeLugares_SeEnviaACentralYSeGuardaEnLaSala()
             Unidad()
-            Dim tienda As String = Path.Combine(Path.GetTempPath(), "h22_central_" & Guid.NewGuid().ToString("N"))
+            Dim tienda As String = Path.Combine(Path.GetTempPath(), "vbtests_central_" & Guid.NewGuid().ToString("N"))
             Dim puerto As Integer
             Dim proceso As Process = AccionesTests.CentralPropia(tienda, puerto)
             Dim servidor As String = BELDETOR.Framework.Util.Constants.gsServerInscripcion
