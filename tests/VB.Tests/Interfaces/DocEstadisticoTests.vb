@@ -155,7 +155,7 @@ Namespace Interfaces
                 Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
                     Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
                     Busca(Of DateTimePicker)(doc, "dtMes").Value = New Date(2006, 2, 1)
-                    doc.GetType().GetMethod("ReporteEstadistico", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc, New Object() {"EST-H1", ""})
+                    doc.GetType().GetMethod("ReporteEstadistico", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc, New Object() {"EST-200602", ""})
                     Dim general As String = File.ReadAllText(Path.Combine(carpeta, "dnEstadisticoMensual.xls.txt")).Split({"sheet" & vbTab}, StringSplitOptions.None)(2)
                     Assert.Contains("A29" & vbTab & "ESPECIAL MIXTA", general)
                     Assert.Contains("Q29" & vbTab & "1" & vbLf, general)
@@ -204,8 +204,8 @@ Namespace Interfaces
 
         <Fact>
         Public Sub VistaPrevia_ReimprimeElReciboDeAsistencia()
-            Ejecuta({"insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '01', 'EST-H24', 1)",
-                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '02', 'ASI-H24', 1)"})
+            Ejecuta({"insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '01', 'EST-200601', 1)",
+                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '02', 'ASI-200601', 1)"})
             Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
                 Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
                 Dim envios As DataGridView = Busca(Of DataGridView)(doc, "dgEnvios")
@@ -213,13 +213,13 @@ Namespace Interfaces
                 envios.CurrentCell = fila.Cells(0)
                 Busca(Of Button)(doc, "btnVistaPrevia").PerformClick()
                 Dim recibo As String = File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt"))
-                Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & "ASI-H24", recibo)
+                Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & "ASI-200601", recibo)
                 Assert.Contains("Los acuses se generaron exitosamente", dialogos.Textos)
 
                 ' The Word path, taken where OpenOffice is not installed.
                 File.Delete(Path.Combine(carpeta, "ReciboAsistencia.doc.txt"))
-                doc.ImpresionReporteAsistencia("ASI-H24", "03/02/2006")
-                Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & "ASI-H24", File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
+                doc.ImpresionReporteAsistencia("ASI-200601", "03/02/2006")
+                Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & "ASI-200601", File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
             End Using
         End Sub
 
@@ -229,10 +229,10 @@ Namespace Interfaces
         ''' </summary>
         <Fact>
         Public Sub VistaPrevia_ListaOrdenada_ReimprimeElMesElegido()
-            Ejecuta({"insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '01', 'EST-H24', 1)",
-                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '02', 'ASI-H24', 1)",
-                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-01-04', '200512', '01', 'EST-H23', 1)",
-                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-01-04', '200512', '02', 'ASI-H23', 1)"})
+            Ejecuta({"insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '01', 'EST-200601', 1)",
+                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-02-03', '200601', '02', 'ASI-200601', 1)",
+                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-01-04', '200512', '01', 'EST-200512', 1)",
+                     "insert into bitacoraenvios (Fecha_Envio, MesInfo, TipoDocumento, Folio, Estatus) values ('2006-01-04', '200512', '02', 'ASI-200512', 1)"})
             Try
                 Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
                     Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
@@ -241,7 +241,7 @@ Namespace Interfaces
                     Dim fila As DataGridViewRow = envios.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(CType(r.DataBoundItem, DataRowView)("sMesInfo")) = "200601")
                     envios.CurrentCell = fila.Cells(0)
                     Busca(Of Button)(doc, "btnVistaPrevia").PerformClick()
-                    Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & "ASI-H24", File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
+                    Assert.Contains("bookmark" & vbTab & "Recibo" & vbTab & "ASI-200601", File.ReadAllText(Path.Combine(carpeta, "ReciboAsistencia.doc.txt")))
                 End Using
             Finally
                 Ejecuta({"delete from bitacoraenvios where MesInfo = '200512'"})

@@ -166,7 +166,7 @@ Namespace Placa
             ' 72 meal times of the rations. The calendar holds the last day of the planned menus.
             Catalogos()
             Dim feriado As Date = LunesPlaneado().AddDays(11)
-            Sql("insert into dianolaborable values (@p0, 'PRUEBA H8') on conflict do nothing", feriado)
+            Sql("insert into dianolaborable values (@p0, 'PRUEBA CONCENTRADO') on conflict do nothing", feriado)
             Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH29PLACA000000001', 'LACTANTE', '2024-12-01', 3)")
             Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH29PLACA000000001')")
             Dim concentradoPrevio As Integer = UltimoConcentrado()
@@ -205,7 +205,7 @@ Namespace Placa
                     Directory.Delete(salida, True)
                 End Using
             Finally
-                Sql("delete from dianolaborable where Descripcion = 'PRUEBA H8'")
+                Sql("delete from dianolaborable where Descripcion = 'PRUEBA CONCENTRADO'")
                 Sql("update tbl_pca_parametros set dPrimeraMinuta = @p0 where iCveParametro = 1", primeraMinuta)
                 BorraPlaneacion(concentradoPrevio)
                 Sql("delete from asistencias where CURPNino = 'TH29PLACA000000001'")

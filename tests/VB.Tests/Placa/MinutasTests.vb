@@ -111,7 +111,7 @@ Namespace Placa
         Public Sub OrdenCompra_GuardaElProveedorElegidoEnElDetalle()
             Dim lunes As Date = LunesPlaneado()
             Assert.Empty(New BELDETOR.Command.Placa.OrdenCompra.PlacaGenerarOrdenesCompraCmd(1, lunes, lunes.AddDays(1), Nothing, Nothing, Nothing).Execute())
-            Sql("insert into tbl_pca_catproveedor (cEmpresa, cRepresentante, cGiro, cRFC) values ('ABARROTES PRUEBA H6', 'JUAN PEREZ', 'ABARROTES', 'APH600101AB1')")
+            Sql("insert into tbl_pca_catproveedor (cEmpresa, cRepresentante, cGiro, cRFC) values ('ABARROTES PRUEBA LINEA', 'JUAN PEREZ', 'ABARROTES', 'APH600101AB1')")
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     Dim frm = AbrePlaca(Of Global.IxdeVio.frmOrdenCompra)(main, "opcPcaGenerarOrdenCompra_Click")
@@ -136,19 +136,19 @@ Namespace Placa
                     detalle.CurrentCell = detalle.Rows(0).Cells("ProveedorColumn")
                     detalle.BeginEdit(True)
                     Dim combo = CType(detalle.EditingControl, ComboBox)
-                    combo.SelectedIndex = combo.FindStringExact("ABARROTES PRUEBA H6")
+                    combo.SelectedIndex = combo.FindStringExact("ABARROTES PRUEBA LINEA")
                     detalle.NotifyCurrentCellDirty(True)
                     detalle.EndEdit()
                     Dim linea As Long = CLng(detalle.Rows(0).Cells(0).Value)
                     Pulsa(frm, "btnGuardarDatos")
                     Assert.Contains("correctamente", avisos.Textos.Last())
-                    Assert.Equal(Convert.ToString(Sql("select iCveCatProveedor from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H6'")),
+                    Assert.Equal(Convert.ToString(Sql("select iCveCatProveedor from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA LINEA'")),
                                  Convert.ToString(Sql("select iCveCatProveedor from tbl_pca_ordencompra_detalle where iCveOrdenCompra_Detalle = @p0", linea)))
                     ' Reloaded from the database, the line shows the name of the supplier whose key it stores.
-                    Assert.Equal("ABARROTES PRUEBA H6", detalle.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CLng(r.Cells(0).Value) = linea).Cells("ProveedorColumn").FormattedValue)
+                    Assert.Equal("ABARROTES PRUEBA LINEA", detalle.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CLng(r.Cells(0).Value) = linea).Cells("ProveedorColumn").FormattedValue)
                 End Using
             Finally
-                Sql("delete from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H6'")
+                Sql("delete from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA LINEA'")
             End Try
         End Sub
 
@@ -179,22 +179,22 @@ Namespace Placa
 
         <Fact>
         Public Sub OrdenCompra_BuscaProveedorYLoSelecciona()
-            Sql("insert into tbl_pca_catproveedor (cEmpresa, cRepresentante, cGiro, cRFC) values ('ABARROTES PRUEBA H8', 'JUAN PEREZ', 'ABARROTES', 'APH800101AB1')")
+            Sql("insert into tbl_pca_catproveedor (cEmpresa, cRepresentante, cGiro, cRFC) values ('ABARROTES PRUEBA BUSCA', 'JUAN PEREZ', 'ABARROTES', 'APH800101AB1')")
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     ' The search dialog: the supplier found by its company is accepted.
                     LlenaUnaVez(Of Global.IxdeVio.frmBuscaProveedorRFC)(avisos, Sub(f)
-                                                                               Busca(Of TextBox)(f, "txtBuscadorEmpresa").Text = "ABARROTES PRUEBA H8"
+                                                                               Busca(Of TextBox)(f, "txtBuscadorEmpresa").Text = "ABARROTES PRUEBA BUSCA"
                                                                                Pulsa(f, "btnAceptar")
                                                                            End Sub)
                     Dim frm = AbrePlaca(Of Global.IxdeVio.frmOrdenCompra)(main, "opcPcaGenerarOrdenCompra_Click")
                     Dim pestanas = Busca(Of TabControl)(frm, "tbcOrdenesCompra")
                     pestanas.SelectedTab = pestanas.TabPages("TabPage")
                     Pulsa(frm, "btnBuscaProvvedor")
-                    Assert.Equal("ABARROTES PRUEBA H8", Busca(Of Label)(frm, "lblEmpresaBuscada").Text)
+                    Assert.Equal("ABARROTES PRUEBA BUSCA", Busca(Of Label)(frm, "lblEmpresaBuscada").Text)
                 End Using
             Finally
-                Sql("delete from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA H8'")
+                Sql("delete from tbl_pca_catproveedor where cEmpresa = 'ABARROTES PRUEBA BUSCA'")
             End Try
         End Sub
 

@@ -35,7 +35,7 @@ Namespace Placa
             Sql("delete from tbl_pca_stockalimentos where iCveStockAlimentos = 9812")
             Sql("delete from tbl_pca_catingrediente where iCveIngrediente = 9812")
             Sql("delete from tbl_pca_catproveedor where cRFC = 'PRU990101AAA'")
-            Sql("delete from dianolaborable where Descripcion = 'PRUEBA H29'")
+            Sql("delete from dianolaborable where Descripcion = 'PRUEBA CALENDARIO'")
         End Sub
 
         Private Shared Sub Elige(ByVal combo As ComboBox, ByVal valor As Integer)
@@ -86,7 +86,7 @@ Namespace Placa
 
         <Fact>
         Public Sub DiasNoLaborables_DistingueCalendarioFinDeSemanaYDiaLaborable()
-            Sql("insert into dianolaborable values ('2031-06-04', 'PRUEBA H29')")
+            Sql("insert into dianolaborable values ('2031-06-04', 'PRUEBA CALENDARIO')")
             Using main As Global.IxdeVio.frmMain = MainIniciado()
                 Dim frm = AbrePlaca(Of Global.IxdeVio.frmDiasNoLaborables)(main, "opcPcaDiasNoLaborables_Click")
                 Dim fecha = Busca(Of DateTimePicker)(frm, "dtpFecha")
@@ -96,7 +96,7 @@ Namespace Placa
                 Pulsa(frm, "btnConsultar")
                 Assert.Equal("Día no laborable (calendario)", resultado.Text)
                 Dim dias = Busca(Of DataGridView)(frm, "dgvDias")
-                Assert.Equal("PRUEBA H29", CStr(dias.Rows(0).Cells(1).Value))
+                Assert.Equal("PRUEBA CALENDARIO", CStr(dias.Rows(0).Cells(1).Value))
 
                 fecha.Value = New Date(2031, 6, 7)
                 Pulsa(frm, "btnConsultar")
