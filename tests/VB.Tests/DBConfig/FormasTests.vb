@@ -125,11 +125,10 @@ Public Class ConfiguraDBConfigTests
 
     <Fact>
     Public Sub Job3_ConfigurarEscribeLaUnidadLosTurnosLasSalasYLaVersion()
-        ' The first configuration runs on a freshly generated BDSIAG (the stand-in's RESTORE, as in Job 2).
+        ' The first configuration runs on a freshly generated BDSIAG (the stand-in's RESTORE, as Generar does).
         Using cn As New SqlConnection("Server=" & Servidor & ";DataBase=master;User ID=sa;Password=sa;Pooling=false")
             cn.Open()
-            Dim restaura As New SqlCommand("RESTORE DATABASE BDSIAG FROM DISK = 'beldetor.bak'", cn)
-            restaura.ExecuteNonQuery()
+            Call New SqlCommand("RESTORE DATABASE BDSIAG FROM DISK = 'beldetor.bak'", cn).ExecuteNonQuery()
         End Using
         Try
             Assert.Equal("La configuración fue exitosa", Configura("guarderia0001", "Central2026"))
