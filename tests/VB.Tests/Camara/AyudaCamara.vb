@@ -10,7 +10,7 @@ Imports Xunit
 ''' <summary>
 ''' What the camera tests share: the stand-in camera (stubs/DirectShowLib) showing an image drawn
 ''' here, the registry kept in a folder of its own, the camera chosen through frmConfigCamara, and
-''' the camera forms that are still out of IxdeVio's build until frmAcciones comes in.
+''' the camera forms, reached by name.
 ''' </summary>
 Friend Module AyudaCamara
 
@@ -41,11 +41,11 @@ Friend Module AyudaCamara
         End Using
     End Sub
 
-    ''' <summary>A camera form by name: frmCamara, frmImpresionCredencial and frmDetalleAutorizado
-    ''' compile only with frmAcciones, so they are reached late-bound.</summary>
+    ''' <summary>A camera form by name (frmCamara, frmImpresionCredencial, frmDetalleAutorizado),
+    ''' reached late-bound.</summary>
     Public Function Forma(ByVal nombre As String) As Form
         Dim tipo As Type = GetType(Global.IxdeVio.frmConfigCamara).Assembly.GetType("IxdeVio." & nombre)
-        Assert.True(tipo IsNot Nothing, "IxdeVio." & nombre & " is still out of IxdeVio's build (it waits for frmAcciones).")
+        Assert.True(tipo IsNot Nothing, "IxdeVio." & nombre & " is not in IxdeVio's build.")
         Return CType(Activator.CreateInstance(tipo), Form)
     End Function
 
