@@ -35,7 +35,7 @@ Namespace Placa
 
         <Fact>
         Public Sub FormulasLacteas_CalculaLasFormulasYRechazaAUnMenorFueraDeLactantes()
-            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH8FORMULA00000001', 'MATERNAL', @p0, 3)", Date.Today.AddMonths(-20))
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TFORMULA0000000001', 'MATERNAL', @p0, 3)", Date.Today.AddMonths(-20))
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     Dim frm = AbrePlaca(Of Global.IxdeVio.frmFormulasLacteas)(main, "opcPcaCalcularFormulasLacteas_Click")
@@ -47,36 +47,36 @@ Namespace Placa
                     ' A 20-month child takes no bottles: the command's message.
                     Dim pestanas = Busca(Of TabControl)(frm, "tcFormulas")
                     pestanas.SelectedTab = pestanas.TabPages("tpLecheMaterna")
-                    Busca(Of TextBox)(frm, "txtCurp").Text = "TH8FORMULA00000001"
+                    Busca(Of TextBox)(frm, "txtCurp").Text = "TFORMULA0000000001"
                     Pulsa(frm, "btnAgregar")
                     Assert.Contains("no es candidato", avisos.Textos.Last())
                 End Using
             Finally
                 Sql("delete from tbl_pca_formulamodprotseg")
-                Sql("delete from ninos where CURPNino = 'TH8FORMULA00000001'")
+                Sql("delete from ninos where CURPNino = 'TFORMULA0000000001'")
             End Try
         End Sub
 
         <Fact>
         Public Sub FormulasLacteas_BuscarLlenaLaCurpDelLactanteElegido()
-            Sql("insert into ninos (CURPNino, ApellidoPaterno, Nombre, FechaNacimiento, CveEstatus) values ('TH6LACTANTE0000001', 'BUSCADO', 'LACTANTE', @p0, 3)", Date.Today.AddMonths(-3))
-            Sql("insert into salasnino (CURPNino, MesIngreso, CveNumeroSala) values ('TH6LACTANTE0000001', '202001', '101')")
+            Sql("insert into ninos (CURPNino, ApellidoPaterno, Nombre, FechaNacimiento, CveEstatus) values ('TLACTANTE000000001', 'BUSCADO', 'LACTANTE', @p0, 3)", Date.Today.AddMonths(-3))
+            Sql("insert into salasnino (CURPNino, MesIngreso, CveNumeroSala) values ('TLACTANTE000000001', '202001', '101')")
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     ' The search dialog: the infant found by its CURP is accepted.
                     LlenaUnaVez(Of Global.IxdeVio.frmBuscaNinoCurp)(avisos, Sub(f)
-                                                                           Busca(Of TextBox)(f, "txtCurp").Text = "TH6LACTANTE0000001"
+                                                                           Busca(Of TextBox)(f, "txtCurp").Text = "TLACTANTE000000001"
                                                                            Pulsa(f, "btnAceptar")
                                                                        End Sub)
                     Dim frm = AbrePlaca(Of Global.IxdeVio.frmFormulasLacteas)(main, "opcPcaCalcularFormulasLacteas_Click")
                     Dim pestanas = Busca(Of TabControl)(frm, "tcFormulas")
                     pestanas.SelectedTab = pestanas.TabPages("tpLecheMaterna")
                     Pulsa(frm, "btnBuscarNino")
-                    Assert.Equal("TH6LACTANTE0000001", Busca(Of TextBox)(frm, "txtCurp").Text)
+                    Assert.Equal("TLACTANTE000000001", Busca(Of TextBox)(frm, "txtCurp").Text)
                 End Using
             Finally
-                Sql("delete from salasnino where CURPNino = 'TH6LACTANTE0000001'")
-                Sql("delete from ninos where CURPNino = 'TH6LACTANTE0000001'")
+                Sql("delete from salasnino where CURPNino = 'TLACTANTE000000001'")
+                Sql("delete from ninos where CURPNino = 'TLACTANTE000000001'")
             End Try
         End Sub
 
@@ -99,8 +99,8 @@ Namespace Placa
         <Fact>
         Public Sub ConcentradoRaciones_VisualizarCenso_GuardarValidaYDevuelveElCensoEditado()
             ' A child present on Monday 3 March 2025; the census dialog as Visualizar Censo opens it.
-            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH58CENSO000000001', 'MATERNAL', '2022-12-01', 3)")
-            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH58CENSO000000001')")
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TCENSOEDITADO00001', 'MATERNAL', '2022-12-01', 3)")
+            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TCENSOEDITADO00001')")
             Try
                 Using avisos As New Avisos(), main As Global.IxdeVio.frmMain = MainIniciado()
                     Dim frm = AbrePlaca(Of Global.IxdeVio.frmConcentradoRaciones)(main, "opcPcaConcentradoRacionesServ_Click")
@@ -120,8 +120,8 @@ Namespace Placa
                     Assert.False(Busca(Of Button)(frm, "btnVisualizarCenso").Enabled)
                 End Using
             Finally
-                Sql("delete from asistencias where CURPNino = 'TH58CENSO000000001'")
-                Sql("delete from ninos where CURPNino = 'TH58CENSO000000001'")
+                Sql("delete from asistencias where CURPNino = 'TCENSOEDITADO00001'")
+                Sql("delete from ninos where CURPNino = 'TCENSOEDITADO00001'")
             End Try
         End Sub
 
@@ -138,8 +138,8 @@ Namespace Placa
         <Fact>
         Public Sub ReporteConcentradoCenso_ImprimeElPromedioDeLaSemanaComoTal()
             ' A child present on Monday 3 March 2025: the period's report ends with the week's average.
-            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH54CENSO000000001', 'MATERNAL', '2022-12-01', 3)")
-            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH54CENSO000000001')")
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TCENSOREPORTE00001', 'MATERNAL', '2022-12-01', 3)")
+            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TCENSOREPORTE00001')")
             Dim salida As String = Path.Combine(Path.GetTempPath(), "vbtests_censo_" & Guid.NewGuid().ToString("N"))
             Environment.SetEnvironmentVariable("OFFICE_OUTPUT_DIR", salida)
             Try
@@ -155,8 +155,8 @@ Namespace Placa
                 End Using
             Finally
                 If Directory.Exists(salida) Then Directory.Delete(salida, True)
-                Sql("delete from asistencias where CURPNino = 'TH54CENSO000000001'")
-                Sql("delete from ninos where CURPNino = 'TH54CENSO000000001'")
+                Sql("delete from asistencias where CURPNino = 'TCENSOREPORTE00001'")
+                Sql("delete from ninos where CURPNino = 'TCENSOREPORTE00001'")
             End Try
         End Sub
 
@@ -167,8 +167,8 @@ Namespace Placa
             Catalogos()
             Dim feriado As Date = LunesPlaneado().AddDays(11)
             Sql("insert into dianolaborable values (@p0, 'PRUEBA CONCENTRADO') on conflict do nothing", feriado)
-            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TH29PLACA000000001', 'LACTANTE', '2024-12-01', 3)")
-            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TH29PLACA000000001')")
+            Sql("insert into ninos (CURPNino, Nombre, FechaNacimiento, CveEstatus) values ('TPLANEACION0000001', 'LACTANTE', '2024-12-01', 3)")
+            Sql("insert into asistencias (Consecutivo, Fecha, MesIngreso, CURPNino) values (1, '2025-03-03', '202503', 'TPLANEACION0000001')")
             Dim concentradoPrevio As Integer = UltimoConcentrado()
             ' The cycle starts this Monday: the current week is its first, a planning week.
             Dim primeraMinuta As Object = Sql("select dPrimeraMinuta from tbl_pca_parametros where iCveParametro = 1")
@@ -208,8 +208,8 @@ Namespace Placa
                 Sql("delete from dianolaborable where Descripcion = 'PRUEBA CONCENTRADO'")
                 Sql("update tbl_pca_parametros set dPrimeraMinuta = @p0 where iCveParametro = 1", primeraMinuta)
                 BorraPlaneacion(concentradoPrevio)
-                Sql("delete from asistencias where CURPNino = 'TH29PLACA000000001'")
-                Sql("delete from ninos where CURPNino = 'TH29PLACA000000001'")
+                Sql("delete from asistencias where CURPNino = 'TPLANEACION0000001'")
+                Sql("delete from ninos where CURPNino = 'TPLANEACION0000001'")
                 BorraCatalogos()
             End Try
         End Sub
