@@ -5,7 +5,7 @@ Imports Xunit
 Namespace Placa
 
     ''' <summary>
-    ''' PlaCA (1): stock entry, warehouse voucher, non-working days, suppliers and purchase orders,
+    ''' PlaCA: stock entry, warehouse voucher, non-working days, suppliers and purchase orders,
     ''' and the stock report, through the forms frmMain opens, against the SQL Server stand-in.
     ''' </summary>
     Public Class StockTests
