@@ -37,7 +37,6 @@ namespace BELDETOR.Framework.Cryptography
             // verifier must compare against that text. Temp files sit beside the entry assembly,
             // so that folder must be writable and an entry assembly must exist.
             string FileOut = "";
-            string signedFile = "";
             string inputFileB64 = "";
             inputFileB64 = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) + "\\" + "BASE64X509" + Guid.NewGuid().ToString("N") + ".tmp";
             //Convertir el archivo a BASE64
@@ -49,8 +48,7 @@ namespace BELDETOR.Framework.Cryptography
             {
                 //Load des archivos in certificates 
                 X509Certificate2 cert = LoadCertificate(sPathCert, sPathKey, sPassword);
-                signedFile = SignData(inputFileB64, FileOut, cert);
-                return signedFile;
+                return SignData(inputFileB64, FileOut, cert);
             }
             catch (Exception e)
             {
@@ -170,9 +168,7 @@ namespace BELDETOR.Framework.Cryptography
         public string CertificateToBase64(string sPathCer)
         {
             // Base64 of the certificate file bytes exactly as stored.
-            string _function = "";
-            _function = Convert.ToBase64String(ReadInputFile(sPathCer));
-            return _function;
+            return Convert.ToBase64String(ReadInputFile(sPathCer));
         }
 
         /// <summary>
@@ -510,8 +506,7 @@ namespace BELDETOR.Framework.Cryptography
                 if (destino == null)
                     return null;
 
-                RSACryptoServiceProvider rsaprivkey = DecodePrivateKeyInfo(destino); //DecodePrivateKeyInfo
-                return rsaprivkey;
+                return DecodePrivateKeyInfo(destino); //DecodePrivateKeyInfo
             }
             catch (Exception exc)
             {				// any common exception
@@ -588,8 +583,7 @@ namespace BELDETOR.Framework.Cryptography
                 //------ at this stage, the remaining sequence should be the RSA private key
 
                 byte[] rsaprivkey = binr.ReadBytes((int)(lenstream - mem.Position));
-                RSACryptoServiceProvider rsacsp = DecodeRSAPrivateKey(rsaprivkey);
-                return rsacsp;
+                return DecodeRSAPrivateKey(rsaprivkey);
             }
 
             catch (Exception exc)
@@ -640,8 +634,7 @@ namespace BELDETOR.Framework.Cryptography
                 // closed MemoryStream.
                 decrypt.Close();
 
-                byte[] salida = msDecrypt.ToArray();
-                return salida;
+                return msDecrypt.ToArray();
             }
             catch (Exception exc)
             {
