@@ -20,9 +20,7 @@ namespace BELDETOR.Framework.Util
         }
         public int Compare(object x, object y) 
         {
-            int returnVal= 0;
-            returnVal = String.Compare(((ListViewItem)x).SubItems[col].ToString(), ((ListViewItem)y).SubItems[col].ToString());
-            return returnVal;
+            return String.Compare(((ListViewItem)x).SubItems[col].ToString(), ((ListViewItem)y).SubItems[col].ToString());
         }
     }
 }

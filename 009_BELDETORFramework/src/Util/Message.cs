@@ -11,12 +11,10 @@ namespace BELDETOR.Framework.Util
 
        public static String GetMessage(Int32 pi_Mensaje)
        {
-           String ls_Mensaje = "";
            MensajeDto lo_Mensaje = new MensajeDto();
            lo_Mensaje.iMensajeId = pi_Mensaje;
            lo_Mensaje = go_listMensajes.ElementAt(pi_Mensaje - 1);
-           ls_Mensaje = lo_Mensaje.cDescripcion;
-           return ls_Mensaje;
+           return lo_Mensaje.cDescripcion;
 
        }
        
