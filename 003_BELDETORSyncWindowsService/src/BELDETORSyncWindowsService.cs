@@ -210,7 +210,7 @@ namespace BELDETORSyncWindowsService
                     // *********** Realizo la sincronización
                     
                   AldeVan.DataSync sincroniza = new AldeVan.DataSync();
-                  sincroniza.SincronizaIxdeVio(AddressBELDETOR, (ProgressBar)null, (ProgressBar)null, (Label)null, AddressPlaCA);
+                  sincroniza.SincronizaIxdeVio(AddressBELDETOR, null, null, null, AddressPlaCA);
 
                     // *********** Actualiza tabla de monitoreo de la sincronización
               
@@ -310,12 +310,12 @@ namespace BELDETORSyncWindowsService
             fechaMonitor = System.DateTime.Today;
 
             char[] char_spli_hora = { ':' };
-            char[] char_spli_hora2 = { '/' };
+            char[] char_spli_fecha = { '/' };
             char[] char_spli_ultsync = { '|' };
 
 
-            double horaIni = int.Parse((horaInicio.Split(char_spli_hora))[0].ToString());
-            int horaFi = int.Parse((horaFin.Split(char_spli_hora))[0].ToString()) - 1;
+            double horaIni = int.Parse((horaInicio.Split(char_spli_hora))[0]);
+            int horaFi = int.Parse((horaFin.Split(char_spli_hora))[0]) - 1;
 
             int dia = 0;
             int hora = 0;
@@ -323,8 +323,8 @@ namespace BELDETORSyncWindowsService
             {
                 // UltimaSync is read as day/month/year|hour:minute; only the day of the month is
                 // compared with today.
-                dia = int.Parse((ultimaSync.Split(char_spli_hora2))[0].ToString().Trim());
-                hora = int.Parse((ultimaSync.Split(char_spli_ultsync))[1].ToString().Split(char_spli_hora)[0].ToString().Trim());
+                dia = int.Parse((ultimaSync.Split(char_spli_fecha))[0].Trim());
+                hora = int.Parse((ultimaSync.Split(char_spli_ultsync))[1].Split(char_spli_hora)[0].Trim());
             }
 
 
