@@ -44,29 +44,29 @@ namespace BELDETOR.Dto
 
         public override string ToString()
         {
-            string gi = "";
-            gi += base.ToString();
-            gi = gi + this.iCveIngrediente.ToString() + "|";
-            gi = gi + this.cDescripcion + "|";
-            gi = gi + this.iGramos.ToString() + "|";
+            string cadena = "";
+            cadena += base.ToString();
+            cadena = cadena + this.iCveIngrediente.ToString() + "|";
+            cadena = cadena + this.cDescripcion + "|";
+            cadena = cadena + this.iGramos.ToString() + "|";
             // Decimals are printed with the current culture, so the decimal separator can be a
             // comma. A comma here can be mistaken for a field boundary by parsers that split on
             // commas.
-            gi = gi + this.dKilocalorias.ToString() + "|";
-            gi = gi + this.dProteinas.ToString() + "|";
-            gi = gi + this.dLipidos.ToString() + "|";
-            gi = gi + this.dHidratos.ToString() + "|";
-            gi = gi + this.dHierro.ToString() + "|";
-            gi = gi + this.dSodio.ToString() + "|";
-            gi = gi + this.dPotasio.ToString() + "|";
-            gi = gi + this.dFactorCorreccion.ToString() + "|";
-            gi = gi + this.iCveCatSubGrupoAlimenticio.ToString() + "|";
-            gi = gi + this.iCveCatUnidadMedida.ToString() + "|";
-            gi = gi + this.cClaveCBA + "|";
+            cadena = cadena + this.dKilocalorias.ToString() + "|";
+            cadena = cadena + this.dProteinas.ToString() + "|";
+            cadena = cadena + this.dLipidos.ToString() + "|";
+            cadena = cadena + this.dHidratos.ToString() + "|";
+            cadena = cadena + this.dHierro.ToString() + "|";
+            cadena = cadena + this.dSodio.ToString() + "|";
+            cadena = cadena + this.dPotasio.ToString() + "|";
+            cadena = cadena + this.dFactorCorreccion.ToString() + "|";
+            cadena = cadena + this.iCveCatSubGrupoAlimenticio.ToString() + "|";
+            cadena = cadena + this.iCveCatUnidadMedida.ToString() + "|";
+            cadena = cadena + this.cClaveCBA + "|";
             // A missing substitution key prints as an empty field, not as "0".
-            gi = gi + this.iCveCatIngredienteSustitucion.ToString() + "|";
-            gi = gi + this.bEliminado.ToString() + "|";
-            return gi;
+            cadena = cadena + this.iCveCatIngredienteSustitucion.ToString() + "|";
+            cadena = cadena + this.bEliminado.ToString() + "|";
+            return cadena;
         }
     }
 }

@@ -29,14 +29,14 @@ namespace BELDETOR.Dto
         /// </summary>
         public override string ToString()
         {
-            string gi = "";
-            gi += base.ToString();
-            gi = gi + this.iCveMenu.ToString() + "|";
-            gi = gi + this.iConsecutivo.ToString() + "|";
-            gi = gi + this.cDescripcion + "|";
-            gi = gi + this.iCveCatRegimenAlimenticio.ToString() + "|";
-            gi = gi + this.bEliminado.ToString() + "|";
-            return gi;
+            string cadena = "";
+            cadena += base.ToString();
+            cadena = cadena + this.iCveMenu.ToString() + "|";
+            cadena = cadena + this.iConsecutivo.ToString() + "|";
+            cadena = cadena + this.cDescripcion + "|";
+            cadena = cadena + this.iCveCatRegimenAlimenticio.ToString() + "|";
+            cadena = cadena + this.bEliminado.ToString() + "|";
+            return cadena;
         }
     }
 }

@@ -39,22 +39,22 @@ namespace BELDETOR.Dto
         /// </summary>
         public override string ToString()
         {
-            string gi = "";
-            gi += base.ToString();
-            gi = gi + this.iCveMinutaDesarrollada.ToString() + "|";
-            gi = gi + this.CveNumeroUnidad + "|";
-            gi = gi + this.CveDelegacion + "|";
-            gi = gi + this.CveEsquema + "|";
-            gi = gi + this.CveLocalidad + "|";
-            gi = gi + this.iNumeroMinuta.ToString() + "|";
-            gi = gi + this.iCveConcentradoRaciones.ToString() + "|";
+            string cadena = "";
+            cadena += base.ToString();
+            cadena = cadena + this.iCveMinutaDesarrollada.ToString() + "|";
+            cadena = cadena + this.CveNumeroUnidad + "|";
+            cadena = cadena + this.CveDelegacion + "|";
+            cadena = cadena + this.CveEsquema + "|";
+            cadena = cadena + this.CveLocalidad + "|";
+            cadena = cadena + this.iNumeroMinuta.ToString() + "|";
+            cadena = cadena + this.iCveConcentradoRaciones.ToString() + "|";
             // Nullable dates print empty when null. Otherwise they show the culture-dependent date
             // and time.
-            gi = gi + this.dFechaElaboracion.ToString() + "|";
-            gi = gi + this.dFechaAplicacion.ToString() + "|";
-            gi = gi + this.bFrutaAsignada.ToString() + "|";
-            gi = gi + this.iCveOrdenCompra.ToString() + "|";
-            return gi;
+            cadena = cadena + this.dFechaElaboracion.ToString() + "|";
+            cadena = cadena + this.dFechaAplicacion.ToString() + "|";
+            cadena = cadena + this.bFrutaAsignada.ToString() + "|";
+            cadena = cadena + this.iCveOrdenCompra.ToString() + "|";
+            return cadena;
         }
     }
 }

@@ -72,29 +72,29 @@ namespace BELDETOR.Dto
         /// </summary>
         public override string ToString()
         {
-            string gi = "";
-            gi += base.ToString();
-            gi = gi + this.iCveMinutaDesarrollada_Detalle.ToString() + "|";
-            gi = gi + this.CveNumeroUnidad + "|";
-            gi = gi + this.CveDelegacion + "|";
-            gi = gi + this.CveEsquema + "|";
-            gi = gi + this.CveLocalidad + "|";
-            gi = gi + this.iCveMinutaDesarrollada.ToString() + "|";
-            gi = gi + this.iCveMenuPlatilloDesarrollado.ToString() + "|";
-            gi = gi + this.iCveIngrediente.ToString() + "|";
-            gi = gi + this.iCveCatIngredienteSustitucion.ToString() + "|";
-            gi = gi + this.iCveCatRegimenAlimenticio.ToString() + "|";
-            gi = gi + this.iCveCatPlatillo.ToString() + "|";
-            gi = gi + this.iCveHorarioAlimentacion.ToString() + "|";
-            gi = gi + this.iCveCatTiempoAlimentacion.ToString() + "|";
-            gi = gi + this.iCveMenu.ToString() + "|";
-            gi = gi + this.dCantidadIngredienteOriginal.ToString() + "|";
-            gi = gi + this.dCantidadIngredienteSustituido.ToString() + "|";
-            gi = gi + this.iAsistentes.ToString() + "|";
-            gi = gi + this.cHoraProgramada + "|";
-            gi = gi + this.cClasificacionReporteMinuta + "|";
-            gi = gi + this.bEnviar.ToString() + "|";
-            return gi;
+            string cadena = "";
+            cadena += base.ToString();
+            cadena = cadena + this.iCveMinutaDesarrollada_Detalle.ToString() + "|";
+            cadena = cadena + this.CveNumeroUnidad + "|";
+            cadena = cadena + this.CveDelegacion + "|";
+            cadena = cadena + this.CveEsquema + "|";
+            cadena = cadena + this.CveLocalidad + "|";
+            cadena = cadena + this.iCveMinutaDesarrollada.ToString() + "|";
+            cadena = cadena + this.iCveMenuPlatilloDesarrollado.ToString() + "|";
+            cadena = cadena + this.iCveIngrediente.ToString() + "|";
+            cadena = cadena + this.iCveCatIngredienteSustitucion.ToString() + "|";
+            cadena = cadena + this.iCveCatRegimenAlimenticio.ToString() + "|";
+            cadena = cadena + this.iCveCatPlatillo.ToString() + "|";
+            cadena = cadena + this.iCveHorarioAlimentacion.ToString() + "|";
+            cadena = cadena + this.iCveCatTiempoAlimentacion.ToString() + "|";
+            cadena = cadena + this.iCveMenu.ToString() + "|";
+            cadena = cadena + this.dCantidadIngredienteOriginal.ToString() + "|";
+            cadena = cadena + this.dCantidadIngredienteSustituido.ToString() + "|";
+            cadena = cadena + this.iAsistentes.ToString() + "|";
+            cadena = cadena + this.cHoraProgramada + "|";
+            cadena = cadena + this.cClasificacionReporteMinuta + "|";
+            cadena = cadena + this.bEnviar.ToString() + "|";
+            return cadena;
         }
     }
 }

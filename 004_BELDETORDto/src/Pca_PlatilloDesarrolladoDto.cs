@@ -27,13 +27,13 @@ namespace BELDETOR.Dto
         /// </summary>
         public override string ToString()
         {
-            string gi = "";
-            gi += base.ToString();
-            gi = gi + this.iCvePlatilloDesarrollado.ToString() + "|";
-            gi = gi + this.iCveCatPlatillo.ToString() + "|";
-            gi = gi + this.iCveCatRegimenAlimenticio.ToString() + "|";
-            gi = gi + this.bEliminado.ToString() + "|";
-            return gi;
+            string cadena = "";
+            cadena += base.ToString();
+            cadena = cadena + this.iCvePlatilloDesarrollado.ToString() + "|";
+            cadena = cadena + this.iCveCatPlatillo.ToString() + "|";
+            cadena = cadena + this.iCveCatRegimenAlimenticio.ToString() + "|";
+            cadena = cadena + this.bEliminado.ToString() + "|";
+            return cadena;
         }
     }
 }

@@ -24,15 +24,15 @@ namespace BELDETOR.Dto
 
         public override string ToString()
         {
-            string gi = "";
-            gi += base.ToString();
-            gi = gi + this.iCvePorcionIngrediente.ToString() + "|";
+            string cadena = "";
+            cadena += base.ToString();
+            cadena = cadena + this.iCvePorcionIngrediente.ToString() + "|";
             // The decimal is printed with the current culture's separator.
-            gi = gi + this.dCantidad.ToString() + "|";
-            gi = gi + this.iCveIngrediente.ToString() + "|";
-            gi = gi + this.iCvePlatilloDesarrollado.ToString() + "|";
-            gi = gi + this.bEliminado.ToString() + "|";
-            return gi;
+            cadena = cadena + this.dCantidad.ToString() + "|";
+            cadena = cadena + this.iCveIngrediente.ToString() + "|";
+            cadena = cadena + this.iCvePlatilloDesarrollado.ToString() + "|";
+            cadena = cadena + this.bEliminado.ToString() + "|";
+            return cadena;
         }
     }
 }

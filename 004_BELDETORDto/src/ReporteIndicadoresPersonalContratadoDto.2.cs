@@ -204,22 +204,22 @@ namespace BELDETOR.Dto
         /// </summary>
         public override string ToString()
         {
-            string gi = "";
-            gi += base.ToString();
-            gi = gi + this.sCveNumeroSala + "|"; 
-            gi = gi + this.sDescSala + "|"; 
-            gi = gi + this.siCveCategoria.ToString() + "|"; 
-            gi = gi + this.sDescCategoria + "|"; 
-            gi = gi + this.iCapacidad.ToString() + "|"; 
-            gi = gi + this.iNinosInscritos.ToString() + "|"; 
-            gi = gi + this.iPlantillaTeorica.ToString() + "|"; 
-            gi = gi + this.iPlantillaContratada.ToString() + "|"; 
-            gi = gi + this.iPlazasNoCubiertas.ToString() + "|"; 
-            gi = gi + this.iTotalAsistencias.ToString() + "|"; 
-            gi = gi + this.iTotalFaltas.ToString() + "|"; 
-            gi = gi + this.sCveTurno + "|"; 
-            gi = gi + this.sIndicador + "|"; 
-            return gi;
+            string cadena = "";
+            cadena += base.ToString();
+            cadena = cadena + this.sCveNumeroSala + "|"; 
+            cadena = cadena + this.sDescSala + "|"; 
+            cadena = cadena + this.siCveCategoria.ToString() + "|"; 
+            cadena = cadena + this.sDescCategoria + "|"; 
+            cadena = cadena + this.iCapacidad.ToString() + "|"; 
+            cadena = cadena + this.iNinosInscritos.ToString() + "|"; 
+            cadena = cadena + this.iPlantillaTeorica.ToString() + "|"; 
+            cadena = cadena + this.iPlantillaContratada.ToString() + "|"; 
+            cadena = cadena + this.iPlazasNoCubiertas.ToString() + "|"; 
+            cadena = cadena + this.iTotalAsistencias.ToString() + "|"; 
+            cadena = cadena + this.iTotalFaltas.ToString() + "|"; 
+            cadena = cadena + this.sCveTurno + "|"; 
+            cadena = cadena + this.sIndicador + "|"; 
+            return cadena;
         }
 
         /// <summary>

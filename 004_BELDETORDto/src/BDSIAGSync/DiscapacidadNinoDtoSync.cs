@@ -86,19 +86,19 @@ namespace BELDETOR.Dto.BDSIAGSync
         /// </summary>
         public override string ToString()
         {
-            String Separador = "";
-            Separador += base.ToString();
-            Separador += this.sCveDiscapacidad + "|";
-            Separador += this.sCveGrupoDiscapacidad + "|";
-            Separador += this.sCURPNino + "|";
-            Separador += this.sCveNumeroUnidad + "|";
-            Separador += this.sCveDelegacion + "|";
-            Separador += this.sCveEsquema + "|";
-            Separador += this.sCveLocalidad + "|";
-            Separador += this.iConsecutivo.ToString() + "|";
-            Separador += this.dFechaInicioDiscapacidad.ToString() + "|";
-            Separador += this.dFechaFinDiscapacidad.ToString() + "|";
-            return Separador;
+            String cadena = "";
+            cadena += base.ToString();
+            cadena += this.sCveDiscapacidad + "|";
+            cadena += this.sCveGrupoDiscapacidad + "|";
+            cadena += this.sCURPNino + "|";
+            cadena += this.sCveNumeroUnidad + "|";
+            cadena += this.sCveDelegacion + "|";
+            cadena += this.sCveEsquema + "|";
+            cadena += this.sCveLocalidad + "|";
+            cadena += this.iConsecutivo.ToString() + "|";
+            cadena += this.dFechaInicioDiscapacidad.ToString() + "|";
+            cadena += this.dFechaFinDiscapacidad.ToString() + "|";
+            return cadena;
         }
     }
 }
