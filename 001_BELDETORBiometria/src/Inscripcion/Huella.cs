@@ -940,7 +940,7 @@ namespace BELDETOR.Biometria.Inscripcion
                         sw.Stop();
                         
                         matchedCount++;
-                        MatchingResult? tmpResult = (MatchingResult?)null;
+                        MatchingResult? tmpResult = null;
                         // Identificamos si el resultado del match es tan bueno como queremos o si el match dió cero resultados
                         if (tmpScore != 0 || showAllResults)
                         {
@@ -1070,8 +1070,7 @@ namespace BELDETOR.Biometria.Inscripcion
             Settings settings = Properties.Settings.Default;
             float oldResolutionHorz = image.HorzResolution;
             float oldResolutionVert = image.VertResolution;
-            NGrayscaleImage grayscale = (NGrayscaleImage)NImage.FromImage(NPixelFormat.Grayscale, 0, oldResolutionHorz, oldResolutionVert, image);
-            return grayscale;
+            return (NGrayscaleImage)NImage.FromImage(NPixelFormat.Grayscale, 0, oldResolutionHorz, oldResolutionVert, image);
         }
 
         /// <summary>
@@ -1102,22 +1101,18 @@ namespace BELDETOR.Biometria.Inscripcion
         /// </summary>
         private string GetStatusString(Utils.ErrorHuella errorCode, int score, string id)
         {
-            String str = "";
-            str = GetStatusString(errorCode, score, id, "", 0, 0);
-            return str;
+            return GetStatusString(errorCode, score, id, "", 0, 0);
         }
 
         private string GetStatusString(Utils.ErrorHuella errorCode, int score, string id,
             string defaultDescription, int iMano, int iDedo)
         {
-            String str = "";
-                str = (int)errorCode + "@"
+            return (int)errorCode + "@"
                     + Utils.GetErrorDescription(errorCode, defaultDescription)
                     + "@"
                     + score + "@" + id
                     + "@" + iMano.ToString()
                     + "@" + iDedo.ToString();
-            return str;
         }
 
         /// <summary>

@@ -446,7 +446,7 @@ namespace BELDETOR.Biometria.Personal
                 MatchingResult? match;
                 try
                 {
-                    match = this.Identify((byte[])this.Template.Save(),
+                    match = this.Identify(this.Template.Save(),
                         false, false, out matchedCount, out countThreshold, out results, out matchTime, out seTime, out canceled);
                 }
                 catch (Exception ex)
@@ -505,7 +505,7 @@ namespace BELDETOR.Biometria.Personal
             MatchingResult? match;
             try
             {
-                match = Identify((byte[])Template.Save(),
+                match = Identify(Template.Save(),
                     settings.MatchAllDatabase, settings.ShowAllMatchingResults, out matchedCount, out countThreshold, out results, out matchTime, out seTime, out canceled);
                 if (canceled)
                 {
@@ -996,7 +996,7 @@ namespace BELDETOR.Biometria.Personal
             NImage image = null;
             try
             {
-                image = NImage.FromBitmap((Bitmap)ea);
+                image = NImage.FromBitmap(ea);
 
             }
             catch (Exception ex)
@@ -1044,19 +1044,15 @@ namespace BELDETOR.Biometria.Personal
         /// <returns>Mensaje del estatus que muestra el posible error</returns>
         private string GetStatusString(Utils.ErrorHuella errorCode, int score, string id)
         {
-            string msg = "";
             // Short form: the description is passed empty and hand and finger become 0.
-            msg = GetStatusString(errorCode, score, id, "",0,0);
-            return msg;
+            return GetStatusString(errorCode, score, id, "",0,0);
         }
         private string GetStatusString(Utils.ErrorHuella errorCode, int score, string id, string defaultDescription, int iMano, int iDedo)
         {
-            string msg = "";
             // The status text is six fields joined by '@': code, description, score, id, hand,
             // finger. Example: score 57 and id "X1" give "<code>@<description>@57@X1@0@0". An '@'
             // inside the description or id would shift the fields for a reader that splits on it.
-            msg = ((int)errorCode) + "@" + Utils.GetErrorDescription(errorCode, defaultDescription) + "@" + score + "@" + id + "@" + iMano.ToString() + "@" + iDedo.ToString();
-            return msg;
+            return ((int)errorCode) + "@" + Utils.GetErrorDescription(errorCode, defaultDescription) + "@" + score + "@" + id + "@" + iMano.ToString() + "@" + iDedo.ToString();
         }
 
         /// <summary>
@@ -1151,7 +1147,7 @@ namespace BELDETOR.Biometria.Personal
 
                     if (Patron != null)
                     {
-                        return (byte[])Patron.Save();
+                        return Patron.Save();
                     }
                 }
             }
