@@ -1032,11 +1032,11 @@ namespace BELDETOR.Biometria.Inscripcion
         /// <summary>
         /// Entry point for prints that come from the host as a bitmap instead of from a scanner.
         /// </summary>
-        public void RecognizeBitmap(Bitmap ea)
+        public void RecognizeBitmap(Bitmap bitmap)
         {
             try
             {
-                NGrayscaleImage image = openBitmap(ea);
+                NGrayscaleImage image = openBitmap(bitmap);
                 OnImage(image, String.Format("Imagen cargada del bitmap "), true);
             }
             catch (Exception ex)
@@ -1051,13 +1051,13 @@ namespace BELDETOR.Biometria.Inscripcion
         /// Returns null after writing the status when the bitmap cannot be read. Otherwise it
         /// returns a grayscale image with the source's resolution.
         /// </summary>
-        private NGrayscaleImage openBitmap(Bitmap ea)
+        private NGrayscaleImage openBitmap(Bitmap bitmap)
         {
             NImage image = null;
 
             try
             {
-                image = NImage.FromBitmap(ea);
+                image = NImage.FromBitmap(bitmap);
             }
             catch (Exception ax)
             {
@@ -1171,8 +1171,8 @@ namespace BELDETOR.Biometria.Inscripcion
                 
                 // The check runs on a grayscale copy rebuilt through a Bitmap, not on the image
                 // passed in.
-                Bitmap ea = huella.ToBitmap();
-                NGrayscaleImage image = openBitmap(ea);
+                Bitmap bitmap = huella.ToBitmap();
+                NGrayscaleImage image = openBitmap(bitmap);
 
                 NFRecord tempHuella = Data.NFExtractor.Extract(image, NFPosition.Unknown, NFImpressionType.LiveScanPlain, out status);
                 if (tempHuella != null)
@@ -1211,8 +1211,8 @@ namespace BELDETOR.Biometria.Inscripcion
                     MemoryStream memory = new MemoryStream();
                     picResultado.Image.Save(memory, ImageFormat.Bmp);
                     memory.Position = 0;
-                    Bitmap ea = (Bitmap)Image.FromStream(memory);
-                    NGrayscaleImage image = openBitmap(ea);
+                    Bitmap bitmap = (Bitmap)Image.FromStream(memory);
+                    NGrayscaleImage image = openBitmap(bitmap);
 
                     NFRecord tempHuella = Data.NFExtractor.Extract(image, NFPosition.Unknown, NFImpressionType.LiveScanPlain, out status);
                     if (tempHuella != null)

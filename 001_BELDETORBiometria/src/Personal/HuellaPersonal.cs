@@ -333,10 +333,10 @@ namespace BELDETOR.Biometria.Personal
                 if (resultImages[availableCount] != null) resultImages[availableCount].Dispose();
                 resultImages[availableCount] = image2;
                 resultImage = image2;
-                using (NImage image3 = NImages.GetGrayscaleColorWrapper(image2, resultImageMinColor, resultImageMaxColor))
+                using (NImage wrapper = NImages.GetGrayscaleColorWrapper(image2, resultImageMinColor, resultImageMaxColor))
                 {
                     if (resultBitmaps[availableCount] != null) resultBitmaps[availableCount].Dispose();
-                    resultBitmaps[availableCount] = image3.ToBitmap();
+                    resultBitmaps[availableCount] = wrapper.ToBitmap();
                 }
 
                 // A clone is kept for generalization because the template itself goes to nfView2,
@@ -971,11 +971,11 @@ namespace BELDETOR.Biometria.Personal
         /// <summary>
         /// Reconoce la imagen de la huella
         /// </summary>
-        public void RecognizeBitmap(Bitmap ea)
+        public void RecognizeBitmap(Bitmap bitmap)
         {
             try
             {
-                NGrayscaleImage image = openBitmap(ea);
+                NGrayscaleImage image = openBitmap(bitmap);
                 // fromFile is true for bitmaps and false for scanner images; OnImage does not
                 // branch on it.
                 OnImage(image, String.Format("Imagen cargada del bitmap "), true);
@@ -990,13 +990,13 @@ namespace BELDETOR.Biometria.Personal
         /// <summary>
         /// Carga un bitmap en imagen
         /// </summary>
-        /// <param name="ea"> bitmap a convertir</param>
-        private NGrayscaleImage openBitmap(Bitmap ea)
+        /// <param name="bitmap"> bitmap a convertir</param>
+        private NGrayscaleImage openBitmap(Bitmap bitmap)
         {
             NImage image = null;
             try
             {
-                image = NImage.FromBitmap(ea);
+                image = NImage.FromBitmap(bitmap);
 
             }
             catch (Exception ex)
@@ -1008,10 +1008,10 @@ namespace BELDETOR.Biometria.Personal
                 return null;
             }
 
-            float resolution = image.HorzResolution;
-            float resolution2 = image.VertResolution;
+            float resolutionHorz = image.HorzResolution;
+            float resolutionVert = image.VertResolution;
             // Converts to grayscale while keeping the bitmap's horizontal and vertical resolution.
-            return (NGrayscaleImage)NImage.FromImage(NPixelFormat.Grayscale, 0, resolution, resolution2, image);
+            return (NGrayscaleImage)NImage.FromImage(NPixelFormat.Grayscale, 0, resolutionHorz, resolutionVert, image);
 
         }
 
@@ -1097,14 +1097,14 @@ namespace BELDETOR.Biometria.Personal
             try
             {
                 NfeExtractionStatus Estado;
-                Bitmap hu;
+                Bitmap bitmap;
                 NGrayscaleImage Imagen;
                 NFRecord Patron;
                 // The check runs on a bitmap copy, so this trial extraction does not touch the
                 // caller's image.
-                hu = huella.ToBitmap();
+                bitmap = huella.ToBitmap();
 
-                Imagen = openBitmap(hu);
+                Imagen = openBitmap(bitmap);
                 Patron = DataPersonal.NFExtractor.Extract(Imagen, NFPosition.Unknown, NFImpressionType.LiveScanPlain, out Estado);
                 // Only a null template rejects the image; the extraction status is not examined.
                 if (Patron != null)
