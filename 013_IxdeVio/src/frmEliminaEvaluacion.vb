@@ -99,7 +99,7 @@ Public Class frmEliminaEvaluacion
 
         Dim lstEvDPNinoExtDto As New List(Of EvDProgramacionNinoExamenExtendedDto)
         Dim evalDto As New EvDProgramacionNinoExamenDto
-        evalDto.sCURPNino = txtCurp.Text.ToString
+        evalDto.sCURPNino = txtCurp.Text
         Dim cmd As New EvDBuscarEvaluacionesEliminarCmd(evalDto)
         dc = cmd.Execute()
         If dc.Count > 0 Then

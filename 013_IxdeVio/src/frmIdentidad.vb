@@ -66,7 +66,7 @@ Public Class frmIdentidad
             _oid.sConfirmPwd = txtConfirmPass.Text
             ' The picker uses the Short format, so its text holds only the date and parses back,
             ' in the current culture, to midnight of that day.
-            _oid.dTiempoVida = Convert.ToDateTime(dateExpiPass.Text.ToString())
+            _oid.dTiempoVida = Convert.ToDateTime(dateExpiPass.Text)
             ' Stored as text in the current culture's date and time format, not as a DateTime.
             _oid.sFecPwd = CType(System.DateTime.Now, String)
             _oid.sActivo = "1"

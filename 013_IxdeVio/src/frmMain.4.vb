@@ -475,7 +475,7 @@ Partial Public Class frmMain
     Private Function EdadEnDiasMenor(CURPMenor As String) As Integer
         ' The string is day-first, so Convert.ToDateTime depends on the current culture reading
         ' dd/MM/yyyy. The century is always fixed to 20.
-        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).ToString.PadLeft(2, "0"c) & "/" & _
+        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).PadLeft(2, "0"c) & "/" & _
                          Integer.Parse(Mid(Trim(CURPMenor), 7, 2)).ToString.PadLeft(2, "0"c) & "/" & _
                          "20" & Mid(Trim(CURPMenor), 5, 2)
         Dim lfechaNac As Date = Convert.ToDateTime(lsFecha)
@@ -489,7 +489,7 @@ Partial Public Class frmMain
     ''' Same parsing rules as EdadEnDiasMenor; keep both in step if the format changes.
     ''' </summary>
     Private Function fechaNacimientoMenor(CURPMenor As String) As Date
-        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).ToString.PadLeft(2, "0"c) & "/" & _
+        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).PadLeft(2, "0"c) & "/" & _
                           Integer.Parse(Mid(Trim(CURPMenor), 7, 2)).ToString.PadLeft(2, "0"c) & "/" & _
                           "20" & Mid(Trim(CURPMenor), 5, 2)
         Dim lfechaNac As Date = Convert.ToDateTime(lsFecha)

@@ -85,7 +85,7 @@ Partial Public Class frmReportes
         resultado.getBookmarks().getByName("diaInicial").getAnchor().String = dtSemana.Value.Date.Day
         resultado.getBookmarks().getByName("diaFinal").getAnchor().String = dFfin.Day
         ' The month name is written in the current culture's language.
-        resultado.getBookmarks().getByName("mesFinal").getAnchor().String = Format(dFfin.Date, "MMMM").ToString
+        resultado.getBookmarks().getByName("mesFinal").getAnchor().String = Format(dFfin.Date, "MMMM")
         resultado.getBookmarks().getByName("anioFinal").getAnchor().String = dFfin.Year
 
         ' Row 1 of the first table is the header and the template has one empty data row, so data

@@ -97,7 +97,7 @@ Partial Public Class frmReportes
                 objTables.getTextTables.getByIndex(0).getCellByName("B2").String = dtoLocClues.sDescripcion
 
                 ' The month name comes from the current culture, then is uppercased.
-                objTables.getTextTables.getByIndex(0).getCellByName("D1").String = Format(dtIni.Value.Date, "MMMM").ToString.ToUpper
+                objTables.getTextTables.getByIndex(0).getCellByName("D1").String = Format(dtIni.Value.Date, "MMMM").ToUpper
 
                 ' Needs at least one delegation in the list. An empty list throws here and the
                 ' Catch below reports it.

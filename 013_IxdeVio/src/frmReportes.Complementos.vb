@@ -119,7 +119,7 @@ Partial Public Class frmReportes
         Dim resultado As Microsoft.Office.Interop.Word.Document = oWord.Documents(1)
         resultado.Bookmarks("diaInicial").Range.Text = dtSemana.Value.Date.Day
         resultado.Bookmarks("diaFinal").Range.Text = dFfin.Day
-        resultado.Bookmarks("mesFinal").Range.Text = Format(dFfin.Date, "MMMM").ToString
+        resultado.Bookmarks("mesFinal").Range.Text = Format(dFfin.Date, "MMMM")
         resultado.Bookmarks("anioFinal").Range.Text = dFfin.Year
 
         Dim nn As Integer = 2

@@ -76,7 +76,7 @@ Public Class frmSrvWindows
         If valor Is Nothing = True Or valor Is DBNull.Value Then
             Return ""
         Else
-            Return CStr(valor).ToString
+            Return CStr(valor)
         End If
     End Function
     Private Function EstadoServicio() As Boolean
