@@ -9,7 +9,7 @@ Public Class FrmPruebas
             Dim x As Integer = CInt(CDbl(TextValidator1.Text) / CDbl(TextValidator2.Text))
         Catch ex As Exception
             Dim excList As New ExceptionList
-            Dim error_ As New FatalException(ex.Message, CStr(0))
+            Dim error_ As New FatalException(ex.Message, "0")
             excList.Add(error_)
             RedirectToErrorForm("Página de Prueba", "- Error generado : ", excList)
         End Try

@@ -931,7 +931,7 @@ Public Class frmReportesPersonal
 
         Catch exc As Exception
             Dim exceptionList As New ExceptionList()
-            Dim exceptionFatal = New FatalException(exc.Message, CStr(0))
+            Dim exceptionFatal = New FatalException(exc.Message, "0")
             exceptionList.Add(exceptionFatal)
             RedirectToErrorForm("Reportes de Personal", "- Generar Reporte : ", exceptionList)
 

@@ -15,7 +15,7 @@ Public Class frmVacunaAdicional
     ''' <summary>
     ''' Vaccine type key sent to the search. Only vaccines of this type fill the list.
     ''' </summary>
-    Private eCveVacunaAdicional As String = CStr(3)
+    Private eCveVacunaAdicional As String = "3"
     Private nuevaDosis As Boolean = False
 
 #Region " Métodos "
@@ -97,10 +97,10 @@ Public Class frmVacunaAdicional
                 ' Vaccine keys 16 and 17 take a fixed dose number and never set nuevaDosis,
                 ' whatever the lookup returns.
                 nuevaDosis = False
-                lblDosis.Text = CStr(4)
+                lblDosis.Text = "4"
             ElseIf cartilla.sCveVacuna = 17 Then
                 nuevaDosis = False
-                lblDosis.Text = CStr(2)
+                lblDosis.Text = "2"
             Else
                 ' For every other vaccine nuevaDosis is True only when the lookup finds no
                 ' existing dose.
