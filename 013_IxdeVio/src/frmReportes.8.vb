@@ -65,7 +65,7 @@ Partial Public Class frmReportes
         Dim losreportes As New List(Of BELDETOR.Dto.ControlPoblacion.ReporteEstadisticoDto)
         ' Execute returns the error list. Fatal errors go to the error form and the rest to the
         ' validation form. In both cases no report is produced.
-        Me.Errores = DirectCast(generaReporte, BELDETOR.Command.AbstractCmd).Execute()
+        Me.Errores = generaReporte.Execute()
         If Me.Errores.Count > 0 Then
             If (ErrorHandler.HasFatalErrors(Me.Errores)) Then
                 Me.Errores.OrderBySeverity()
