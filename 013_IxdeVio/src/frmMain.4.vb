@@ -481,8 +481,7 @@ Partial Public Class frmMain
         Dim lfechaNac As Date = Convert.ToDateTime(lsFecha)
         Dim oTime As TimeSpan = Date.Now() - lfechaNac
         ' TimeSpan.Days counts whole days only; a partial day is dropped.
-        Dim diasEdad As Integer = oTime.Days
-        Return diasEdad
+        Return oTime.Days
 
     End Function
     ''' <summary>
@@ -492,8 +491,7 @@ Partial Public Class frmMain
         Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).PadLeft(2, "0"c) & "/" & _
                           Integer.Parse(Mid(Trim(CURPMenor), 7, 2)).ToString.PadLeft(2, "0"c) & "/" & _
                           "20" & Mid(Trim(CURPMenor), 5, 2)
-        Dim lfechaNac As Date = Convert.ToDateTime(lsFecha)
-        Return lfechaNac
+        Return Convert.ToDateTime(lsFecha)
 
     End Function
     ''' <summary>
