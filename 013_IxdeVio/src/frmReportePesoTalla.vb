@@ -117,7 +117,7 @@ Public Class frmReportePesoTalla
 
             If listResultDto IsNot Nothing Then
                 If listResultDto.Count = 0 Then
-                    MsgBox("No hay registros con Alteración de peso en ese rango de fechas", 64, Nothing)
+                    MsgBox("No hay registros con Alteración de peso en ese rango de fechas", MsgBoxStyle.Information, Nothing)
                     Exit Sub
                 End If
             Else
@@ -243,7 +243,7 @@ Public Class frmReportePesoTalla
                 excelApp.DisplayAlerts = False
                 excelApp.Quit()
             End If
-            MsgBox("No se puede mostrar el reporte", 64, Nothing)
+            MsgBox("No se puede mostrar el reporte", MsgBoxStyle.Information, Nothing)
         Finally
             ' The thread culture is restored on every path, including the early exits.
             Thread.CurrentThread.CurrentCulture = oldCI
@@ -263,7 +263,7 @@ Public Class frmReportePesoTalla
 
             If listResultDto IsNot Nothing Then
                 If listResultDto.Count = 0 Then
-                    MsgBox("No hay registros con Alteración de peso en ese rango de fechas", 64, Nothing)
+                    MsgBox("No hay registros con Alteración de peso en ese rango de fechas", MsgBoxStyle.Information, Nothing)
                     Exit Sub
                 End If
             Else
@@ -440,7 +440,7 @@ Public Class frmReportePesoTalla
 
             If datosDelListado IsNot Nothing Then
                 If datosDelListado.Count = 0 Then
-                    MsgBox("No hay registros para este mes", 64, Nothing)
+                    MsgBox("No hay registros para este mes", MsgBoxStyle.Information, Nothing)
                     Exit Sub
                 End If
             Else
@@ -512,7 +512,7 @@ Public Class frmReportePesoTalla
                 excelApp.DisplayAlerts = False
                 excelApp.Quit()
             End If
-            MsgBox("No se puede mostrar el reporte", 64, Nothing)
+            MsgBox("No se puede mostrar el reporte", MsgBoxStyle.Information, Nothing)
         Finally
             Thread.CurrentThread.CurrentCulture = oldCI
         End Try
@@ -534,7 +534,7 @@ Public Class frmReportePesoTalla
             datosDelListado = DataTableToLista(DgPesoTalla.DataSource)
             If datosDelListado IsNot Nothing Then
                 If datosDelListado.Count = 0 Then
-                    MsgBox("No hay registros para este mes", 64, Nothing)
+                    MsgBox("No hay registros para este mes", MsgBoxStyle.Information, Nothing)
                     Exit Sub
                 End If
             Else
