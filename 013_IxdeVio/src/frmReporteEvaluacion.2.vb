@@ -193,7 +193,7 @@ Partial Public Class frmReporteEvaluacion
                     ' becomes 26, and item 3 lands in row 29.
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "B" & (iFila + iFilaRespuesta).ToString).HorizontalAlignment = Microsoft.Office.Interop.Excel.Constants.xlCenter
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "B" & (iFila + iFilaRespuesta).ToString).VerticalAlignment = Microsoft.Office.Interop.Excel.Constants.xlCenter
-                    xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "B" & (iFila + iFilaRespuesta).ToString).ReadingOrder = -5002
+                    xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "B" & (iFila + iFilaRespuesta).ToString).ReadingOrder = Microsoft.Office.Interop.Excel.Constants.xlContext
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "B" & (iFila + iFilaRespuesta).ToString).Orientation = 90
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "B" & (iFila + iFilaRespuesta).ToString).MergeCells = True
                     xlapplication.Cells(iFila + iFilaResultado, 2) = sAreaActual
@@ -203,7 +203,7 @@ Partial Public Class frmReporteEvaluacion
 
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "C" & (iFila + iFilaResultado).ToString).HorizontalAlignment = Microsoft.Office.Interop.Excel.Constants.xlRight
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "C" & (iFila + iFilaResultado).ToString).VerticalAlignment = Microsoft.Office.Interop.Excel.Constants.xlCenter
-                    xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "C" & (iFila + iFilaResultado).ToString).ReadingOrder = -5002
+                    xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "C" & (iFila + iFilaResultado).ToString).ReadingOrder = Microsoft.Office.Interop.Excel.Constants.xlContext
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "C" & (iFila + iFilaResultado).ToString).MergeCells = True
                     xlapplication.Cells(iFila + iFilaResultado, 2) = "Resultados"
                     xlapplication.Range("B" & (iFila + iFilaResultado).ToString, "H" & (iFila + iFilaResultado).ToString).Interior.ColorIndex = 15
