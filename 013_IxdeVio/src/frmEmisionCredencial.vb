@@ -54,7 +54,7 @@ Public Class frmEmisionCredencial
 
             End If
 
-            If listCredenciales(Indice).iCveEstatus = 8 OrElse listCredenciales(Indice).iCveEstatus = 0 Then
+            If listCredenciales(Indice).iCveEstatus = ECredencial.BAJA OrElse listCredenciales(Indice).iCveEstatus = 0 Then
 
                 btnCrearCredencial.Visible = True
                 btnCancelarCredencial.Visible = False
@@ -188,7 +188,7 @@ Public Class frmEmisionCredencial
             credencialDto.sCURPNino = Curp
             credencialDto.siFolio = listCredenciales(Indice).siFolio
             ' Status 8 is what ActivarBotones treats as creatable again.
-            credencialDto.iCveEstatus = 8
+            credencialDto.iCveEstatus = ECredencial.BAJA
             credencialDto.bPuedeImprimirse = False
 
             Dim cancelar As New ExpCancelarCredencialCmd(credencialDto)

@@ -108,7 +108,7 @@ Partial Public Class frmExamenMedico
         RegistraExamenMedico()
         If dc.Count = 0 And EstadoFormularioAcciones = "2" Then
             If _apto Then
-                SolicitudDto.iCveEstatus = 2
+                SolicitudDto.iCveEstatus = EEstatus.Tramite
                 SolicitudDto.dFechaCancelacion = Nothing
                 SolicitudDto.iIdMotivoCancelacion = Nothing
                 SolicitudDto.iIdMedioCancelacion = Nothing

@@ -502,7 +502,7 @@ Partial Public Class frmMain
 
 
         Dim uniDto As New UnidadDto
-        dto.iCveEstatus = 2 ' Estatus tramitado
+        dto.iCveEstatus = EEstatus.Tramite ' Estatus tramitado
         dto.dFechaTramite = Date.Now
         Dim infoGuarderia As New Web.Service.InformacionGuarderia
         uniDto.sCveDelegacion = infoGuarderia.ClaveDelegacion
