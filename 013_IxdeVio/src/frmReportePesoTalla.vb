@@ -257,7 +257,7 @@ Public Class frmReportePesoTalla
         Dim objServiceManager, objSheets, objSheet, objRoot As Object
         Dim Rincrement As Short
 
-        Dim son As String
+        Dim rutaPlantilla As String
         Dim param(0) As Object
         Try
 
@@ -272,9 +272,9 @@ Public Class frmReportePesoTalla
 
             Cursor.Current = Cursors.WaitCursor
 
-            son = gsAppPath & "rptAlteracionPeso_OO.xls"
+            rutaPlantilla = gsAppPath & "rptAlteracionPeso_OO.xls"
 
-            objServiceManager = OOoTools.OpenDocumentOpenOffice(son)
+            objServiceManager = OOoTools.OpenDocumentOpenOffice(rutaPlantilla)
 
             objSheets = objServiceManager.Sheets
             objSheet = objSheets.getByIndex(0)
@@ -526,7 +526,7 @@ Public Class frmReportePesoTalla
         Dim objServiceManager, objSheets, objSheet, objRoot As Object
 
         Dim Rincrement As Short
-        Dim son As String
+        Dim rutaPlantilla As String
         Dim param(0) As Object
         Dim datosDelListado As New List(Of NinoTallaPesoExtendedDto)
         Try
@@ -549,9 +549,9 @@ Public Class frmReportePesoTalla
 
             Cursor.Current = Cursors.WaitCursor
 
-            son = Constants.gsAppPath & "rptListadoNinosCorrespondenTomaPesoTalla2_OO.xls"
+            rutaPlantilla = Constants.gsAppPath & "rptListadoNinosCorrespondenTomaPesoTalla2_OO.xls"
 
-            objServiceManager = OOoTools.OpenDocumentOpenOffice(son)
+            objServiceManager = OOoTools.OpenDocumentOpenOffice(rutaPlantilla)
 
             objSheets = objServiceManager.Sheets
             objSheet = objSheets.getByIndex(0)
