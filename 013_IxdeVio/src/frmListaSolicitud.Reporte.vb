@@ -8,8 +8,6 @@ Partial Public Class frmListaSolicitud
 
     Private Function ReporteSolicitudes() As Boolean
 
-        Dim Exito As Boolean = False
-
         If listSolicitudPendiente.Count = 0 Then
             MsgBox("No hay información de Solicitudes", MsgBoxStyle.Information, "Solicitudes Pendientes")
             Exit Function
@@ -55,8 +53,7 @@ Partial Public Class frmListaSolicitud
         Next
 
         xlWorkSht.Application.Visible = True
-        Exito = True
-        Return Exito
+        Return True
     End Function
 
 End Class

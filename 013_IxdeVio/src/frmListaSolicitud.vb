@@ -120,7 +120,6 @@ Public Class frmListaSolicitud
 
 #Region "Variables"
         Dim AlSolicitud As ArrayList = New ArrayList()
-        Dim Exito As Boolean = False
 
         Dim rutaDocumento As String
 #End Region
@@ -198,10 +197,7 @@ Public Class frmListaSolicitud
             iAnio = 0
             iMeses = 0
         Next
-        Exito = True
-
-
-        Return Exito
+        Return True
     End Function
 
 
