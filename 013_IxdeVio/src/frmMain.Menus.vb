@@ -475,25 +475,23 @@ Partial Public Class frmMain
     Private Function EdadEnDiasMenor(CURPMenor As String) As Integer
         ' The string is day-first, so Convert.ToDateTime depends on the current culture reading
         ' dd/MM/yyyy. The century is always fixed to 20.
-        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).ToString.PadLeft(2, "0"c) & "/" & _
+        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).PadLeft(2, "0"c) & "/" & _
                          Integer.Parse(Mid(Trim(CURPMenor), 7, 2)).ToString.PadLeft(2, "0"c) & "/" & _
                          "20" & Mid(Trim(CURPMenor), 5, 2)
         Dim lfechaNac As Date = Convert.ToDateTime(lsFecha)
         Dim oTime As TimeSpan = Date.Now() - lfechaNac
         ' TimeSpan.Days counts whole days only; a partial day is dropped.
-        Dim diasEdad As Integer = oTime.Days
-        Return diasEdad
+        Return oTime.Days
 
     End Function
     ''' <summary>
     ''' Same parsing rules as EdadEnDiasMenor; keep both in step if the format changes.
     ''' </summary>
     Private Function fechaNacimientoMenor(CURPMenor As String) As Date
-        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).ToString.PadLeft(2, "0"c) & "/" & _
+        Dim lsFecha As String = Mid(Trim(CURPMenor), 9, 2).PadLeft(2, "0"c) & "/" & _
                           Integer.Parse(Mid(Trim(CURPMenor), 7, 2)).ToString.PadLeft(2, "0"c) & "/" & _
                           "20" & Mid(Trim(CURPMenor), 5, 2)
-        Dim lfechaNac As Date = Convert.ToDateTime(lsFecha)
-        Return lfechaNac
+        Return Convert.ToDateTime(lsFecha)
 
     End Function
     ''' <summary>
@@ -504,7 +502,7 @@ Partial Public Class frmMain
 
 
         Dim uniDto As New UnidadDto
-        dto.iCveEstatus = 2 ' Estatus tramitado
+        dto.iCveEstatus = EEstatus.Tramite ' Estatus tramitado
         dto.dFechaTramite = Date.Now
         Dim infoGuarderia As New Web.Service.InformacionGuarderia
         uniDto.sCveDelegacion = infoGuarderia.ClaveDelegacion
