@@ -38,9 +38,9 @@ Public Class frmGenera
     End Sub
 
     Private Sub btnGenerar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGenerar.Click
-        Dim sNticArchivoBackUpNew As String = "beldetor.bak"
-        Dim sNticArchivoBackUpData As String = "bdsiag.mdf"
-        Dim sNticArchivoBackUpLog As String = "bdsiag.ldf"
+        Dim sNombreArchivoBackUpNew As String = "beldetor.bak"
+        Dim sNombreArchivoBackUpData As String = "bdsiag.mdf"
+        Dim sNombreArchivoBackUpLog As String = "bdsiag.ldf"
 
         ' The folder is treated as the instance root. BACKUP and Data are created under it if
         ' missing.
@@ -59,9 +59,9 @@ Public Class frmGenera
         ' The bundled backup is looked for one level above the executable's folder, e.g.
         ' C:\App\bin\setup.exe gives C:\App\beldetor.bak.
         Dim fiAplicacion As New FileInfo(Path.GetFullPath(System.Reflection.Assembly.GetEntryAssembly().Location))
-        Dim fiBackUpNew As New FileInfo(fiAplicacion.Directory.Parent.FullName & "\" & sNticArchivoBackUpNew)
-        Dim fiBackUpDataMDF As New FileInfo(diDataDirectory.FullName & "\" & sNticArchivoBackUpData)
-        Dim fiBackUpDataLDF As New FileInfo(diDataDirectory.FullName & "\" & sNticArchivoBackUpLog)
+        Dim fiBackUpNew As New FileInfo(fiAplicacion.Directory.Parent.FullName & "\" & sNombreArchivoBackUpNew)
+        Dim fiBackUpDataMDF As New FileInfo(diDataDirectory.FullName & "\" & sNombreArchivoBackUpData)
+        Dim fiBackUpDataLDF As New FileInfo(diDataDirectory.FullName & "\" & sNombreArchivoBackUpLog)
 
         ' Any existing bdsiag data and log files in Data are deleted first, so the command always
         ' receives unused target paths.
