@@ -68,29 +68,29 @@ Public Class DataSyncAseguradoCmd
         Dim dtosEnviados As List(Of AseguradoDto)
         ' When no records are pending, nothing is sent and the dto keeps the central count and
         ' status it arrived with.
-        If DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Count > 0 Then
+        If EnvioInformacion.Instancia.DatosAsegurado.Count > 0 Then
             dtosEnviados = EnviarAsegurados()
             ActualizaStatusEnvioAsegurado(dtosEnviados)
             ' The central count is the number of records queued for sending, not a figure returned
             ' by the server, and it is set even when some records were rejected.
-            dto.iNumeroRegistrosCentral = DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Count
+            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosAsegurado.Count
             dto.bEstatus = True
 
         End If
 
         ' The singleton is shared, so it is cleared first to make sure only this table's count
         ' goes out in the following send.
-        DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Clear()
+        EnvioInformacion.Instancia.DatosConteoTablas.Clear()
         Dim bdto As New ConteoTablasDto
         bdto.NombreTable = dto.sNombreTabla
         bdto.NumeroRegistros = dto.iNumeroRegistros
         bdto.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
         bdto.Estatus = dto.bEstatus
-        DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Add(bdto)
+        EnvioInformacion.Instancia.DatosConteoTablas.Add(bdto)
 
         Dim dtosConteoTablas As List(Of ConteoTablasDto)
         ' This always holds because one entry was added just above.
-        If DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Count > 0 Then
+        If EnvioInformacion.Instancia.DatosConteoTablas.Count > 0 Then
             dtosConteoTablas = ip.EnvioConteoTablas
         End If
 
@@ -243,7 +243,7 @@ Public Class DataSyncAseguradoCmd
 
             ' Cleared first so records queued by an earlier run on the shared singleton are not
             ' sent again.
-            DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Clear()
+            EnvioInformacion.Instancia.DatosAsegurado.Clear()
             For Each dto As BELDETOR.Dto.AseguradoDto In cltses
                 Dim newDto As New AseguradoDto
                 newDto.sApellidoPaterno = dto.sApellidoPaterno
@@ -278,7 +278,7 @@ Public Class DataSyncAseguradoCmd
                 ' The photo bytes travel only in this outbound direction.
                 newDto.Foto = dto.btFoto
 
-                DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Add(newDto)
+                EnvioInformacion.Instancia.DatosAsegurado.Add(newDto)
             Next
 
             ' On the catch path the function falls through and returns False, the Boolean default.

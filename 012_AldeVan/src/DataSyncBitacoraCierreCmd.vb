@@ -165,7 +165,7 @@ Public Class DataSyncBitacoraCierreCmd
                            Where lis.sMensaje.Length > 0
                           Select lis).ToList()
             For Each cat As BitacoraCierreDtoSync In lstMensajes
-                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(CType(cat, BitacoraCierreDtoSync).sMensaje))
+                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(cat.sMensaje))
             Next
         Catch ex As Exception
             ' Only a WebException gets a status-based message. Any other exception adds its own

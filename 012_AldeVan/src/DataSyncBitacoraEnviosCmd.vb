@@ -168,7 +168,7 @@ Public Class DataSyncBitacoraEnviosCmd
                            Where Not String.IsNullOrEmpty(lis.sMensaje)
                           Select lis).ToList()
             For Each cat As BitacoraEnviosDtoSync In lstMensajes
-                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(CType(cat, BitacoraEnviosDtoSync).sMensaje))
+                ExceptionList.Add(New BELDETOR.Framework.Exceptions.AbstractException(cat.sMensaje))
             Next
         Catch ex As Exception
             blnErrorEnvio = True

@@ -69,25 +69,25 @@ Public Class DataSyncEmpresaAseguradoCmd
         singleton.PrgBarSync = prgBarSync
         singleton.UrlServer = strServer
         GenerarListadoEmpresaAsegurado()
-        If (CType(Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado, System.Collections.ArrayList).Count > 0) Then
+        If (Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado.Count > 0) Then
             Dim listEmpresaAsegurado As List(Of IxdeVio.Web.Service.wsBeldetorSyncSmartClient.EmpresaAseguradoDto)
             listEmpresaAsegurado = EnviarEmpresaAsegurado()
             ' The central count is the number of records queued for sending, not a figure returned
             ' by the service. When nothing was queued, iNumeroRegistrosCentral and bEstatus keep
             ' whatever values the caller put in the dto.
-            dto.iNumeroRegistrosCentral = CType(Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado, System.Collections.ArrayList).Count
+            dto.iNumeroRegistrosCentral = Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado.Count
             dto.bEstatus = True
         End If
         ' The count list is cleared first, so the send below carries only this table's row. After
         ' the Add, the Count check is always true.
-        CType(Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas, System.Collections.ArrayList).Clear()
+        Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Clear()
         Dim newConteoTablasDto As IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto = New IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto()
         newConteoTablasDto.NombreTable = dto.sNombreTabla
         newConteoTablasDto.NumeroRegistros = dto.iNumeroRegistros
         newConteoTablasDto.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
         newConteoTablasDto.Estatus = dto.bEstatus
-        CType(Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas, System.Collections.ArrayList).Add(newConteoTablasDto)
-        If (CType(Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas, System.Collections.ArrayList).Count > 0) Then
+        Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Add(newConteoTablasDto)
+        If (Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Count > 0) Then
             Dim listEmpresaAsegurado As List(Of IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto)
             listEmpresaAsegurado = singleton.EnvioConteoTablas()
         End If
@@ -121,7 +121,7 @@ Public Class DataSyncEmpresaAseguradoCmd
             Dim DaoEmpresaAfiliado As BELDETOR.Dao.EmpresaAseguradoDao = New BELDETOR.Dao.EmpresaAseguradoDao(Me.sqlConnection, Me.sqlTransaction)
             Dim listAsegurado As List(Of BELDETOR.Dto.EmpresaAseguradoDto)
             listAsegurado = DaoEmpresaAfiliado.SEARCH_EMPRESAASEGURADO_SYNC()
-            CType(Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado, System.Collections.ArrayList).Clear()
+            Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado.Clear()
             For Each asegurado In listAsegurado
                 Dim emp As New IxdeVio.Web.Service.wsBeldetorSyncSmartClient.EmpresaAseguradoDto
                 emp.sNSS = asegurado.sNSS
@@ -144,7 +144,7 @@ Public Class DataSyncEmpresaAseguradoCmd
                 emp.siCveEntidadFederativa = asegurado.siCveEntidadFederativa
                 emp.sHorarioObservaciones = asegurado.sHorarioObservaciones
 
-                CType(Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado, System.Collections.ArrayList).Add(emp)
+                Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado.Add(emp)
             Next
 
             Return bResult

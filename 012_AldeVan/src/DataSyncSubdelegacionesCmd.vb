@@ -178,7 +178,7 @@ Public Class DataSyncSubdelegacionesCmd : Inherits AbstractCmd
                           Select lis).ToList()
 
                 For Each lisDto In result
-                    ExceptionList.Add(New AbstractException(CStr(lisDto.sMensaje)))
+                    ExceptionList.Add(New AbstractException(lisDto.sMensaje))
                 Next
 
             Catch ex As Exception

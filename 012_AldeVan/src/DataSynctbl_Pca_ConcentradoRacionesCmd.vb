@@ -68,12 +68,12 @@ Public Class DataSynctbl_Pca_ConcentradoRacionesCmd
 
         ' With no queued rows, the dto keeps whatever iNumeroRegistrosCentral and bEstatus it
         ' already had.
-        If DirectCast(EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones, System.Collections.ArrayList).Count > 0 Then
+        If EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones.Count > 0 Then
             Dim lstPca_ConcentradoRaciones = Me.EnviarPca_ConcentradoRaciones()
             Me.ActualizaStatusEnvioPca_ConcentradoRaciones(lstPca_ConcentradoRaciones)
             ' This counts the rows queued, not the rows the server accepted. For example, 12 rows
             ' queued gives 12 even if some come back with sMensaje errors.
-            Me.dto.iNumeroRegistrosCentral = DirectCast(EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones, System.Collections.ArrayList).Count()
+            Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones.Count()
             ' Set whenever rows were queued, even when the send failed, because
             ' EnviarPca_ConcentradoRaciones catches its own exceptions.
             Me.dto.bEstatus = True
@@ -81,16 +81,16 @@ Public Class DataSynctbl_Pca_ConcentradoRacionesCmd
 
         ' DatosConteoTablas is shared, so it is emptied first and only this table's count row is
         ' sent.
-        DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, System.Collections.ArrayList).Clear()
+        EnvioInformacion.Instancia.DatosConteoTablas.Clear()
 
         Dim dtoWS As wsBeldetorSyncSmartClient.ConteoTablasDto = New wsBeldetorSyncSmartClient.ConteoTablasDto()
         dtoWS.NombreTable = Me.dto.sNombreTabla
         dtoWS.NumeroRegistros = Me.dto.iNumeroRegistros
         dtoWS.NumeroRegistrosCentral = Me.dto.iNumeroRegistrosCentral
         dtoWS.Estatus = Me.dto.bEstatus
-        DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, System.Collections.ArrayList).Add(dtoWS)
+        EnvioInformacion.Instancia.DatosConteoTablas.Add(dtoWS)
 
-        If DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, System.Collections.ArrayList).Count() > 0 Then
+        If EnvioInformacion.Instancia.DatosConteoTablas.Count() > 0 Then
             proxy.EnvioConteoTablas()
         End If
 
@@ -127,7 +127,7 @@ Public Class DataSynctbl_Pca_ConcentradoRacionesCmd
 
             ' Clearing the shared list before filling it keeps records from an earlier command
             ' from being sent again.
-            DirectCast(EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones, System.Collections.ArrayList).Clear()
+            EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones.Clear()
 
             For Each dtoLinq As Pca_ConcentradoRacionesDto In listdtoPca_ConcentradoRaciones
                 Dim dtoWS As Pca_ConcentradoRacionesDtoSync = New Pca_ConcentradoRacionesDtoSync()
@@ -144,7 +144,7 @@ Public Class DataSynctbl_Pca_ConcentradoRacionesCmd
                 dtoWS.bPlaneado = dtoLinq.bPlaneado.Value
                 dtoWS.bAutomatico = dtoLinq.bAutomatico.Value
 
-                DirectCast(EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones, System.Collections.ArrayList).Add(dtoWS)
+                EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones.Add(dtoWS)
             Next
 
             Return resultado

@@ -74,12 +74,12 @@ Public Class DataSynctbl_Pca_MinutaDesarrollada_DetalleCmd
 
         ' With no local rows the detail send is skipped, and iNumeroRegistrosCentral and bEstatus
         ' keep the values the caller put in dto.
-        If CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle, ArrayList).Count > 0 Then
+        If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Count > 0 Then
             Dim listMinutaDesarrolladaDetalleEnviadas = EnviarPca_MinutaDesarrollada_Detalle()
             ActualizaStatusEnvioPca_MinutaDesarrollada_Detalle(listMinutaDesarrolladaDetalleEnviadas)
             ' The central count is the number of rows queued for sending, not the number returned
             ' by the server. For example, 12 queued rows give 12, whatever the response holds.
-            dto.iNumeroRegistrosCentral = CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle, ArrayList).Count
+            dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Count
 
             ' An estatus of 1 reports False; any other value reports True.
             If estatus = 1 Then
@@ -92,16 +92,16 @@ Public Class DataSynctbl_Pca_MinutaDesarrollada_DetalleCmd
 
         ' This list is shared with other table commands, so it is cleared first. Otherwise counts
         ' from an earlier table would be sent again with this one.
-        CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Clear()
+        IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Clear()
         Dim dtoWs As New IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto
         dtoWs.NombreTable = dto.sNombreTabla
         dtoWs.NumeroRegistros = dto.iNumeroRegistros
         dtoWs.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
         dtoWs.Estatus = dto.bEstatus
 
-        CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Add(dtoWs)
+        IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Add(dtoWs)
         ' Right after the Add, the list holds exactly one entry: this table's counts.
-        If CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Count > 0 Then
+        If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Count > 0 Then
             Dim listRespuesta = instanciaEnvioPtoCtrlLista.EnvioConteoTablas()
 
         End If
@@ -129,7 +129,7 @@ Public Class DataSynctbl_Pca_MinutaDesarrollada_DetalleCmd
             Dim listaPca_MinutaDesarrollada_Detalle As List(Of BELDETOR.Dto.Pca_MinutaDesarrollada_DetalleDto) = dao.SEARCH_PCA_MINUTA_DESARROLLADA_DETALLE_SYNC_ENV(estatus)
             ' Cleared before filling because the list lives on the shared instance. Without this,
             ' rows from a previous run would be sent twice.
-            CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle, ArrayList).Clear()
+            IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Clear()
 
 
             For Each listPca_MinutaDesarrollada_Detalle As BELDETOR.Dto.Pca_MinutaDesarrollada_DetalleDto In listaPca_MinutaDesarrollada_Detalle
@@ -158,7 +158,7 @@ Public Class DataSynctbl_Pca_MinutaDesarrollada_DetalleCmd
 
 
 
-                CType(IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle, ArrayList).Add(dtows)
+                IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Add(dtows)
 
 
 
