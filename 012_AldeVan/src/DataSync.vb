@@ -289,7 +289,7 @@ Public Class DataSync
     ''' method's name.
     ''' </summary>
     Public Function ObtieneCambiosDeServidor(ByVal ServBELDETORSync As String) As IxdeVio.Web.Service.wsBeldetorSyncSmartClient.DatosSync
-        Dim x As IxdeVio.Web.Service.wsBeldetorSyncSmartClient.DatosSync
+        Dim cambiosServidor As IxdeVio.Web.Service.wsBeldetorSyncSmartClient.DatosSync
         Dim resultado As String = "0"
         Dim mensaje As String = ""
         Dim proxySync As New IxdeVio.Web.Service.Proxy.ProxySync(ServBELDETORSync)
@@ -316,7 +316,7 @@ Public Class DataSync
                         versionSync.NumVersionCliente = dataVersionServerDTO.iVersion
                     End If
 
-                    x = proxySync.SyncCentralAUnidad(versionSync)
+                    cambiosServidor = proxySync.SyncCentralAUnidad(versionSync)
                 End If
             Catch xz As System.Net.WebException
                 Dim msg As String = ""
@@ -335,7 +335,7 @@ Public Class DataSync
                 mensaje = ex.ToString
                 Throw New Exception("Problema no identificado con la conexión al servidor." & vbCrLf & ex.ToString)
             End Try
-            Return x
+            Return cambiosServidor
         Catch ex As Exception
             Debug.Write("ActualizaCambiosEnServidor: " & ex.ToString)
             Dim bitacoraHistoricoSyncDto As New BitacoraHistoricoSyncDto
@@ -698,7 +698,7 @@ Public Class DataSync
     Public Shared Function InstalaServicioWindows() As Boolean
 
         Dim scServer As New ServiceProcess.ServiceController
-        Dim va As Boolean = False
+        Dim bExisteArchivo As Boolean = False
 
         ' The parent of the System folder, e.g. C:\Windows\System32 gives C:\Windows. The
         ' service folder goes at that drive's root, e.g. C:\BeldetorSyncSrvW.
@@ -715,11 +715,11 @@ Public Class DataSync
             ' The match is case-insensitive. The service executable must sit next to the entry
             ' assembly, or installation stops before anything is changed.
             If Path.GetFileName(str).ToLower = gsNombreServicioWindows.Trim.ToLower & ".exe" Then
-                va = True
+                bExisteArchivo = True
             End If
         Next
 
-        If Not va Then
+        If Not bExisteArchivo Then
             Throw New Exception("Archivo de Servicio Windows NO Encontrado")
         End If
 

@@ -239,12 +239,12 @@ Public Class DataSyncAseguradoCmd
 
         Try
             Dim dao As New AseguradoDao(sqlConnection, sqlTransaction)
-            Dim cltses = dao.SEARCH_ASEGURADOS_SYNC()
+            Dim lstAsegurados = dao.SEARCH_ASEGURADOS_SYNC()
 
             ' Cleared first so records queued by an earlier run on the shared singleton are not
             ' sent again.
             EnvioInformacion.Instancia.DatosAsegurado.Clear()
-            For Each dto As BELDETOR.Dto.AseguradoDto In cltses
+            For Each dto As BELDETOR.Dto.AseguradoDto In lstAsegurados
                 Dim newDto As New AseguradoDto
                 newDto.sApellidoPaterno = dto.sApellidoPaterno
                 newDto.sNSS = dto.sNSS

@@ -52,7 +52,7 @@ Public Class DataSyncNinosCmd
     End Function
 
     Protected Overrides Function PerformOperation() As Boolean
-        Dim flat As Boolean = True
+        Dim bResultado As Boolean = True
 
         ' The proxy is a shared single instance, so its lists outlive this command and are cleared
         ' before each fill.
@@ -72,12 +72,12 @@ Public Class DataSyncNinosCmd
 
         'ENVIO DE CATALOGOS
         IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Clear()
-        Dim dtoRest As New IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto
-        dtoRest.NombreTable = dto.sNombreTabla
-        dtoRest.NumeroRegistros = dto.iNumeroRegistros
-        dtoRest.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
-        dtoRest.Estatus = dto.bEstatus
-        IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Add(dtoRest)
+        Dim dtoConteo As New IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto
+        dtoConteo.NombreTable = dto.sNombreTabla
+        dtoConteo.NumeroRegistros = dto.iNumeroRegistros
+        dtoConteo.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
+        dtoConteo.Estatus = dto.bEstatus
+        IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Add(dtoConteo)
         Dim lbConteoTablas As List(Of IxdeVio.Web.Service.wsBeldetorSyncSmartClient.ConteoTablasDto)
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Count > 0 Then
             lbConteoTablas = proxy.EnvioConteoTablas()
@@ -86,7 +86,7 @@ Public Class DataSyncNinosCmd
         ' The empty message follows both sends.
         RaiseEvent MandaMensaje("")
         ' Always True; callers must inspect ExceptionList and validation errors to detect failure.
-        Return flat
+        Return bResultado
     End Function
 
     ''' <summary>

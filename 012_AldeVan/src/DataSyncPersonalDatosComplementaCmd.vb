@@ -97,8 +97,8 @@ Public Class DataSyncPersonalDatosComplementaCmd
     Dim bResult As Boolean = True
     Try
       ' The DAO uses this command's connection and transaction.
-      Dim mNormatividad As New PersonalDatosComplementariosDao(sqlConnection, sqlTransaction)
-      Dim ListPersonalDatosComplementa As List(Of PersonalDatosComplementariosDto) = mNormatividad.ObtenerPersonalDatosComplementaSync
+      Dim datosComplementaDao As New PersonalDatosComplementariosDao(sqlConnection, sqlTransaction)
+      Dim ListPersonalDatosComplementa As List(Of PersonalDatosComplementariosDto) = datosComplementaDao.ObtenerPersonalDatosComplementaSync
       ' The queue is emptied after the query succeeds. This stops records from an earlier run on
       ' the shared instance being sent again.
       Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalDatosComplementa.Clear()

@@ -113,12 +113,12 @@ Public Class DataSynctbl_EncBajaRespuestaCmd
 			EncBajaRespuestaDao = New EncBajaRespuestaDao(sqlConnection, sqlTransaction)
 			Dim resultados = EncBajaRespuestaDao.SEARCH_ENC_BAJA_RESPUESTA_SYNC()
 			For Each item In resultados
-				Dim newita As New BELDETOR.Dto.BDSIAGSync.EncBajaRespuestaDtoSync
-				newita.IdProgramacion = item.IdProgramacion
-				newita.IdCategoriaPregunta = item.IdCategoriaPregunta
-				newita.Respuesta = item.Respuesta
-				newita.RespuestaAbierta = item.RespuestaAbierta
-				EnvioInformacion.Instancia.DatosEncBajaRespuesta.Add(newita)
+				Dim respuestaSync As New BELDETOR.Dto.BDSIAGSync.EncBajaRespuestaDtoSync
+				respuestaSync.IdProgramacion = item.IdProgramacion
+				respuestaSync.IdCategoriaPregunta = item.IdCategoriaPregunta
+				respuestaSync.Respuesta = item.Respuesta
+				respuestaSync.RespuestaAbierta = item.RespuestaAbierta
+				EnvioInformacion.Instancia.DatosEncBajaRespuesta.Add(respuestaSync)
 			Next
 			Return isOk
 		Catch ex As Exception

@@ -57,9 +57,9 @@ Public Class DataSynctbl_Pca_CensoCmd
         Dim returnValue As Boolean = True
         ' The progress bar and server URL must be set on the shared instance before any send call
         ' uses them.
-        Dim instanciUOI As EnvioInformacion = EnvioInformacion.Instancia
-        instanciUOI.PrgBarSync = prgBarSync
-        instanciUOI.UrlServer = strServer
+        Dim instanciaEnvio As EnvioInformacion = EnvioInformacion.Instancia
+        instanciaEnvio.PrgBarSync = prgBarSync
+        instanciaEnvio.UrlServer = strServer
         GenerarListadoPca_Censo()
         Dim listaEnviada As List(Of Pca_CensoDtoSync)
         ' With no records marked for sync, nothing is sent, and the central count and status keep
@@ -83,7 +83,7 @@ Public Class DataSynctbl_Pca_CensoCmd
         EnvioInformacion.Instancia.DatosConteoTablas.Add(dtoAux)
         Dim resultado As List(Of wsBeldetorSyncSmartClient.ConteoTablasDto)
         If EnvioInformacion.Instancia.DatosConteoTablas.Count > 0 Then
-            resultado = instanciUOI.EnvioConteoTablas()
+            resultado = instanciaEnvio.EnvioConteoTablas()
         End If
         ' The empty message signals the end of this command, so listeners can clear the progress
         ' text.
@@ -111,16 +111,16 @@ Public Class DataSynctbl_Pca_CensoCmd
 
             Dim listPca_Censo As List(Of Pca_CensoDto) = dao.SEARCH_PCA_CENSO_SYNC()
 
-            For Each mud As Pca_CensoDto In listPca_Censo
-                Dim mudSync As New Pca_CensoDtoSync
-                mudSync.iCveCenso = mud.iCveCenso
-                mudSync.sCveNumeroUnidad = mud.CveNumeroUnidad
-                mudSync.sCveDelegacion = mud.CveDelegacion
-                mudSync.sCveEsquema = mud.CveEsquema
-                mudSync.sCveLocalidad = mud.CveLocalidad
-                mudSync.iCveConcentradoRaciones = mud.iCveConcentradoRaciones
-                mudSync.bEditado = mud.bEditado
-                EnvioInformacion.Instancia.DatosPca_Censo.Add(mudSync)
+            For Each censo As Pca_CensoDto In listPca_Censo
+                Dim censoSync As New Pca_CensoDtoSync
+                censoSync.iCveCenso = censo.iCveCenso
+                censoSync.sCveNumeroUnidad = censo.CveNumeroUnidad
+                censoSync.sCveDelegacion = censo.CveDelegacion
+                censoSync.sCveEsquema = censo.CveEsquema
+                censoSync.sCveLocalidad = censo.CveLocalidad
+                censoSync.iCveConcentradoRaciones = censo.iCveConcentradoRaciones
+                censoSync.bEditado = censo.bEditado
+                EnvioInformacion.Instancia.DatosPca_Censo.Add(censoSync)
             Next
 
             Return returnValue

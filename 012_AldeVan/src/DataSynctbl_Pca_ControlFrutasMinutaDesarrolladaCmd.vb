@@ -136,7 +136,7 @@ Public Class DataSynctbl_Pca_ControlFrutasMinutaDesarrolladaCmd
             Dim listaPca_ControlFrutasMinutaDesarrollada As List(Of Pca_ControlFrutasMinutaDesarrolladaDto) = _
                         daoPca_ControlFrutasMinutaDesarrollada.SEARCH_PCA_CONTROL_FRUTAS_MINUTA_DESARROLLADA_SYNC_ENV(estatus)
 
-            Dim snc As BDSIAGSync.Pca_ControlFrutasMinutaDesarrolladaDtoSync = Nothing
+            Dim controlFrutasSync As BDSIAGSync.Pca_ControlFrutasMinutaDesarrolladaDtoSync = Nothing
 
             ' Cleared before filling so rows from a previous run on the shared instance are not
             ' sent again.
@@ -145,19 +145,19 @@ Public Class DataSynctbl_Pca_ControlFrutasMinutaDesarrolladaCmd
             For Each PCA As Pca_ControlFrutasMinutaDesarrolladaDto In listaPca_ControlFrutasMinutaDesarrollada
 
 
-                snc = New BDSIAGSync.Pca_ControlFrutasMinutaDesarrolladaDtoSync()
+                controlFrutasSync = New BDSIAGSync.Pca_ControlFrutasMinutaDesarrolladaDtoSync()
 
-                snc.iCveControlFrutasMinutaDesarrollada = PCA.iCveControlFrutasMinutaDesarrollada
-                snc.sCveNumeroUnidad = PCA.CveNumeroUnidad
-                snc.sCveDelegacion = PCA.CveDelegacion
-                snc.sCveEsquema = PCA.CveEsquema
-                snc.sCveLocalidad = PCA.CveLocalidad
-                snc.iCveMinutaDesarrollada_Detalle = PCA.iCveMinutaDesarrollada_Detalle
-                snc.iCveCatFrutas = PCA.iCveCatFrutas
+                controlFrutasSync.iCveControlFrutasMinutaDesarrollada = PCA.iCveControlFrutasMinutaDesarrollada
+                controlFrutasSync.sCveNumeroUnidad = PCA.CveNumeroUnidad
+                controlFrutasSync.sCveDelegacion = PCA.CveDelegacion
+                controlFrutasSync.sCveEsquema = PCA.CveEsquema
+                controlFrutasSync.sCveLocalidad = PCA.CveLocalidad
+                controlFrutasSync.iCveMinutaDesarrollada_Detalle = PCA.iCveMinutaDesarrollada_Detalle
+                controlFrutasSync.iCveCatFrutas = PCA.iCveCatFrutas
                 ' The local field dProporcion maps to the sync field nProporcion;
                 ' ConvertToPca_ControlFrutasMinutaDesarrolladaDto maps it back.
-                snc.nProporcion = PCA.dProporcion
-                Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_ControlFrutasMinutaDesarrollada.Add(snc)
+                controlFrutasSync.nProporcion = PCA.dProporcion
+                Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_ControlFrutasMinutaDesarrollada.Add(controlFrutasSync)
             Next
 
             ' True only when every row was copied; on an exception False is returned, and rows

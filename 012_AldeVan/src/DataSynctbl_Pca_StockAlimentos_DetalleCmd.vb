@@ -115,20 +115,20 @@ Public Class DataSynctbl_Pca_StockAlimentos_DetalleCmd
             ' earlier run are not sent again.
             Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Clear()
             ' Each local row is copied field by field into the sync type the service accepts.
-            For Each SigianReporteDto As Pca_StockAlimentos_DetalleDto In listPca_StockAlimentos_Detalle
-                Dim SigianReporteDtows As New BDSIAGSync.Pca_StockAlimentos_DetalleDtoDSync()
+            For Each stockDetalleDto As Pca_StockAlimentos_DetalleDto In listPca_StockAlimentos_Detalle
+                Dim stockDetalleSync As New BDSIAGSync.Pca_StockAlimentos_DetalleDtoDSync()
 
-                SigianReporteDtows.iCveStockAlimentosDetalle = SigianReporteDto.iCveStockAlimentosDetalle
-                SigianReporteDtows.sCveNumeroUnidad = SigianReporteDto.CveNumeroUnidad
-                SigianReporteDtows.sCveDelegacion = SigianReporteDto.CveDelegacion
-                SigianReporteDtows.sCveEsquema = SigianReporteDto.CveEsquema
-                SigianReporteDtows.sCveLocalidad = SigianReporteDto.CveLocalidad
-                SigianReporteDtows.iCveStockAlimentos = SigianReporteDto.iCveStockAlimentos
-                SigianReporteDtows.sPresentacion = SigianReporteDto.cPresentacion
-                SigianReporteDtows.nExistencia = SigianReporteDto.dExistencia
-                SigianReporteDtows.dFechaEntrada = SigianReporteDto.dFechaEntrada
+                stockDetalleSync.iCveStockAlimentosDetalle = stockDetalleDto.iCveStockAlimentosDetalle
+                stockDetalleSync.sCveNumeroUnidad = stockDetalleDto.CveNumeroUnidad
+                stockDetalleSync.sCveDelegacion = stockDetalleDto.CveDelegacion
+                stockDetalleSync.sCveEsquema = stockDetalleDto.CveEsquema
+                stockDetalleSync.sCveLocalidad = stockDetalleDto.CveLocalidad
+                stockDetalleSync.iCveStockAlimentos = stockDetalleDto.iCveStockAlimentos
+                stockDetalleSync.sPresentacion = stockDetalleDto.cPresentacion
+                stockDetalleSync.nExistencia = stockDetalleDto.dExistencia
+                stockDetalleSync.dFechaEntrada = stockDetalleDto.dFechaEntrada
 
-                Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Add(SigianReporteDtows)
+                Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Add(stockDetalleSync)
             Next
 
             Return bResult

@@ -90,13 +90,13 @@ Public Class DataSynctbl_PersonalBajaCmd
         Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Clear()
 
         'Crear indice por tabla del numero de registros
-        Dim ConteoTand As New wsBeldetorSyncSmartClient.ConteoTablasDto
+        Dim dtoConteo As New wsBeldetorSyncSmartClient.ConteoTablasDto
         ' Built after the send, so it reflects the central count and status set just above.
-        ConteoTand.NombreTable = dto.sNombreTabla
-        ConteoTand.NumeroRegistros = dto.iNumeroRegistros
-        ConteoTand.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
-        ConteoTand.Estatus = dto.bEstatus
-        Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Add(ConteoTand)
+        dtoConteo.NombreTable = dto.sNombreTabla
+        dtoConteo.NumeroRegistros = dto.iNumeroRegistros
+        dtoConteo.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
+        dtoConteo.Estatus = dto.bEstatus
+        Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosConteoTablas.Add(dtoConteo)
 
         'Enviar información de Conteo de tablas 
         Dim respServer As List(Of wsBeldetorSyncSmartClient.ConteoTablasDto)
@@ -128,14 +128,14 @@ Public Class DataSynctbl_PersonalBajaCmd
             ' cleared in the catch below.
             Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Clear()
 
-            Dim PersonalBajatand As wsBeldetorSyncSmartClient.PersonalBajaDto
+            Dim personalBajaWeb As wsBeldetorSyncSmartClient.PersonalBajaDto
             For Each item As Dto.PersonalBajaDto In listPBDto
-                PersonalBajatand = New wsBeldetorSyncSmartClient.PersonalBajaDto
-                PersonalBajatand.iConsecutivo = item.iConsecutivo
-                PersonalBajatand.sCurp = item.sCurp
-                PersonalBajatand.dFechaBaja = item.dFechaBaja
+                personalBajaWeb = New wsBeldetorSyncSmartClient.PersonalBajaDto
+                personalBajaWeb.iConsecutivo = item.iConsecutivo
+                personalBajaWeb.sCurp = item.sCurp
+                personalBajaWeb.dFechaBaja = item.dFechaBaja
 
-                Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Add(PersonalBajatand)
+                Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Add(personalBajaWeb)
             Next
 
             Return bRes
