@@ -394,7 +394,7 @@ namespace IxdeVio.Web.Service.Command
                     loWSSol.dFechaEmision = (DateTime)Sols.dFechaEmision;
                     loWSSol.dFechaProbableInscripcion = (DateTime)Sols.dFechaProbableInscripcion;
                     loWSSol.dFechaOrientacionInicial = (DateTime)Sols.dFechaOrientacionInicial;
-                    loWSSol.sObservaciones = (String)Sols.sObservaciones;
+                    loWSSol.sObservaciones = Sols.sObservaciones;
                     loWSSol.iCveEstatus = (short)Sols.iCveEstatus;
                     loWSSol.dFechaInscripcion = (DateTime)Sols.dFechaInscripcion;
                     loWSSol.dFechaTramite = (DateTime)Sols.dFechaTramite;
@@ -487,7 +487,7 @@ namespace IxdeVio.Web.Service.Command
             dto.dFechaProbableInscripcion = dtows.dFechaProbableInscripcion;
             dto.dFechaOrientacionInicial = dtows.dFechaOrientacionInicial;
             dto.sObservaciones = dtows.sObservaciones;
-            dto.iCveEstatus = (short)dtows.iCveEstatus;
+            dto.iCveEstatus = dtows.iCveEstatus;
             dto.dFechaInscripcion = dtows.dFechaInscripcion;
             dto.dFechaTramite = dtows.dFechaTramite;
             dto.bEnviar = dtows.bEjecutado;
@@ -521,9 +521,9 @@ namespace IxdeVio.Web.Service.Command
                     loWSBaja.sCURPNino = baja.sCURPNino;
                     loWSBaja.dFechaReingreso = (DateTime)baja.dFechaReingreso;
                     loWSBaja.dFechaBaja = (DateTime)baja.dFechaBaja;
-                    loWSBaja.sCveTipoBaja = (String)baja.sCveTipoBaja;
-                    loWSBaja.sCveMotivoBaja = (String)baja.sCveMotivoBaja;
-                    loWSBaja.sObservaciones = (String)baja.sObservaciones;
+                    loWSBaja.sCveTipoBaja = baja.sCveTipoBaja;
+                    loWSBaja.sCveMotivoBaja = baja.sCveMotivoBaja;
+                    loWSBaja.sObservaciones = baja.sObservaciones;
                     loWSBaja.bEjecutado = (bool)baja.bEnviar;
                     EnvioInformacion.Instancia.DatosBaja.Add(loWSBaja);
                 }

@@ -568,11 +568,11 @@ namespace IxdeVio.Web.Service.Command
             evDTipoDto.iAnio = bajaExtendedDto.iAnio;
             // sFecha is the year followed by the month. A one-digit month gets a leading zero
             // below, so month 3 gives the year followed by "03".
-            evDTipoDto.sFecha = Convert.ToString(evDTipoDto.iAnio.ToString()) + Convert.ToString(evDTipoDto.iMes.ToString());
+            evDTipoDto.sFecha = evDTipoDto.iAnio.ToString() + evDTipoDto.iMes.ToString();
 
             if (evDTipoDto.iMes.ToString().Length == 1)
             {
-                evDTipoDto.sFecha = Convert.ToString(evDTipoDto.iAnio.ToString()) + "0" + Convert.ToString(evDTipoDto.iMes.ToString());
+                evDTipoDto.sFecha = evDTipoDto.iAnio.ToString() + "0" + evDTipoDto.iMes.ToString();
             }
 
             try
