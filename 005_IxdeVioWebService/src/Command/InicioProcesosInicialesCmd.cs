@@ -67,9 +67,9 @@ namespace IxdeVio.Web.Service.Command
         /// </summary>
         private string sEnter = Convert.ToString('\r');
         /// <summary>
-        /// string tabulador
+        /// string salto de línea
         /// </summary>
-        private string sTabulador = Convert.ToString('\n');
+        private string sSaltoLinea = Convert.ToString('\n');
 
         /// <summary>
         /// iRespuesta del mensaje
@@ -185,7 +185,7 @@ namespace IxdeVio.Web.Service.Command
                     // value stays 0 and the conversion is skipped. Only a returned 1 is taken as
                     // the user choosing Yes.
                     int iLocalRes = 0;
-                    MuestraMensaje("El sistema detectó que tiene bajas temporales con fecha de reingreso del 01/08/2005 o posterior. " + sEnter + sTabulador + sEnter + sTabulador + "   * Si da clic en [Si], el sistema convertira estas bajas en defitivas." + sEnter + sTabulador + "   * Si da clic en [No] verifique sus bajas temporales y cuando vuelva a entrar al sistema de clic en [Si]." + sEnter + sTabulador + "   * Si no da clic en [Si] el sistema ejecutará automáticamente el proceso el 1/08/2005.", false, Microsoft.VisualBasic.MsgBoxStyle.YesNo, ref iLocalRes);
+                    MuestraMensaje("El sistema detectó que tiene bajas temporales con fecha de reingreso del 01/08/2005 o posterior. " + sEnter + sSaltoLinea + sEnter + sSaltoLinea + "   * Si da clic en [Si], el sistema convertira estas bajas en defitivas." + sEnter + sSaltoLinea + "   * Si da clic en [No] verifique sus bajas temporales y cuando vuelva a entrar al sistema de clic en [Si]." + sEnter + sSaltoLinea + "   * Si no da clic en [Si] el sistema ejecutará automáticamente el proceso el 1/08/2005.", false, Microsoft.VisualBasic.MsgBoxStyle.YesNo, ref iLocalRes);
 
                     if (iLocalRes == 1)
                     {
@@ -208,7 +208,7 @@ namespace IxdeVio.Web.Service.Command
             // iRespuesta is just overwritten.
             if (DateTime.Now.DayOfWeek == DayOfWeek.Friday)
             {
-                MuestraMensaje("Recuerde realizar su respaldo. " + sEnter + sTabulador + "Si usted ya lo realizó, haga caso omiso de este mensaje.", false, Microsoft.VisualBasic.MsgBoxStyle.Information, ref this.iRespuesta);
+                MuestraMensaje("Recuerde realizar su respaldo. " + sEnter + sSaltoLinea + "Si usted ya lo realizó, haga caso omiso de este mensaje.", false, Microsoft.VisualBasic.MsgBoxStyle.Information, ref this.iRespuesta);
             }
 
             #endregion
@@ -315,7 +315,7 @@ namespace IxdeVio.Web.Service.Command
                     {
                         // The critical range runs from the first day of next week to 4 days later.
                         // For example, if next week starts on day D, the message shows D to D+4.
-                        MuestraMensaje("Recuerde que las fechas criticas para la prox. " + sEnter + sTabulador + "Planeación de Alimentos son del " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).ToShortDateString() + " al " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).AddDays(4).ToShortDateString() + " .", false, Microsoft.VisualBasic.MsgBoxStyle.Information, ref iRespuesta);
+                        MuestraMensaje("Recuerde que las fechas criticas para la prox. " + sEnter + sSaltoLinea + "Planeación de Alimentos son del " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).ToShortDateString() + " al " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).AddDays(4).ToShortDateString() + " .", false, Microsoft.VisualBasic.MsgBoxStyle.Information, ref iRespuesta);
                     }
                 }
 
@@ -371,7 +371,7 @@ namespace IxdeVio.Web.Service.Command
                 // planning week.
                 if (iCicloActual == 2 | iCicloActual == 4 | iCicloActual == 6 | iCicloActual == 8)
                 {
-                    MuestraMensaje("Recuerde que las fechas criticas para la prox. " + sEnter + sTabulador + "Planeación de Alimentos son del " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).ToShortDateString() + " al " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).AddDays(4).ToShortDateString() + " .", false, Microsoft.VisualBasic.MsgBoxStyle.Information, ref iRespuesta);
+                    MuestraMensaje("Recuerde que las fechas criticas para la prox. " + sEnter + sSaltoLinea + "Planeación de Alimentos son del " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).ToShortDateString() + " al " + CommonUtils.GetDateFirstDayWeek(dHoy.AddDays(7)).AddDays(4).ToShortDateString() + " .", false, Microsoft.VisualBasic.MsgBoxStyle.Information, ref iRespuesta);
                 }
             }
         }

@@ -55,12 +55,12 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia {
 
         private void Inicia() {
             UnidadDto dtoUnidad = new UnidadDto();
-            WebServicesInicioCmd RRC = new WebServicesInicioCmd(dtoUnidad);           
+            WebServicesInicioCmd cmdInicio = new WebServicesInicioCmd(dtoUnidad);           
             try
             {
                 // Exceptions from Execute are discarded, so only errors reported in the returned
                 // list are kept.
-                listException = RRC.Execute();
+                listException = cmdInicio.Execute();
             }
             catch { }
         }
@@ -73,11 +73,11 @@ namespace IxdeVio.Web.Service.Proxy.Vigencia {
             timer.Stop();
 
             VigenciaDto dtoVigencias = new VigenciaDto();   
-            WebServicesCierrePeriodoCmd rrc = new WebServicesCierrePeriodoCmd(dtoVigencias,url);
+            WebServicesCierrePeriodoCmd cmdCierrePeriodo = new WebServicesCierrePeriodoCmd(dtoVigencias,url);
 
             try
             {
-                listException = rrc.Execute();
+                listException = cmdCierrePeriodo.Execute();
             }
             finally
             {
