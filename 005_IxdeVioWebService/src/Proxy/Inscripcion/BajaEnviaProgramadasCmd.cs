@@ -114,7 +114,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     ninoDtoUpdate.StartNullDto();
                     // Child status 4 marks the withdrawal, as does the same value on the
                     // application and the parent below.
-                    ninoDtoUpdate.siCveEstatus = 4;
+                    ninoDtoUpdate.siCveEstatus = (short)Constants.EEstatus.Baja;
                     ninoDtoUpdate.sCURPNino = nino.sCURPNino.Trim();
                     ninoDao.UPDATE_NINO(ninoDtoUpdate);
 
@@ -122,12 +122,12 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                     credencialDtoUpdate.StartNullDto();
                     credencialDtoUpdate.sCURPNino = nino.sCURPNino.Trim();
                     // Credential status 8 is the withdrawal status, as the existing comment notes.
-                    credencialDtoUpdate.iCveEstatus = 8;//baja
+                    credencialDtoUpdate.iCveEstatus = (short)Constants.ECredencial.BAJA;//baja
                     credencialDao.UPDATE_ESTATUS_CREDENCIAL(credencialDtoUpdate);//credencial baja
 
                     SolicitudDto solicitudDtoUpdate = new SolicitudDto();
                     solicitudDtoUpdate.StartNullDto();
-                    solicitudDtoUpdate.iCveEstatus = 4;
+                    solicitudDtoUpdate.iCveEstatus = (short)Constants.EEstatus.Baja;
                     // The application is keyed by the untrimmed CURP, unlike the child and
                     // credential updates.
                     solicitudDtoUpdate.sCURPNino = nino.sCURPNino;
@@ -153,7 +153,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
                             aseguradoDto.StartNullDto();
                             // Parent status 4 is applied only when no children remain under the
                             // NSS.
-                            aseguradoDto.siCveEstatus = 4;
+                            aseguradoDto.siCveEstatus = (short)Constants.EEstatus.Baja;
                             aseguradoDto.sNSS = ninoDtoUpdate.sNSS;
                             aseguradoDao.UPDATE_ASEGURADO(aseguradoDto);
                         }
