@@ -378,8 +378,7 @@ namespace IxdeVio.Web.Service.Proxy.CambioTipoTutor
             vigenciaDto.dFechaBaja = DateTime.MinValue;
             vigenciaDto.iIdCatTipoTutor = (short)Tutor.TipoTutorDRARONO; //Becario
             vigenciaDto.sMatricula = matricula;
-            ResultadoVigencia resultado = this.wsVigencia.ConsultarVigenciaNSS(vigenciaDto);
-            return resultado;
+            return this.wsVigencia.ConsultarVigenciaNSS(vigenciaDto);
         }
 
         /// <summary>

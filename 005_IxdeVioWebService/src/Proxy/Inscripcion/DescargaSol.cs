@@ -81,8 +81,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
             wService.Url = sServerInscripcion;
             try
             {
-                wsInscripcion.SolicitudDto[] sols = wService.DescargaSolicitudes();
-                return sols;
+                return wService.DescargaSolicitudes();
             }
             catch (System.Net.WebException exWeb)
             {
@@ -109,8 +108,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
             }
             try
             {
-                bool okConfirma = wService.ConfirmaSolicitudDescargada(array);
-                return okConfirma;
+                return wService.ConfirmaSolicitudDescargada(array);
             }
             catch (System.Net.WebException exWeb)
             {

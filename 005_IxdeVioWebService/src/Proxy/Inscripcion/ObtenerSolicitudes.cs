@@ -70,8 +70,7 @@ namespace IxdeVio.Web.Service.Proxy.Inscripcion
             
 			try
 			{
-                wsInscripcion.SolicitudDto[] _dtos = wService.ObtenerSolicitudesNino(sCURPNino);
-                return _dtos;
+                return wService.ObtenerSolicitudesNino(sCURPNino);
 			}
 			catch(System.Net.WebException exWeb)
 			{
