@@ -55,11 +55,11 @@ Public Class DataSyncAseguradoCmd
 
     Protected Overrides Function PerformOperation() As Boolean
         Dim bResultado As Boolean = True
-        Dim ip As EnvioInformacion = EnvioInformacion.Instancia
+        Dim envio As EnvioInformacion = EnvioInformacion.Instancia
         ' These are set on the shared singleton, so they remain in place for any later user of the
         ' instance.
-        ip.PrgBarSync = prgBarSync
-        ip.UrlServer = strServer
+        envio.PrgBarSync = prgBarSync
+        envio.UrlServer = strServer
 
 
         '1.- Poblar el listado de Datos Asegurado a Sincronizar
@@ -91,7 +91,7 @@ Public Class DataSyncAseguradoCmd
         Dim dtosConteoTablas As List(Of ConteoTablasDto)
         ' This always holds because one entry was added just above.
         If EnvioInformacion.Instancia.DatosConteoTablas.Count > 0 Then
-            dtosConteoTablas = ip.EnvioConteoTablas
+            dtosConteoTablas = envio.EnvioConteoTablas
         End If
 
         ' An empty message clears the progress text shown to subscribers.
@@ -211,17 +211,17 @@ Public Class DataSyncAseguradoCmd
     End Sub
 
     Private Function EnviarAsegurados() As System.Collections.Generic.List(Of AseguradoDto)
-        Dim lisDatosSyncContactorAseg As New List(Of AseguradoDto)
-        Dim ip As EnvioInformacion = EnvioInformacion.Instancia
+        Dim listAseguradosEnviados As New List(Of AseguradoDto)
+        Dim envio As EnvioInformacion = EnvioInformacion.Instancia
         RaiseEvent MandaMensaje("Enviando Información de Asegurados")
         Try
-            lisDatosSyncContactorAseg = ip.EnvioAsegurados()
+            listAseguradosEnviados = envio.EnvioAsegurados()
             ' A non-empty sMensaje marks a record the server rejected; each one is reported, but
             ' the full list is still returned.
-            Dim valido = lisDatosSyncContactorAseg.Where(Function(lis) lis.sMensaje.Length > 0).Select(Function(lis) lis).ToList()
+            Dim listaConError = listAseguradosEnviados.Where(Function(lis) lis.sMensaje.Length > 0).Select(Function(lis) lis).ToList()
 
-            For Each DatosSyncContactorAseg In valido
-                ExceptionList.Add(New AbstractException(DatosSyncContactorAseg.sMensaje))
+            For Each aseguradoConError In listaConError
+                ExceptionList.Add(New AbstractException(aseguradoConError.sMensaje))
             Next
         Catch wex As Exception
             If TypeOf wex Is Net.WebException Then
@@ -231,7 +231,7 @@ Public Class DataSyncAseguradoCmd
             End If
         End Try
         ' If the send throws before assignment, this is the empty list created at the top.
-        Return lisDatosSyncContactorAseg
+        Return listAseguradosEnviados
     End Function
 
     Private Function GenerarListadoAsegurados() As Boolean

@@ -151,8 +151,8 @@ Public Class DataSynctbl_Pca_CensoCmd
             listPca_Censo = instanciPca_Censo.EnvioPca_Censo()
             ' Entries the server returns with a non-empty sMensaje are the ones logged as errors,
             ' one per record.
-            Dim listaCorrecto = listPca_Censo.Where(Function(lis) lis.sMensaje.Length > 0).Select(Function(lis) lis).ToList()
-            For Each Pca_Censo As Pca_CensoDtoSync In listaCorrecto
+            Dim listaConError = listPca_Censo.Where(Function(lis) lis.sMensaje.Length > 0).Select(Function(lis) lis).ToList()
+            For Each Pca_Censo As Pca_CensoDtoSync In listaConError
                 ExceptionList.Add(New AbstractException(Pca_Censo.sMensaje))
             Next
         Catch ex As Exception

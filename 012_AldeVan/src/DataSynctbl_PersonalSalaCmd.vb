@@ -138,8 +138,8 @@ Public Class DataSynctbl_PersonalSalaCmd
             EnvioInformacion.Instancia.DatosPersonalSala.Clear()
 
             For Each itemPersonalSala As PersonalSalaDto In objPersonalSala
-                Dim objTempObjPermiso As New wsBeldetorSyncSmartClient.PersonalSalaDto
-                With objTempObjPermiso
+                Dim personalSalaWs As New wsBeldetorSyncSmartClient.PersonalSalaDto
+                With personalSalaWs
                     .iConsecutivo = itemPersonalSala.iConsecutivo
                     .sCurp = itemPersonalSala.sCurp
                     .sCveNumeroSala = itemPersonalSala.sCveNumeroSala
@@ -148,7 +148,7 @@ Public Class DataSynctbl_PersonalSalaCmd
                     .dFechaInicio = itemPersonalSala.dFechaIncio
                     .dFechaFin = itemPersonalSala.dFechaFin
                 End With
-                EnvioInformacion.Instancia.DatosPersonalSala.Add(objTempObjPermiso)
+                EnvioInformacion.Instancia.DatosPersonalSala.Add(personalSalaWs)
             Next
 
             Return bResult
