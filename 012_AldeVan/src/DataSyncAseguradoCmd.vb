@@ -55,11 +55,11 @@ Public Class DataSyncAseguradoCmd
 
     Protected Overrides Function PerformOperation() As Boolean
         Dim bResultado As Boolean = True
-        Dim ip As EnvioInformacion = EnvioInformacion.Instancia
+        Dim envio As EnvioInformacion = EnvioInformacion.Instancia
         ' These are set on the shared singleton, so they remain in place for any later user of the
         ' instance.
-        ip.PrgBarSync = prgBarSync
-        ip.UrlServer = strServer
+        envio.PrgBarSync = prgBarSync
+        envio.UrlServer = strServer
 
 
         '1.- Poblar el listado de Datos Asegurado a Sincronizar
@@ -68,30 +68,30 @@ Public Class DataSyncAseguradoCmd
         Dim dtosEnviados As List(Of AseguradoDto)
         ' When no records are pending, nothing is sent and the dto keeps the central count and
         ' status it arrived with.
-        If DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Count > 0 Then
+        If EnvioInformacion.Instancia.DatosAsegurado.Count > 0 Then
             dtosEnviados = EnviarAsegurados()
             ActualizaStatusEnvioAsegurado(dtosEnviados)
             ' The central count is the number of records queued for sending, not a figure returned
             ' by the server, and it is set even when some records were rejected.
-            dto.iNumeroRegistrosCentral = DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Count
+            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosAsegurado.Count
             dto.bEstatus = True
 
         End If
 
         ' The singleton is shared, so it is cleared first to make sure only this table's count
         ' goes out in the following send.
-        DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Clear()
+        EnvioInformacion.Instancia.DatosConteoTablas.Clear()
         Dim bdto As New ConteoTablasDto
         bdto.NombreTable = dto.sNombreTabla
         bdto.NumeroRegistros = dto.iNumeroRegistros
         bdto.NumeroRegistrosCentral = dto.iNumeroRegistrosCentral
         bdto.Estatus = dto.bEstatus
-        DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Add(bdto)
+        EnvioInformacion.Instancia.DatosConteoTablas.Add(bdto)
 
         Dim dtosConteoTablas As List(Of ConteoTablasDto)
         ' This always holds because one entry was added just above.
-        If DirectCast(EnvioInformacion.Instancia.DatosConteoTablas, ArrayList).Count > 0 Then
-            dtosConteoTablas = ip.EnvioConteoTablas
+        If EnvioInformacion.Instancia.DatosConteoTablas.Count > 0 Then
+            dtosConteoTablas = envio.EnvioConteoTablas
         End If
 
         ' An empty message clears the progress text shown to subscribers.
@@ -211,17 +211,17 @@ Public Class DataSyncAseguradoCmd
     End Sub
 
     Private Function EnviarAsegurados() As System.Collections.Generic.List(Of AseguradoDto)
-        Dim lisDatosSyncContactorAseg As New List(Of AseguradoDto)
-        Dim ip As EnvioInformacion = EnvioInformacion.Instancia
+        Dim listAseguradosEnviados As New List(Of AseguradoDto)
+        Dim envio As EnvioInformacion = EnvioInformacion.Instancia
         RaiseEvent MandaMensaje("Enviando Información de Asegurados")
         Try
-            lisDatosSyncContactorAseg = ip.EnvioAsegurados()
+            listAseguradosEnviados = envio.EnvioAsegurados()
             ' A non-empty sMensaje marks a record the server rejected; each one is reported, but
             ' the full list is still returned.
-            Dim valido = lisDatosSyncContactorAseg.Where(Function(lis) lis.sMensaje.Length > 0).Select(Function(lis) lis).ToList()
+            Dim listaConError = listAseguradosEnviados.Where(Function(lis) lis.sMensaje.Length > 0).Select(Function(lis) lis).ToList()
 
-            For Each DatosSyncContactorAseg In valido
-                ExceptionList.Add(New AbstractException(DatosSyncContactorAseg.sMensaje))
+            For Each aseguradoConError In listaConError
+                ExceptionList.Add(New AbstractException(aseguradoConError.sMensaje))
             Next
         Catch wex As Exception
             If TypeOf wex Is Net.WebException Then
@@ -231,7 +231,7 @@ Public Class DataSyncAseguradoCmd
             End If
         End Try
         ' If the send throws before assignment, this is the empty list created at the top.
-        Return lisDatosSyncContactorAseg
+        Return listAseguradosEnviados
     End Function
 
     Private Function GenerarListadoAsegurados() As Boolean
@@ -239,12 +239,12 @@ Public Class DataSyncAseguradoCmd
 
         Try
             Dim dao As New AseguradoDao(sqlConnection, sqlTransaction)
-            Dim cltses = dao.SEARCH_ASEGURADOS_SYNC()
+            Dim lstAsegurados = dao.SEARCH_ASEGURADOS_SYNC()
 
             ' Cleared first so records queued by an earlier run on the shared singleton are not
             ' sent again.
-            DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Clear()
-            For Each dto As BELDETOR.Dto.AseguradoDto In cltses
+            EnvioInformacion.Instancia.DatosAsegurado.Clear()
+            For Each dto As BELDETOR.Dto.AseguradoDto In lstAsegurados
                 Dim newDto As New AseguradoDto
                 newDto.sApellidoPaterno = dto.sApellidoPaterno
                 newDto.sNSS = dto.sNSS
@@ -278,7 +278,7 @@ Public Class DataSyncAseguradoCmd
                 ' The photo bytes travel only in this outbound direction.
                 newDto.Foto = dto.btFoto
 
-                DirectCast(EnvioInformacion.Instancia.DatosAsegurado, ArrayList).Add(newDto)
+                EnvioInformacion.Instancia.DatosAsegurado.Add(newDto)
             Next
 
             ' On the catch path the function falls through and returns False, the Boolean default.
