@@ -57,20 +57,20 @@ Public Class DataGridColoredTextBoxColumn
             objNinoIngresoRango = cmd.GetSalasNino13()
             objNinoIngresado = cmd.GetSalasNino
 
-            Dim views As String = objNinoIngresoRango.sCURPNino
-            Dim views2 As String = objNinoIngresado.sCURPNino
+            Dim curpIngresoRango As String = objNinoIngresoRango.sCURPNino
+            Dim curpIngresado As String = objNinoIngresado.sCURPNino
 
             ' An empty result counts as no match, so only a non-empty sCURPNino shades the cell.
-            If (views = "") Then
-                views = Nothing
+            If (curpIngresoRango = "") Then
+                curpIngresoRango = Nothing
             End If
-            If (views2 = "") Then
-                views2 = Nothing
+            If (curpIngresado = "") Then
+                curpIngresado = Nothing
             End If
 
             If Not (data Is Nothing) Then
 
-                If Not IsNothing(views) Then
+                If Not IsNothing(curpIngresoRango) Then
 
                     backBrush = New LinearGradientBrush(bounds, Color.FromArgb(255, 200, 200), Color.FromArgb(128, 20, 20), LinearGradientMode.BackwardDiagonal)
                     foreBrush = New SolidBrush(Color.White)
@@ -78,7 +78,7 @@ Public Class DataGridColoredTextBoxColumn
                 End If
 
                 ' Either lookup alone shades the cell, and both set identical brushes.
-                If Not IsNothing(views2) AndAlso IsNothing(views) Then
+                If Not IsNothing(curpIngresado) AndAlso IsNothing(curpIngresoRango) Then
 
                     backBrush = New LinearGradientBrush(bounds, Color.FromArgb(255, 200, 200), Color.FromArgb(128, 20, 20), LinearGradientMode.BackwardDiagonal)
                     foreBrush = New SolidBrush(Color.White)

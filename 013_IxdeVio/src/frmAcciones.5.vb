@@ -245,14 +245,14 @@ Partial Class frmAcciones
                 Else
                     chkNPeriodoAdaptacion.Checked = asegurado.bAdaptacion.Value
                 End If
-                Dim oCorrePelotsm As System.IO.MemoryStream
-                Dim oBMSoCONO As System.Drawing.Bitmap
+                Dim msFotoAsegurado As System.IO.MemoryStream
+                Dim bmpFotoAsegurado As System.Drawing.Bitmap
                 'obtener la foto del asegurado
                 If Not asegurado.btFoto Is Nothing Then
                     If asegurado.btFoto.Length > 0 Then
-                        oCorrePelotsm = New System.IO.MemoryStream(asegurado.btFoto)
-                        oBMSoCONO = New System.Drawing.Bitmap(oCorrePelotsm)
-                        picAsegurado.Image = oBMSoCONO
+                        msFotoAsegurado = New System.IO.MemoryStream(asegurado.btFoto)
+                        bmpFotoAsegurado = New System.Drawing.Bitmap(msFotoAsegurado)
+                        picAsegurado.Image = bmpFotoAsegurado
                     End If
                 End If
                 ' Any other tutor type leaves both options as they were.

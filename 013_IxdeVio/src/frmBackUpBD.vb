@@ -189,21 +189,21 @@ Public Class frmBackUpBD
 
 #Region "Form"
     Private Sub frmBackUpBD_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim threadCrearBDSQLEXpress As Thread
+        Dim threadAccion As Thread
         ' Turned off for the whole program; the worker threads close this form through BeginInvoke.
         Control.CheckForIllegalCrossThreadCalls = False
         ' iAccion must be set before the form loads: 1 restores, 2 saves a copy, 3 shrinks the
         ' log. Any other value starts no work and leaves the form open.
         Select Case iAccion
             Case 1 'En caso que sea 1, significa que va a restaurar
-                threadCrearBDSQLEXpress = New Thread(AddressOf RestaurarBaseDatos)
-                threadCrearBDSQLEXpress.Start()
+                threadAccion = New Thread(AddressOf RestaurarBaseDatos)
+                threadAccion.Start()
             Case 2 ' 2 Significa que va a generar el BackUp
-                threadCrearBDSQLEXpress = New Thread(AddressOf RespaldarBaseDatos)
-                threadCrearBDSQLEXpress.Start()
+                threadAccion = New Thread(AddressOf RespaldarBaseDatos)
+                threadAccion.Start()
             Case 3
-                threadCrearBDSQLEXpress = New Thread(AddressOf ReducirBaseDatos)
-                threadCrearBDSQLEXpress.Start()
+                threadAccion = New Thread(AddressOf ReducirBaseDatos)
+                threadAccion.Start()
         End Select
     End Sub
 #End Region

@@ -117,14 +117,14 @@ Partial Public Class frmDocEstadistico
                 tareaAgrupaFiltros = New List(Of Task)
 
 
-                Dim tereargumento As Task
+                Dim tareaFiltroModalidad1 As Task
                 If (bValidaInicio = True) Then
 
 
-                    tereargumento = Task.Run(Sub()
+                    tareaFiltroModalidad1 = Task.Run(Sub()
                                                  FiltraModalidad1()
                                              End Sub)
-                    tareaAgrupaFiltros.Add(tereargumento)
+                    tareaAgrupaFiltros.Add(tareaFiltroModalidad1)
                     wb.Worksheets(2).Visible = True
 
 
