@@ -466,7 +466,7 @@ Partial Public Class frmAcciones
 
 
             ' Passed as the mail movement type for EnviaCorreoSolicitudTramiteInscripcionCmd.
-            Dim iCveTipoMovCorreo As Int32 = Convert.ToInt32(10)
+            Dim iCveTipoMovCorreo As Int32 = 10
 
             Dim EnviaCorreoSolicitudTramiteInscripcionCmd As New Web.Service.Command.EnviaCorreoSolicitudTramiteInscripcionCmd(iCveTipoMovCorreo, ListaSolicitudes)
             dc = EnviaCorreoSolicitudTramiteInscripcionCmd.Execute()

@@ -59,7 +59,7 @@ Partial Class frmAcciones
         nino.dFechaNacimiento = fechaNacimiento
         nino.dFechaInscripcion = dtSFechaInscripcion.Value
         nino.iCveEstatus = Estado
-        nino.sCURPNino = CStr(txtNCURP.Text)
+        nino.sCURPNino = txtNCURP.Text
         ' Option Compare Text makes these caption checks case-insensitive, but the "&" mnemonic
         ' must match. Any other caption sends 3.
         If btnCambioEstado.Text = "&Tramitar" Then

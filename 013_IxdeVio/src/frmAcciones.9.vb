@@ -118,7 +118,7 @@ Partial Public Class frmAcciones
         frmExamMed.SolicitudDto.dcFolio = Folio
         frmExamMed.SolicitudDto.sCURPNino = txtNCURP.Text
         frmExamMed.SolicitudDto.iRedictaminacion = 0
-        frmExamMed.SolicitudDto.dFechaTramite = CDate(dtnFechaTramite.Value)
+        frmExamMed.SolicitudDto.dFechaTramite = dtnFechaTramite.Value
         ' These cancellation values are for a child found not fit: the exam form cancels the
         ' request with them, and clears them for a fit child.
         frmExamMed.SolicitudDto.dFechaCancelacion = Date.Now

@@ -30,7 +30,7 @@ Public Class frmAdminAcceso
         Else
             fijo = 0
         End If
-        dto.sDescripcion = txtNombre.Text.ToString
+        dto.sDescripcion = txtNombre.Text
         dto.siIsPermanente = fijo
         sqlInsertaPerfil = New AccesoComunInsertarPerfilCmd(dto)
         ' A non-empty result means the command failed. Fatal errors are sorted by severity and

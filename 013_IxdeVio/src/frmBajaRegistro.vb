@@ -275,8 +275,8 @@ Public Class frmBajaRegistro
         dgBajas.Refresh()
 
         If Not oNino Is Nothing Then
-            txtNombreNino.Text = oNino.sNombre.ToString.TrimEnd(chars) + " " + oNino.sApellidoPaterno.ToString.TrimEnd(chars) + " " + oNino.sApellidoMaterno.ToString.TrimEnd(chars)
-            lblNombreServer.Text = oNino.sNombre.ToString.TrimEnd(chars) + " " + oNino.sApellidoPaterno.ToString.TrimEnd(chars) + " " + oNino.sApellidoMaterno.ToString.TrimEnd(chars)
+            txtNombreNino.Text = oNino.sNombre.TrimEnd(chars) + " " + oNino.sApellidoPaterno.TrimEnd(chars) + " " + oNino.sApellidoMaterno.TrimEnd(chars)
+            lblNombreServer.Text = oNino.sNombre.TrimEnd(chars) + " " + oNino.sApellidoPaterno.TrimEnd(chars) + " " + oNino.sApellidoMaterno.TrimEnd(chars)
             ' Reading .Value on the nullable dates requires the child data to include both birth
             ' and enrolment dates.
             lblFecNacServer.Text = oNino.dFechaNacimiento.Value.ToShortDateString()
@@ -424,7 +424,7 @@ Public Class frmBajaRegistro
             If txtConsecutivo.Text = "" Then
                 oBaja.iConsecutivo = 0
             Else
-                oBaja.iConsecutivo = Convert.ToInt32(txtConsecutivo.Text.ToString)
+                oBaja.iConsecutivo = Convert.ToInt32(txtConsecutivo.Text)
             End If
             oBaja.dFechaBaja = dtBaja.Value.ToShortDateString()
             oBaja.dFechaReingreso = dtReingreso.Value
@@ -547,7 +547,7 @@ Public Class frmBajaRegistro
                 MsgBox("Necesitas seleccionar un registro", MsgBoxStyle.Information, "Registro de Bajas")
                 Exit Sub
             End If
-            oBaja.iConsecutivo = Convert.ToInt32(txtConsecutivo.Text.ToString)
+            oBaja.iConsecutivo = Convert.ToInt32(txtConsecutivo.Text)
             oBaja.dFechaBaja = dtBaja.Value
             oBaja.dFechaReingreso = dtReingreso.Value
             oBaja.sCURPNino = txtCurp.Text

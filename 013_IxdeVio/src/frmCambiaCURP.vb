@@ -48,7 +48,7 @@ Public Class frmCambiaCURP
                             MsgBox("Los datos de fecha de nacimiento no se pueden modificar", MsgBoxStyle.Information, "Modifica CURP")
                             Exit Sub
                         Else
-                            If (ExisteCURP(Me.txtCURPNuevo.Text.ToString) = True) Then
+                            If (ExisteCURP(Me.txtCURPNuevo.Text) = True) Then
                                 If Me.dc.Count = 0 Then
                                     MsgBox("El CURP ya está registrado a otro niño, no puede asignarse a dos niños diferentes", MsgBoxStyle.Information, "Modifica CURP")
                                 End If
@@ -57,8 +57,8 @@ Public Class frmCambiaCURP
                                 Dim NinoDto As New BELDETOR.Dto.Inscripcion.NinoExtendedDto
                                 ' sCURP carries the current CURP that identifies the child;
                                 ' sCURPNino carries the replacement.
-                                NinoDto.sCURP = Me.txtCurp.Text.ToString
-                                NinoDto.sCURPNino = Me.txtCURPNuevo.Text.ToString
+                                NinoDto.sCURP = Me.txtCurp.Text
+                                NinoDto.sCURPNino = Me.txtCURPNuevo.Text
 
 
                                 Dim expCambiarCurp As New BELDETOR.Command.Expediente.ExpCambiarCURPNinoCmd(NinoDto)
@@ -94,7 +94,7 @@ Public Class frmCambiaCURP
         ' The lookup runs only once all 18 characters are present.
         If Me.txtCURPNuevo.TextLength = 18 Then
             Dim NinoDto As New BELDETOR.Dto.NinoDto
-            NinoDto.sCURPNino = Me.txtCurp.Text.ToString
+            NinoDto.sCURPNino = Me.txtCurp.Text
 
             Dim expBuscarNino As New BELDETOR.Command.Expediente.ExpBuscarNinoCmd(NinoDto)
             Me.dc = expBuscarNino.Execute()

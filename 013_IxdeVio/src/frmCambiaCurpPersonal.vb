@@ -36,7 +36,7 @@ Public Class frmCambiaCurpPersonal
             If txtCURP.Text = txtCURPNuevo.Text Then
                 MsgBox("El CURP es el mismo a modificar, deben de ser diferentes los valores", vbInformation, "Modifica CURP Personal")
             Else
-                If ExisteCURP(txtCURPNuevo.Text.ToString) Then
+                If ExisteCURP(txtCURPNuevo.Text) Then
                     If dc Is Nothing OrElse dc.Count = 0 Then
                         MsgBox("El CURP ya está registrado a otra persona, no puede asignarse a dos personas diferentes", vbInformation, "Modifica CURP Personal")
                     End If
@@ -45,8 +45,8 @@ Public Class frmCambiaCurpPersonal
                     Dim PersonalDto As New BELDETOR.Dto.Personal.PersonalExtendedDto
                     ' sCurp carries the current CURP that identifies the person; sCURPPersonal
                     ' carries the replacement.
-                    PersonalDto.sCurp = txtCURP.Text.ToString
-                    PersonalDto.sCURPPersonal = txtCURPNuevo.Text.ToString
+                    PersonalDto.sCurp = txtCURP.Text
+                    PersonalDto.sCURPPersonal = txtCURPNuevo.Text
                     Dim PersonalCmd As New BELDETOR.Command.Personal.PersonalCambiarCURPCmd(PersonalDto)
                     dc = PersonalCmd.Execute
                     ' Any message returned means the change was not made; only an empty collection

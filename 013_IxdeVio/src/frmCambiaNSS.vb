@@ -44,10 +44,10 @@ Public Class frmCambiaNSS
             Dim dtoAsegurado As New BELDETOR.Dto.AseguradoDto
             Dim novoAsegurado As New BELDETOR.Dto.AseguradoDto
 
-            dtoAsegurado.sNSS = Me.txtNSSAnterior.Text.ToString()
+            dtoAsegurado.sNSS = Me.txtNSSAnterior.Text
             ' The change command gets the old NSS in sNSS and the new NSS in sCURP.
-            dtoAsegurado.sCURP = Me.txtNSSNuevo.Text.ToString()
-            novoAsegurado.sNSS = Me.txtNSSNuevo.Text.ToString()
+            dtoAsegurado.sCURP = Me.txtNSSNuevo.Text
+            novoAsegurado.sNSS = Me.txtNSSNuevo.Text
 
             ' The change command is built here but runs only if the lookup below reports no
             ' messages and finds no person with the new NSS.

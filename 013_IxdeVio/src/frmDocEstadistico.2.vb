@@ -162,9 +162,9 @@ Partial Public Class frmDocEstadistico
             '(Aqui si van los datos tales cuales a como estan en el Front)
 
             envio.sMesInfo = dtMes.Value.Year.ToString + dtMes.Value.Month.ToString.PadLeft(2, "0")
-            envio.sRFC = txtRFC.Text.ToString
-            envio.sPathCertificado = tbArchivoCertificado.Text.ToString()
-            envio.sPwdCertificado = tbPwdCertificado.Text.ToString()
+            envio.sRFC = txtRFC.Text
+            envio.sPathCertificado = tbArchivoCertificado.Text
+            envio.sPwdCertificado = tbPwdCertificado.Text
             envio.sCveNumeroUnidad = BELDETOR.Framework.Util.Constants.gsCveNumeroUnidad
             envio.sCveDelegacion = BELDETOR.Framework.Util.Constants.gsCveDelegacion
             ' This is always "01". The chosen send type (1 ordinary, 2 temporary, 3 definitive)
