@@ -224,7 +224,6 @@ Partial Public Class frmAcciones
     ''' </summary>
     Private Function ObtenerResultadoVigencia(dto As wsVigencia.DatosAseguradoDto) As wsVigencia.ResultadoVigencia
         Dim paramdto As New wsVigencia.DatosAseguradoDto
-        Dim resultado As New wsVigencia.ResultadoVigencia
         Dim ws As New wsVigencia.Vigencia
         ws.Url = gsServerSINDO
         Dim infoguarderia As New InformacionGuarderia
@@ -238,9 +237,7 @@ Partial Public Class frmAcciones
         paramdto.dFechaBaja = Nothing
         paramdto.iIdCatTipoTutor = dto.iIdCatTipoTutor
         paramdto.sMatricula = dto.sMatricula.Trim()
-        resultado = ws.ConsultarVigenciaNSS(paramdto)
-
-        Return resultado
+        Return ws.ConsultarVigenciaNSS(paramdto)
     End Function
 
     ''' <summary>

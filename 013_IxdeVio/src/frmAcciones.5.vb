@@ -411,8 +411,7 @@ Partial Class frmAcciones
         If minutos.Length = 1 Then
             minutos = "0" & minutos
         End If
-        sHorario = horas & ":" & minutos
-        Return sHorario
+        Return horas & ":" & minutos
     End Function
 
     Public Sub ObtenerModalidad()

@@ -80,8 +80,7 @@ Public Class frmConfigCamara
     End Function
 
     Private Function getDevices2() As DsDevice()
-        Dim devices = DsDevice.GetDevicesOfCat(FilterCategory.VideoInputDevice)
-        Return devices
+        Return DsDevice.GetDevicesOfCat(FilterCategory.VideoInputDevice)
     End Function
 
     'Guardar configuración de la Cámara Seleccionada en ConfigCamara.xml
