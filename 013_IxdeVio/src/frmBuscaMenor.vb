@@ -16,9 +16,9 @@ Public Class frmBuscaMenor
         Dim ninoDto As New BELDETOR.Dto.NinoDto
         Dim list As New List(Of BELDETOR.Dto.NinoDto)
         ninoDto.siCveEstatus = 3
-        Dim error_bkp As CtrlPobBuscarNinoEstatusCmd = New CtrlPobBuscarNinoEstatusCmd(ninoDto)
+        Dim buscarNinoCmd As CtrlPobBuscarNinoEstatusCmd = New CtrlPobBuscarNinoEstatusCmd(ninoDto)
 
-        dc = CType(error_bkp, BELDETOR.Command.AbstractCmd).Execute
+        dc = CType(buscarNinoCmd, BELDETOR.Command.AbstractCmd).Execute
         If dc.Count > 0 Then
             If BELDETOR.Framework.Exceptions.ErrorHandler.HasFatalErrors(dc) Then
                 dc.OrderBySeverity()
@@ -27,7 +27,7 @@ Public Class frmBuscaMenor
                 RedirectToValidationForm("Búsqueda de Menor", "- Cargar Niños :", dc)
             End If
         Else
-            list = error_bkp.GetResultNino
+            list = buscarNinoCmd.GetResultNino
             ' ValueMember is set before DataSource so the first selection change already yields
             ' sCURPNino.
             cbNinos.ValueMember = "sCURPNino"
@@ -42,9 +42,9 @@ Public Class frmBuscaMenor
 
         Dim credencialDto As New BELDETOR.Dto.CredencialDto
         credencialDto.sCURPNino = cbNinos.SelectedValue
-        Dim error_bkp As CtrlPobBuscarAutorizadosCmd = New CtrlPobBuscarAutorizadosCmd(credencialDto)
+        Dim buscarAutorizadosCmd As CtrlPobBuscarAutorizadosCmd = New CtrlPobBuscarAutorizadosCmd(credencialDto)
 
-        dc = CType(error_bkp, BELDETOR.Command.AbstractCmd).Execute
+        dc = CType(buscarAutorizadosCmd, BELDETOR.Command.AbstractCmd).Execute
         If dc.Count > 0 Then
             listCredencialesDto = New List(Of CredencialExtendedDto)
             cbResponsables.DataSource = Nothing
@@ -55,7 +55,7 @@ Public Class frmBuscaMenor
                 RedirectToValidationForm("Búsqueda de Menor", "- Cargar Niños :", dc)
             End If
         Else
-            listCredencialesDto = error_bkp.GetResultCredenciales
+            listCredencialesDto = buscarAutorizadosCmd.GetResultCredenciales
             cbResponsables.ValueMember = "sCvePersonaAutorizada"
             cbResponsables.DisplayMember = "sNombreAsegurado"
             cbResponsables.DataSource = listCredencialesDto
