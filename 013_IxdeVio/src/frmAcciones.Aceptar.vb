@@ -158,8 +158,8 @@ Partial Public Class frmAcciones
         If Not CamposValidos() Then Exit Sub
         Dim solicitud As SolicitudDto = obtieneSolicitudModificar()
         Dim nino As NinoExtendedInscripcionDto = obtieneNinoModificar()
-        solicitud.iCveEstatus = 3
-        nino.siCveEstatus = 3
+        solicitud.iCveEstatus = EEstatus.Inscrito
+        nino.siCveEstatus = EEstatus.Inscrito
         Dim cmd As New InscripcionAceptarInscribirCmd(solicitud, obtieneAseguradoModificar(), obtieneEmpresaAseguradoAgregar(), obtieneSalaNinoModificar(), nino, ObtieneProgramaEvaluacionNino())
         dc = cmd.Execute()
         If HuboErrores("- Inscribir :") Then Exit Sub

@@ -15,7 +15,7 @@ Public Class frmBuscaMenor
 
         Dim ninoDto As New BELDETOR.Dto.NinoDto
         Dim list As New List(Of BELDETOR.Dto.NinoDto)
-        ninoDto.siCveEstatus = 3
+        ninoDto.siCveEstatus = EEstatus.Inscrito
         Dim buscarNinoCmd As CtrlPobBuscarNinoEstatusCmd = New CtrlPobBuscarNinoEstatusCmd(ninoDto)
 
         dc = CType(buscarNinoCmd, BELDETOR.Command.AbstractCmd).Execute
