@@ -67,9 +67,7 @@ Public Class frmCambioTipoTutor
 
     Private Function ObtenerListaSolicitudes() As List(Of Dto.Inscripcion.SolicitudExtendedDto)
         Dim _lstSolicitudes As List(Of Dto.Inscripcion.SolicitudExtendedDto)
-        Dim _lstVacia As List(Of Dto.Inscripcion.SolicitudExtendedDto)
-        _lstVacia = New List(Of Dto.Inscripcion.SolicitudExtendedDto)()
-        _lstSolicitudes = _lstVacia
+        _lstSolicitudes = New List(Of Dto.Inscripcion.SolicitudExtendedDto)()
         Dim _cmd As New Expediente.CambioTipoTutor.ExpBuscarSolicitudesCambioTipoTutorCmd()
         dc = _cmd.Execute()
         ' When the command returns any message, no result is read. Fatal errors go to the error
