@@ -108,7 +108,7 @@ Partial Public Class frmDocEstadistico
                 ultimoFolioAsistencia = envioExtDto.sFolioAsistencia
             End If
 
-            Dim vuelta As String = ultimoRegistro.sMesInfo
+            Dim mesUltimoRegistro As String = ultimoRegistro.sMesInfo
 
             Try
                 ' A receipt is only rebuilt when both the statistical folio and the attendance
@@ -122,7 +122,7 @@ Partial Public Class frmDocEstadistico
                     ' sMesInfo is read as year then month, so it needs at least six characters;
                     ' "202403" becomes "01-03-2024", the first day of that month. CDate parses
                     ' this text with the current culture.
-                    dtMes.Value = CDate("01-" & vuelta.Substring(4, 2) & "-" & vuelta.Substring(0, 4))
+                    dtMes.Value = CDate("01-" & mesUltimoRegistro.Substring(4, 2) & "-" & mesUltimoRegistro.Substring(0, 4))
                     ' A found record must carry a send date, because Value is read without a
                     ' check. The round trip through ToLongDateString drops the time of day before
                     ' the date is stored as text.
