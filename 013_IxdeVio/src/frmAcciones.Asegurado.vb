@@ -59,7 +59,7 @@ Partial Class frmAcciones
         nino.dFechaNacimiento = fechaNacimiento
         nino.dFechaInscripcion = dtSFechaInscripcion.Value
         nino.iCveEstatus = Estado
-        nino.sCURPNino = CStr(txtNCURP.Text)
+        nino.sCURPNino = txtNCURP.Text
         ' Option Compare Text makes these caption checks case-insensitive, but the "&" mnemonic
         ' must match. Any other caption sends 3.
         If btnCambioEstado.Text = "&Tramitar" Then
@@ -245,14 +245,14 @@ Partial Class frmAcciones
                 Else
                     chkNPeriodoAdaptacion.Checked = asegurado.bAdaptacion.Value
                 End If
-                Dim oCorrePelotsm As System.IO.MemoryStream
-                Dim oBMSoCONO As System.Drawing.Bitmap
+                Dim msFotoAsegurado As System.IO.MemoryStream
+                Dim bmpFotoAsegurado As System.Drawing.Bitmap
                 'obtener la foto del asegurado
                 If Not asegurado.btFoto Is Nothing Then
                     If asegurado.btFoto.Length > 0 Then
-                        oCorrePelotsm = New System.IO.MemoryStream(asegurado.btFoto)
-                        oBMSoCONO = New System.Drawing.Bitmap(oCorrePelotsm)
-                        picAsegurado.Image = oBMSoCONO
+                        msFotoAsegurado = New System.IO.MemoryStream(asegurado.btFoto)
+                        bmpFotoAsegurado = New System.Drawing.Bitmap(msFotoAsegurado)
+                        picAsegurado.Image = bmpFotoAsegurado
                     End If
                 End If
                 ' Any other tutor type leaves both options as they were.
@@ -411,8 +411,7 @@ Partial Class frmAcciones
         If minutos.Length = 1 Then
             minutos = "0" & minutos
         End If
-        sHorario = horas & ":" & minutos
-        Return sHorario
+        Return horas & ":" & minutos
     End Function
 
     Public Sub ObtenerModalidad()
