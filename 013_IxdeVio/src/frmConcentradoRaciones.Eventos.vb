@@ -3,7 +3,7 @@ Imports BELDETOR.Dto.Placa
 Imports BELDETOR.Command.Placa.ConcentradoDeRaciones
 
 ''' <summary>
-''' What frmConcentradoRaciones' pieces use and no piece holds: the concentrates list on load, the
+''' What frmConcentradoRaciones's other files use: the concentrates list on load, the
 ''' census of the counting period (PlacaCalcularConcentradoCensoCmd), its review in frmAdministrarCenso
 ''' (which hands back ConteosCenso and CensoEditado), and the automatic planning (PlacaGenerarPlaneacionCmd).
 ''' </summary>

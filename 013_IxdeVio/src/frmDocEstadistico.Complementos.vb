@@ -7,7 +7,7 @@ Imports BELDETOR.Framework.Logger
 Imports BELDETOR.Framework.Util
 
 ''' <summary>
-''' What frmDocEstadistico calls and its pieces lack: the sheet fillers that ReporteEstadistico runs
+''' Members frmDocEstadistico calls: the sheet fillers that ReporteEstadistico runs
 ''' on tasks, the OpenOffice version of the signature file, the Word version of the attendance
 ''' receipt and the attendance lists' button.
 ''' </summary>

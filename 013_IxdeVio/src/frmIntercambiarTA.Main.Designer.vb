@@ -2,8 +2,8 @@ Partial Class frmIntercambiarTA
     Inherits IxdeVio.AbstractForm
 
     ''' <summary>
-    ''' The form's main designer part, written from its pieces: InitializeComponent creates the 412
-    ''' controls the pieces declare, sets up those no piece sets up (the menu grid tlpMenus, menus 38
+    ''' The form's main designer part: InitializeComponent creates the 412 controls that the other
+    ''' designer files declare, sets up those they leave out (the menu grid tlpMenus, menus 38
     ''' to 40 as menu 37, the lists, combos and buttons), and runs InitializeComponentPart2 to Part7
     ''' (Part2 sets up menu 38's labels from lblNumeroMenu38's alignment on).
     ''' </summary>

@@ -7,8 +7,8 @@ Imports BELDETOR.Command.Placa.ReporteMinutaDesarrollada
 Imports BELDETOR.Framework.Exceptions
 
 ''' <summary>
-''' What frmOrdenCompra's pieces call and no piece holds: the data calls and grid fillers of its three
-''' tabs, the handlers of the close, exit and supplier buttons.
+''' The data calls and grid fillers of frmOrdenCompra's three tabs, and the handlers of the close,
+''' exit and supplier buttons.
 ''' </summary>
 Partial Public Class frmOrdenCompra
 

@@ -8,7 +8,7 @@ Imports BELDETOR.Framework.Util
 Imports BELDETOR.Framework.Exceptions
 
 ''' <summary>
-''' What frmReportes calls and its pieces lack: the unit's data for the headers (Buscadatos, through
+''' Members frmReportes calls: the unit's data for the headers (Buscadatos, through
 ''' frmDocEstadistico's), the Word/Excel versions of the reports whose OpenOffice version exists, the
 ''' attendance sheet filler of the Excel path, the nutrition and pick-up reports, and the insured
 ''' statistics sheet (through frmDocEstadistico's).
