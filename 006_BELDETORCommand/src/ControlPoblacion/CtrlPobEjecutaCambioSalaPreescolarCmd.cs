@@ -119,13 +119,13 @@ namespace BELDETOR.Command.ControlPoblacion
                                 if (estatusMesYaCerradoAct == false)
                                 {
                                     // guarda los datos del cambio de sala
-                                    dtoSalasNino.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[x]).sCURPNino;
+                                    dtoSalasNino.sCURPNino = listCargaDatosGrid[x].sCURPNino;
                                     dtoSalasNino.sMesIngreso = sMesInsc;
                                     dtoSalasNino.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                                     dtoSalasNino.sCveDelegacion = Constants.gsCveDelegacion;
                                     dtoSalasNino.sCveNumeroSala = listCargaDatosGrid[x].sCveSalaPropuesta;
                                     dtoSalasNino.dFechaRegistro = System.DateTime.Now;
-                                    dtoSalasNino.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[x]).sCveTurno;
+                                    dtoSalasNino.sCveTurno = listCargaDatosGrid[x].sCveTurno;
                                     InsertUpdateCambioSala(dtoSalasNino);
                                 }
                                 else
@@ -145,13 +145,13 @@ namespace BELDETOR.Command.ControlPoblacion
                                 estatusMesYaCerradoAct = BitacoraEnvioDao.GET_ESTATUS_MES_ENVIO(dtoBitacoraEnvio);
                                 if (estatusMesYaCerradoAct == false)
                                 {
-                                    dtoSalasNino.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[x]).sCURPNino;
+                                    dtoSalasNino.sCURPNino = listCargaDatosGrid[x].sCURPNino;
                                     dtoSalasNino.sMesIngreso = sMesInsc;
                                     dtoSalasNino.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                                     dtoSalasNino.sCveDelegacion = Constants.gsCveDelegacion;
                                     dtoSalasNino.sCveNumeroSala = listCargaDatosGrid[x].sCveSalaPropuesta;
                                     dtoSalasNino.dFechaRegistro = System.DateTime.Now;
-                                    dtoSalasNino.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[x]).sCveTurno;
+                                    dtoSalasNino.sCveTurno = listCargaDatosGrid[x].sCveTurno;
                                     InsertUpdateCambioSala(dtoSalasNino);
                                 }
                                 else
@@ -176,7 +176,7 @@ namespace BELDETOR.Command.ControlPoblacion
             {
                 // Last day of the last sent month, e.g. "200612" gives 31 Dec 2006. Text that is
                 // not a six-digit year and month throws here, outside any try block.
-                DateTime dFechaLimiteAux = new DateTime (Int32.Parse(dtMesMinimoCap.ToString().Substring(0, 4)), Int32.Parse(dtMesMinimoCap.ToString().Substring(4)), DateTime.DaysInMonth(Int32.Parse(dtMesMinimoCap.ToString().Substring(0, 4)), Int32.Parse(dtMesMinimoCap.ToString().Substring(4))));
+                DateTime dFechaLimiteAux = new DateTime (Int32.Parse(dtMesMinimoCap.Substring(0, 4)), Int32.Parse(dtMesMinimoCap.Substring(4)), DateTime.DaysInMonth(Int32.Parse(dtMesMinimoCap.Substring(0, 4)), Int32.Parse(dtMesMinimoCap.Substring(4))));
 
                 List<SalaNinoExtendedDto> lisCambios = new List<SalaNinoExtendedDto>();
                 // Changes can still go through only for these three month values, and only while
@@ -186,14 +186,14 @@ namespace BELDETOR.Command.ControlPoblacion
                 {
                     for (int i = 0; i < listCargaDatosGrid.Count; i++)
                     {
-                        dtoFecInscAnterior.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                        dtoFecInscAnterior.sCURPNino = listCargaDatosGrid[i].sCURPNino;
                         dtoFecInscAnterior.dFechaInscripcionNueva = listCargaDatosGrid[i].dFechaInscripcion;
                         resultFecInscAnterior = FechaInscripcionanteior(dtoFecInscAnterior);
                         // A null previous inscription date converts to DateTime.MinValue. That
                         // never matches the expected date, so the child is left out.
                         dFechaDefault = resultFecInscAnterior.dFechaInscripcionAnterior;
 
-                        dtoSalasNino.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                        dtoSalasNino.sCURPNino = listCargaDatosGrid[i].sCURPNino;
                         iCountSalas = CuantasSalas(dtoSalasNino);
                         sUltimoMesInscrito = UltimoMesInscrito(dtoSalasNino);
                         // Each case passes the first day of the following month and that month's
@@ -204,9 +204,9 @@ namespace BELDETOR.Command.ControlPoblacion
                                 if (validaFechasCambioSala(Convert.ToDateTime(dFechaDefault), Convert.ToInt32(iCountSalas), sUltimoMesInscrito, new DateTime(2007, 3, 1), "200703"))
                                 {
                                     SalaNinoExtendedDto dtoAux = new SalaNinoExtendedDto();
-                                    dtoAux.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dtoAux.sCURPNino = listCargaDatosGrid[i].sCURPNino;
                                     dtoAux.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
-                                    dtoAux.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[i]).sCveTurno;
+                                    dtoAux.sCveTurno = listCargaDatosGrid[i].sCveTurno;
                                     dtoAux.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dtoAux.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dtoAux.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
@@ -219,14 +219,14 @@ namespace BELDETOR.Command.ControlPoblacion
                                 if (validaFechasCambioSala(Convert.ToDateTime(dFechaDefault), Convert.ToInt32(iCountSalas), sUltimoMesInscrito, new DateTime(2007, 2, 1), "200702"))
                                 {
                                     SalaNinoExtendedDto dtoAux = new SalaNinoExtendedDto();
-                                    dtoAux.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dtoAux.sCURPNino = listCargaDatosGrid[i].sCURPNino;
                                     dtoAux.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
                                     dtoAux.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dtoAux.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dtoAux.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
                                     dtoAux.sSalaPropuesta2 = listCargaDatosGrid[i].sSalaPropuesta2;
                                     dtoAux.sDescripcionTurno = listCargaDatosGrid[i].sDescripcionTurno;
-                                    dtoAux.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[i]).sCveTurno;
+                                    dtoAux.sCveTurno = listCargaDatosGrid[i].sCveTurno;
                                     lisCambios.Add(dtoAux);
                                 }
                                 break;
@@ -234,14 +234,14 @@ namespace BELDETOR.Command.ControlPoblacion
                                 if (validaFechasCambioSala(Convert.ToDateTime(dFechaDefault), Convert.ToInt32(iCountSalas), sUltimoMesInscrito, new DateTime(2007, 1, 1), "200701"))
                                 {
                                     SalaNinoExtendedDto dtoAux = new SalaNinoExtendedDto();
-                                    dtoAux.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[i]).sCURPNino;
+                                    dtoAux.sCURPNino = listCargaDatosGrid[i].sCURPNino;
                                     dtoAux.sCveSalaPropuesta = listCargaDatosGrid[i].sCveSalaPropuesta;
                                     dtoAux.sNombreMenor = listCargaDatosGrid[i].sNombreMenor;
                                     dtoAux.dFechaNacimiento = listCargaDatosGrid[i].dFechaNacimiento;
                                     dtoAux.sSalaPropuesta = listCargaDatosGrid[i].sSalaPropuesta;
                                     dtoAux.sSalaPropuesta2 = listCargaDatosGrid[i].sSalaPropuesta2;
                                     dtoAux.sDescripcionTurno = listCargaDatosGrid[i].sDescripcionTurno;
-                                    dtoAux.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[i]).sCveTurno;
+                                    dtoAux.sCveTurno = listCargaDatosGrid[i].sCveTurno;
                                     lisCambios.Add(dtoAux);
                                 }
                                 break;
@@ -272,13 +272,13 @@ namespace BELDETOR.Command.ControlPoblacion
                                 if (DateAndTime.Month(dFechaRegistro) + 1 == 13)
                                 {
                                     sMesInsc = String.Format((Convert.ToString(DateAndTime.Year(dFechaRegistro) + 1)), "0000") + "01";
-                                    dtoSalasNino.sCURPNino = ((SalaNinoDto)dtoCambios).sCURPNino;
+                                    dtoSalasNino.sCURPNino = dtoCambios.sCURPNino;
                                     dtoSalasNino.sMesIngreso = sMesInsc;
                                     dtoSalasNino.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                                     dtoSalasNino.sCveDelegacion = Constants.gsCveDelegacion;
                                     dtoSalasNino.sCveNumeroSala = dtoCambios.sCveSalaPropuesta;
                                     dtoSalasNino.dFechaRegistro = System.DateTime.Now;
-                                    dtoSalasNino.sCveTurno = ((SalaNinoDto)dtoCambios).sCveTurno;
+                                    dtoSalasNino.sCveTurno = dtoCambios.sCveTurno;
                                     InsertUpdateCambioSala(dtoSalasNino);
                                 }
                                 else
@@ -286,13 +286,13 @@ namespace BELDETOR.Command.ControlPoblacion
                                     String mes = "";
                                     mes = String.Format((Convert.ToString(DateAndTime.Month(dFechaRegistro) + 1)), "00").PadLeft(2, '0');
                                     sMesInsc = String.Format((Convert.ToString(DateAndTime.Year(dFechaRegistro))), "0000") + mes;
-                                    dtoSalasNino.sCURPNino = ((SalaNinoDto)dtoCambios).sCURPNino;
+                                    dtoSalasNino.sCURPNino = dtoCambios.sCURPNino;
                                     dtoSalasNino.sMesIngreso = sMesInsc;
                                     dtoSalasNino.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                                     dtoSalasNino.sCveDelegacion = Constants.gsCveDelegacion;
                                     dtoSalasNino.sCveNumeroSala = dtoCambios.sCveSalaPropuesta;
                                     dtoSalasNino.dFechaRegistro = System.DateTime.Now;
-                                    dtoSalasNino.sCveTurno = ((SalaNinoDto)dtoCambios).sCveTurno;
+                                    dtoSalasNino.sCveTurno = dtoCambios.sCveTurno;
                                     InsertUpdateCambioSala(dtoSalasNino);
                                 }
                             }
@@ -337,13 +337,13 @@ namespace BELDETOR.Command.ControlPoblacion
                                         if (estatusMesYaCerradoAct == false)
                                         {
                                             // guarda los datos del cambio de sala
-                                            dtoSalasNino.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[x]).sCURPNino;
+                                            dtoSalasNino.sCURPNino = listCargaDatosGrid[x].sCURPNino;
                                             dtoSalasNino.sMesIngreso = sMesInsc;
                                             dtoSalasNino.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                                             dtoSalasNino.sCveDelegacion = Constants.gsCveDelegacion;
                                             dtoSalasNino.sCveNumeroSala = listCargaDatosGrid[x].sCveSalaPropuesta;
                                             dtoSalasNino.dFechaRegistro = System.DateTime.Now;
-                                            dtoSalasNino.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[x]).sCveTurno;
+                                            dtoSalasNino.sCveTurno = listCargaDatosGrid[x].sCveTurno;
                                             InsertUpdateCambioSala(dtoSalasNino);
                                         }
                                         else
@@ -361,13 +361,13 @@ namespace BELDETOR.Command.ControlPoblacion
                                         estatusMesYaCerradoAct = BitacoraEnvioDao.GET_ESTATUS_MES_ENVIO(dtoBitacoraEnvio);
                                         if (estatusMesYaCerradoAct == false)
                                         {
-                                            dtoSalasNino.sCURPNino = ((SalaNinoDto)listCargaDatosGrid[x]).sCURPNino;
+                                            dtoSalasNino.sCURPNino = listCargaDatosGrid[x].sCURPNino;
                                             dtoSalasNino.sMesIngreso = sMesInsc;
                                             dtoSalasNino.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
                                             dtoSalasNino.sCveDelegacion = Constants.gsCveDelegacion;
                                             dtoSalasNino.sCveNumeroSala = listCargaDatosGrid[x].sCveSalaPropuesta;
                                             dtoSalasNino.dFechaRegistro = System.DateTime.Now;
-                                            dtoSalasNino.sCveTurno = ((SalaNinoDto)listCargaDatosGrid[x]).sCveTurno;
+                                            dtoSalasNino.sCveTurno = listCargaDatosGrid[x].sCveTurno;
                                             InsertUpdateCambioSala(dtoSalasNino);
                                         }
                                         else
