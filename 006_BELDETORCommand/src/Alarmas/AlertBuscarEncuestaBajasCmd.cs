@@ -151,9 +151,9 @@ namespace BELDETOR.Command.Alarmas
 
             foreach (var encuestaBaja in listEncuestaBaja)
             {
-                // Anio is cast and Folio converted to int, so a non-numeric or out-of-range folio
+                // Folio is converted to int, so a non-numeric or out-of-range folio
                 // throws and aborts the whole search.
-                solExtentedDto = solDao.SEARCH_SOLICITUD_CAMBIO_TIPO_TUTOR((int)encuestaBaja.Anio,
+                solExtentedDto = solDao.SEARCH_SOLICITUD_CAMBIO_TIPO_TUTOR(encuestaBaja.Anio,
                     Convert.ToInt32(encuestaBaja.Folio));
                 encuestaBaja.Solicitud = solExtentedDto;
             }

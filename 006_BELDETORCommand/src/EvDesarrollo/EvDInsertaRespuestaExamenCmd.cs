@@ -66,8 +66,8 @@ namespace BELDETOR.Command.EvDesarrollo
             {
             EvDProgramacionNinoExamenExtendedDto dtoEvallAdeExtendida = new EvDProgramacionNinoExamenExtendedDto(dtoEvDProNinoExamen);
                 dtoEvallAdeExtendida.iCveTipoEvaluacionAnt = (int)dtoEvallAdeExtendida.iCveTipoEvaluacion;
-                dtoEvallAdeExtendida.iCveTipoEvaluacion = (short)6;
-                dtoEvDProNinoExamen.iCveTipoEvaluacion = (short)6;
+                dtoEvallAdeExtendida.iCveTipoEvaluacion = 6;
+                dtoEvDProNinoExamen.iCveTipoEvaluacion = 6;
                 // Forcing bAplicado to 0 makes every answer of an early evaluation an insert,
                 // never an update.
                 resultProgramacionNinoExamen.bAplicado = 0;
