@@ -181,10 +181,10 @@ namespace BELDETOR.Command.Sistema
              programacionDto.iAnio = bajaExtendedDto.iAnio;
              // Builds sFecha as year followed by a two-digit month. For year Y and month 4 the
              // first pass gives Y4, then padding gives Y04. Month 11 stays Y11.
-             programacionDto.sFecha = Convert.ToString(programacionDto.iAnio.ToString()) + Convert.ToString(programacionDto.iMes.ToString());
+             programacionDto.sFecha = programacionDto.iAnio.ToString() + programacionDto.iMes.ToString();
              if (programacionDto.iMes.ToString().Length == 1)
             {
-                programacionDto.sFecha = Convert.ToString(programacionDto.iAnio.ToString()) + "0" + Convert.ToString(programacionDto.iMes.ToString());
+                programacionDto.sFecha = programacionDto.iAnio.ToString() + "0" + programacionDto.iMes.ToString();
             }
 
             // Any exception is turned into false, which skips the success path.
