@@ -49,7 +49,7 @@ namespace BELDETOR.Command.ControlPoblacion
 			this.dtoSala.sCveNumeroSala = "111";
 			this.dtoSala.sCveNumeroUnidad = Constants.gsCveNumeroUnidad;
 			this.dtoSala.sCveDelegacion = Constants.gsCveDelegacion;
-			long num = salaDao.GET_EXISTE_SALA_EN_UNIDAD(this.dtoSalasNinoConstant);
+			long existeSala = salaDao.GET_EXISTE_SALA_EN_UNIDAD(this.dtoSalasNinoConstant);
 			this.returnDtoSala = salaDao.GET_CAPACIDAD_POR_SALA(this.dtoSala);
 			// Passes a new dto and replaces it with the returned object, so dFechaFinCiclo is
 			// whatever the DAO loads.
@@ -57,7 +57,7 @@ namespace BELDETOR.Command.ControlPoblacion
 			// Adds a validation error only when all four conditions hold: group "111" exists in
 			// this unit, it has capacity, the child is in group "111", and the registration date
 			// is after the cycle end. Processing goes on to the proposal either way.
-			if (num == 1L && this.dtoSalasNino.sCveNumeroSala == "111" && this.returnDtoSala.iCapacidad > 0 && this.dtoSalasNino.dFechaRegistro > this.dtoUnidad.dFechaFinCiclo)
+			if (existeSala == 1L && this.dtoSalasNino.sCveNumeroSala == "111" && this.returnDtoSala.iCapacidad > 0 && this.dtoSalasNino.dFechaRegistro > this.dtoUnidad.dFechaFinCiclo)
 			{
 				base.AddValidationError("Su fecha de terminación de curso no es válida. Verifique la fecha para poder hacer los cambios de sala.");
 			}
@@ -75,48 +75,48 @@ namespace BELDETOR.Command.ControlPoblacion
 			SalaDao salaDao = new SalaDao(this.sqlConnection, this.sqlTransaction);
 			SalaNinoDao salaNinoDao = new SalaNinoDao(this.sqlConnection, this.sqlTransaction);
 			// Holds the last day of the registration month.
-			DateTime dateTime = this.dtoSalasNino.dFechaRegistro;
-			int day = DateTime.DaysInMonth(dateTime.Year, dateTime.Month);
-			dateTime = new DateTime(dateTime.Year, dateTime.Month, day);
+			DateTime dUltimoDiaMes = this.dtoSalasNino.dFechaRegistro;
+			int day = DateTime.DaysInMonth(dUltimoDiaMes.Year, dUltimoDiaMes.Month);
+			dUltimoDiaMes = new DateTime(dUltimoDiaMes.Year, dUltimoDiaMes.Month, day);
 			// The following month as yyyyMM. Only the year and month are used, so any day
 			// adjustment by DateAdd has no effect. A December registration gives the next year
 			// with "01".
-			DateTime dateTime2 = DateAndTime.DateAdd(DateInterval.Month, 1.0, this.dtoSalasNino.dFechaRegistro);
-			string text = "";
-			string text2 = dateTime2.Year.ToString();
-			string text3 = dateTime2.Month.ToString();
-			if (text3.Length == 1)
+			DateTime dMesSiguiente = DateAndTime.DateAdd(DateInterval.Month, 1.0, this.dtoSalasNino.dFechaRegistro);
+			string sMesSiguiente = "";
+			string sAnio = dMesSiguiente.Year.ToString();
+			string sMes = dMesSiguiente.Month.ToString();
+			if (sMes.Length == 1)
 			{
-				text3 = "0" + text3;
+				sMes = "0" + sMes;
 			}
-			text = text2 + text3;
-			string text4 = "";
-			string text5 = "";
-			string text6 = "";
-			text4 = Convert.ToString(salaDao.COUNT_MAX_SALA());
-			text5 = Convert.ToString(salaDao.COUNT_MAX_SALA_CAP());
+			sMesSiguiente = sAnio + sMes;
+			string sSalaMaxima = "";
+			string sUltimaSalaConCapacidad = "";
+			string sSalaPorAsignar = "";
+			sSalaMaxima = Convert.ToString(salaDao.COUNT_MAX_SALA());
+			sUltimaSalaConCapacidad = Convert.ToString(salaDao.COUNT_MAX_SALA_CAP());
 			// Proposes the next group number, capped at the highest group. If it still exceeds the
 			// highest group with capacity, a validation error is added but the search still runs.
 			// For example, with current 3, highest 5 and highest-with-capacity 3, it proposes 4
 			// and reports the capacity error. Convert.ToInt32 throws if sCveNumeroSala is not
 			// numeric.
-			text6 = Convert.ToString(Convert.ToInt32(this.dtoSalasNino.sCveNumeroSala) + 1);
-			if (Convert.ToInt32(text6) > Convert.ToInt32(text4))
+			sSalaPorAsignar = Convert.ToString(Convert.ToInt32(this.dtoSalasNino.sCveNumeroSala) + 1);
+			if (Convert.ToInt32(sSalaPorAsignar) > Convert.ToInt32(sSalaMaxima))
 			{
-				text6 = text4;
+				sSalaPorAsignar = sSalaMaxima;
 			}
-			if (Convert.ToInt32(text6) > Convert.ToInt32(text5))
+			if (Convert.ToInt32(sSalaPorAsignar) > Convert.ToInt32(sUltimaSalaConCapacidad))
 			{
 				base.AddValidationError("No se puede realizar el proceso de cambio de salas. \n \rVerifique la capacidad de sus salas, ya que tiene capacidad instalada insuficiente.");
 			}
-			this.dtoSalasNinoExtended.dUltimodDiaMes = dateTime;
+			this.dtoSalasNinoExtended.dUltimodDiaMes = dUltimoDiaMes;
 			this.dtoSalasNinoExtended.sCveNumeroSala = this.dtoSalasNino.sCveNumeroSala;
 			this.dtoSalasNinoExtended.sCveTurno = this.dtoSalasNino.sCveTurno;
 			this.dtoSalasNinoExtended.sMesIngreso = this.dtoSalasNino.sMesIngreso;
-			this.dtoSalasNinoExtended.sCveSalaPorAsignar = text6;
-			this.dtoSalasNinoExtended.sCveUltimaSalaConcapacidad = text5;
+			this.dtoSalasNinoExtended.sCveSalaPorAsignar = sSalaPorAsignar;
+			this.dtoSalasNinoExtended.sCveUltimaSalaConcapacidad = sUltimaSalaConCapacidad;
 			this.dtoSalasNinoExtended.sSalaPC = "111";
-			this.dtoSalasNinoExtended.sMesSiguiente = text;
+			this.dtoSalasNinoExtended.sMesSiguiente = sMesSiguiente;
 			this.listSalasNinoExtended = salaNinoDao.SEARCH_MENORES_CAMBIO_SALA_PREESCOLAR(this.dtoSalasNinoExtended);
 			if (this.listSalasNinoExtended.Count > 0)
 			{
