@@ -65,19 +65,19 @@ namespace BELDETOR.Command.Inscripcion
             int cantSolAceptada = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.EnTramite))
                    .Where(x => !(x.sCveDelegacion == Constants.gsCveDelegacion && x.sCveLocalidad == Constants.gsCveLocalidad
                    && x.sCveEsquema == Constants.gsCveEsquema && x.sNumeroUnidad == Constants.gsCveNumeroUnidad)).Count();
-            IList<SolicitudExtendedDto> litadoSolicituditadesMismaGuarderia = new List<SolicitudExtendedDto>();
+            IList<SolicitudExtendedDto> listadoSolicitudesMismaGuarderia = new List<SolicitudExtendedDto>();
             SolicitudExtendedDto ultimaSolicitudPendienteDto = new SolicitudExtendedDto();
-            litadoSolicituditadesMismaGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Pendiente)).ToList<SolicitudExtendedDto>();
+            listadoSolicitudesMismaGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.Pendiente)).ToList<SolicitudExtendedDto>();
             // Most recent pending request by dFechaTramite, or null when there is none. It is read
             // only under cantPendientesMismaGuarderia == 1 guards, where it is that single
             // request.
-            ultimaSolicitudPendienteDto = litadoSolicituditadesMismaGuarderia.OrderByDescending(x => x.dFechaTramite).FirstOrDefault();
-            IList<SolicitudExtendedDto> litadoSolicituditadesOtraGuarderia = new List<SolicitudExtendedDto>();
+            ultimaSolicitudPendienteDto = listadoSolicitudesMismaGuarderia.OrderByDescending(x => x.dFechaTramite).FirstOrDefault();
+            IList<SolicitudExtendedDto> listadoSolicitudesOtraGuarderia = new List<SolicitudExtendedDto>();
             SolicitudExtendedDto ultimaSolicitudPendienteOtraGuarderiaDto = new SolicitudExtendedDto();
-            litadoSolicituditadesOtraGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.EnTramite)).ToList<SolicitudExtendedDto>();
+            listadoSolicitudesOtraGuarderia = listaSolicitudDto.Where(x => x.iCveEstatus == Convert.ToInt16(Constants.EEstatusSolicitudInternet.EnTramite)).ToList<SolicitudExtendedDto>();
             // First EnTramite request in list order, with no sorting. It is read only where
             // cantPendienteOtraGuarderia > 0, so it is never null there.
-            ultimaSolicitudPendienteOtraGuarderiaDto = litadoSolicituditadesOtraGuarderia.FirstOrDefault();
+            ultimaSolicitudPendienteOtraGuarderiaDto = listadoSolicitudesOtraGuarderia.FirstOrDefault();
 
             SalaDao objSalaDao = new SalaDao(sqlConnection, sqlTransaction);
 
