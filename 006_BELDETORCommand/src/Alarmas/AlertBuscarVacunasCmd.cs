@@ -91,7 +91,7 @@ namespace BELDETOR.Command.Alarmas
     
     #region Private Methods
 
-    #region Tema s85
+    #region Vacunas Omitidas
     private void VacunasOmitidas()
     {
       if (this.cartillaVacunacionExtendedDto.alVacunasOmitidas.Count > 0)
