@@ -45,8 +45,7 @@ namespace BELDETOR.Command.ControlPoblacion
         /// </summary>
         protected override bool IsValidInput()
         {
-            bool bIsInValid = true;
-            return bIsInValid;
+            return true;
         }
 
         /// <summary>

@@ -41,8 +41,7 @@ namespace BELDETOR.Command.ControlPoblacion
         /// </summary>
         protected override bool IsValidInput()
         {
-            bool bIsInValid = true;
-            return bIsInValid;
+            return true;
         }
 
         protected override bool PerformOperation()

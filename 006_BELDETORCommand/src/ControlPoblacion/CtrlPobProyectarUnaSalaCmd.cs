@@ -73,8 +73,7 @@ namespace BELDETOR.Command.ControlPoblacion
         /// </summary>
         protected override bool IsValidInput()
         {
-            bool result = true;
-            return result;
+            return true;
         }
 
         /// <summary>

@@ -51,8 +51,7 @@ namespace BELDETOR.Command.Inscripcion
 
         protected override bool IsValidInput()
         {
-            bool bIsValido = true;
-            return bIsValido;
+            return true;
         }
 
         /// <summary>
