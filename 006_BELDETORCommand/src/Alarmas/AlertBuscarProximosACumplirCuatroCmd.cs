@@ -53,8 +53,7 @@ namespace BELDETOR.Command.Alarmas
 
             _lisaNinos = solDao.SEARCH_ALARMA_PROXIMOS_A_CUMPLIR_CUATRO();
             // Succeeds only when at least one child is found.
-            var res = _lisaNinos.Count > 0;
-            return res;
+            return _lisaNinos.Count > 0;
         }
 
         #endregion

@@ -35,8 +35,7 @@ namespace BELDETOR.Command.Placa.AsignarFrutasAguaPlatillo
             Pca_MenuPlatilloDesarrolladoDao pca_MenuPlatilloDesarrolladoDao = new Pca_MenuPlatilloDesarrolladoDao(sqlConnection, sqlTransaction);
             _menusPlatillosDesarrollados = pca_MenuPlatilloDesarrolladoDao.READ_DISPONIBILIDAD_FRUTAS_MINUTA_DESARROLLADA(_iCveMinutaDesarrollada);
 
-            bool blnRetorno = _menusPlatillosDesarrollados.Count > 0 ? true : false;
-            return blnRetorno;
+            return _menusPlatillosDesarrollados.Count > 0 ? true : false;
         }
 
         public List<Pca_MenuPlatilloDesarrolladoDto> GetResult() => _menusPlatillosDesarrollados;

@@ -46,8 +46,7 @@ namespace BELDETOR.Command.Placa.OrdenCompra
 
             // An empty catalogue is reported as failure, though the query itself succeeded and the
             // empty list stays available.
-            bool result = _listaGruposAlimenticios.Count > 0;
-            return result;
+            return _listaGruposAlimenticios.Count > 0;
         }
 
         public List<Pca_CatGrupoAlimenticioDto> GetResult()

@@ -51,8 +51,7 @@ namespace BELDETOR.Command.Placa.OrdenCompra
 
             // Only a null list counts as failure; an empty list is still success, unlike the other
             // search commands here.
-            bool result = _listaOrdenCompraDetalle != null;
-            return result;
+            return _listaOrdenCompraDetalle != null;
         }
 
         public List<Pca_OrdenCompra_DetalleDto> GetResult()

@@ -51,8 +51,7 @@ namespace BELDETOR.Command.Placa.OrdenCompra
             _listaOrdenesCompra = ordenCompraDao.SEARCH_ORDENES_COMPRA_PERIODO_SURTIDO(_fechaSurtidoInicial, _fechaSurtidoFinal);
             // A period with no orders makes the command report failure; callers should not treat
             // that as a database error.
-            bool result = _listaOrdenesCompra.Count > 0;
-            return result;
+            return _listaOrdenesCompra.Count > 0;
         }
 
         public List<Pca_OrdenCompraDto> GetResult()

@@ -43,8 +43,7 @@ namespace BELDETOR.Command.Placa.OrdenCompra
 
             // An empty catalogue makes the command report failure even though the query ran;
             // GetResult still returns the empty list.
-            bool result = _listaProveedores.Count > 0;
-            return result;
+            return _listaProveedores.Count > 0;
         }
 
         public List<Pca_CatProveedorDto> GetResult()

@@ -52,8 +52,7 @@ namespace BELDETOR.Command.Placa.ReporteMinutaDesarrollada
             var mdDao = new Pca_MinutaDesarrollada_DetalleDao(sqlConnection, sqlTransaction);
             _listaMinutaDesarrolladaDetalle = mdDao.READ_MINUTA_DESARROLLADA_DETALLE_REPORTE_ORIGINAL(_tipoConsulta, _fechaAplicacion, _iCveConcentradoRaciones);
 
-            bool result = _listaMinutaDesarrolladaDetalle.Count > 0;
-            return result;
+            return _listaMinutaDesarrolladaDetalle.Count > 0;
         }
 
         public List<Pca_MinutaDesarrollada_DetalleExtendedDto> GetResult()

@@ -56,8 +56,7 @@ namespace BELDETOR.Command.Placa.ReporteMinutaDesarrollada
             _listaMinutaDesarrolladaDetalle = mdDao.READ_MINUTA_DESARROLLADA_DETALLE_REPORTE_SUSTITUIDA(_tipoConsulta, _fechaAplicacion, _iCveConcentradoRaciones);
 
             // No rows counts as failure.
-            bool result = _listaMinutaDesarrolladaDetalle.Count > 0;
-            return result;
+            return _listaMinutaDesarrolladaDetalle.Count > 0;
         }
 
         public List<Pca_MinutaDesarrollada_DetalleExtendedDto> GetResult()

@@ -55,8 +55,7 @@ namespace BELDETOR.Command.Placa.ReporteMinutaDesarrollada
 
             // An empty range reports failure, with the empty list still available through
             // GetResult.
-            bool result = _listaMinutasDesarrolladas.Count > 0;
-            return result;
+            return _listaMinutasDesarrolladas.Count > 0;
         }
 
         public List<Pca_MinutaDesarrolladaExtendedDto> GetResult()
