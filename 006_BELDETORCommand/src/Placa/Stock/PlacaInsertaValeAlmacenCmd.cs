@@ -48,8 +48,7 @@ namespace BELDETOR.Command.Placa.Stock
             _iCveMovimientoStock = movStockDao.CREATE_MOVIMIENTO_STOCK(_iCveStockAlimentos, _dCantidad, _cJustificacion);
 
             // Only a positive movement key counts as success; zero or negative fails the command.
-            bool result = _iCveMovimientoStock > 0;
-            return result;
+            return _iCveMovimientoStock > 0;
         }
 
         public int GetResult()

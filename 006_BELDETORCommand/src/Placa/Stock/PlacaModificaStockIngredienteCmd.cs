@@ -53,8 +53,7 @@ namespace BELDETOR.Command.Placa.Stock
 
             // Unlike the voucher insert, any non-zero key, including a negative one, counts as
             // success here.
-            bool result = _iCveMovimientoStock != 0;
-            return result;
+            return _iCveMovimientoStock != 0;
         }
 
         public int GetResult()

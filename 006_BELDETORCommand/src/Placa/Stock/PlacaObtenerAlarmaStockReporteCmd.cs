@@ -43,8 +43,7 @@ namespace BELDETOR.Command.Placa.Stock
 
             // No alarm rows gives false, so callers cannot tell an empty report from an error by
             // the result alone.
-            bool result = _listStock.Count > 0;
-            return result;
+            return _listStock.Count > 0;
         }
 
         public List<Pca_StockAlimentos_DetalleExtendedDto> GetResult()

@@ -44,8 +44,7 @@ namespace BELDETOR.Command.Placa.Stock
             _listIngredienteStockDto = stockAlimentosDao.SEARCH_STOCK_INGREDIENTES(_iCveTipoStock);
 
             // An empty list for the type is reported as failure.
-            bool result = _listIngredienteStockDto.Count > 0;
-            return result;
+            return _listIngredienteStockDto.Count > 0;
         }
 
         public List<Pca_StockAlimentosDto> GetResult()

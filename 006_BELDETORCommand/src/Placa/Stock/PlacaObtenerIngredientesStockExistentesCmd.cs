@@ -44,8 +44,7 @@ namespace BELDETOR.Command.Placa.Stock
             _listIngredienteExistenteStockDto = stockAlimentosDao.SEARCH_STOCK_INGREDIENTES_EXISTENTES(_cveCatTipoStock);
 
             // Returns false when the stock type has no existing ingredients.
-            bool result = _listIngredienteExistenteStockDto.Count > 0;
-            return result;
+            return _listIngredienteExistenteStockDto.Count > 0;
         }
 
         public List<Pca_StockAlimentosDto> GetResult()

@@ -43,8 +43,7 @@ namespace BELDETOR.Command.Placa.Stock
             _dtoResult = stockDetalleDao.SEARCH_EXISTENCIA_POR_CVESTOCKALIMENTO(_iCveStockAlimento);
 
             // A null DTO from the DAO means no stock detail and fails the command.
-            bool result = _dtoResult != null;
-            return result;
+            return _dtoResult != null;
         }
 
         public Pca_StockAlimentos_DetalleExtendedDto GetResult()

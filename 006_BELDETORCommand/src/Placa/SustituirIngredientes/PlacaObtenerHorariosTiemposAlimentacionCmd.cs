@@ -52,8 +52,7 @@ namespace BELDETOR.Command.Placa.SustituirIngredientes
             _horariosAlimentacion = horariosAlimentacionDao.READ_HORARIOS_ALIMENTACION_SUSTITUCION_INGREDIENTES(_iCveMinutaDesarrollada, _iCveCatRegimenAlimenticio);
             // No schedules makes the command fail, so the result list is only meaningful after
             // success.
-            bool result = _horariosAlimentacion.Count > 0;
-            return result;
+            return _horariosAlimentacion.Count > 0;
         }
 
         public List<Pca_HorarioAlimentacionDto> GetResult()

@@ -30,8 +30,7 @@ namespace BELDETOR.Command.Placa.SustituirIngredientes
             Pca_MinutaDesarrollada_DetalleDao minutaDesarrolladaDetalle = new Pca_MinutaDesarrollada_DetalleDao(sqlConnection, sqlTransaction);
             listaMinutaDesarrolladaDetalle = minutaDesarrolladaDetalle.SEARCH_MINUTA_DESARROLLADA_DETALLE_INGREDIENTES_SUSTITUCION(_iCveMinutaDesarrollada, _iCveHorarioAlimentacion, _iCveCatPlatillo);
             // Returns false when the dish has no matching detail rows.
-            bool result = listaMinutaDesarrolladaDetalle.Count > 0;
-            return result;
+            return listaMinutaDesarrolladaDetalle.Count > 0;
         }
 
         public List<Pca_MinutaDesarrollada_DetalleDto> GetResult()

@@ -43,8 +43,7 @@ namespace BELDETOR.Command.Placa.SustituirIngredientes
             _listDtoReturn = catRegimenAlimenticio.READ_REGIMENES_ALIMENTICIOS();
 
             // An empty catalogue makes the command fail.
-            bool result=_listDtoReturn.Count>0;
-            return result;
+            return _listDtoReturn.Count>0;
         }
 
         public List<Pca_CatRegimenAlimenticioDto> GetResult()
