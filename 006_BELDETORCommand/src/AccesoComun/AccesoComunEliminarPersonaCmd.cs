@@ -45,7 +45,7 @@ namespace BELDETOR.Command.AccesoComun
         /// </summary>
         protected override bool PerformOperation()
         {
-            bool var = false;
+            bool resultado = false;
             IdentidadDto dtoIdentidad = new IdentidadDto();
             PersonaDao personaDao = new PersonaDao(sqlConnection, sqlTransaction);
             IdentidadDao identidadDao = new IdentidadDao(sqlConnection, sqlTransaction);
@@ -60,10 +60,10 @@ namespace BELDETOR.Command.AccesoComun
                 // pointing to a deleted person.
                 identidadDao.DELETE_ALL_IDENTIDAD(dtoIdentidad);
                 personaDao.DELETE_PERSONA(dtoPersona);
-                var = true;
+                resultado = true;
             }
 
-            return var;
+            return resultado;
         }
     }
 }
