@@ -56,10 +56,10 @@ namespace BELDETOR.Command.ControlPoblacion
         }
         protected override bool IsValidInput()
         {
-            bool bIsInValid = true;
+            bool bIsValid = true;
             if (this.asistenciaDto == null)
             {
-                return bIsInValid;
+                return bIsValid;
             }
 
             BitacoraEnviosDao bitacoraEnviosDao = new BitacoraEnviosDao(this.sqlConnection, this.sqlTransaction);
@@ -71,10 +71,10 @@ namespace BELDETOR.Command.ControlPoblacion
             if (bitacoraEnviosDao.GET_ESTATUS_MES_ENVIO(dto))
             {
                 this.AddValidationError("El mes se encuentra cerrado.");
-                bIsInValid = false;
+                bIsValid = false;
             }
 
-            return bIsInValid;
+            return bIsValid;
         }
 
         protected override bool PerformOperation()
