@@ -17,19 +17,19 @@ namespace BELDETOR.Dao.DataSync
 
         public ControlHistoricoDto GET_CUARTETO_CONTROL_HISTORICO()
         {
-            SqlCommand newCommand = base.GetNewCommand("usp_ReadControlHistorico");
+            SqlCommand newCommand = base.GetNewCommand(SP_GET_CUARTETO_CONTROL_HISTORICO);
             newCommand.CommandType = CommandType.StoredProcedure;
-            int num1 = 0;
+            int count = 0;
             SqlDataReader sqlDataReader = newCommand.ExecuteReader();
             ControlHistoricoDto controlHistoricoDto = new ControlHistoricoDto();
             while (sqlDataReader.Read())
             {
-                int num2 = 0;
-                controlHistoricoDto.iCuarteto = DBNullToNotNull.GetInt(sqlDataReader, num2++);
-                num1++;
+                int i = 0;
+                controlHistoricoDto.iCuarteto = DBNullToNotNull.GetInt(sqlDataReader, i++);
+                count++;
             }
             sqlDataReader.Close();
-            if (num1 != 1)
+            if (count != 1)
             {
                 controlHistoricoDto = null;
             }
@@ -37,15 +37,15 @@ namespace BELDETOR.Dao.DataSync
         }
         public List<BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto> SEARCH_RECUPERA_HISTORICO()
         {
-            SqlCommand newCommand = base.GetNewCommand("usp_ReadRecuperaHistorico");
+            SqlCommand newCommand = base.GetNewCommand(SP_SEARCH_RECUPERA_HISTORICO);
             newCommand.CommandType = CommandType.StoredProcedure;
             List<BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto> list = new List<BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto>();
             SqlDataReader sqlDataReader = newCommand.ExecuteReader();
             while (sqlDataReader.Read())
             {
-                int num = 0;
+                int i = 0;
                 BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto items = new BELDETOR.Dto.DataSync.ControlHistoricoExtendedDto();
-                items.sMensaje = DBNullToNotNull.GetString(sqlDataReader, num++);
+                items.sMensaje = DBNullToNotNull.GetString(sqlDataReader, i++);
                 list.Add(items);
             }
             sqlDataReader.Close();
