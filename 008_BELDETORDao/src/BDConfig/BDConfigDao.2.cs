@@ -20,11 +20,11 @@ namespace BELDETOR.Dao.BDConfig
 
             SqlCommand newCommand = base.GetNewCommand(sql);
             newCommand.CommandType = CommandType.Text;
-            bool flag = false;
-            int num = newCommand.ExecuteNonQuery();
+            bool result = false;
+            newCommand.ExecuteNonQuery();
 
-            flag = true;
-            return flag;
+            result = true;
+            return result;
         }
 
         private static string EscapeLiteral(string value)

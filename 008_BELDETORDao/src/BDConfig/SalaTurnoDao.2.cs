@@ -16,22 +16,22 @@ namespace BELDETOR.Dao.BDConfig
 
         public bool DELETE_SALA_TURNO()
         {
-            string ruta = "";
+            string debugInfo = "";
             try
             {
                 SqlCommand newCommand = base.GetNewCommand(SP_DELETE_SALA_TURNO);
                 newCommand.CommandType = CommandType.StoredProcedure;
-                ruta = SP_DELETE_SALA_TURNO;
+                debugInfo = SP_DELETE_SALA_TURNO;
 
-                bool flag = false;
-                int num = newCommand.ExecuteNonQuery();
+                bool result = false;
+                newCommand.ExecuteNonQuery();
 
-                flag = true;
-                return flag;
+                result = true;
+                return result;
             }
             catch (SqlException ex)
             {
-                CommonLogger.EscribeLog("SalaTurnoDao - DELETE_SALA_TURNO : " + ruta +
+                CommonLogger.EscribeLog("SalaTurnoDao - DELETE_SALA_TURNO : " + debugInfo +
                                     " | Error: " + ex.Message);
                 throw ex;
             }
