@@ -12,24 +12,24 @@ namespace BELDETOR.Dao.AccesoComun
 
         public string CREATE_OIDFactory()
         {
-            string ruta = "";
+            string sQuery = "";
             try
             {
-                SqlCommand newCommand = base.GetNewCommand("usp_CreateOIDFactory");
+                SqlCommand newCommand = base.GetNewCommand(SP_CREATE_OIDFactory);
                 newCommand.CommandType = CommandType.StoredProcedure;
 
 
-                string num = ""; 
-                ruta = "usp_CreateOIDFactory";
+                string oid = ""; 
+                sQuery = SP_CREATE_OIDFactory;
 
-                num = newCommand.ExecuteScalar().ToString();
+                oid = newCommand.ExecuteScalar().ToString();
 
-                return num;
+                return oid;
                 
             }
             catch (SqlException ex)
             {
-                CommonLogger.EscribeLog("OIDFactoryDao - CREATE_OIDFactory : " + ruta +
+                CommonLogger.EscribeLog("OIDFactoryDao - CREATE_OIDFactory : " + sQuery +
                                                             " | Error: " + ex.Message);
                 throw ex;
             }
