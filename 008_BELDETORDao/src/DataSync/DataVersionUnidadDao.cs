@@ -93,11 +93,11 @@ debugInfo = "usp_ReadDataVersionUnidad @p_iRegis = " + dto.iVersion.ToString();
         {
 			SqlCommand command = GetNewCommand(SP_INSERT_VERSION);
             command.CommandType = CommandType.StoredProcedure;
-            ((DataVersionUnidadDto)dto).sComando.Append("Insert into BitacoraSincronizacion " +
+            dto.sComando.Append("Insert into BitacoraSincronizacion " +
                                 " values (2,GETDATE(),''" + EscapeLiteral(dto.sCveNumeroUnidad) + "'',''" + EscapeLiteral(dto.sCveDelegacion) +
                                 "'',''" + EscapeLiteral(dto.sCveEsquema) + "'',''" + EscapeLiteral(dto.sCveLocalidad) + "'',''Version'',''" +
                                 EscapeLiteral(dto.sVersion) + "'')'");
-            command.Parameters.Add(NewInputParameter("@p_cComando", SqlDbType.Text, ((DataVersionUnidadDto)dto).sComando.ToString()));              
+            command.Parameters.Add(NewInputParameter("@p_cComando", SqlDbType.Text, dto.sComando.ToString()));              
             command.Parameters.Add(NewInputParameter("@p_nVersion", SqlDbType.VarChar, dto.sVersion));
             Boolean result = false;
             command.ExecuteNonQuery();
