@@ -42,7 +42,7 @@ namespace BELDETOR.Dao
                                                      Convert.ToInt32(dto.sEstatusSolicitud)));
 
             bool isSuccess = false;
-            int num = Comando.ExecuteNonQuery();
+            Comando.ExecuteNonQuery();
             // Any database error throws before this assignment, so the method either returns true
             // or throws, and the affected row count is not checked.
             isSuccess = true;

@@ -552,7 +552,7 @@ namespace BELDETOR.Dao
                 sql = "usp_UpdateSyncPca_Censo @p_iCveCenso = " + dto.iCveCenso + ", @p_CveNumeroUnidad = " + ((!string.IsNullOrEmpty(dto.CveNumeroUnidad)) ? dto.CveNumeroUnidad:"null") + ", @p_CveDelegacion = " + ((!string.IsNullOrEmpty(dto.CveDelegacion)) ? dto.CveDelegacion : "null") + ", @p_CveEsquema = " + ((!string.IsNullOrEmpty(dto.CveEsquema)) ? dto.CveEsquema : "null") + ", @p_CveLocalidad = " + ((!string.IsNullOrEmpty(dto.CveLocalidad)) ? dto.CveLocalidad : "null");
 
                 bool update = false;
-                int tupla = command.ExecuteNonQuery();
+                command.ExecuteNonQuery();
                 update = true;
                 return update;
             }

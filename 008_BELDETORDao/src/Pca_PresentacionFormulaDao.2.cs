@@ -179,7 +179,7 @@ namespace BELDETOR.Dao
                     ", @p_dCantidadFormula = " + (dto.nCantidadFormula == null ? "null" : dto.nCantidadFormula.ToString()) + "";
                 bool res = false;
                 // The affected row count is not checked, so an unknown key still returns true.
-                int xd = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 res = true;
                 return res;
             }

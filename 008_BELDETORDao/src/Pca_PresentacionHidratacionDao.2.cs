@@ -161,7 +161,7 @@ namespace BELDETOR.Dao
 
                 bool res = false;
                 // The affected row count is ignored, so true only means no SQL error.
-                int xd = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 res = true;
                 return res;
             }

@@ -172,8 +172,8 @@ namespace BELDETOR.Dao.Inscripcion
                 // sCURPNino therefore ends the method before the procedure runs.
                 _log = "usp_UpdateSyncExamenMedico  @p_CURPNino = " + dto.sCURPNino.ToString();
                 bool returnValue = false;
-                int a = cmd.ExecuteNonQuery();
-                // True means only that ExecuteNonQuery did not throw. The affected-row count in a
+                cmd.ExecuteNonQuery();
+                // True means only that ExecuteNonQuery did not throw. The affected-row count
                 // is not checked, so a CURP that matches no exam still returns true.
                 returnValue = true;
                 return returnValue;
@@ -492,7 +492,7 @@ namespace BELDETOR.Dao.Inscripcion
                 bool returnValue = false;
                 // The affected-row count is not checked, so an update that matches no row still
                 // returns true.
-                int a = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 returnValue = true;
                 return returnValue;
             }

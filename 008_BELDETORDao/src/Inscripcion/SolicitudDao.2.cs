@@ -339,7 +339,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 // The affected row count is not checked. The method returns true whenever no
                 // SqlException is thrown, even if no row changed.
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 
@@ -505,7 +505,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 // The affected row count is not checked. The method returns true whenever no
                 // SqlException is thrown.
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 
@@ -683,7 +683,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 // The affected row count is not checked. The method returns true whenever no
                 // SqlException is thrown.
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 
@@ -717,7 +717,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 bool resultado = false;
 
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 
@@ -810,7 +810,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 bool resultado = false;
 
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 
@@ -1401,7 +1401,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 // The affected row count is not checked. The method returns true whenever no
                 // SqlException is thrown.
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 
@@ -1516,7 +1516,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 bool resultado = false;
 
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 
@@ -1672,7 +1672,7 @@ namespace BELDETOR.Dao.Inscripcion
 
                 // The affected row count is not checked. The method returns true whenever no
                 // SqlException is thrown.
-                int flag = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 resultado = true;
 

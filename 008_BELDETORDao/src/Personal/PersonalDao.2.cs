@@ -249,7 +249,7 @@ namespace BELDETOR.Dao.Personal
 
                 // The affected-row count is not checked. The method returns true whenever the
                 // procedure runs without a SqlException, even if no row matched the CURP.
-                int num = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 
                 result = true;
                 
@@ -360,7 +360,7 @@ namespace BELDETOR.Dao.Personal
                 // As with the update, the result is true whenever no SqlException occurs, whatever
                 // row count the procedure reports. A duplicate key would surface as a SqlException
                 // instead.
-                int num = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
 
                 result = true;
 
@@ -391,7 +391,7 @@ namespace BELDETOR.Dao.Personal
                 bool result = false;
                 // Returns true when the procedure runs without a SqlException, even if no row had
                 // that CURP.
-                int num = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 
                 result = true;
                 
@@ -755,7 +755,7 @@ namespace BELDETOR.Dao.Personal
                 commandText = "usp_IpeUpdatePersonalBaja @p_cCurp = " + (string.IsNullOrEmpty(dto.sCurp) ? "null" : dto.sCurp);
 
                 bool result = false;
-                int num = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 result = true;
 
                 return result;
@@ -787,7 +787,7 @@ namespace BELDETOR.Dao.Personal
                 bool result = false;
                 // Success is reported without checking the row count. A clash with an existing
                 // CURP shows up only if the procedure raises it as a SqlException.
-                int num = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 result = true;
 
                 return result;
@@ -944,7 +944,7 @@ namespace BELDETOR.Dao.Personal
                 
                 bool result = false;
 
-                int num = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 result = true;
 
                 return result;
