@@ -166,7 +166,7 @@ namespace BELDETOR.Dao
 
                 bool ret = false;
 
-                int argg = spc.ExecuteNonQuery();
+                spc.ExecuteNonQuery();
                 ret = true;
 
                 return ret;
@@ -283,9 +283,9 @@ namespace BELDETOR.Dao
 
                 bool ret = false;
 
-                // The row count is captured but not used, so a rename that matched nothing still
+                // The row count is not used, so a rename that matched nothing still
                 // returns true.
-                int arg = spc.ExecuteNonQuery();
+                spc.ExecuteNonQuery();
                 ret = true;
 
                 return ret;
@@ -429,7 +429,7 @@ namespace BELDETOR.Dao
                 // parsed here. Text that cannot be parsed becomes 0 instead of failing the report,
                 // so 0 can mean either "not recorded" or "unreadable".
                 string sPesoInicial, sTallaInicial, sPCInicial;
-                decimal foo;
+                decimal valorDecimal;
                 while (reader.Read())
                 {
                     int i = 0;
@@ -442,20 +442,20 @@ namespace BELDETOR.Dao
                     sPesoInicial = DBNullToNotNull.GetString(reader, i++);
                     sTallaInicial = DBNullToNotNull.GetString(reader, i++);
                     sPCInicial = DBNullToNotNull.GetString(reader, i++);
-                    // TryParse only tests the text and foo is discarded; Parse then repeats the
+                    // TryParse only tests the text and valorDecimal is discarded; Parse then repeats the
                     // conversion. Both use the current culture, so "3,5" and "3.5" parse
                     // differently depending on the server locale.
-                    if (decimal.TryParse(sPesoInicial, out foo))
+                    if (decimal.TryParse(sPesoInicial, out valorDecimal))
                         reg.nPesoIngreso = decimal.Parse(sPesoInicial);
                     else
                         reg.nPesoIngreso = .0M;
 
-                    if (decimal.TryParse(sTallaInicial, out foo))
+                    if (decimal.TryParse(sTallaInicial, out valorDecimal))
                         reg.nTallaIngreso = decimal.Parse(sTallaInicial);
                     else
                         reg.nTallaIngreso = .0M;
 
-                    if (decimal.TryParse(sPCInicial, out foo))
+                    if (decimal.TryParse(sPCInicial, out valorDecimal))
                         reg.nPCIngreso = decimal.Parse(sPCInicial);
                     else
                         reg.nPCIngreso = .0M;
@@ -897,7 +897,7 @@ namespace BELDETOR.Dao
 
                 bool ret = false;
 
-                int argg = spc.ExecuteNonQuery();
+                spc.ExecuteNonQuery();
                 ret = true;
 
                 return ret;
@@ -1254,7 +1254,7 @@ namespace BELDETOR.Dao
 
                 bool ret = false;
 
-                int argg = spc.ExecuteNonQuery();
+                spc.ExecuteNonQuery();
                 ret = true;
                 return ret;
             }
