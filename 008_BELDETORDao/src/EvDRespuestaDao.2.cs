@@ -126,12 +126,12 @@ namespace BELDETOR.Dao
                 SqlDataReader Sqldr = Command.ExecuteReader();
                 // A single instance is reused across rows, so each row overwrites sCveRespuesta
                 // and only the last row's value remains.
-                EvDRespuestaDto late = new EvDRespuestaDto();
+                EvDRespuestaDto respuesta = new EvDRespuestaDto();
                 while (Sqldr.Read())
                 {
                     int column = 0;
 
-                    late.sCveRespuesta = DBNullToNotNull.GetString(Sqldr, column++);
+                    respuesta.sCveRespuesta = DBNullToNotNull.GetString(Sqldr, column++);
                     iCantidad++;
                 }
 
@@ -140,7 +140,7 @@ namespace BELDETOR.Dao
                 // A result is returned only when the description matches exactly one row; zero or
                 // several matches both give null.
                 if (iCantidad == 1)
-                    oDto = late;
+                    oDto = respuesta;
                 else
                 {
                     oDto = null;
