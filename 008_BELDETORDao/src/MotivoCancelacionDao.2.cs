@@ -38,12 +38,12 @@ namespace BELDETOR.Dao
                 while (reader.Read())
                 {
                     MotivoCancelacionDto MotivoCancelacionAux;
-                    int myint = 0;
+                    int indice = 0;
                     MotivoCancelacionAux = new MotivoCancelacionDto();
                     // Columns are read by position: a 16-bit id, the name, then the active flag.
-                    MotivoCancelacionAux.iIdMotivoCancelacion = DBNullToNotNull.GetInt16(reader, myint++);
-                    MotivoCancelacionAux.cNombre = DBNullToNotNull.GetString(reader, myint++);
-                    MotivoCancelacionAux.bActivo = DBNullToNotNull.GetBool(reader, myint++);
+                    MotivoCancelacionAux.iIdMotivoCancelacion = DBNullToNotNull.GetInt16(reader, indice++);
+                    MotivoCancelacionAux.cNombre = DBNullToNotNull.GetString(reader, indice++);
+                    MotivoCancelacionAux.bActivo = DBNullToNotNull.GetBool(reader, indice++);
                     list.Add(MotivoCancelacionAux);
 
                 }

@@ -44,21 +44,21 @@ namespace BELDETOR.Dao
                 while (dr.Read())
                 {
                     Pca_OrdenCompraDto modelo;
-                    int num = 0;
+                    int i = 0;
                     modelo = new Pca_OrdenCompraDto();
                     // Columns are read by position, so the procedure's select list must keep
                     // exactly this order: order key, unit, delegation, scheme, locality,
                     // elaboration date, supply date, supply option, closed flag. Adding or
                     // reordering a column shifts every later field.
-                    modelo.iCveOrdenCompra = Framework.Util.DBNullToNotNull.GetInt(dr, num++);
-                    modelo.CveNumeroUnidad = Framework.Util.DBNullToNotNull.GetString(dr, num++);
-                    modelo.CveDelegacion = Framework.Util.DBNullToNotNull.GetString(dr, num++);
-                    modelo.CveEsquema = Framework.Util.DBNullToNotNull.GetString(dr, num++);
-                    modelo.CveLocalidad = Framework.Util.DBNullToNotNull.GetString(dr, num++);
-                    modelo.dFechaElaboracion = Framework.Util.DBNullToNotNull.GetDateTime(dr, num++);
-                    modelo.dFechaSurtido = Framework.Util.DBNullToNotNull.GetDateTime(dr, num++);
-                    modelo.iCveOpcionSurtido = Framework.Util.DBNullToNotNull.GetInt(dr, num++);
-                    modelo.bOrdenCerrada = Framework.Util.DBNullToNotNull.GetBool(dr, num++);
+                    modelo.iCveOrdenCompra = Framework.Util.DBNullToNotNull.GetInt(dr, i++);
+                    modelo.CveNumeroUnidad = Framework.Util.DBNullToNotNull.GetString(dr, i++);
+                    modelo.CveDelegacion = Framework.Util.DBNullToNotNull.GetString(dr, i++);
+                    modelo.CveEsquema = Framework.Util.DBNullToNotNull.GetString(dr, i++);
+                    modelo.CveLocalidad = Framework.Util.DBNullToNotNull.GetString(dr, i++);
+                    modelo.dFechaElaboracion = Framework.Util.DBNullToNotNull.GetDateTime(dr, i++);
+                    modelo.dFechaSurtido = Framework.Util.DBNullToNotNull.GetDateTime(dr, i++);
+                    modelo.iCveOpcionSurtido = Framework.Util.DBNullToNotNull.GetInt(dr, i++);
+                    modelo.bOrdenCerrada = Framework.Util.DBNullToNotNull.GetBool(dr, i++);
                     lstModelo.Add(modelo);
                     valor++;
                 }

@@ -32,13 +32,13 @@ namespace BELDETOR.Dao
             while (reader.Read())
             {
                 PrioridadSolicitudDto prioridadporGrupo;
-                int myint = 0;
+                int indice = 0;
                 prioridadporGrupo = new PrioridadSolicitudDto();
                 // Columns are read by position: id, description, priority, active flag.
-                prioridadporGrupo.iId = DBNullToNotNull.GetInt(reader, myint++);
-                prioridadporGrupo.cDescripcion = DBNullToNotNull.GetString(reader, myint++);
-                prioridadporGrupo.iPrioridad = DBNullToNotNull.GetInt(reader, myint++);
-                prioridadporGrupo.bActivo = DBNullToNotNull.GetBool(reader, myint++);
+                prioridadporGrupo.iId = DBNullToNotNull.GetInt(reader, indice++);
+                prioridadporGrupo.cDescripcion = DBNullToNotNull.GetString(reader, indice++);
+                prioridadporGrupo.iPrioridad = DBNullToNotNull.GetInt(reader, indice++);
+                prioridadporGrupo.bActivo = DBNullToNotNull.GetBool(reader, indice++);
                 list.Add(prioridadporGrupo);
             }
             // Closed only on success; an exception while reading leaves the reader open.

@@ -286,19 +286,19 @@ namespace BELDETOR.Dao.Personal
                 while (vReader.Read())
                 {
                     PersonalIdiomasDto vPersonalIdiomasDto = new PersonalIdiomasDto();
-                    int vB = 0;
+                    int i = 0;
                     // This result set has a different layout from the read and search procedures.
                     // It has no language description and no spoken value, so every later ordinal
                     // sits one or two positions earlier. The key is also read with GetInt here
                     // rather than GetInt16.
-                    vPersonalIdiomasDto.iCvePersonalIdiomas = DBNullToNotNull.GetInt(vReader, vB++);
-                    vPersonalIdiomasDto.sCurp = DBNullToNotNull.GetString(vReader, vB++);
-                    vPersonalIdiomasDto.siCveIdioma = DBNullToNotNull.GetInt16(vReader, vB++);
-                    vPersonalIdiomasDto.sCentroEstudios = DBNullToNotNull.GetString(vReader, vB++);
-                    vPersonalIdiomasDto.siEscrito = DBNullToNotNull.GetInt16(vReader, vB++);
-                    vPersonalIdiomasDto.siComprension = DBNullToNotNull.GetInt16(vReader, vB++);
-                    vPersonalIdiomasDto.siLectura = DBNullToNotNull.GetInt16(vReader, vB++);
-                    vPersonalIdiomasDto.siEstatus = DBNullToNotNull.GetInt16(vReader, vB++);
+                    vPersonalIdiomasDto.iCvePersonalIdiomas = DBNullToNotNull.GetInt(vReader, i++);
+                    vPersonalIdiomasDto.sCurp = DBNullToNotNull.GetString(vReader, i++);
+                    vPersonalIdiomasDto.siCveIdioma = DBNullToNotNull.GetInt16(vReader, i++);
+                    vPersonalIdiomasDto.sCentroEstudios = DBNullToNotNull.GetString(vReader, i++);
+                    vPersonalIdiomasDto.siEscrito = DBNullToNotNull.GetInt16(vReader, i++);
+                    vPersonalIdiomasDto.siComprension = DBNullToNotNull.GetInt16(vReader, i++);
+                    vPersonalIdiomasDto.siLectura = DBNullToNotNull.GetInt16(vReader, i++);
+                    vPersonalIdiomasDto.siEstatus = DBNullToNotNull.GetInt16(vReader, i++);
                     listaPersonalIdiomas.Add(vPersonalIdiomasDto);
                 }
                 // An empty result gives an empty list.

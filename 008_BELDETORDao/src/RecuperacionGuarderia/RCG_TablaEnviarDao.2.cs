@@ -71,9 +71,9 @@ namespace BELDETOR.Dao.RecuperacionGuarderia
                 RCG_TablaEnviaDto rCG_TablaEnviaDto;
                 // The column index restarts at 0 for each row, so the name is always read from the
                 // first column.
-                int num = 0;
+                int i = 0;
                 rCG_TablaEnviaDto = new RCG_TablaEnviaDto();
-                rCG_TablaEnviaDto.sTabla = DBNullToNotNull.GetString(dataReader, num++);
+                rCG_TablaEnviaDto.sTabla = DBNullToNotNull.GetString(dataReader, i++);
                 list.Add(rCG_TablaEnviaDto);
             }
             dataReader.Close();
