@@ -52,7 +52,7 @@ namespace BELDETOR.Dao
         /// </summary>
         public UnidadDto GET_VARIABLES_INFO(UnidadDto dto)
         {
-            UnidadDto varXDto = null;
+            UnidadDto resultado = null;
             SqlCommand command = this.GetNewCommand(SP_GET_VARIABLES);
 
             command.CommandType = CommandType.StoredProcedure;
@@ -104,11 +104,11 @@ namespace BELDETOR.Dao
             // Exactly one row is the only success case. Zero rows and duplicate rows both yield
             // null.
             if (i == 1)
-                varXDto = unidad;
+                resultado = unidad;
             else
-                varXDto = null;
+                resultado = null;
 
-            return varXDto;
+            return resultado;
         }
 
 
@@ -119,7 +119,7 @@ namespace BELDETOR.Dao
         public UnidadDto GET_VARIABLES(UnidadDto dto)
         {
             string query = "";
-            UnidadDto varXDto = null;
+            UnidadDto resultado = null;
             SqlCommand command = this.GetNewCommand(SP_GET_VARIABLES);
 
             command.CommandType = CommandType.StoredProcedure;
@@ -146,11 +146,11 @@ namespace BELDETOR.Dao
             dataReader.Close();
 
             if (i == 1)
-                varXDto = unidad;
+                resultado = unidad;
             else
-                varXDto = null;
+                resultado = null;
 
-            return varXDto;
+            return resultado;
         }
 
         /// <summary>
@@ -163,7 +163,7 @@ namespace BELDETOR.Dao
             try
             {
 
-                UnidadDto varXDto = null;
+                UnidadDto resultado = null;
                 SqlCommand command = this.GetNewCommand(SP_GET_UNIDAD_BY_KEY);
 
                 command.CommandType = CommandType.StoredProcedure;
@@ -221,11 +221,11 @@ namespace BELDETOR.Dao
                 dataReader.Close();
 
                 if (i == 1)
-                    varXDto = unidad;
+                    resultado = unidad;
                 else
-                    varXDto = null;
+                    resultado = null;
 
-                return varXDto;
+                return resultado;
             }
             catch (SqlException e)
             {
@@ -412,7 +412,7 @@ namespace BELDETOR.Dao
             try
             {
 
-                UnidadExtendedDto varXDto = null;
+                UnidadExtendedDto resultado = null;
                 SqlCommand command = this.GetNewCommand(SP_GET_GENERA_PREFACTURA);
 
                 command.CommandType = CommandType.StoredProcedure;
@@ -461,11 +461,11 @@ namespace BELDETOR.Dao
                 dataReader.Close();
 
                 if (i == 1)
-                    varXDto = unidadDto;
+                    resultado = unidadDto;
                 else
-                    varXDto = null;
+                    resultado = null;
 
-                return varXDto;
+                return resultado;
             }
             catch (SqlException e)
             {
@@ -578,7 +578,7 @@ namespace BELDETOR.Dao
         /// </summary>
         public UnidadDto GET_FECHA_INICIO()
         {
-            UnidadDto varXDto = null;
+            UnidadDto resultado = null;
             SqlCommand command = this.GetNewCommand(SP_GET_FECHA_INICIO);
 
             command.CommandType = CommandType.StoredProcedure;
@@ -598,11 +598,11 @@ namespace BELDETOR.Dao
             dataReader.Close();
 
             if (i == 1)
-                varXDto = unidad;
+                resultado = unidad;
             else
-                varXDto = null;
+                resultado = null;
 
-            return varXDto;
+            return resultado;
         }
 
         /// <summary>
