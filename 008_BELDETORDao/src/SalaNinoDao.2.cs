@@ -262,11 +262,11 @@ namespace BELDETOR.Dao
                     while (objSqlDataReader.Read())
                     {
                         var iParameter = 0;
-                        var dtoBettwen = new SalaNinoExtendedDto();
-                        dtoBettwen.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        var outputDto = new SalaNinoExtendedDto();
+                        outputDto.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
 
-                        _list.Add(dtoBettwen);
+                        _list.Add(outputDto);
                     }
                     objSqlDataReader.Close();
                     return _list;
@@ -505,11 +505,11 @@ namespace BELDETOR.Dao
                     while (objSqlDataReader.Read())
                     {
                         var iParameter = 0;
-                        var dtoBettwen = new SalaNinoExtendedDto();
-                        dtoBettwen.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        var outputDto = new SalaNinoExtendedDto();
+                        outputDto.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
 
-                        _list.Add(dtoBettwen);
+                        _list.Add(outputDto);
                     }
                     objSqlDataReader.Close();
                     return _list;
@@ -546,11 +546,11 @@ namespace BELDETOR.Dao
                         while (objSqlDataReader.Read())
                         {
                             var iParameter = 0;
-                            var dtoBettwen = new SalaNinoExtendedDto();
-                            dtoBettwen.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                            dtoBettwen.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                            var outputDto = new SalaNinoExtendedDto();
+                            outputDto.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                            outputDto.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
 
-                            _list.Add(dtoBettwen);
+                            _list.Add(outputDto);
                         }
                         objSqlDataReader.Close();
                         return _list;
@@ -753,14 +753,14 @@ namespace BELDETOR.Dao
                     while (objSqlDataReader.Read())
                     {
                         var iParameter = 0;
-                        var dtoBettwen = new SalaNinoExtendedDto();
-                        dtoBettwen.sCURPNino = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sNombreMenor = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sFechaCambioSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        var outputDto = new SalaNinoExtendedDto();
+                        outputDto.sCURPNino = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sNombreMenor = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sFechaCambioSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
 
-                        _list.Add(dtoBettwen);
+                        _list.Add(outputDto);
                     }
                     objSqlDataReader.Close();
 
@@ -793,12 +793,12 @@ namespace BELDETOR.Dao
                     while (objSqlDataReader.Read())
                     {
                         int iParameter = 0;
-                        SalaNinoExtendedDto dtoBettwen = new SalaNinoExtendedDto();
-                        dtoBettwen.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.iGeneroA = DBNullToNotNull.GetInt(objSqlDataReader, iParameter++);
-                        dtoBettwen.iGeneroB = DBNullToNotNull.GetInt(objSqlDataReader, iParameter++);
+                        SalaNinoExtendedDto outputDto = new SalaNinoExtendedDto();
+                        outputDto.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.iGeneroA = DBNullToNotNull.GetInt(objSqlDataReader, iParameter++);
+                        outputDto.iGeneroB = DBNullToNotNull.GetInt(objSqlDataReader, iParameter++);
 
-                        _list.Add(dtoBettwen);
+                        _list.Add(outputDto);
                     }
                     objSqlDataReader.Close();
 
@@ -827,13 +827,13 @@ namespace BELDETOR.Dao
                     while (objSqlDataReader.Read())
                     {
                         int iParameter = 0;
-                        SalaNinoExtendedDto dtoBettwen = new SalaNinoExtendedDto();
-                        dtoBettwen.sCURPNino = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sNombreMenor = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sDescSalaSig = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        SalaNinoExtendedDto outputDto = new SalaNinoExtendedDto();
+                        outputDto.sCURPNino = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sNombreMenor = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sDescSalaSig = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
 
-                        _list.Add(dtoBettwen);
+                        _list.Add(outputDto);
                     }
                     objSqlDataReader.Close();
 
@@ -862,11 +862,11 @@ namespace BELDETOR.Dao
                     while (objSqlDataReader.Read())
                     {
                         int iParameter = 0;
-                        SalaNinoExtendedDto dtoBettwen = new SalaNinoExtendedDto();
-                        dtoBettwen.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        SalaNinoExtendedDto outputDto = new SalaNinoExtendedDto();
+                        outputDto.sCveNumeroSala = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sDescripcion = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
 
-                        _list.Add(dtoBettwen);
+                        _list.Add(outputDto);
                     }
                     objSqlDataReader.Close();
 
@@ -1050,16 +1050,16 @@ namespace BELDETOR.Dao
                     while (objSqlDataReader.Read())
                     {
                         int iParameter = 0;
-                        SalaNinoExtendedDto dtoBettwen = new SalaNinoExtendedDto();
-                        dtoBettwen.sCURPNino = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sNombreMenor = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.dFechaNacimiento = DBNullToNotNull.GetDateTime(objSqlDataReader, iParameter++);
-                        dtoBettwen.sSalaPropuesta = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sSalaPropuesta2 = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sDescripcionTurno = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sCveTurno = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        dtoBettwen.sCveSalaPropuesta = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
-                        _list.Add(dtoBettwen);
+                        SalaNinoExtendedDto outputDto = new SalaNinoExtendedDto();
+                        outputDto.sCURPNino = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sNombreMenor = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.dFechaNacimiento = DBNullToNotNull.GetDateTime(objSqlDataReader, iParameter++);
+                        outputDto.sSalaPropuesta = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sSalaPropuesta2 = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sDescripcionTurno = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sCveTurno = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        outputDto.sCveSalaPropuesta = DBNullToNotNull.GetString(objSqlDataReader, iParameter++);
+                        _list.Add(outputDto);
                     }
                     objSqlDataReader.Close();
 
