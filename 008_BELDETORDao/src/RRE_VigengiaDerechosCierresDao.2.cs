@@ -419,7 +419,7 @@ namespace BELDETOR.Dao
                 cmd.Parameters.Add(NewInputParameter("@p_iMes", SqlDbType.Int, dto.iMes));
                 cmd.Parameters.Add(NewInputParameter("@p_iAnio", SqlDbType.Int, dto.iAnio));
                 lsQuery = "usp_ReadRREVigDerCierresPerAnt @p_iMes = " + dto.iMes + ", @p_iAnio = " + dto.iAnio + "";
-                bool esNinoMyorId = false;
+                bool mesAnteriorCerrado = false;
                 SqlDataReader dr = cmd.ExecuteReader();
                 if (dr.Read())
                 {
@@ -428,11 +428,11 @@ namespace BELDETOR.Dao
                     // a false value in that column, returns false.
                     if (DBNullToNotNull.GetBool(dr, 3))
                     {
-                        esNinoMyorId = true;
+                        mesAnteriorCerrado = true;
                     }
                 }
                 dr.Close();
-                return esNinoMyorId;
+                return mesAnteriorCerrado;
             }
             catch (SqlException ex)
             {
