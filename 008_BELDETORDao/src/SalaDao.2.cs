@@ -575,7 +575,7 @@ namespace BELDETOR.Dao
         public List<SalaExtendedDispDto> SEARCH_SALASDISPONIBILIDAD(string mesInfo)
         {
             var list = new List<SalaExtendedDispDto>();
-            string cmf ="";
+            string sComando ="";
             try
             {
                 SqlCommand cmd = this.GetNewCommand(SalaDao.SP_READ_SALA_DISPONIBILIDAD);
@@ -601,7 +601,7 @@ namespace BELDETOR.Dao
             }
             catch (SqlException e)
             {
-                CommonLogger.EscribeLog("SalaDao - SEARCH_SALASDISPONIBILIDAD : " + cmf + " | Error: " + e.Message);
+                CommonLogger.EscribeLog("SalaDao - SEARCH_SALASDISPONIBILIDAD : " + sComando + " | Error: " + e.Message);
                 throw e;
             }
         }
