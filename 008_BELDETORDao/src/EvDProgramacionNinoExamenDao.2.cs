@@ -751,7 +751,7 @@ namespace BELDETOR.Dao
 
             // This counts the rows read. It equals objLista.Count when the loop ends and is not
             // returned.
-            int ir = 0;
+            int registrosLeidos = 0;
 
             SqlDataReader objReader = null;
 
@@ -783,7 +783,7 @@ namespace BELDETOR.Dao
 
                     objLista.Add(dto);
 
-                    ir++;
+                    registrosLeidos++;
                 }
                 return objLista;
             }
