@@ -44,12 +44,12 @@ namespace BELDETOR.Dao
                 Command.Parameters.Add(NewInputParameter("@p_cCURPNino", SqlDbType.VarChar, dto.sCURPNino));
                 // The cast to DocumentoDto reads bDiscapacidad from the base type. A property with
                 // the same name hidden on the derived DTO would be skipped.
-                Command.Parameters.Add(NewInputParameter("@p_bDiscapacidad", SqlDbType.Bit, ((DocumentoDto)dto).bDiscapacidad));           
+                Command.Parameters.Add(NewInputParameter("@p_bDiscapacidad", SqlDbType.Bit, dto.bDiscapacidad));           
 
                 sQuery = SP_SEARCH_DOCUMENTOS_ENTREGAR + " @p_cCURPNino = " + ((dto.sCURPNino == null) ? "null" : dto.sCURPNino);
                 // Log text only. There is no comma between the parameters, unlike the other
                 // methods.
-                sQuery += " @p_bDiscapacidad = " + ((DocumentoDto)dto).bDiscapacidad.ToString();
+                sQuery += " @p_bDiscapacidad = " + dto.bDiscapacidad.ToString();
 
                 // The reader is closed only on success. After an exception it stays open on the
                 // shared connection.
@@ -95,10 +95,10 @@ namespace BELDETOR.Dao
                 Command.CommandType = CommandType.StoredProcedure;
 
                 Command.Parameters.Add(NewInputParameter("@p_cCURPNino", SqlDbType.VarChar, dto.sCURPNino));
-                Command.Parameters.Add(NewInputParameter("@p_bDiscapacidad", SqlDbType.Bit, ((DocumentoDto)dto).bDiscapacidad));           
+                Command.Parameters.Add(NewInputParameter("@p_bDiscapacidad", SqlDbType.Bit, dto.bDiscapacidad));           
 
                 sQuery = SP_SEARCH_DOCUMENTOS_ENTREGAR + " @p_cCURPNino = " + ((dto.sCURPNino == null) ? "null" : dto.sCURPNino);
-                sQuery += " @p_bDiscapacidad = " + ((DocumentoDto)dto).bDiscapacidad.ToString();
+                sQuery += " @p_bDiscapacidad = " + dto.bDiscapacidad.ToString();
 
                 DataSet             oDataSet    = new DataSet();
                 SqlDataAdapter      adapter     = new SqlDataAdapter(Command);
@@ -129,10 +129,10 @@ namespace BELDETOR.Dao
                 Command.CommandType = CommandType.StoredProcedure;
 
                 Command.Parameters.Add(NewInputParameter("@p_cCURPNino", SqlDbType.VarChar, dto.sCURPNino));
-                Command.Parameters.Add(NewInputParameter("@p_bDiscapacidad", SqlDbType.Bit, ((DocumentoDto)dto).bDiscapacidad));    
+                Command.Parameters.Add(NewInputParameter("@p_bDiscapacidad", SqlDbType.Bit, dto.bDiscapacidad));    
 
                 sQuery = SP_SEARCH_GRUPO_DOCUMENTOS_ENTREGAR + " @p_cCURPNino = " + ((dto.sCURPNino == null) ? "null" : dto.sCURPNino);
-                sQuery += " @p_bDiscapacidad = " + ((DocumentoDto)dto).bDiscapacidad.ToString();
+                sQuery += " @p_bDiscapacidad = " + dto.bDiscapacidad.ToString();
 
                 DataSet             oDataSet = new DataSet();
                 SqlDataAdapter      adapter  = new SqlDataAdapter(Command);

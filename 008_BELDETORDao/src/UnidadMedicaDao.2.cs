@@ -138,7 +138,7 @@ namespace BELDETOR.Dao
                     // Columns are read by name, so column order does not matter; a DBNull in Fecha
                     // throws here, while the string columns turn DBNull into empty text.
                     lrdtoUnidadMedica.dFecha = Convert.ToDateTime(dr["Fecha"]);
-                    ((UnidadMedicaDto)lrdtoUnidadMedica).sNombre = Convert.ToString(dr["UMF"]);
+                    lrdtoUnidadMedica.sNombre = Convert.ToString(dr["UMF"]);
                     lrdtoUnidadMedica.sCURPNino = Convert.ToString(dr["CURPNino"]);
                     lrdtoUnidadMedica.sNombreNino = Convert.ToString(dr["Nombre"]);
                     lrdtoUnidadMedica.sApellidoPaterno = Convert.ToString(dr["ApellidoPaterno"]);

@@ -79,7 +79,7 @@ namespace BELDETOR.Dao.AccesoComun
                     // paternal surname, maternal surname, login, password, lifetime.
                     int iColumn = 0;
                     perfilDto = new PerfilExtendedDto();
-                    ((PerfilDto)perfilDto).sDescripcion = DBNullToNotNull.GetString(rdrReader, iColumn++);
+                    perfilDto.sDescripcion = DBNullToNotNull.GetString(rdrReader, iColumn++);
                     perfilDto.sNombre = DBNullToNotNull.GetString(rdrReader, iColumn++);
                     perfilDto.sApellidoPaterno = DBNullToNotNull.GetString(rdrReader, iColumn++);
                     perfilDto.sApellidoMaterno = DBNullToNotNull.GetString(rdrReader, iColumn++);

@@ -40,8 +40,8 @@ namespace BELDETOR.Dao.Personal
                     // classification key, classification description. The procedure must keep this
                     // order.
                     int i = 0;
-                    ((CategoriasDto)dto).siCveCategoria = DBNullToNotNull.GetInt16(reader, i++);
-                    ((CategoriasDto)dto).sDescCategoria = DBNullToNotNull.GetString(reader, i++);
+                    dto.siCveCategoria = DBNullToNotNull.GetInt16(reader, i++);
+                    dto.sDescCategoria = DBNullToNotNull.GetString(reader, i++);
                     dto.siCveClasificacion = DBNullToNotNull.GetInt16(reader, i++);
                     dto.sDescClasificacion = DBNullToNotNull.GetString(reader, i++);
 
