@@ -680,7 +680,7 @@ namespace BELDETOR.Dao.Inscripcion
                 cmd.Parameters.Add(NewInputParameter("@p_dFechaFin", SqlDbType.DateTime, dto.FechaFinRptRevaloracion));
                 // The short-date text here goes to the log only and depends on the current
                 // culture. The query itself receives the typed DateTime.
-                _log = "usp_ReadNinosConRevaloracion @p_dFechaInicio = '" + dto.FechaInicioRptRevaloracion.ToShortDateString().ToString() + "', @p_dFechaFin = '" + dto.FechaFinRptRevaloracion.ToShortDateString().ToString() + "'";
+                _log = "usp_ReadNinosConRevaloracion @p_dFechaInicio = '" + dto.FechaInicioRptRevaloracion.ToShortDateString() + "', @p_dFechaFin = '" + dto.FechaFinRptRevaloracion.ToShortDateString() + "'";
                 var _dataReader = cmd.ExecuteReader();
                 var list = new List<ExamenMedicoExtendedDto>();
                 ExamenMedicoExtendedDto dto2;
