@@ -301,8 +301,7 @@ namespace BELDETOR.Dao
                 // parameter.Value must be read after this call and not before.
                 Int32 value = cmd.ExecuteNonQuery();
                 Object result = parameter.Value;
-                String resultado = result.ToString();
-                return resultado;
+                return result.ToString();
             }
             catch (SqlException e)
             {

@@ -413,8 +413,7 @@ namespace BELDETOR.Dao
                 // changes.
                 cmd.Parameters.Add(NewInputParameter("@p_bEditado", censo.bEditado));
                 query = "usp_Pca_GenerarCenso @p_iCveConcentradoRaciones =" + censo.iCveConcentradoRaciones.ToString() + ", @p_bEditado=" + censo.bEditado.ToString();
-                int ret = Convert.ToInt32(cmd.ExecuteScalar());
-                return ret;
+                return Convert.ToInt32(cmd.ExecuteScalar());
             }
             catch (SqlException error)
             {

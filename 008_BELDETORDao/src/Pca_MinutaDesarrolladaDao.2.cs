@@ -351,8 +351,7 @@ namespace BELDETOR.Dao
                 spEjecutar = SP_SET_GENERACION_MINUTAS_RDS;
                 // The first column of the first row returned by the generation procedure is passed
                 // back to the caller as text.
-                string res = Convert.ToString(SQLCmd.ExecuteScalar());
-                return res;
+                return Convert.ToString(SQLCmd.ExecuteScalar());
             }
             catch (SqlException sqlExc)
             {

@@ -689,8 +689,7 @@ namespace BELDETOR.Dao
 
                 // Convert.ToBoolean turns a null object into false but throws InvalidCastException
                 // on DBNull. That exception is not a SqlException and passes through uncaught.
-                bool resultado = Convert.ToBoolean(command.ExecuteScalar());
-                return resultado;
+                return Convert.ToBoolean(command.ExecuteScalar());
             }
             catch (SqlException e)
             {

@@ -181,8 +181,7 @@ namespace BELDETOR.Dao
                 cmd.ExecuteNonQuery();
                 // The cast needs the parameter to hold an int after execution; a null or DBNull
                 // value would make it throw InvalidCastException.
-                int regs = (int)paramVal.Value;
-                return regs;
+                return (int)paramVal.Value;
 
             }
             catch (SqlException sqlException)

@@ -51,8 +51,7 @@ namespace BELDETOR.Dao.EncBajas {
                 // The cast expects the stored procedure to return the new Id as an int in the
                 // first column. A null or a non-int value throws here instead of a SqlException,
                 // so it is not logged.
-                int iResultado = (int)sqlCommand.ExecuteScalar();
-                return iResultado;
+                return (int)sqlCommand.ExecuteScalar();
 
             } catch (SqlException ex) {
                 CommonLogger.EscribeLog("EncBajaProgramacionDao - CREATE_PROGRAMACION" + " : " + sComandoSql + " | Error: " + ex.Message);

@@ -523,8 +523,7 @@ namespace BELDETOR.Dao.Placa
                 // show the starting number, the date or any of the counts.
                 spMethod = SP_SET_GENERACION_MINUTAS_RDS;
                 //Ejecuta el comando
-                string result = Convert.ToString(command.ExecuteScalar());
-                return result;
+                return Convert.ToString(command.ExecuteScalar());
             }
             catch (SqlException sqlEx)
             {
