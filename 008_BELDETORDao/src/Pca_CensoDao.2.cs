@@ -64,156 +64,156 @@ namespace BELDETOR.Dao
                     // procedure stops returning this column. The (int) cast needs the column to
                     // come back as SQL int, or it throws InvalidCastException.
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_I_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 1, iAsistencias = (int)rd["Rac_Lact_I_Tom_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_1, iAsistencias = (int)rd["Rac_Lact_I_Tom_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_I_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 2, iAsistencias = (int)rd["Rac_Lact_I_Tom_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_2, iAsistencias = (int)rd["Rac_Lact_I_Tom_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_I_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 3, iAsistencias = (int)rd["Rac_Lact_I_Hid_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Hidratacion_1, iAsistencias = (int)rd["Rac_Lact_I_Hid_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_I_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 4, iAsistencias = (int)rd["Rac_Lact_I_Tom_III"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_3, iAsistencias = (int)rd["Rac_Lact_I_Tom_III"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_I_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 5, iAsistencias = (int)rd["Rac_Lact_I_Tom_IV"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_4, iAsistencias = (int)rd["Rac_Lact_I_Tom_IV"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_I_Tom_V")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 6, iAsistencias = (int)rd["Rac_Lact_I_Tom_V"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_5, iAsistencias = (int)rd["Rac_Lact_I_Tom_V"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_II_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 7, iAsistencias = (int)rd["Rac_Lact_II_Tom_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_1, iAsistencias = (int)rd["Rac_Lact_II_Tom_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_II_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 8, iAsistencias = (int)rd["Rac_Lact_II_Tom_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_2, iAsistencias = (int)rd["Rac_Lact_II_Tom_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_II_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 9, iAsistencias = (int)rd["Rac_Lact_II_Hid_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Hidratacion_1, iAsistencias = (int)rd["Rac_Lact_II_Hid_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_II_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 10, iAsistencias = (int)rd["Rac_Lact_II_Tom_III"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_3, iAsistencias = (int)rd["Rac_Lact_II_Tom_III"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_II_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 11, iAsistencias = (int)rd["Rac_Lact_II_Tom_IV"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_4, iAsistencias = (int)rd["Rac_Lact_II_Tom_IV"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Lact_II_Tom_V")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 12, iAsistencias = (int)rd["Rac_Lact_II_Tom_V"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_5, iAsistencias = (int)rd["Rac_Lact_II_Tom_V"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 13, iAsistencias = (int)rd["Rac_Comp_I_Des"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Desayuno, iAsistencias = (int)rd["Rac_Comp_I_Des"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 14, iAsistencias = (int)rd["Rac_Comp_I_Tom_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_1, iAsistencias = (int)rd["Rac_Comp_I_Tom_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 15, iAsistencias = (int)rd["Rac_Comp_I_Hid_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Hidratacion_1, iAsistencias = (int)rd["Rac_Comp_I_Hid_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 16, iAsistencias = (int)rd["Rac_Comp_I_Com"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Comida, iAsistencias = (int)rd["Rac_Comp_I_Com"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 17, iAsistencias = (int)rd["Rac_Comp_I_Tom_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_2, iAsistencias = (int)rd["Rac_Comp_I_Tom_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 18, iAsistencias = (int)rd["Rac_Comp_I_Hid_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Hidratacion_2, iAsistencias = (int)rd["Rac_Comp_I_Hid_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 19, iAsistencias = (int)rd["Rac_Comp_I_Tom_III"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_3, iAsistencias = (int)rd["Rac_Comp_I_Tom_III"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_I_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 20, iAsistencias = (int)rd["Rac_Comp_I_Tom_IV"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_4, iAsistencias = (int)rd["Rac_Comp_I_Tom_IV"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 21, iAsistencias = (int)rd["Rac_Comp_II_Des"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Desayuno, iAsistencias = (int)rd["Rac_Comp_II_Des"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 22, iAsistencias = (int)rd["Rac_Comp_II_Tom_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_1, iAsistencias = (int)rd["Rac_Comp_II_Tom_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 23, iAsistencias = (int)rd["Rac_Comp_II_Hid_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Hidratacion_1, iAsistencias = (int)rd["Rac_Comp_II_Hid_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 24, iAsistencias = (int)rd["Rac_Comp_II_Com"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Comida, iAsistencias = (int)rd["Rac_Comp_II_Com"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 25, iAsistencias = (int)rd["Rac_Comp_II_Tom_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_2, iAsistencias = (int)rd["Rac_Comp_II_Tom_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 26, iAsistencias = (int)rd["Rac_Comp_II_Hid_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Hidratacion_2, iAsistencias = (int)rd["Rac_Comp_II_Hid_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 27, iAsistencias = (int)rd["Rac_Comp_II_Mer"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Merienda, iAsistencias = (int)rd["Rac_Comp_II_Mer"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 28, iAsistencias = (int)rd["Rac_Comp_II_Tom_III"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_3, iAsistencias = (int)rd["Rac_Comp_II_Tom_III"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_II_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 29, iAsistencias = (int)rd["Rac_Comp_II_Tom_IV"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_4, iAsistencias = (int)rd["Rac_Comp_II_Tom_IV"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 30, iAsistencias = (int)rd["Rac_Comp_III_Des"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Desayuno, iAsistencias = (int)rd["Rac_Comp_III_Des"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 31, iAsistencias = (int)rd["Rac_Comp_III_Tom_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_1, iAsistencias = (int)rd["Rac_Comp_III_Tom_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 32, iAsistencias = (int)rd["Rac_Comp_III_Hid_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Hidratacion_1, iAsistencias = (int)rd["Rac_Comp_III_Hid_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 33, iAsistencias = (int)rd["Rac_Comp_III_Com"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Comida, iAsistencias = (int)rd["Rac_Comp_III_Com"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 34, iAsistencias = (int)rd["Rac_Comp_III_Tom_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_2, iAsistencias = (int)rd["Rac_Comp_III_Tom_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 35, iAsistencias = (int)rd["Rac_Comp_III_Hid_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Hidratacion_2, iAsistencias = (int)rd["Rac_Comp_III_Hid_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 36, iAsistencias = (int)rd["Rac_Comp_III_Mer"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Merienda, iAsistencias = (int)rd["Rac_Comp_III_Mer"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 37, iAsistencias = (int)rd["Rac_Comp_III_Tom_III"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_3, iAsistencias = (int)rd["Rac_Comp_III_Tom_III"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Comp_III_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 38, iAsistencias = (int)rd["Rac_Comp_III_Tom_IV"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_4, iAsistencias = (int)rd["Rac_Comp_III_Tom_IV"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 39, iAsistencias = (int)rd["Rac_Tran_I_Des"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Desayuno, iAsistencias = (int)rd["Rac_Tran_I_Des"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 40, iAsistencias = (int)rd["Rac_Tran_I_Tom_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Tomas_1, iAsistencias = (int)rd["Rac_Tran_I_Tom_I"] });
                     // The feeding-schedule keys here do not follow column order. Rac_Tran_I_Hid_I
                     // maps to 64, sitting between 40 and 41. The second result set repeats this
                     // mapping, and the two must stay in step.
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 64, iAsistencias = (int)rd["Rac_Tran_I_Hid_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Hidratacion_1, iAsistencias = (int)rd["Rac_Tran_I_Hid_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 41, iAsistencias = (int)rd["Rac_Tran_I_Com"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Comida, iAsistencias = (int)rd["Rac_Tran_I_Com"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 42, iAsistencias = (int)rd["Rac_Tran_I_Tom_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Tomas_2, iAsistencias = (int)rd["Rac_Tran_I_Tom_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 43, iAsistencias = (int)rd["Rac_Tran_I_Hid_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Hidratacion_2, iAsistencias = (int)rd["Rac_Tran_I_Hid_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 44, iAsistencias = (int)rd["Rac_Tran_I_ColRef_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_ComidaRefrigeradas_1, iAsistencias = (int)rd["Rac_Tran_I_ColRef_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 45, iAsistencias = (int)rd["Rac_Tran_I_Mer"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Merienda, iAsistencias = (int)rd["Rac_Tran_I_Mer"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 46, iAsistencias = (int)rd["Rac_Tran_I_Tom_III"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Tomas_3, iAsistencias = (int)rd["Rac_Tran_I_Tom_III"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_I_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 47, iAsistencias = (int)rd["Rac_Tran_I_ColRef_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_ComidaRefrigeradas_2, iAsistencias = (int)rd["Rac_Tran_I_ColRef_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 48, iAsistencias = (int)rd["Rac_Tran_II_Des"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Desayuno, iAsistencias = (int)rd["Rac_Tran_II_Des"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 49, iAsistencias = (int)rd["Rac_Tran_II_Tom_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Tomas_1, iAsistencias = (int)rd["Rac_Tran_II_Tom_I"] });
                     // Rac_Tran_II_Hid_I maps to 65, out of sequence between 49 and 50. Keep this
                     // key equal to the one used for PromRac_Tran_II_Hid_I.
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 65, iAsistencias = (int)rd["Rac_Tran_II_Hid_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Hidratacion_1, iAsistencias = (int)rd["Rac_Tran_II_Hid_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 50, iAsistencias = (int)rd["Rac_Tran_II_Com"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Comida, iAsistencias = (int)rd["Rac_Tran_II_Com"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 51, iAsistencias = (int)rd["Rac_Tran_II_Tom_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Tomas_2, iAsistencias = (int)rd["Rac_Tran_II_Tom_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 52, iAsistencias = (int)rd["Rac_Tran_II_Hid_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Hidratacion_2, iAsistencias = (int)rd["Rac_Tran_II_Hid_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 53, iAsistencias = (int)rd["Rac_Tran_II_ColRef_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_ComidaRefrigeradas_1, iAsistencias = (int)rd["Rac_Tran_II_ColRef_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 54, iAsistencias = (int)rd["Rac_Tran_II_Mer"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Merienda, iAsistencias = (int)rd["Rac_Tran_II_Mer"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 55, iAsistencias = (int)rd["Rac_Tran_II_Tom_III"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Tomas_3, iAsistencias = (int)rd["Rac_Tran_II_Tom_III"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Tran_II_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 56, iAsistencias = (int)rd["Rac_Tran_II_ColRef_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_ComidaRefrigeradas_2, iAsistencias = (int)rd["Rac_Tran_II_ColRef_II"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_I_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 57, iAsistencias = (int)rd["Rac_Norm_I_Des"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_Desayuno, iAsistencias = (int)rd["Rac_Norm_I_Des"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_I_ColMat")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 58, iAsistencias = (int)rd["Rac_Norm_I_ColMat"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidaMatutina, iAsistencias = (int)rd["Rac_Norm_I_ColMat"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_I_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 59, iAsistencias = (int)rd["Rac_Norm_I_Com"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_Comida, iAsistencias = (int)rd["Rac_Norm_I_Com"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_I_ColVes")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 60, iAsistencias = (int)rd["Rac_Norm_I_ColVes"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidaVespertina, iAsistencias = (int)rd["Rac_Norm_I_ColVes"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_I_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 61, iAsistencias = (int)rd["Rac_Norm_I_ColRef_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidasRefrigeradas_1, iAsistencias = (int)rd["Rac_Norm_I_ColRef_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_I_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 62, iAsistencias = (int)rd["Rac_Norm_I_Mer"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_Merienda, iAsistencias = (int)rd["Rac_Norm_I_Mer"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_I_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 63, iAsistencias = (int)rd["Rac_Norm_I_ColRef_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidasRefrigeradas_2, iAsistencias = (int)rd["Rac_Norm_I_ColRef_II"] });
                     // The Norm_II keys start at 66, after 64 and 65 were given to the Tran
                     // hydration columns. Norm_II_Des to Norm_II_ColRef_II take 66 to 72 in order.
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_II_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 66, iAsistencias = (int)rd["Rac_Norm_II_Des"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_Desayuno, iAsistencias = (int)rd["Rac_Norm_II_Des"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_II_ColMat")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 67, iAsistencias = (int)rd["Rac_Norm_II_ColMat"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidaMatutina, iAsistencias = (int)rd["Rac_Norm_II_ColMat"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_II_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 68, iAsistencias = (int)rd["Rac_Norm_II_Com"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_Comida, iAsistencias = (int)rd["Rac_Norm_II_Com"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_II_ColVes")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 69, iAsistencias = (int)rd["Rac_Norm_II_ColVes"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidaVespertina, iAsistencias = (int)rd["Rac_Norm_II_ColVes"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_II_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 70, iAsistencias = (int)rd["Rac_Norm_II_ColRef_I"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidasRefrigeradas_1, iAsistencias = (int)rd["Rac_Norm_II_ColRef_I"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_II_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 71, iAsistencias = (int)rd["Rac_Norm_II_Mer"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_Merienda, iAsistencias = (int)rd["Rac_Norm_II_Mer"] });
                     if (!rd.IsDBNull(rd.GetOrdinal("Rac_Norm_II_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 72, iAsistencias = (int)rd["Rac_Norm_II_ColRef_II"] });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidasRefrigeradas_2, iAsistencias = (int)rd["Rac_Norm_II_ColRef_II"] });
                     list.Add(Censo);
                 }
                 // Moves to the second result set, which holds the weekly averages. Its rows are
@@ -234,151 +234,151 @@ namespace BELDETOR.Dao
                     // nearest whole number, and ties go to the even number. For example, 2.5 gives
                     // 2 and 3.5 gives 4. A cast here would throw for any non-int column.
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_I_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 1, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_I_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 2, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_II"]) });
                     if (!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_I_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 3, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Hid_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Hidratacion_1, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Hid_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_I_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 4, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_III"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_3, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_III"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_I_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 5, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_IV"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_4, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_IV"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_I_Tom_V")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 6, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_V"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_1_Tomas_5, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_I_Tom_V"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_II_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 7, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_II_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 8, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_II"]) });
                     if (!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_II_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 9, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Hid_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Hidratacion_1, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Hid_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_II_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 10, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_III"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_3, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_III"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_II_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 11, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_IV"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_4, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_IV"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Lact_II_Tom_V")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 12, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_V"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Lactantes_2_Tomas_5, iAsistencias = Convert.ToInt32(rd["PromRac_Lact_II_Tom_V"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 13, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Des"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Desayuno, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Des"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 14, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 15, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Hid_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Hidratacion_1, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Hid_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 16, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Com"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Comida, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Com"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 17, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 18, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Hid_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Hidratacion_2, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Hid_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 19, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_III"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_3, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_III"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_I_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 20, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_IV"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_1_Tomas_4, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_I_Tom_IV"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 21, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Des"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Desayuno, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Des"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 22, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 23, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Hid_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Hidratacion_1, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Hid_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 24, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Com"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Comida, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Com"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 25, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 26, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Hid_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Hidratacion_2, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Hid_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 27, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Mer"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Merienda, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Mer"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 28, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_III"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_3, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_III"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_II_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 29, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_IV"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_2_Tomas_4, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_II_Tom_IV"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 30, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Des"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Desayuno, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Des"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 31, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 32, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Hid_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Hidratacion_1, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Hid_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 33, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Com"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Comida, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Com"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 34, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 35, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Hid_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Hidratacion_2, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Hid_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 36, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Mer"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Merienda, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Mer"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 37, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_III"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_3, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_III"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Comp_III_Tom_IV")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 38, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_IV"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Comidas_3_Tomas_4, iAsistencias = Convert.ToInt32(rd["PromRac_Comp_III_Tom_IV"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 39, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Des"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Desayuno, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Des"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 40, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Tom_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Tomas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Tom_I"]) });
                     // The key is 64, matching Rac_Tran_I_Hid_I in the daily set.
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 64, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Hid_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Hidratacion_1, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Hid_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 41, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Com"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Comida, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Com"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 42, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Tom_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Tomas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Tom_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 43, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Hid_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Hidratacion_2, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Hid_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 44, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_ColRef_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_ComidaRefrigeradas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_ColRef_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 45, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Mer"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Merienda, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Mer"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 46, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Tom_III"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_Tomas_3, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_Tom_III"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_I_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 47, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_ColRef_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_1_ComidaRefrigeradas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_I_ColRef_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 48, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Des"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Desayuno, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Des"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Tom_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 49, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Tom_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Tomas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Tom_I"]) });
                     // The key is 65, matching Rac_Tran_II_Hid_I in the daily set.
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Hid_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 65, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Hid_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Hidratacion_1, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Hid_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 50, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Com"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Comida, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Com"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Tom_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 51, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Tom_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Tomas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Tom_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Hid_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 52, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Hid_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Hidratacion_2, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Hid_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 53, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_ColRef_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_ComidaRefrigeradas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_ColRef_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 54, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Mer"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Merienda, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Mer"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_Tom_III")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 55, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Tom_III"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_Tomas_3, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_Tom_III"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Tran_II_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 56, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_ColRef_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Tran_2_ComidaRefrigeradas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Tran_II_ColRef_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_I_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 57, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_Des"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_Desayuno, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_Des"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_I_ColMat")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 58, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColMat"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidaMatutina, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColMat"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_I_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 59, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_Com"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_Comida, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_Com"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_I_ColVes")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 60, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColVes"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidaVespertina, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColVes"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_I_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 61, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColRef_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidasRefrigeradas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColRef_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_I_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 62, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_Mer"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_Merienda, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_Mer"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_I_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 63, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColRef_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_1_ComidasRefrigeradas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_I_ColRef_II"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_II_Des")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 66, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_Des"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_Desayuno, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_Des"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_II_ColMat")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 67, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColMat"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidaMatutina, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColMat"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_II_Com")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 68, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_Com"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_Comida, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_Com"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_II_ColVes")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 69, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColVes"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidaVespertina, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColVes"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_II_ColRef_I")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 70, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColRef_I"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidasRefrigeradas_1, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColRef_I"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_II_Mer")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 71, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_Mer"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_Merienda, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_Mer"]) });
                     if(!rd.IsDBNull(rd.GetOrdinal("PromRac_Norm_II_ColRef_II")))
-                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = 72, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColRef_II"]) });
+                        Censo.Lista_Pca_Censo_Detalle.Add(new Pca_Censo_DetalleDto { iCveHorarioAlimentacion = (int)Constants.EPca_HorarioAlimentacion.Normal_2_ComidasRefrigeradas_2, iAsistencias = Convert.ToInt32(rd["PromRac_Norm_II_ColRef_II"]) });
                     list.Add(Censo);
                 }
                 rd.Close();
