@@ -260,9 +260,9 @@ namespace BELDETOR.Dao.AccesoComun
                                                 + ", @p_cOIDPerfil = " + (dto.sOIDPerfil == null ? "null" : dto.sOIDPerfil)
                                                 + ", @p_cstrDescripcion = " + (dto.sDescripcion == null ? "null" : dto.sDescripcion);
                 bool blnOk = false;
-                // The value in x is never read. Success is reported regardless of how many rows
+                // The affected row count is not read. Success is reported regardless of how many rows
                 // were updated.
-                int x = cmdCommand.ExecuteNonQuery();
+                cmdCommand.ExecuteNonQuery();
                 blnOk = true;
                 return blnOk;
             }

@@ -284,9 +284,9 @@ namespace BELDETOR.Dao.AccesoComun
                                                 + ", @p_cstrAp_mat = " + (dto.sAp_mat == null ? "null" : dto.sAp_mat)
                                                 + ", @p_cstrEmail = " + (dto.sEMail == null ? "null" : dto.sEMail);
                 bool blnOk = false;
-                // The value in x is never read. The method returns true even if no persona was
+                // The affected row count is not read. The method returns true even if no persona was
                 // updated.
-                int x = cmdCommand.ExecuteNonQuery();
+                cmdCommand.ExecuteNonQuery();
                 blnOk = true;
                 return blnOk;
             }
