@@ -120,14 +120,14 @@ namespace BELDETOR.Dao
                                               " @p_CURPNino = " + dto.sCURPNino +
                                               " @p_iConsecutivo = " + dto.iConsecutivo.ToString();
 
-                Boolean blAltaTutorOK         = false;
+                Boolean blResultadoOK         = false;
                 // The affected-row count is ignored. The method returns true even when no row
                 // matched. Failure shows up only as an exception.
-                int     iRowsAltaTutorOK      = Command.ExecuteNonQuery();
+                Command.ExecuteNonQuery();
 
-                blAltaTutorOK                 = true;
+                blResultadoOK                 = true;
 
-                return blAltaTutorOK;
+                return blResultadoOK;
             }
             catch (SqlException e)
             {
@@ -158,13 +158,13 @@ namespace BELDETOR.Dao
                                               ", @p_CveGrupoDiscapacidad = " + ((dto.sCveGrupoDiscapacidad == null) ? "null" : dto.sCveGrupoDiscapacidad) +
                                               ", @p_CURPNino = " + ((dto.sCURPNino == null) ? "null" : dto.sCURPNino);
 
-                Boolean blAltaTutorOK       = false;
+                Boolean blResultadoOK       = false;
                 // Returns true whenever no exception is thrown, even if zero rows were written.
-                int iRowsAltaTutorOK        = Command.ExecuteNonQuery();
+                Command.ExecuteNonQuery();
 
-                blAltaTutorOK               = true;
+                blResultadoOK               = true;
 
-                return blAltaTutorOK;
+                return blResultadoOK;
             }
             catch (SqlException e)
             {
@@ -193,12 +193,12 @@ namespace BELDETOR.Dao
                                               ", @p_CveGrupoDiscapacidad = " + ((dto.sCveGrupoDiscapacidad == null) ? "null" : dto.sCveGrupoDiscapacidad) +
                                               ", @p_CURPNino = " + ((dto.sCURPNino == null) ? "null" : dto.sCURPNino);
 
-                Boolean blAltaTutorOK       = false;
-                int iRowsAltaTutorOK        = Command.ExecuteNonQuery();
+                Boolean blResultadoOK       = false;
+                Command.ExecuteNonQuery();
 
-                blAltaTutorOK               = true;
+                blResultadoOK               = true;
 
-                return blAltaTutorOK;
+                return blResultadoOK;
             }
             catch (SqlException e)
             {
