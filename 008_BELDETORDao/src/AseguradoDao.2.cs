@@ -1044,12 +1044,10 @@ namespace BELDETOR.Dao
                 // after the equals sign rather than the word null.
                 sp = "conCambiaNSS @NSSAnterior = " + anteriorNss + ",  @NSSNueva = " + nuevoNss;
 
-                // This holds the affected-row count from ExecuteNonQuery, not a reader. It is -1
+                // This returns the affected-row count from ExecuteNonQuery, not a reader. It is -1
                 // when the procedure sets NOCOUNT ON, and 0 can mean that no record carried the
                 // old number.
-                int datareader = oSqlComm.ExecuteNonQuery();
-
-                return datareader;
+                return oSqlComm.ExecuteNonQuery();
 
 
             }
