@@ -79,7 +79,7 @@ namespace BELDETOR.Dao.AccesoComun
                     // paternal surname, maternal surname, login, password, lifetime.
                     int iColumn = 0;
                     perfilDto = new PerfilExtendedDto();
-                    ((PerfilDto)perfilDto).sDescripcion = DBNullToNotNull.GetString(rdrReader, iColumn++);
+                    perfilDto.sDescripcion = DBNullToNotNull.GetString(rdrReader, iColumn++);
                     perfilDto.sNombre = DBNullToNotNull.GetString(rdrReader, iColumn++);
                     perfilDto.sApellidoPaterno = DBNullToNotNull.GetString(rdrReader, iColumn++);
                     perfilDto.sApellidoMaterno = DBNullToNotNull.GetString(rdrReader, iColumn++);
@@ -260,9 +260,9 @@ namespace BELDETOR.Dao.AccesoComun
                                                 + ", @p_cOIDPerfil = " + (dto.sOIDPerfil == null ? "null" : dto.sOIDPerfil)
                                                 + ", @p_cstrDescripcion = " + (dto.sDescripcion == null ? "null" : dto.sDescripcion);
                 bool blnOk = false;
-                // The value in x is never read. Success is reported regardless of how many rows
+                // The affected row count is not read. Success is reported regardless of how many rows
                 // were updated.
-                int x = cmdCommand.ExecuteNonQuery();
+                cmdCommand.ExecuteNonQuery();
                 blnOk = true;
                 return blnOk;
             }

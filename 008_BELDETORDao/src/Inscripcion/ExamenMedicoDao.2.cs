@@ -172,8 +172,8 @@ namespace BELDETOR.Dao.Inscripcion
                 // sCURPNino therefore ends the method before the procedure runs.
                 _log = "usp_UpdateSyncExamenMedico  @p_CURPNino = " + dto.sCURPNino.ToString();
                 bool returnValue = false;
-                int a = cmd.ExecuteNonQuery();
-                // True means only that ExecuteNonQuery did not throw. The affected-row count in a
+                cmd.ExecuteNonQuery();
+                // True means only that ExecuteNonQuery did not throw. The affected-row count
                 // is not checked, so a CURP that matches no exam still returns true.
                 returnValue = true;
                 return returnValue;
@@ -492,7 +492,7 @@ namespace BELDETOR.Dao.Inscripcion
                 bool returnValue = false;
                 // The affected-row count is not checked, so an update that matches no row still
                 // returns true.
-                int a = cmd.ExecuteNonQuery();
+                cmd.ExecuteNonQuery();
                 returnValue = true;
                 return returnValue;
             }
@@ -680,7 +680,7 @@ namespace BELDETOR.Dao.Inscripcion
                 cmd.Parameters.Add(NewInputParameter("@p_dFechaFin", SqlDbType.DateTime, dto.FechaFinRptRevaloracion));
                 // The short-date text here goes to the log only and depends on the current
                 // culture. The query itself receives the typed DateTime.
-                _log = "usp_ReadNinosConRevaloracion @p_dFechaInicio = '" + dto.FechaInicioRptRevaloracion.ToShortDateString().ToString() + "', @p_dFechaFin = '" + dto.FechaFinRptRevaloracion.ToShortDateString().ToString() + "'";
+                _log = "usp_ReadNinosConRevaloracion @p_dFechaInicio = '" + dto.FechaInicioRptRevaloracion.ToShortDateString() + "', @p_dFechaFin = '" + dto.FechaFinRptRevaloracion.ToShortDateString() + "'";
                 var _dataReader = cmd.ExecuteReader();
                 var list = new List<ExamenMedicoExtendedDto>();
                 ExamenMedicoExtendedDto dto2;
