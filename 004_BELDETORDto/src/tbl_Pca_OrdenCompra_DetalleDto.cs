@@ -40,10 +40,10 @@ namespace BELDETOR.Dto
         {
         }
         //copy constructor
-        public tbl_Pca_OrdenCompra_DetalleDto(tbl_Pca_OrdenCompra_DetalleDto dto)
+        public tbl_Pca_OrdenCompra_DetalleDto(tbl_Pca_OrdenCompra_DetalleDto dto) : base(dto)
         {
-            // The base default constructor runs first. Inside this class iCveOrdenCompra is the
-            // int? property, so this line leaves the base long key untouched. _iCveOrdenCompra
+            // The base copy constructor runs first and copies the header fields, the long key
+            // included. Inside this class iCveOrdenCompra is the int? property; _iCveOrdenCompra
             // receives the same value again at the end.
             this.iCveOrdenCompra = dto.iCveOrdenCompra;
             this.dFechaElaboracion = dto.dFechaElaboracion;
