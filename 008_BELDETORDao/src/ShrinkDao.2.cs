@@ -1,4 +1,5 @@
 using System;
+using System.Configuration;
 using System.Data.SqlClient;
 using System.Data;
 using BELDETOR.Framework.Logger;
@@ -69,8 +70,11 @@ namespace BELDETOR.Dao
 
 
                 // This connection is opened outside the DAO's shared connection and transaction,
-                // because it must run against master and change the database state.
-                SqlConnection newConnection = new SqlConnection("Data Source = localhost\\BELDETOR;Initial Catalog = master; User ID = sa; Password = YOUR_PASSWORD");
+                // because it must run against master and change the database state. Its connection
+                // string is the appSettings value ConexionMaster of the program's .config, or else
+                // the built-in one.
+                string conexion = ConfigurationManager.AppSettings["ConexionMaster"];
+                SqlConnection newConnection = new SqlConnection(String.IsNullOrEmpty(conexion) ? "Data Source = localhost\\BELDETOR;Initial Catalog = master; User ID = sa; Password = YOUR_PASSWORD" : conexion);
 
                 newConnection.Open();
 
