@@ -94,6 +94,7 @@ namespace BELDETORSyncWindowsService
                 oEventos.WriteEntry("El Servicio de Sincronización del sistema IxdeVio no ha podido ser iniciado.  Mensaje:  " + ex.Message, EventLogEntryType.Error);
 
                 OnStop();
+                throw;
             }
 
         }

@@ -90,6 +90,7 @@ namespace BELDETORSyncWindowsService
                         , EventLogEntryType.Error);
                                        
                 OnStop();
+                throw;
             }
         }
 

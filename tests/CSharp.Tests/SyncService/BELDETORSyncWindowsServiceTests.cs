@@ -132,6 +132,16 @@ namespace CSharp.Tests.SyncService
         }
 
         [Fact]
+        public void Un_arranque_fallido_no_se_da_por_bueno()
+        {
+            // A schedule whose start hour does not read as a number: the start fails instead of
+            // leaving a service that runs and never syncs.
+            var error = Assert.Throws<TargetInvocationException>(() => Inicia("4", "08.00", "18:00", ""));
+
+            Assert.IsType<FormatException>(error.InnerException);
+        }
+
+        [Fact]
         public void Sin_enlace_con_central_la_sincronizacion_se_reintenta()
         {
             Inicia("2", "00:00", "02:00", "");
