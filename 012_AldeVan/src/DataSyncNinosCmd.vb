@@ -10,8 +10,9 @@ Imports IxdeVio.Web.Service.Proxy
 Imports System.Windows.Forms.ProgressBar
 
 ''' <summary>
-''' Sends the locally registered children to the central server, then reports this table's row
-''' counts. Failures never stop the command; they land in ExceptionList or as validation errors.
+''' Sends the locally registered children to the central server, marks those it accepts as sent,
+''' then reports this table's row counts. Failures never stop the command; they land in
+''' ExceptionList or as validation errors.
 ''' </summary>
 Public Class DataSyncNinosCmd
     Inherits BELDETOR.Command.AbstractCmd
@@ -64,6 +65,7 @@ Public Class DataSyncNinosCmd
         ' Only DatosNinos is checked here; the return value of GenerarListadoNinos is not used.
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosNinos.Count > 0 Then
             lbNinosEnv = EnviarNinos()
+            ActualizaStatusEnvioNinos(lbNinosEnv)
             ' This counts the rows read locally and sent, not the rows the server accepted. With
             ' no rows it is left unchanged, as is bEstatus.
             dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosNinos.Count

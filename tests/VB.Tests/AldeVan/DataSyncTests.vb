@@ -43,5 +43,24 @@ Namespace AldeVanTests
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
             End Try
         End Sub
+
+        ''' <summary>
+        ''' A child pending upload for unit 0001 is marked sent once central accepts it.
+        ''' </summary>
+        <Fact>
+        Public Sub DataSyncNinosCmd_marca_enviados_los_ninos_aceptados()
+            ConexionBd()
+            Dim proceso As Process = AyudaDBConfig.ArrancaCentral()
+            Ejecuta("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre) values ('0001', '09', 'G', '01', 'U'); " &
+                    "delete from ninos where CURPNino = 'ENVI200101HDFNNN01'; insert into ninos (CURPNino, Nombre, FechaNacimiento, FechaInscripcion, CveEstatus, NumeroModificacion) " &
+                    "values ('ENVI200101HDFNNN01', 'ENVIADO', '2020-01-01', '2026-01-05', 1, 0)")
+            Try
+                Call New Global.AldeVan.DataSyncNinosCmd(Central, Nothing, New BELDETOR.Dto.ConteoTablasDto() With {.sNombreTabla = "tbl_Nino"}).Execute()
+                Assert.False(CBool(Ejecuta("select bEnviar from ninos where CURPNino = 'ENVI200101HDFNNN01'")))
+            Finally
+                Ejecuta("delete from unidad; delete from ninos where CURPNino = 'ENVI200101HDFNNN01'")
+                If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
     End Class
 End Namespace
