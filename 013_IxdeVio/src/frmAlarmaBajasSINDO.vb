@@ -56,19 +56,19 @@ Public Class frmAlarmaBajasSINDO
                 If aseguradoDto.dFechaBajaSINDO = Nothing Then
                     oDocumentoOO.getTextTables().getByIndex(1).getCellByName("D" + i.ToString).String = ""
                 Else
-                    oDocumentoOO.getTextTables().getByIndex(1).getCellByName("D" + i.ToString).String = listAlarmaBajaSINDO(j).dFechaUltimaVerificacion.Value.ToShortDateString
+                    oDocumentoOO.getTextTables().getByIndex(1).getCellByName("D" + i.ToString).String = listAlarmaBajaSINDO(j).dFechaBajaSINDO.Value.ToShortDateString
                 End If
 
                 If CDate(aseguradoDto.sUltimoDiaServicio) = Nothing Then
                     oDocumentoOO.getTextTables().getByIndex(1).getCellByName("E" + i.ToString).String = ""
                 Else
-                    oDocumentoOO.getTextTables().getByIndex(1).getCellByName("E" + i.ToString).String = listAlarmaBajaSINDO(j).dFechaBajaSINDO.Value.ToShortDateString
+                    oDocumentoOO.getTextTables().getByIndex(1).getCellByName("E" + i.ToString).String = listAlarmaBajaSINDO(j).sUltimoDiaServicio
                 End If
 
                 If aseguradoDto.iDiasRestantes = Nothing Then
                     oDocumentoOO.getTextTables().getByIndex(1).getCellByName("F" + i.ToString).String = ""
                 Else
-                    oDocumentoOO.getTextTables().getByIndex(1).getCellByName("F" + i.ToString).String = listAlarmaBajaSINDO(j).sUltimoDiaServicio.ToString
+                    oDocumentoOO.getTextTables().getByIndex(1).getCellByName("F" + i.ToString).String = listAlarmaBajaSINDO(j).iDiasRestantes.ToString
                 End If
                 i = i + 1
                 j = j + 1
@@ -116,19 +116,19 @@ Public Class frmAlarmaBajasSINDO
                 If aseguradoDto.dFechaBajaSINDO = Nothing Then
                     oDoc.Tables(2).Cell(i, 4).Range.Text = ""
                 Else
-                    oDoc.Tables(2).Cell(i, 4).Range.Text = aseguradoDto.dFechaUltimaVerificacion.Value.ToShortDateString
+                    oDoc.Tables(2).Cell(i, 4).Range.Text = aseguradoDto.dFechaBajaSINDO.Value.ToShortDateString
                 End If
 
                 If CDate(aseguradoDto.sUltimoDiaServicio) = Nothing Then
                     oDoc.Tables(2).Cell(i, 5).Range.Text = ""
                 Else
-                    oDoc.Tables(2).Cell(i, 5).Range.Text = aseguradoDto.dFechaBajaSINDO.Value.ToShortDateString
+                    oDoc.Tables(2).Cell(i, 5).Range.Text = aseguradoDto.sUltimoDiaServicio
                 End If
 
                 If aseguradoDto.iDiasRestantes = Nothing Then
                     oDoc.Tables(2).Cell(i, 6).Range.Text = ""
                 Else
-                    oDoc.Tables(2).Cell(i, 6).Range.Text = aseguradoDto.sUltimoDiaServicio.ToString
+                    oDoc.Tables(2).Cell(i, 6).Range.Text = aseguradoDto.iDiasRestantes.ToString
                 End If
                 i = i + 1
             Next

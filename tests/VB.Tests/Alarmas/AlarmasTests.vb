@@ -99,6 +99,27 @@ Namespace Alarmas
         End Sub
 
         ''' <summary>
+        ''' A tutor withdrawn in SINDO on the 3rd: the report's drop date, last day (the 15th) and days
+        ''' left, as the list shows them, in OpenOffice and in Word.
+        ''' </summary>
+        <Fact>
+        Public Sub PicBajaSINDO_ImprimeFechaDeBajaUltimoDiaYDiasRestantes()
+            TutorSinVerificar()
+            Ejecuta("update asegurados set FechaBajaSINDO = date_trunc('month', now()) + interval '2 days' where NSS = @nss")
+            Dim quince As New Date(Date.Today.Year, Date.Today.Month, 15)
+            Dim celdas As String = "D2" & vbTab & quince.AddDays(-12).ToShortDateString & vbLf & "E2" & vbTab & quince.ToString("dd/MM/yyyy") & vbLf & "F2" & vbTab & (quince - Date.Today).Days & vbLf
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Llama(frm, "picAlarmaBajaSINDO_Click")
+                Dim lista As Form = frm.MdiChildren.Single(Function(f) TypeOf f Is Global.IxdeVio.frmAlarmaBajasSINDO)
+                Busca(Of Button)(lista, "btnVistaPrevia").PerformClick()
+                Assert.Contains(celdas, File.ReadAllText(Path.Combine(salida, "rptAlarmaBajaSINDO.doc.txt")))
+                File.Delete(Path.Combine(salida, "rptAlarmaBajaSINDO.doc.txt"))
+                Invoca(lista, "ReporteBajaSINDO")
+                Assert.Contains(celdas, File.ReadAllText(Path.Combine(salida, "rptAlarmaBajaSINDO.doc.txt")))
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' The requests in process (opened by frmMain.Menus's picAlarmaSolicitudesTramite_Click, as here):
         ''' listed and printed on Excel.
         ''' </summary>
