@@ -24,7 +24,7 @@ Partial Public Class frmAlarmaVigencia
             Dim sSemana As String
             Dim iFila As Integer
 
-            If DateTime.Now.Day < 15 Then
+            If DateTime.Now.Day > 15 Then
                 sSemana = "Segundo periodo de " & Format(DateTime.Now, "MMMM")
             Else
                 sSemana = "Primer periodo de " & Format(DateTime.Now, "MMMM")
@@ -85,7 +85,7 @@ Partial Public Class frmAlarmaVigencia
             Dim oDoc As Microsoft.Office.Interop.Word.Document = oWord.Documents(1)
             Dim sSemana As String
 
-            If DateTime.Now.Day < 15 Then
+            If DateTime.Now.Day > 15 Then
                 sSemana = "Segundo periodo de " & Format(DateTime.Now, "MMMM")
             Else
                 sSemana = "Primer periodo de " & Format(DateTime.Now, "MMMM")

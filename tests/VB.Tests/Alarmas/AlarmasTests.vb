@@ -98,6 +98,18 @@ Namespace Alarmas
             End Using
         End Sub
 
+        ''' <summary>The rights report's period: the 1st to the 15th are the first, later days the second.</summary>
+        <Fact>
+        Public Sub PicVigencias_ImprimeElPeriodoDelDia()
+            TutorSinVerificar()
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Llama(frm, "picAlarmaVigencias_Click")
+                Invoca(frm.MdiChildren.Single(Function(f) TypeOf f Is Global.IxdeVio.frmAlarmaVigencia), "ReporteVigencias_OO")
+                Dim periodo As String = If(Date.Today.Day <= 15, "Primer", "Segundo") & " periodo de " & Format(Date.Today, "MMMM")
+                Assert.Contains("B4" & vbTab & periodo & vbLf, File.ReadAllText(Path.Combine(salida, "rptAlarmaVigencia.doc.txt")))
+            End Using
+        End Sub
+
         ''' <summary>
         ''' A tutor withdrawn in SINDO on the 3rd: the report's drop date, last day (the 15th) and days
         ''' left, as the list shows them, in OpenOffice and in Word.
