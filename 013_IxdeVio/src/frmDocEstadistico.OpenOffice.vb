@@ -232,7 +232,7 @@ Partial Public Class frmDocEstadistico
             oSheet.getCellByPosition(26, 39).String = SolTramite
             oSheet.getCellByPosition(27, 39).String = Becados
             oSheet.getCellByPosition(28, 39).String = Dispersion
-            oSheet.getCellByPosition(27, 39).String = Dispersion_Sug
+            oSheet.getCellByPosition(29, 39).String = Dispersion_Sug
 
             ' An empty FechaEnvio uses the current long date plus short time. Otherwise only the
             ' date part is written. CDate parses with the current culture and throws

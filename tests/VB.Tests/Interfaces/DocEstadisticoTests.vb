@@ -168,6 +168,33 @@ Namespace Interfaces
             End Try
         End Sub
 
+        ''' <summary>
+        ''' The statistics' receipt on the OpenOffice path, room 101 with 3 scholarships, 4 places
+        ''' authorised and 5 suggested: each total keeps its own cell of the totals row (32, after the
+        ''' twelve rooms).
+        ''' </summary>
+        <Fact>
+        Public Sub EstadisticoOpenOffice_TotalesDeBecadosYDisponibilidad()
+            Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
+            Dim curp As String = "TZ" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant() & "HDFZZZ"
+            DatosEnvio(curp)
+            Ejecuta({"update salas set BecadosSEP = 3, DispAutorizada = 4, DispSugerida = 5 where CveNumeroUnidad = '0002' and CveNumeroSala = '101'"})
+            Try
+                Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                    Dim doc As Global.IxdeVio.frmDocEstadistico = AbreDocEstadistico(frm)
+                    Busca(Of DateTimePicker)(doc, "dtMes").Value = New Date(2006, 2, 1)
+                    doc.GetType().GetMethod("ReporteEstadistico_OO", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(doc, New Object() {"EST-200602", ""})
+                    Dim recibo As String = File.ReadAllText(Path.Combine(carpeta, "dnEstadisticoMensual.xls.txt"))
+                    Assert.Contains("AB32" & vbTab & "3" & vbLf, recibo)
+                    Assert.Contains("AC32" & vbTab & "4" & vbLf, recibo)
+                    Assert.Contains("AD32" & vbTab & "5" & vbLf, recibo)
+                End Using
+            Finally
+                Constants.gsCveDelegacion = anteriores(0) : Constants.gsCveNumeroUnidad = anteriores(1) : Constants.gsCveLocalidad = anteriores(2) : Constants.gsCveEsquema = anteriores(3)
+                BorraEnvio(curp)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub GenerarListasAsistencias_GuardaLasListasDelMesCerrado()
             Dim anteriores As String() = {Constants.gsCveDelegacion, Constants.gsCveNumeroUnidad, Constants.gsCveLocalidad, Constants.gsCveEsquema}
