@@ -25,7 +25,6 @@ Partial Public Class frmReportes
         Dim lFactornino As Decimal
         Dim lAsistencias, lFaltasJust, lFaltasInjust, lNinosaseg, lNinosDrarono As Integer
         Dim iRetiros As Integer
-        Dim asistenciasfila(10) As Integer
 
         ReporteEstadisticoCierre_OO = 0
 
@@ -74,7 +73,8 @@ Partial Public Class frmReportes
                 Me.RedirectToValidationForm("Reportes Control de Población", "- Genera Reporte :", Me.Errores)
             End If
         Else
-            losreportes = generaReporte.GetReporteEstadistico()
+            ' The room rows only (the result also holds the per-type and unit totals).
+            losreportes = generaReporte.GetReporteEstadistico().FindAll(Function(r) r.iClasificacionReporte = 1)
 
             ' With no rows there is nothing to validate or print, so the template is never opened.
             If losreportes.Count = 0 Then
@@ -246,9 +246,6 @@ Partial Public Class frmReportes
 
                     st.getCellByPosition(15, positionrow).String = Trim(losreportes(indice).iAsistencias)
                     lAsistencias = lAsistencias + Val(losreportes(indice).iAsistencias)
-                    ' asistenciasfila has 11 slots (0 to 10), one per room in record order. Slots
-                    ' for missing rooms stay 0 when passed on.
-                    asistenciasfila(indice) = Val(losreportes(indice).iAsistencias)
 
                     st.getCellByPosition(16, positionrow).String = Trim(losreportes(indice).iPromedioDiarioAsistencias)
                     lPromedioDiario = lPromedioDiario + Val(losreportes(indice).iPromedioDiarioAsistencias)
@@ -288,11 +285,9 @@ Partial Public Class frmReportes
                 End While
 
 
-                Dim iMediaAsistencia(11) As Integer
-
-                ' The eleven attendance values are passed positionally, with the first record's
-                ' worked days. The result is read back by the same room index.
-                iMediaAsistencia = My.Forms.Main.Promedio_Diario_de_Asistencia(asistenciasfila(0), asistenciasfila(1), asistenciasfila(2), asistenciasfila(3), asistenciasfila(4), asistenciasfila(5), asistenciasfila(6), asistenciasfila(7), asistenciasfila(8), asistenciasfila(9), asistenciasfila(10), losreportes(0).iDiasLaborados)
+                ' One daily average per room row, in list order (ordinary and special rooms in
+                ' their own calls), with the first record's worked days.
+                Dim iMediaAsistencia() As Integer = BELDETOR.Dto.ControlPoblacion.ReporteEstadisticoDto.PromediosPorSala(losreportes, salasRegulares, salasEspeciales, AddressOf My.Forms.Main.Promedio_Diario_de_Asistencia)
 
                 ' The second pass writes the computed average into column 16 of each room row,
                 ' replacing what the first pass put there.

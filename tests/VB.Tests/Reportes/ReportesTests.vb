@@ -235,6 +235,27 @@ Namespace Reportes
         End Sub
 
         ''' <summary>
+        ''' The month-end statistics (ReporteEstadisticoCierre_OO) of the unit with thirteen rooms: every
+        ''' room and no totals rows among them (rows 19 to 31), each room's own daily average (Q), then
+        ''' the totals (row 33).
+        ''' </summary>
+        <Fact>
+        Public Sub EstadisticoCierre_TreceSalas_TodasLasSalasSinTotales()
+            SalasConEspeciales()
+            Using dialogos As New Dialogos(), frm As Global.IxdeVio.frmMain = MainIniciado()
+                Dim reportes As Global.IxdeVio.frmReportes = CType(AbreReportes(frm), Global.IxdeVio.frmReportes)
+                reportes.yearC = Date.Today.Year
+                reportes.mesC = Date.Today.Month
+                reportes.ReporteEstadisticoCierre_OO()
+                Dim oo As String = Salida("dnEstadisticoMensual.xls")
+                Assert.Contains("A31" & vbTab & "ESPECIAL MIXTA", oo)
+                Assert.Contains("Q30" & vbTab & "1" & vbLf, oo)
+                Assert.Contains("P33" & vbTab, oo)
+                Assert.DoesNotContain("TOTAL", oo)
+            End Using
+        End Sub
+
+        ''' <summary>
         ''' The basic indicators on the OpenOffice path: room P925's average attendance is its own
         ''' four over its three days (row 15), and the year's attendances are the unit's (row 26).
         ''' </summary>
