@@ -54,10 +54,12 @@ Public Class frmAdminAcceso
         Dim perfil As PerfilDto
         If Not IsNothing(dgvPerfiles.CurrentRow) Then
             ' The grid row index is used as the list index, so grid rows must stay in table order.
-            ' On an empty table with no current row, perfiles(0) throws.
             perfil = perfiles(dgvPerfiles.CurrentRow.Index())
-        Else
+        ElseIf perfiles.Count > 0 Then
             perfil = perfiles(0)
+        Else
+            ' No profiles yet: nothing to show.
+            Exit Sub
         End If
         txtNombre.Text = perfil.sDescripcion
         chkExpira.Checked = perfil.siIsPermanente <> 0

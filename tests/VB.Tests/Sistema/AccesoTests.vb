@@ -86,6 +86,21 @@ Namespace Sistema
             End Using
         End Sub
 
+        ''' <summary>With no profiles yet the form opens with an empty profile grid.</summary>
+        <Fact>
+        Public Sub Acceso_SinPerfiles_AbreLaForma()
+            ConexionBd()
+            Ejecuta("create table perfiles_prueba as select * from perfiles; delete from perfiles")
+            Try
+                Using dialogos As New Dialogos(), frm As New Global.IxdeVio.frmAdminAcceso()
+                    frm.Show()
+                    Assert.Equal(0, Busca(Of DataGridView)(frm, "dgvPerfiles").Rows.Count)
+                End Using
+            Finally
+                Ejecuta("insert into perfiles select * from perfiles_prueba; drop table perfiles_prueba")
+            End Try
+        End Sub
+
         ''' <summary>frmPersona's Modificar and Eliminar run the update and delete commands.</summary>
         <Fact>
         Public Sub Persona_ModificaYEliminaLaPersonaElegida()
