@@ -40,23 +40,30 @@ Public Class frmBackUpBD
             sVariableEntorno = rClave.GetValue("SQLPath", 0)
             sVariableEntorno &= "\Data"
             rClave.Close()
-            If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) AndAlso File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
-                ' The old files are deleted first because File.Copy without overwrite throws when the
-                ' target exists.
-                If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
-                    File.Delete(sVariableEntorno & "\bdsiag.ldf")
-                End If
+            Try
+                If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) AndAlso File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
+                    ' The old files are deleted first because File.Copy without overwrite throws when the
+                    ' target exists.
+                    If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
+                        File.Delete(sVariableEntorno & "\bdsiag.ldf")
+                    End If
 
-                If File.Exists(sVariableEntorno & "\bdsiag.mdf") Then
-                    File.Delete(sVariableEntorno & "\bdsiag.mdf")
-                End If
+                    If File.Exists(sVariableEntorno & "\bdsiag.mdf") Then
+                        File.Delete(sVariableEntorno & "\bdsiag.mdf")
+                    End If
 
-                ' Reads the copy that RespaldarBaseDatos writes to the root of C:.
-                File.Copy("C:\bdsiag.ldf", sVariableEntorno & "\bdsiag.ldf")
-                File.Copy("C:\bdsiag.mdf", sVariableEntorno & "\bdsiag.mdf")
-            Else
+                    ' Reads the copy that RespaldarBaseDatos writes to the root of C:.
+                    File.Copy("C:\bdsiag.ldf", sVariableEntorno & "\bdsiag.ldf")
+                    File.Copy("C:\bdsiag.mdf", sVariableEntorno & "\bdsiag.mdf")
+                Else
+                    MsgBox("No se pudo realizar el BackUp de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
+                End If
+            Catch ex As Exception
+                ' A file that cannot be deleted or copied ends the job with its message, and the
+                ' service is started again.
                 MsgBox("No se pudo realizar el BackUp de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
-            End If
+                sOpcion.Start()
+            End Try
 
         Else
             ' The service is left stopped on this path too.
@@ -64,8 +71,8 @@ Public Class frmBackUpBD
         End If
 
         Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
-        ' Drops pooled connections opened before the service stopped. The service is not restarted
-        ' here.
+        ' Drops pooled connections opened before the service stopped. After a restore the service
+        ' is started again only when a file operation failed.
         SqlConnection.ClearAllPools()
     End Sub
 #End Region
@@ -94,16 +101,23 @@ Public Class frmBackUpBD
             rClave.Close()
             ' The copies' full path, as File.Copy resolves it: with MONO_IOMAP, File.Exists and
             ' File.Delete look a drive-letter path up elsewhere.
-            If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) Then
-                File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
-            End If
+            Try
+                If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) Then
+                    File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
+                End If
 
-            If File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
-                File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
-            End If
+                If File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
+                    File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
+                End If
 
-            File.Copy(sVariableEntorno & "\bdsiag.ldf", "C:\bdsiag.ldf")
-            File.Copy(sVariableEntorno & "\bdsiag.mdf", "C:\bdsiag.mdf")
+                File.Copy(sVariableEntorno & "\bdsiag.ldf", "C:\bdsiag.ldf")
+                File.Copy(sVariableEntorno & "\bdsiag.mdf", "C:\bdsiag.mdf")
+            Catch ex As Exception
+                ' A file that cannot be deleted or copied ends the job with its message, and the
+                ' service is started again.
+                MsgBox("No se pudo realizar el BackUp de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
+                sOpcion.Start()
+            End Try
 
         Else
             MsgBox("No se pudo realizar el BackUp de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
@@ -136,45 +150,52 @@ Public Class frmBackUpBD
             sVariableEntorno &= "\Data"
             rClave.Close()
 
-            If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) Then
-                File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
-            End If
+            Try
+                If File.Exists(Path.GetFullPath("C:\bdsiag.ldf")) Then
+                    File.Delete(Path.GetFullPath("C:\bdsiag.ldf"))
+                End If
 
-            If File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
-                File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
-            End If
+                If File.Exists(Path.GetFullPath("C:\bdsiag.mdf")) Then
+                    File.Delete(Path.GetFullPath("C:\bdsiag.mdf"))
+                End If
 
-            ' Saves a copy of both files before the log is removed.
-            If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
-                File.Copy(sVariableEntorno & "\bdsiag.ldf", "C:\bdsiag.ldf")
-            End If
+                ' Saves a copy of both files before the log is removed.
+                If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
+                    File.Copy(sVariableEntorno & "\bdsiag.ldf", "C:\bdsiag.ldf")
+                End If
 
-            If File.Exists(sVariableEntorno & "\bdsiag.mdf") Then
-                File.Copy(sVariableEntorno & "\bdsiag.mdf", "C:\bdsiag.mdf")
-            End If
+                If File.Exists(sVariableEntorno & "\bdsiag.mdf") Then
+                    File.Copy(sVariableEntorno & "\bdsiag.mdf", "C:\bdsiag.mdf")
+                End If
 
-            ' The log is deleted while the service is down, so the service starts with only the
-            ' .mdf in the data folder.
-            If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
-                File.Delete(sVariableEntorno & "\bdsiag.ldf")
-            End If
+                ' The log is deleted while the service is down, so the service starts with only the
+                ' .mdf in the data folder.
+                If File.Exists(sVariableEntorno & "\bdsiag.ldf") Then
+                    File.Delete(sVariableEntorno & "\bdsiag.ldf")
+                End If
             
-            ' Starts the service only if it is stopped or stopping.
-            If sOpcion.Status.Equals(ServiceControllerStatus.Stopped) Or sOpcion.Status.Equals(ServiceControllerStatus.StopPending) Then
-                 sOpcion.Start()
-                ' Paso 3, Comparando para ver si ya arranco
-                sOpcion.WaitForStatus(ServiceControllerStatus.Running)
-                ' Clears the pools again so new connections go to the restarted service.
-                SqlConnection.ClearAllPools()
-                System.Threading.Thread.Sleep(Util.Constants.giSleepThread)
-            End If
+                ' Starts the service only if it is stopped or stopping.
+                If sOpcion.Status.Equals(ServiceControllerStatus.Stopped) Or sOpcion.Status.Equals(ServiceControllerStatus.StopPending) Then
+                     sOpcion.Start()
+                    ' Paso 3, Comparando para ver si ya arranco
+                    sOpcion.WaitForStatus(ServiceControllerStatus.Running)
+                    ' Clears the pools again so new connections go to the restarted service.
+                    SqlConnection.ClearAllPools()
+                    System.Threading.Thread.Sleep(Util.Constants.giSleepThread)
+                End If
 
-            Dim command As New MyApplication.RegenerarLdfCmd(sVariableEntorno)
-            command.PerformOperation()
+                Dim command As New MyApplication.RegenerarLdfCmd(sVariableEntorno)
+                command.PerformOperation()
 
-            If File.Exists(sVariableEntorno & "\bdsiag_log.LDF") Then
-                File.Delete(sVariableEntorno & "\bdsiag_log.LDF")
-            End If
+                If File.Exists(sVariableEntorno & "\bdsiag_log.LDF") Then
+                    File.Delete(sVariableEntorno & "\bdsiag_log.LDF")
+                End If
+            Catch ex As Exception
+                ' A file that cannot be deleted or copied ends the job with its message, and the
+                ' service is started again.
+                MsgBox("No se pudo realizar la reducción del LDF de la Base de Datos.", vbInformation, "BackUp de la Base de Datos del BELDETOR")
+                If sOpcion.Status.Equals(ServiceControllerStatus.Stopped) Then sOpcion.Start()
+            End Try
 
             
 

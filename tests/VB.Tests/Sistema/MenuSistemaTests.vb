@@ -293,6 +293,22 @@ Namespace Sistema
             End Try
         End Sub
 
+        ''' <summary>A backup whose data files cannot be copied says so and starts the service again.</summary>
+        <Fact>
+        Public Sub Respaldo_SinArchivosDeDatos_LoAvisaYArrancaElServicio()
+            PreparaServidor()
+            Microsoft.Win32.Registry.LocalMachine.CreateSubKey(ClaveSql).SetValue("SQLPath", Path.Combine(Path.GetTempPath(), "SinDatos"))
+            Try
+                Using respuestas As New Respuestas(Date.Today), frm As New Global.IxdeVio.frmMain()
+                    MenuPrincipalTests.Clic(frm, "opcSistGenerarRespaldo")
+                    Assert.Contains("No se pudo realizar el BackUp de la Base de Datos.", respuestas.Textos)
+                End Using
+                Assert.Equal("Running", File.ReadAllLines(Servicio)(0))
+            Finally
+                LimpiaServidor()
+            End Try
+        End Sub
+
         ''' <summary>
         ''' Mantenimiento a Base de Datos: frmBackUpBD (iAccion 3) keeps a copy of both files in C:\,
         ''' deletes the log, starts the service again and has the server (localhost\BELDETOR, found
