@@ -41,6 +41,7 @@ Namespace Sistema
 
         <Fact>
         Public Sub Sincronizar_SinCentral_LoAvisaYLoAnotaEnElLog()
+            ConexionBd()
             Dim anterior As String = BELDETOR.Framework.Util.Constants.gsServerBELDETORSync
             Dim log As New Global.AldeVan.LogSync
             Try
