@@ -375,7 +375,7 @@ Partial Public Class frmAcciones
                             ' exam, but the number of days added depends on the weekday of the
                             ' processing date.
                             Select Case lista(0).dFechaTramite.Value.DayOfWeek
-                                Case DayOfWeek.Monday, DayOfWeek.Sunday,
+                                Case DayOfWeek.Monday, DayOfWeek.Tuesday, DayOfWeek.Sunday,
                                      DayOfWeek.Wednesday, DayOfWeek.Thursday
                                     Fecha2 = lista(0).dFechaExamenNoRequisitado.Value.AddDays(7)
                                 Case DayOfWeek.Friday

@@ -53,8 +53,8 @@ Public Class frmAdminAcceso
         Dim perfiles = DataTableToLista(dgvPerfiles.DataSource)
         Dim perfil As PerfilDto
         If Not IsNothing(dgvPerfiles.CurrentRow) Then
-            ' The grid row index is used as the list index, so grid rows must stay in table order.
-            perfil = perfiles(dgvPerfiles.CurrentRow.Index())
+            ' The current row's table row gives the list index, so a sorted grid still finds it.
+            perfil = perfiles(dgvPerfiles.DataSource.Rows.IndexOf(dgvPerfiles.CurrentRow.DataBoundItem.Row))
         ElseIf perfiles.Count > 0 Then
             perfil = perfiles(0)
         Else
@@ -107,7 +107,7 @@ Public Class frmAdminAcceso
         Try
             ' The DTO is rebuilt from the table at the current row. With no current row this
             ' throws, and the Catch wraps the full exception text in a new Exception.
-            dto = perfiles(dgvPerfiles.CurrentRow.Index())
+            dto = perfiles(dgvPerfiles.DataSource.Rows.IndexOf(dgvPerfiles.CurrentRow.DataBoundItem.Row))
             dto.sDescripcion = txtNombre.Text
             If chkExpira.Checked Then
                 chk = 1

@@ -101,6 +101,27 @@ Namespace Sistema
             End Try
         End Sub
 
+        ''' <summary>With the profile grid sorted by its header, Modificar renames the profile chosen in it.</summary>
+        <Fact>
+        Public Sub Acceso_PerfilesOrdenados_ModificaElPerfilElegido()
+            ConexionBd()
+            Ejecuta("insert into perfiles (OIDPerfil, strDescripcion, blnIsPermanente) values ('Z901', 'ZZ PRUEBA ORDEN', 0)")
+            Try
+                Using dialogos As New Dialogos(), frm As New Global.IxdeVio.frmAdminAcceso()
+                    frm.Show()
+                    Dim grid As DataGridView = Busca(Of DataGridView)(frm, "dgvPerfiles")
+                    grid.Sort(grid.Columns(0), System.ComponentModel.ListSortDirection.Descending)
+                    grid.CurrentCell = grid(0, 0)
+                    Busca(Of Control)(frm, "txtNombre").Text = "ZZ PRUEBA ORDEN 2"
+                    Pulsa(frm, "btnModificar")
+                End Using
+                Assert.Equal("ZZ PRUEBA ORDEN 2", Ejecuta("select strDescripcion from perfiles where OIDPerfil = 'Z901'"))
+                Assert.Equal("ADMINISTRADOR", Ejecuta("select strDescripcion from perfiles where OIDPerfil = '0001'"))
+            Finally
+                Ejecuta("delete from perfiles where OIDPerfil = 'Z901'; update perfiles set strDescripcion = 'ADMINISTRADOR' where OIDPerfil = '0001'")
+            End Try
+        End Sub
+
         ''' <summary>frmPersona's Modificar and Eliminar run the update and delete commands.</summary>
         <Fact>
         Public Sub Persona_ModificaYEliminaLaPersonaElegida()

@@ -419,6 +419,26 @@ Namespace Solicitudes
             End Try
         End Sub
 
+        ''' <summary>A request processed on a Tuesday: its limit date is the later one, counted from the non-required exam.</summary>
+        <Fact>
+        Public Sub Consultar_TramitadaEnMartes_LimiteDesdeElExamenNoRequisitado()
+            Catalogos()
+            Dim curpNino As String = Curp("MARA")
+            Dim nss As String = NssValido()
+            Dim folio As String = Pendiente(9314, curpNino, nss, 2)
+            Sql("update solicitudes set FechaTramite = '2026-01-06', dFechaExamenNoRequisitado = '2026-01-20' where CURPNino = @p0", curpNino)
+            Try
+                Using avisos As New Avisos(), main As New Global.IxdeVio.frmMain()
+                    Dim frm As Global.IxdeVio.frmAcciones = AbreDesdeMenu(Of Global.IxdeVio.frmAcciones)(main, "opcSolTramRegistro_Click")
+                    Texto(frm, "txtFolio", folio)
+                    Clic(frm, "btnConsultar")
+                    Assert.Equal(New Date(2026, 1, 27), Busca(Of DateTimePicker)(frm, "dtSFechaLimite").Value.Date)
+                End Using
+            Finally
+                BorraPendiente(curpNino, nss)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub Requisitos_SeImprimenConLosDatosDeLaSolicitud()
             Catalogos()
