@@ -217,8 +217,8 @@ namespace IxdeVio.Web.Service.Command
 
             #region BORRAR AL CERRAR MES
             // Adds absence withdrawals missing from the scheduled list, matched by trimmed CURP,
-            // so no child is processed twice. Added entries carry only CURP, status and a false
-            // disability flag.
+            // so no child is processed twice. Added entries carry CURP, status, NSS, the
+            // consecutive-absences reason and a false disability flag.
             foreach (NinoDto itemValida in ninosBajaFlatasDto)
             {
                 bool existeCurp = false;
@@ -235,6 +235,8 @@ namespace IxdeVio.Web.Service.Command
                     NinoExtendedInscripcionDto nuevoNinoAgregaDto = new NinoExtendedInscripcionDto();
                     nuevoNinoAgregaDto.sCURPNino = itemValida.sCURPNino.Trim();
                     nuevoNinoAgregaDto.siCveEstatus = itemValida.siCveEstatus;
+                    nuevoNinoAgregaDto.sNSS = ninoDao.GET_NINO_BY_CURP(itemValida).sNSS;
+                    nuevoNinoAgregaDto.iBajaCveMotivo = (Int16)Constants.EMotivoBaja.BajaPorFaltasConsecutivas;
                     nuevoNinoAgregaDto.bDiscapacidad = false;
                     ninosBajaProgramadaDto.Add(nuevoNinoAgregaDto);
                 }

@@ -221,6 +221,7 @@ namespace BELDETOR.Command.Bajas
       CredencialDto credencialDto = new CredencialDto();
       credencialDto.StartNullDto();
       credencialDto.sCURPNino = this.bajasDto.sCURPNino;
+      credencialDto.iCveEstatus = (short)BELDETOR.Framework.Util.Constants.ECredencial.BAJA;
       result = credencialDao.UPDATE_ESTATUS_CREDENCIAL(credencialDto);
 
       Inscripcion.SolicitudDao solDao = new Inscripcion.SolicitudDao(this.sqlConnection, this.sqlTransaction);

@@ -11,8 +11,8 @@ using BELDETOR.Framework.Util;
 namespace BELDETOR.Command.Inscripcion
 {
     /// <summary>
-    /// Cancels an accepted enrollment in one transaction by updating the request and the child and
-    /// writing an audit log entry.
+    /// Cancels an accepted enrollment in one transaction by updating the request and the child,
+    /// returning one place to the given room if there is one, and writing an audit log entry.
     /// </summary>
     public class InscripcionAceptarEliminarCmd : AbstractCmd
     {
@@ -56,6 +56,10 @@ namespace BELDETOR.Command.Inscripcion
             // The return value is true only if every update and the audit insert succeed.
             bRes = solicitudDao.UPDATE_SOLICITUD(this.solicitudDto);
             bRes &= ninoDao.UPDATE_NINO(this.ninoDto);
+            if (this.salaExtendedDto != null)
+            {
+                bRes &= ActualizaDisponibilidadSala();
+            }
 
             // A new OID is generated per audit entry and assigned before the insert that uses it.
             sBitacoraOID = bitacoraDao.CREATE_OID();

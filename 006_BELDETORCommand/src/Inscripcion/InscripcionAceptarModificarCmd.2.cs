@@ -163,11 +163,11 @@ namespace BELDETOR.Command.Inscripcion
                     }
 
                 }
-                // Outside PorCorregir the birth date is nulled before the update, so this update
-                // does not carry a new birth date.
+                // Outside PorCorregir the enrollment date is nulled before the update, so this
+                // update does not carry a new enrollment date.
                 if (this.solicitudDto.iCveEstatus != (int)Constants.EstadoSolicitudInscripcion.PorCorregir)
                 {
-                    this.ninoDto.dFechaNacimiento = null;
+                    this.ninoDto.dFechaInscripcion = null;
                 }
 
                 // Marks the child record as modified before the final update.

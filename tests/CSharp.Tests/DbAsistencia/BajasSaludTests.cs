@@ -112,6 +112,25 @@ namespace CSharp.Tests.DbAsistencia
         }
 
         [Fact]
+        public void CierreMes_LaBajaPorFaltasConsecutivasReingresaAlNinoEnPeriodoDeRenovacion()
+        {
+            DateTime hoy = DateTime.Today;
+            string curp = Nino(hoy.AddYears(-3), hoy.AddDays(-60));
+            try
+            {
+                Sql("insert into bajas (Consecutivo, CURPNino, FechaBaja, CveTipoBaja, CveMotivoBaja) values (1, '" + curp + "', '" + hoy.AddDays(-1).ToString("yyyy-MM-dd") + "', '01', '03')");
+                var errores = new IxdeVio.Web.Service.Command.SistEjecutarProcesoCierreMesCmd(new BajaExtendedDto { iMes = hoy.Month, iAnio = hoy.Year, sMesInfo = Mes(hoy) }).Execute();
+                Assert.True(errores.Count == 0, Mensajes(errores));
+                Assert.Equal("6", Sql("select CveEstatus from ninos where CURPNino = '" + curp + "'").ToString());
+                Assert.Equal("6", Sql("select CveEstatus from solicitudes where CURPNino = '" + curp + "'").ToString());
+            }
+            finally
+            {
+                Borra(curp);
+            }
+        }
+
+        [Fact]
         public void Vacuna_LaDosisAdicionalSeNumeraAvisaVencidaYAplicadaSaleDeLaAlarma()
         {
             DateTime hoy = DateTime.Today;

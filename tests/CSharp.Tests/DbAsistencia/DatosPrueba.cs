@@ -13,7 +13,7 @@ namespace CSharp.Tests.DbAsistencia
     /// </summary>
     static class DatosPrueba
     {
-        public static void Sql(string texto)
+        public static object Sql(string texto)
         {
             ConexionBd.Asegura();
             string puerto = Environment.GetEnvironmentVariable("SQLSTANDIN_PORT");
@@ -22,7 +22,7 @@ namespace CSharp.Tests.DbAsistencia
             using (var cmd = new SqlCommand(texto, con))
             {
                 con.Open();
-                cmd.ExecuteNonQuery();
+                return cmd.ExecuteScalar();
             }
         }
 
