@@ -71,10 +71,9 @@ Public Class DataSyncAseguradoCmd
         If EnvioInformacion.Instancia.DatosAsegurado.Count > 0 Then
             dtosEnviados = EnviarAsegurados()
             ActualizaStatusEnvioAsegurado(dtosEnviados)
-            ' The central count is the number of records queued for sending, not a figure returned
-            ' by the server, and it is set even when some records were rejected.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosAsegurado.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = dtosEnviados.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (dtosEnviados.Count > 0)
 
         End If
 

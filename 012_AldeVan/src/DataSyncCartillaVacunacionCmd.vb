@@ -77,10 +77,9 @@ Public Class DataSyncCartillaVacunacionCmd
         If EnvioInformacion.Instancia.DatosCartillaVacunacion.Count > 0 Then
             listCartillaVacunacion = EnviarCartillaVacunacion()
             ActualizaStatusEnvioCartillaVacunacion(listCartillaVacunacion)
-            ' The central count is the number of records sent, not the number confirmed in the
-            ' reply. For example, 12 sent with 2 rejected still reports 12.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCartillaVacunacion.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listCartillaVacunacion.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listCartillaVacunacion.Count > 0)
         End If
 
         ' This is cleared before the single entry is added, so only this table's counts go out

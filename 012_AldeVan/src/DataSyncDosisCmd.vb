@@ -58,13 +58,10 @@ Public Class DataSyncDosisCmd
         ' When no dose rows are read, nothing is sent and dto keeps the values the caller set.
         ' The count row below still goes out.
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDosis.Count > 0 Then
-            EnviarDosis()
-            ' Counts the rows sent, not rows confirmed by the server. For example, 45 local
-            ' doses give 45 even if some return with an sMensaje.
-            dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDosis.Count
-            ' True after any send attempt, whether or not per-record errors or a caught
-            ' exception followed.
-            dto.bEstatus = True
+            Dim listDosis = EnviarDosis()
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listDosis.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listDosis.Count > 0)
 
         End If
 

@@ -72,11 +72,10 @@ Public Class DataSyncEmpresaAseguradoCmd
         If (Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado.Count > 0) Then
             Dim listEmpresaAsegurado As List(Of IxdeVio.Web.Service.wsBeldetorSyncSmartClient.EmpresaAseguradoDto)
             listEmpresaAsegurado = EnviarEmpresaAsegurado()
-            ' The central count is the number of records queued for sending, not a figure returned
-            ' by the service. When nothing was queued, iNumeroRegistrosCentral and bEstatus keep
-            ' whatever values the caller put in the dto.
-            dto.iNumeroRegistrosCentral = Sincronizacion.EnvioInformacion.Instancia.DatosEmpresaAsegurado.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted. When nothing was queued,
+            ' iNumeroRegistrosCentral and bEstatus keep whatever values the caller put in the dto.
+            dto.iNumeroRegistrosCentral = listEmpresaAsegurado.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listEmpresaAsegurado.Count > 0)
         End If
         ' The count list is cleared first, so the send below carries only this table's row. After
         ' the Add, the Count check is always true.

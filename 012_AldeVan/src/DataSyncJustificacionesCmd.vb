@@ -65,10 +65,9 @@ Public Class DataSyncJustificacionesCmd
         If EnvioInformacion.Instancia.DatosJustificacion.Count > 0 Then
             r_Justificacion = EnviarJustificacion()
             ActualizaStatusEnvioJustificacion(r_Justificacion)
-            ' Counts the rows queued, not the rows the service accepted. Example: 8 queued with 3
-            ' returned carrying a message still gives 8.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosJustificacion.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = r_Justificacion.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (r_Justificacion.Count > 0)
 
         End If
         ' The list lives on the shared instance, so it is cleared to post only this table's count.

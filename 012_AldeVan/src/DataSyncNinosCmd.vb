@@ -66,10 +66,10 @@ Public Class DataSyncNinosCmd
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosNinos.Count > 0 Then
             lbNinosEnv = EnviarNinos()
             ActualizaStatusEnvioNinos(lbNinosEnv)
-            ' This counts the rows read locally and sent, not the rows the server accepted. With
-            ' no rows it is left unchanged, as is bEstatus.
-            dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosNinos.Count
-            dto.bEstatus = True
+            ' This counts the rows the server accepted. With no rows it is left unchanged, as is
+            ' bEstatus.
+            dto.iNumeroRegistrosCentral = lbNinosEnv.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (lbNinosEnv.Count > 0)
         End If
 
         'ENVIO DE CATALOGOS

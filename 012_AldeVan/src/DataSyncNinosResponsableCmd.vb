@@ -71,11 +71,9 @@ Public Class DataSyncNinosResponsableCmd
         If EnvioInformacion.Instancia.DatosNinoResponsable.Count > 0 Then
             Dim listNinoResp = EnviarNinoResponsable()
             ActualizaStatusEnvioNinoResponsable(listNinoResp)
-            ' The central count is taken from the number of links read locally and sent, not from
-            ' the server's reply. For example, if 120 links were sent and 5 came back with a
-            ' message, the central count is still 120.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosNinoResponsable.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listNinoResp.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listNinoResp.Count > 0)
         End If
 
         'Limpiar lista de dto

@@ -74,10 +74,9 @@ Public Class DataSyncNinosTallaPesoCmd
         If EnvioInformacion.Instancia.DatosNinosTallaPeso.Count > 0 Then
             Dim listNinosTallaPeso As List(Of NinosTallaPesoDtoSync) = EnviarNinoTallaPeso()
             ActualizaStatusEnvioNinoTallaPeso(listNinosTallaPeso)
-            ' The central count is the number of records sent, not the number the server
-            ' reported as saved.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosNinosTallaPeso.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listNinosTallaPeso.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listNinosTallaPeso.Count > 0)
         End If
 
         ' The shared count list is cleared so that only this table's entry goes out in this

@@ -63,11 +63,9 @@ Public Class DataSyncPersonalDatosComplementaCmd
     ' whatever values the dto already held. Those values are still reported below.
     If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalDatosComplementa.Count > 0 Then
       PersonalDatosComplementa = EnviarPersonalDatosComplementa()
-      ' This is the number of records queued for sending, not the number the server accepted.
-      ' For example, if 120 are queued and 3 come back with server messages, it still reports
-      ' 120.
-      dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalDatosComplementa.Count
-      dto.bEstatus = True
+      ' This is the number of records the server accepted.
+      dto.iNumeroRegistrosCentral = PersonalDatosComplementa.Where(Function(lis) lis.bEjecutado).Count()
+      dto.bEstatus = (PersonalDatosComplementa.Count > 0)
     End If
     ' The proxy is a shared instance that keeps earlier items, so the counts list is emptied
     ' first and only this table's row goes out.

@@ -88,10 +88,9 @@ Public Class DataSyncPersonalExperienciaProfCmd
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Count > 0 Then
             Dim datModificadosCentral As List(Of BELDETOR.Dto.BDSIAGSync.PersonalExperienciaProfDtoSync)
             datModificadosCentral = EnviarPersonalExperienciaProf()
-            ' The central count is the number of rows sent, taken from the outgoing list. It
-            ' is not the size of the list the server returned.
+            ' The central count is the number of rows the server accepted.
             If datModificadosCentral IsNot Nothing Then
-                Me.dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Count
+                Me.dto.iNumeroRegistrosCentral = datModificadosCentral.Where(Function(lis) lis.bEjecutado).Count()
                 Me.dto.bEstatus = True
             End If
         End If
@@ -150,7 +149,7 @@ Public Class DataSyncPersonalExperienciaProfCmd
                 ppsync.Puesto = pexep.sPuesto
                 ppsync.Funciones = pexep.sFunciones
                 ppsync.Referencia = pexep.sReferencia
-                ppsync.Telefono = pexep.sReferencia
+                ppsync.Telefono = pexep.sTelefono
                 ppsync.Estatus = pexep.siEstatus
                 IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Add(ppsync)
             Next

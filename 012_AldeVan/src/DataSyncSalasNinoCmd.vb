@@ -73,10 +73,9 @@ Public Class DataSyncSalasNinoCmd
         If EnvioInformacion.Instancia.DatosSalaNino.Count > 0 Then
             Dim listSalasNinoDto As List(Of wsBeldetorSyncSmartClient.SalaNinoDto) = EnviarSalasNino()
             ActualizaStatusEnvioSalasNino(listSalasNinoDto)
-            ' This is the number of rows queued for sending, not the number the server accepted.
-            ' For example, 5 pending rows with 2 rejected still record 5 here.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosSalaNino.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listSalasNinoDto.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listSalasNinoDto.Count > 0)
         End If
 
         'Limpiamos los ConteoTablas Sync del Web Service

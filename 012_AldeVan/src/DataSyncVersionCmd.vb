@@ -61,11 +61,11 @@ Public Class DataSyncVersionCmd : Inherits AbstractCmd
         If EnvioInformacion.Instancia().DatosVersion.Count > 0 Then
             listVersion = EnviarVersion()
             ActualizaStatusEnvioVersion(listVersion)
-            ' Both counts take the size of the local list, not of the server's reply. For example,
-            ' 3 local version rows make both counts 3.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia().DatosVersion.Count
+            ' The central count is the number of rows the server accepted; the local count is the
+            ' size of the local list.
+            dto.iNumeroRegistrosCentral = listVersion.Where(Function(lis) lis.bEjecutado).Count()
             dto.iNumeroRegistros = EnvioInformacion.Instancia().DatosVersion.Count
-            dto.bEstatus = True
+            dto.bEstatus = (listVersion.Count > 0)
         End If
 
         ' Cleared so the central server receives only this table's count. After the Add the list

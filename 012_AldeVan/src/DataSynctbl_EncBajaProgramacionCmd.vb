@@ -84,10 +84,9 @@ Public Class DataSynctbl_EncBajaProgramacionCmd
         If bListadoGenerado AndAlso EnvioInformacion.Instancia.DatosEncBajaProgramacion.Count > 0 Then
             listEncBajaProgramacion = EnviarEncBajaProgramacion()
             Me.ActualizaStatusEnvioEncBajaProgramacion(listEncBajaProgramacion)
-            ' The central count is the number of rows sent, not the number of rows in the server's
-            ' reply.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEncBajaProgramacion.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listEncBajaProgramacion.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listEncBajaProgramacion.Count > 0)
         End If
 
         ' The shared count list is emptied so that only this table's single count entry is sent.

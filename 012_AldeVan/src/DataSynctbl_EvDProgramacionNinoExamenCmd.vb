@@ -83,11 +83,10 @@ Public Class DataSynctbl_EvDProgramacionNinoExamenCmd
             listEnviadosEvDProgramacionNinoExamen = EnviarEvDProgramacionNinoExamen()
             ActualizaStatusEnvioEvDProgramacionNinoExamen(listEnviadosEvDProgramacionNinoExamen)
 
-            ' The central count is the number of rows queued for sending, not the number the
-            ' service accepted. If 12 rows are queued and 2 come back with a message, it is still
-            ' 12. With no rows, the count and bEstatus keep whatever the caller's dto held.
-            Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEvDProgramacionNinoExamen.Count
-            Me.dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            ' With no rows, the count and bEstatus keep whatever the caller's dto held.
+            Me.dto.iNumeroRegistrosCentral = listEnviadosEvDProgramacionNinoExamen.Where(Function(lis) lis.bEjecutado).Count()
+            Me.dto.bEstatus = (listEnviadosEvDProgramacionNinoExamen.Count > 0)
         End If
 
 

@@ -69,13 +69,9 @@ Public Class DataSynctbl_Pca_CatProveedorCmd
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_CatProveedor.Count > 0 Then
             Dim listPca_CatProveedor As List(Of Pca_CatProveedorDtoSync)
             listPca_CatProveedor = EnviarPca_CatProveedor()
-            ' The central count is the number of records sent, not the number accepted. For
-            ' example, 40 records sent gives 40 even if the server returned messages for some of
-            ' them.
-            dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_CatProveedor.Count
-            ' Set once the send completes. Rejections do not clear it; they are reported through
-            ' ExceptionList and validation errors.
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listPca_CatProveedor.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listPca_CatProveedor.Count > 0)
         End If
 
         'Actualiza Arreglo de Conteo Tablas

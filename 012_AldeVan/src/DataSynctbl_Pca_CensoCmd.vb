@@ -67,10 +67,9 @@ Public Class DataSynctbl_Pca_CensoCmd
         If EnvioInformacion.Instancia.DatosPca_Censo.Count > 0 Then
             listaEnviada = EnviarPca_Censo()
             ActualizaStatusEnvioPca_Censo(listaEnviada)
-            ' The central count is the number of records sent, not a figure returned by the
-            ' server.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_Censo.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listaEnviada.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listaEnviada.Count > 0)
         End If
         ' The shared singleton may still hold counts from an earlier command, so it is cleared to
         ' send only this table's row.

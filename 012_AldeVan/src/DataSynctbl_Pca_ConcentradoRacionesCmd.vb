@@ -71,12 +71,9 @@ Public Class DataSynctbl_Pca_ConcentradoRacionesCmd
         If EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones.Count > 0 Then
             Dim lstPca_ConcentradoRaciones = Me.EnviarPca_ConcentradoRaciones()
             Me.ActualizaStatusEnvioPca_ConcentradoRaciones(lstPca_ConcentradoRaciones)
-            ' This counts the rows queued, not the rows the server accepted. For example, 12 rows
-            ' queued gives 12 even if some come back with sMensaje errors.
-            Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_ConcentradoRaciones.Count()
-            ' Set whenever rows were queued, even when the send failed, because
-            ' EnviarPca_ConcentradoRaciones catches its own exceptions.
-            Me.dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            Me.dto.iNumeroRegistrosCentral = lstPca_ConcentradoRaciones.Where(Function(lis) lis.bEjecutado).Count()
+            Me.dto.bEstatus = (lstPca_ConcentradoRaciones.Count > 0)
         End If
 
         ' DatosConteoTablas is shared, so it is emptied first and only this table's count row is

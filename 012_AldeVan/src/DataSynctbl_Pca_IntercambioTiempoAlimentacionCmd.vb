@@ -64,11 +64,9 @@ Public Class DataSynctbl_Pca_IntercambioTiempoAlimentacionCmd
             'Enviar informacion 
             listPca_IntercambioTiempoAlimentacionSync = EnviarPca_IntercambioTiempoAlimentacion()
             ActualizaStatusEnvioPca_IntercambioTiempoAlimentacion(listPca_IntercambioTiempoAlimentacionSync)
-            ' The central count is the number of rows queued for sending, not the number the
-            ' server accepted. For example, 12 queued rows give 12 even if 3 come back with an
-            ' sMensaje.
-            dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_IntercambioTiempoAlimentacion.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listPca_IntercambioTiempoAlimentacionSync.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listPca_IntercambioTiempoAlimentacionSync.Count > 0)
         End If
 
         ' DatosConteoTablas is shared with other sync commands. Clearing it first means the count

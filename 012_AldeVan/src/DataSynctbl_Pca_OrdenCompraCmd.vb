@@ -69,11 +69,9 @@ Public Class DataSynctbl_Pca_OrdenCompraCmd
             exitosDto = EnviarPca_OrdenCompra()
             ActualizaStatusEnvioPca_OrdenCompra(exitosDto)
 			
-            ' The central count is the number of rows queued, not the number the server accepted.
-            ' For example, 12 queued rows with 2 server messages still report 12, and bEstatus is
-            ' still True.
-            dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_OrdenCompra.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = exitosDto.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (exitosDto.Count > 0)
         End If
 
        

@@ -69,9 +69,8 @@ Public Class DataSynctbl_Pca_StockAlimentos_DetalleCmd
             listPca_StockAlimentos_Detalle = EnviarPca_StockAlimentos_Detalle()
             ActualizaStatusEnvioPca_StockAlimentos_Detalle(listPca_StockAlimentos_Detalle)
 
-            ' The central count is read from the shared list filled by
-            ' GenerarListadoPca_StockAlimentos_Detalle, not from the list the server returned.
-            dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_StockAlimentos_Detalle.Count
+            ' The central count is the number of rows the server reports as accepted.
+            dto.iNumeroRegistrosCentral = listPca_StockAlimentos_Detalle.Where(Function(lis) lis.bEjecutado).Count()
             dto.bEstatus = (listPca_StockAlimentos_Detalle.Count > 0)
         End If
 

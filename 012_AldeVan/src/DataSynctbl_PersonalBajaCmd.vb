@@ -79,11 +79,11 @@ Public Class DataSynctbl_PersonalBajaCmd
 
         'Enviando personas de bajas 
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Count > 0 Then
-            ActualizaStatusEnvioPersonalBaja(EnviarPersonalBaja())
-            ' The central count records how many dismissals were sent, not how many the server
-            ' accepted. For example, 5 sent with 2 rejected still stores 5.
-            dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalBaja.Count
-            dto.bEstatus = True
+            Dim listBajas = EnviarPersonalBaja()
+            ActualizaStatusEnvioPersonalBaja(listBajas)
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listBajas.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (listBajas.Count > 0)
         End If
 
         'Limpiar la lista de conteo ws-beldetor-tablas

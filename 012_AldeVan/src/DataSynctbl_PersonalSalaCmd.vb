@@ -89,11 +89,10 @@ Public Class DataSynctbl_PersonalSalaCmd
         '' SE ENVIA INFORMACIÒN DE MOVIMIENTOS A LA CENTRAL.'
         If EnvioInformacion.Instancia.DatosPersonalSala.Count > 0 Then
             Dim envioMovimientos As List(Of wsBeldetorSyncSmartClient.PersonalSalaDto) = EnviarPersonalSala()
-            ' The central count is the number of rows queued for sending, not the number accepted.
-            ' For example, 12 rows sent with 2 rejected still records 12. When no rows are queued,
-            ' the count and status keep the values the dto had on entry.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonalSala.Count
-            dto.bEstatus = True
+            ' The central count is the number of rows the server accepted.
+            ' When no rows are queued, the count and status keep the values the dto had on entry.
+            dto.iNumeroRegistrosCentral = envioMovimientos.Where(Function(lis) lis.bEjecutado).Count()
+            dto.bEstatus = (envioMovimientos.Count > 0)
         End If
 
         ' The shared count list is emptied so that only this table's count is sent, and counts

@@ -10,6 +10,7 @@ Namespace AldeVanTests
     ''' </summary>
     Public Class DataSyncTests
         Private Const Central As String = "http://127.0.0.1:8090/SIAGC_WS/BeldetorSyncSmartClient.asmx"
+        Private Const Caido As String = "http://127.0.0.1:1/SIAGC_WS/BeldetorSyncSmartClient.asmx"
 
         Private Shared Function Ejecuta(ByVal sql As String) As Object
             Using cn As New SqlConnection("Server=127.0.0.1," & Puerto() & ";Database=BDSIAG;User ID=sa;Password=sa")
@@ -60,6 +61,44 @@ Namespace AldeVanTests
             Finally
                 Ejecuta("delete from unidad; delete from ninos where CURPNino = 'ENVI200101HDFNNN01'")
                 If proceso IsNot Nothing Then proceso.Kill() : proceso.WaitForExit()
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' With central out of reach, a child, a food-stock row and a staff course pending upload are not counted as received there.
+        ''' </summary>
+        <Fact>
+        Public Sub Sin_central_los_pendientes_no_cuentan_como_recibidos()
+            ConexionBd()
+            Ejecuta("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre) values ('0001', '09', 'G', '01', 'U'); " &
+                    "insert into ninos (CURPNino, Nombre, FechaNacimiento, FechaInscripcion, CveEstatus, NumeroModificacion) values ('CAID200101HDFNNN01', 'CAIDO', '2020-01-01', '2026-01-05', 1, 0); " &
+                    "insert into tbl_pca_stockalimentos_detalle (iCveStockAlimentos, cPresentacion, dExistencia, dFechaEntrada) values (1, 'CAIDO', 1, '2026-01-05'); " &
+                    "insert into tbl_personaldatoscomplementarios (cCurp, cCurso, iHoras, iCveTipoDocumento, iEstatus, dPeriodoDesde, dPeriodoHasta) values ('CAID800101HDFLLL01', 'CAIDO', 1, 1, 1, '2020-01-01', '2020-02-01')")
+            Dim ninos As New BELDETOR.Dto.ConteoTablasDto(), stock As New BELDETOR.Dto.ConteoTablasDto(), cursos As New BELDETOR.Dto.ConteoTablasDto()
+            Try
+                Call New Global.AldeVan.DataSyncNinosCmd(Caido, Nothing, ninos).Execute()
+                Call New Global.AldeVan.DataSynctbl_Pca_StockAlimentos_DetalleCmd(Caido, Nothing, stock).Execute()
+                Call New Global.AldeVan.DataSyncPersonalDatosComplementaCmd(Caido, Nothing, cursos).Execute()
+                Assert.Equal({0, 0, 0}, {ninos.iNumeroRegistrosCentral, stock.iNumeroRegistrosCentral, cursos.iNumeroRegistrosCentral})
+                Assert.False(ninos.bEstatus Or cursos.bEstatus)
+            Finally
+                Ejecuta("delete from unidad; delete from ninos where CURPNino = 'CAID200101HDFNNN01'; delete from tbl_pca_stockalimentos_detalle where cPresentacion = 'CAIDO'; delete from tbl_personaldatoscomplementarios where cCurso = 'CAIDO'")
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' A work-experience row goes out with its own phone, not its reference.
+        ''' </summary>
+        <Fact>
+        Public Sub DataSyncPersonalExperienciaProfCmd_envia_el_telefono()
+            ConexionBd()
+            Ejecuta("delete from unidad; insert into unidad (CveNumeroUnidad, CveDelegacion, CveEsquema, CveLocalidad, Nombre) values ('0001', '09', 'G', '01', 'U'); " &
+                    "insert into tbl_personalexperienciaprof (cCurp, cCompania, cReferencia, cTelefono, iEstatus) values ('TELE800101HDFLLL01', 'ACME', 'JUAN PEREZ', '5551234567', 1)")
+            Try
+                Call New Global.AldeVan.DataSyncPersonalExperienciaProfCmd(Caido, Nothing, New BELDETOR.Dto.ConteoTablasDto()).Execute()
+                Assert.Equal("5551234567", Global.IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalExperienciaProf.Cast(Of BELDETOR.Dto.BDSIAGSync.PersonalExperienciaProfDtoSync)().Single(Function(p) p.Curp = "TELE800101HDFLLL01").Telefono)
+            Finally
+                Ejecuta("delete from unidad; delete from tbl_personalexperienciaprof where cCurp = 'TELE800101HDFLLL01'")
             End Try
         End Sub
     End Class
