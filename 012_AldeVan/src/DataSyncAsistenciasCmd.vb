@@ -65,9 +65,8 @@ Public Class DataSyncAsistenciasCmd
         If Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistencia.Count > 0 Then
             Dim listReingresos As List(Of wsBeldetorSyncSmartClient.AsistenciaDto) = Me.EnviarAsistencias()
             Me.ActualizaStatusEnvioAsistencias(listReingresos)
-            ' The central count is taken as the number of rows just sent, not as a figure returned
-            ' by the server.
-            Me.dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistencia.Count
+            ' The central count is the number of rows the server accepted.
+            Me.dto.iNumeroRegistrosCentral = listReingresos.Where(Function(lis) lis.bEjecutado).Count()
             ' An estatus of 1 reports sync as not complete. Any other value reports it as
             ' complete.
             If Me.estatus = 1 Then

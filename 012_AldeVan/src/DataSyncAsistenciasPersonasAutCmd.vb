@@ -58,9 +58,8 @@ Public Class DataSyncAsistenciasPersonasAutCmd
         If GenerarListadoAsistenciaPersonaAut() AndAlso (IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistenciaPersonaAut.Count > 0) Then
             listaAsistenciapersonaAut = EnviarAsistenciaPersonaAut()
             ActualizaStatusEnvioAsistenciaPersonaAut(listaAsistenciapersonaAut)
-            ' This is the number of records queued for sending, so records the server rejected are
-            ' still counted.
-            dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosAsistenciaPersonaAut.Count
+            ' This is the number of records the server accepted.
+            dto.iNumeroRegistrosCentral = listaAsistenciapersonaAut.Where(Function(lis) lis.bEjecutado).Count()
             ' The same estatus also chose which rows the DAO search returned. A value of 1 sets
             ' bEstatus False, and any other value sets it True.
             If estatus = 1 Then

@@ -74,10 +74,9 @@ Public Class DataSyncBajasCmd
             Dim lstEnviadas As List(Of wsBeldetorSyncSmartClient.BajaDto) = EnviarBajas()
             ActualizaStatusEnvioBajas(lstEnviadas)
 
-            ' The central count is the number of records queued for sending, whether or not the
-            ' service reported errors for some of them.
+            ' The central count is the number of rows the server accepted.
             If lstEnviadas.Count > 0 Then
-                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBaja.Count
+                Me.dto.iNumeroRegistrosCentral = lstEnviadas.Where(Function(lis) lis.bEjecutado).Count()
                 Me.dto.bEstatus = True
             End If
 

@@ -70,11 +70,10 @@ Public Class DataSyncBitacoraCierreCmd
         If blnListado AndAlso EnvioInformacion.Instancia.DatosBitacoraCierre.Count > 0 Then
             Dim iErroresPrevios As Integer = ExceptionList.Count
             Dim lstEnviados As List(Of BitacoraCierreDtoSync) = EnviarBitacoraCierre()
-            ' This central count is the number of local records queued. It is not a figure
-            ' returned by the server, and it is set only when EnviarBitacoraCierre returned
-            ' records and reported no per-record errors.
+            ' This central count is the number of rows the server accepted, and it is set only
+            ' when EnviarBitacoraCierre returned records and reported no per-record errors.
             If lstEnviados.Count > 0 AndAlso ExceptionList.Count = iErroresPrevios Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBitacoraCierre.Count
+                dto.iNumeroRegistrosCentral = lstEnviados.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             Else
                 dto.bEstatus = False

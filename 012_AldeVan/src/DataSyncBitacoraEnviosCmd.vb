@@ -69,12 +69,11 @@ Public Class DataSyncBitacoraEnviosCmd
         ' whatever the caller put in the dto. The count record below is still sent.
         If EnvioInformacion.Instancia.DatosBitacoraEnvios.Count > 0 Then
             Dim intErrores As Integer = ExceptionList.Count
-            EnviarBitacoraEnvios()
-            ' This central count is the number of local records queued. It is not a figure
-            ' returned by the server, and it is set only when EnviarBitacoraEnvios reported no
-            ' errors.
+            Dim lstEnviados = EnviarBitacoraEnvios()
+            ' This central count is the number of rows the server accepted, and it is set only
+            ' when EnviarBitacoraEnvios reported no errors.
             If Not blnErrorEnvio AndAlso ExceptionList.Count = intErrores Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosBitacoraEnvios.Count
+                dto.iNumeroRegistrosCentral = lstEnviados.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             Else
                 dto.bEstatus = False

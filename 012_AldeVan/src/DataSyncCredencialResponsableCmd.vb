@@ -75,10 +75,9 @@ Public Class DataSyncCredencialResponsableCmd
         ' arrived with.
         If EnvioInformacion.Instancia.DatosCredencialResponsable.Count > 0 Then
             ListCredencialeSync = EnviarCredencialResponsable()
-            ' This counts records sent, not records accepted: 50 sent with 2 rejected still
-            ' reports 50.
+            ' This counts the records the server accepted.
             If bEnvioExitoso Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCredencialResponsable.Count
+                dto.iNumeroRegistrosCentral = ListCredencialeSync.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             Else
                 dto.bEstatus = False

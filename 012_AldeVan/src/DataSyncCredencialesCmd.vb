@@ -76,9 +76,8 @@ Public Class DataSyncCredencialesCmd
             If bEnvioFallido Then
                 dto.bEstatus = False
             Else
-                ' This counts records sent, not records accepted: 120 sent with 3 rejected still
-                ' reports 120.
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosCredenciales.Count
+                ' This counts the records the server accepted.
+                dto.iNumeroRegistrosCentral = ListCredencialeSync.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             End If
         End If

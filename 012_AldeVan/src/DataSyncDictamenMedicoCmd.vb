@@ -68,10 +68,9 @@ Public Class DataSyncDictamenMedicoCmd
         ' values the caller's dto already held.
         If EnvioInformacion.Instancia.DatosDictamenMedico.Count > 0 Then
             lstDictamenMedicoSync = EnviarDictamenMedico()
-            ' The central count is set to the number of records sent, not to a figure from the
-            ' server's response.
+            ' The central count is set to the number of records the server accepted.
             If lstDictamenMedicoSync IsNot Nothing Then
-                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosDictamenMedico.Count
+                Me.dto.iNumeroRegistrosCentral = lstDictamenMedicoSync.Where(Function(lis) lis.bEjecutado).Count()
                 Me.dto.bEstatus = True
             End If
         End If

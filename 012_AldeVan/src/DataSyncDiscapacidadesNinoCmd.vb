@@ -59,11 +59,10 @@ Public Class DataSyncDiscapacidadesNinoCmd
         ' iNumeroRegistrosCentral and bEstatus keep whatever values the caller's dto already had.
         If EnvioInformacion.Instancia.DatosDiscapacidadNino.Count > 0 Then
             Dim listDiscapacidadNino As List(Of DiscapacidadNinoDtoSync) = EnviarDiscapacidadNino()
-            ' The central count is the number of rows handed to the service, not a count returned
-            ' by the server. For example, 12 local rows sent gives iNumeroRegistrosCentral = 12.
+            ' The central count is the number of rows the server accepted.
             If listDiscapacidadNino.Count > 0 Then
                 ActualizaStatusEnvioDiscapacidadNino(listDiscapacidadNino)
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosDiscapacidadNino.Count
+                dto.iNumeroRegistrosCentral = listDiscapacidadNino.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             Else
                 dto.bEstatus = False

@@ -61,9 +61,9 @@ Public Class DataSyncDocumentosNinoCmd
             Dim erroresPrevios As Integer = ExceptionList.Count
             Dim listaEnviada As List(Of BELDETOR.Dto.BDSIAGSync.DocumentosNinoDtoSync) = EnviarDocumentosNino()
             If listaEnviada.Count > 0 AndAlso ExceptionList.Count = erroresPrevios Then
-                ' The central count is the number of records sent, not a figure from the server.
+                ' The central count is the number of records the server accepted.
                 ' It is only set when the send returned records and none came back with an sMensaje.
-                dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosDocumentosNino.Count
+                dto.iNumeroRegistrosCentral = listaEnviada.Where(Function(lis) lis.bEjecutado).Count()
                 ' Status is set to True only when the send completed without errors.
                 dto.bEstatus = True
             Else

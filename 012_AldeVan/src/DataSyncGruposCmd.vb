@@ -62,10 +62,9 @@ Public Class DataSyncGruposCmd
         ' count row below is still posted.
         If EnvioInformacion.Instancia.DatosGrupos.Count > 0 Then
             r_Grupos = EnviarGrupos()
-            ' This is the number of rows queued for sending, not the number the service accepted.
-            ' Example: 10 queued with 2 returned carrying a message still gives 10.
+            ' This is the number of rows the service accepted.
             If Not bErrorEnvio Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosGrupos.Count
+                dto.iNumeroRegistrosCentral = r_Grupos.Where(Function(lis) lis.bEjecutado).Count()
             End If
             dto.bEstatus = Not bErrorEnvio
 

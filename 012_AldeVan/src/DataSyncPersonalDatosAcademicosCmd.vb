@@ -59,10 +59,10 @@ Public Class DataSyncPersonalDatosAcademicosCmd
         ' values the caller put in dto.
         If EnvioInformacion.Instancia.DatosPersonalDatosAcademicos.Count > 0 Then
             respuestaDto = EnviarPersonalDatosAcademicos()
-            ' The central count is the number of records sent, not the number the server accepted;
-            ' rejected rows are only reported through ExceptionList.
+            ' The central count is the number of records the server accepted; rejected rows are
+            ' reported through ExceptionList.
             If Not bErrorEnvio Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonalDatosAcademicos.Count
+                dto.iNumeroRegistrosCentral = respuestaDto.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             End If
         End If

@@ -88,10 +88,9 @@ Public Class DataSyncPersonalIdiomasCmd
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIdiomas.Count > 0 Then
             Dim datModificadosCentral As List(Of BELDETOR.Dto.BDSIAGSync.PersonalIdiomasDtoSync)
             datModificadosCentral = EnviarPersonalIdiomas()
-            ' When the send succeeds, central count equals the number of rows sent from the
-            ' outgoing list. The server's returned list is not counted.
+            ' When the send succeeds, central count is the number of rows the server accepted.
             If bEnvioCorrecto Then
-                Me.dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPersonalIdiomas.Count
+                Me.dto.iNumeroRegistrosCentral = datModificadosCentral.Where(Function(lis) lis.bEjecutado).Count()
                 Me.dto.bEstatus = True
             Else
                 Me.dto.bEstatus = False

@@ -68,10 +68,9 @@ Public Class DataSyncPersonasAutorizadasCmd
         If EnvioInformacion.Instancia.DatosPersonaAutorizada.Count > 0 Then
             listPersonasAutorizadas = EnviarPersonasAutorizadas()
             ActualizaStatusEnvioPersonasAutorizadas(listPersonasAutorizadas)
-            ' The central count is the number of records sent, rejected ones included, not the
-            ' number the service accepted.
+            ' The central count is the number of records the service accepted.
             If listPersonasAutorizadas.Count > 0 Then
-                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonaAutorizada.Count
+                Me.dto.iNumeroRegistrosCentral = listPersonasAutorizadas.Where(Function(lis) lis.bEjecutado).Count()
                 Me.dto.bEstatus = True
             Else
                 Me.dto.bEstatus = False

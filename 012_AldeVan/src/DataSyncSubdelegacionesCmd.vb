@@ -61,10 +61,9 @@ Public Class DataSyncSubdelegacionesCmd : Inherits AbstractCmd
             If bListado AndAlso Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSubdelegaciones.Count > 0 Then
                 Dim listaSub As List(Of BDSIAGSync.SubdelegacionesDtoSync) = EnviarSubdelegaciones()
 
-                ' The central count is the number of rows sent, not the length of the list the
-                ' service returned.
+                ' The central count is the number of rows the service accepted.
                 If listaSub IsNot Nothing Then
-                    dto.iNumeroRegistrosCentral = Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosSubdelegaciones.Count
+                    dto.iNumeroRegistrosCentral = listaSub.Where(Function(lis) lis.bEjecutado).Count()
                     dto.bEstatus = True
                 End If
 

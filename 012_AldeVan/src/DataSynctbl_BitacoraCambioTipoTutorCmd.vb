@@ -67,9 +67,8 @@ Public Class DataSynctbl_BitacoraCambioTipoTutorCmd
             bitacoraCambioTipoTutorFinal = EnviarBitacoraCambioTipoTutor()
             If bitacoraCambioTipoTutorFinal IsNot Nothing AndAlso bitacoraCambioTipoTutorFinal.Count > 0 Then
                 ActualizaStatusEnvioBitacoraCambioTipoTutor(bitacoraCambioTipoTutorFinal)
-                ' The central count is the number of records sent, not a count returned by the server.
-                ' For example, 12 local log rows give iNumeroRegistrosCentral = 12.
-                dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosBitacoraCambioTipoTutor.Count
+                ' The central count is the number of records the server accepted.
+                dto.iNumeroRegistrosCentral = bitacoraCambioTipoTutorFinal.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             Else
                 dto.bEstatus = False

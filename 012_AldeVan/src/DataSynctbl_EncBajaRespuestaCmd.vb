@@ -73,10 +73,9 @@ Public Class DataSynctbl_EncBajaRespuestaCmd
 		If EnvioInformacion.Instancia.DatosEncBajaRespuesta.Count > 0 Then
 			Dim lista As List(Of BELDETOR.Dto.BDSIAGSync.EncBajaRespuestaDtoSync) = EnviarEncBajaRespuesta()
 			ActualizaStatusEnvioEncBajaRespuesta(lista)
-			' When the server answered, this stores the number of rows gathered locally, read before
-			' any per-row server message is looked at. Rows the server rejected are still counted.
+			' When the server answered, this stores the number of rows the server accepted.
 			If lista.Count > 0 Then
-				dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosEncBajaRespuesta.Count
+				dto.iNumeroRegistrosCentral = lista.Where(Function(lis) lis.bEjecutado).Count()
 				dto.bEstatus = True
 			End If
 		End If

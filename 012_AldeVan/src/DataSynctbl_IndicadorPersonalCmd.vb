@@ -58,10 +58,8 @@ Public Class DataSynctbl_IndicadorPersonalCmd
         ' in the constructor.
         If EnvioInformacion.Instancia.DatosIndicadorPersonalSync.Count > 0 Then
             Dim listIndicadorPersonal As List(Of wsBeldetorSyncSmartClient.IndicadorPersonalSyncDto) = Me.EnviarIndicadorPersonal()
-            ' The central count is the number of records prepared for sending, not the number
-            ' the service accepted. For example, 12 pending rows set iNumeroRegistrosCentral
-            ' to 12 even if 3 come back with an error message.
-            dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosIndicadorPersonalSync.Count
+            ' The central count is the number of records the service accepted.
+            dto.iNumeroRegistrosCentral = listIndicadorPersonal.Where(Function(lis) lis.bEjecutado).Count()
             ' An estatus of 1 reports bEstatus False, and any other value reports True. The
             ' same estatus also filters which rows the local query returns.
             If estatus = 1 Then

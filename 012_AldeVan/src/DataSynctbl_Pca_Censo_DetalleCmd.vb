@@ -65,10 +65,9 @@ Public Class DataSynctbl_Pca_Censo_DetalleCmd
             listPca_Censo_DetalleDtoSync = EnviarPca_Censo_Detalle()
             ActualizaStatusEnvioPca_Censo_Detalle(listPca_Censo_DetalleDtoSync)
 
-            ' The central count is the number of records sent, not a count taken from the server's
-            ' reply.
+            ' The central count is the number of records the server accepted.
             If listPca_Censo_DetalleDtoSync.Count > 0 Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_Censo_Detalle.Count
+                dto.iNumeroRegistrosCentral = listPca_Censo_DetalleDtoSync.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             End If
 

@@ -83,8 +83,8 @@ Public Class DataSynctbl_Pca_ControlFrutasMinutaDesarrolladaCmd
             lidtoPca_ControlFrutasMinutaDesarrollada = EnviarPca_ControlFrutasMinutaDesarrollada()
             ActualizaStatusEnvioPca_ControlFrutasMinutaDesarrollada(lidtoPca_ControlFrutasMinutaDesarrollada)
 
-            ' Takes the number of rows built for sending, not a count returned by the server.
-            dto.iNumeroRegistrosCentral = Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_ControlFrutasMinutaDesarrollada.Count
+            ' Takes the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = lidtoPca_ControlFrutasMinutaDesarrollada.Where(Function(lis) lis.bEjecutado).Count()
             ' An estatus of 1 reports the sync as failed (False); any other value reports success.
             If estatus = 1 Then
                 dto.bEstatus = False

@@ -60,10 +60,9 @@ Public Class DataSynctbl_Pca_MinutaDesarrolladaCmd
         ' put in the dto.
         If EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Count > 0 Then
             listPca_MinutaDesarrollada = EnviarPca_MinutaDesarrollada()
-            ' This counts the records sent, not the records accepted. For example, 12 records sent
-            ' with 2 rejected still gives 12.
+            ' This counts the records the server accepted.
             If listPca_MinutaDesarrollada IsNot Nothing Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada.Count
+                dto.iNumeroRegistrosCentral = listPca_MinutaDesarrollada.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             End If
         End If

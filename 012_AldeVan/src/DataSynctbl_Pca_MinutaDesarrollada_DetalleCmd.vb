@@ -77,9 +77,8 @@ Public Class DataSynctbl_Pca_MinutaDesarrollada_DetalleCmd
         If IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Count > 0 Then
             Dim listMinutaDesarrolladaDetalleEnviadas = EnviarPca_MinutaDesarrollada_Detalle()
             ActualizaStatusEnvioPca_MinutaDesarrollada_Detalle(listMinutaDesarrolladaDetalleEnviadas)
-            ' The central count is the number of rows queued for sending, not the number returned
-            ' by the server. For example, 12 queued rows give 12, whatever the response holds.
-            dto.iNumeroRegistrosCentral = IxdeVio.Web.Service.Proxy.Sincronizacion.EnvioInformacion.Instancia.DatosPca_MinutaDesarrollada_Detalle.Count
+            ' The central count is the number of rows the server accepted.
+            dto.iNumeroRegistrosCentral = listMinutaDesarrolladaDetalleEnviadas.Where(Function(lis) lis.bEjecutado).Count()
 
             ' An estatus of 1 reports False; any other value reports True.
             If estatus = 1 Then

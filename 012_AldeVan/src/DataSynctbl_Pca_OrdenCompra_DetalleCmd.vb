@@ -66,11 +66,11 @@ Public Class DataSynctbl_Pca_OrdenCompra_DetalleCmd
             newValoresPca = EnviarPca_OrdenCompra_Detalle()
             ActualizaStatusEnvioPca_OrdenCompra_Detalle(newValoresPca)
 
-            ' The central count is the number of rows this run sent, not a count returned by the
-            ' server. When nothing is pending, this line is skipped and both the count and
-            ' bEstatus keep the values the dto already had.
+            ' The central count is the number of rows the server accepted. When nothing is
+            ' pending, this line is skipped and both the count and bEstatus keep the values the
+            ' dto already had.
             If newValoresPca.Count > 0 Then
-                dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPca_OrdenCompra_Detalle.Count
+                dto.iNumeroRegistrosCentral = newValoresPca.Where(Function(lis) lis.bEjecutado).Count()
                 dto.bEstatus = True
             End If
         End If

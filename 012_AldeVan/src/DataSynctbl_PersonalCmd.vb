@@ -66,9 +66,8 @@ Public Class DataSynctbl_PersonalCmd
             Dim listRetornoPersonal = EnviarPersonal()
             If listRetornoPersonal IsNot Nothing Then
                 ActualizaStatusEnvioPersonal(listRetornoPersonal)
-                ' The central count is the number of rows sent, not the number the service reports
-                ' back.
-                Me.dto.iNumeroRegistrosCentral = EnvioInformacion.Instancia.DatosPersonal.Count
+                ' The central count is the number of rows the service accepted.
+                Me.dto.iNumeroRegistrosCentral = listRetornoPersonal.Where(Function(lis) lis.bEjecutado).Count()
                 Me.dto.bEstatus = True
             Else
                 Me.dto.bEstatus = False
