@@ -256,12 +256,44 @@ namespace BELDETOR.Framework.Cryptography
                 myRSA.ImportCspBlob(RSAcsp.ExportCspBlob(true));
                 //' Add it to the certificate, so that it can be used for signing and signature verification
                 // Mono refuses the PrivateKey setter (PlatformNotSupportedException); CopyWithPrivateKey attaches the same key.
-                CertX509 = CertX509.CopyWithPrivateKey(myRSA);
+                CertX509 = CertX509.CopyWithPrivateKey(new LlaveSinRelleno(myRSA.ExportParameters(true)));
                 return CertX509;
             }
             catch (Exception e)
             {
                 throw new Exception("LoadCertificate: Error Cargar el certificado verificar su certificado digital. " + e.Message);
+            }
+        }
+
+        /// <summary>
+        /// The key's values without leading zero bytes. Mono exports each private value padded to
+        /// its full length, and its native certificate store drops a key whose padded value then
+        /// starts with a zero byte (a private exponent one byte shorter than the modulus, say), so
+        /// the certificate would sign with no private key.
+        /// </summary>
+        private sealed class LlaveSinRelleno : RSA
+        {
+            private readonly RSAParameters parametros;
+
+            public LlaveSinRelleno(RSAParameters llave)
+            {
+                Func<byte[], byte[]> sinCeros = valor => valor.SkipWhile(b => b == 0).ToArray();
+                parametros = new RSAParameters
+                {
+                    Modulus = sinCeros(llave.Modulus), Exponent = sinCeros(llave.Exponent), D = sinCeros(llave.D),
+                    P = sinCeros(llave.P), Q = sinCeros(llave.Q), DP = sinCeros(llave.DP), DQ = sinCeros(llave.DQ),
+                    InverseQ = sinCeros(llave.InverseQ)
+                };
+            }
+
+            public override RSAParameters ExportParameters(bool includePrivateParameters)
+            {
+                return includePrivateParameters ? parametros : new RSAParameters { Modulus = parametros.Modulus, Exponent = parametros.Exponent };
+            }
+
+            public override void ImportParameters(RSAParameters parameters)
+            {
+                throw new NotSupportedException();
             }
         }
         /// <summary>

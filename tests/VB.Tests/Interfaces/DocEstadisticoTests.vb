@@ -54,10 +54,28 @@ Namespace Interfaces
 
         ''' <summary>
         ''' A test certificate (.cer, DER) and its private key (.key: PKCS #8 encrypted with PBES2,
-        ''' PBKDF2 and 3DES, as the unit's key files come) with the password "clave".
+        ''' PBKDF2 and 3DES, as the unit's key files come) with the password "clave". The key's private
+        ''' exponent is a byte shorter than its modulus, as about one key in a hundred has it.
         ''' </summary>
         Private Sub Certificado()
-            For Each argumentos As String In {"req -x509 -newkey rsa:2048 -nodes -keyout llave.pem -out cert.pem -days 30 -subj /CN=GOR010101AB1",
+            File.WriteAllText(Path.Combine(carpeta, "llave.pem"), String.Join(vbLf,
+                "-----BEGIN PRIVATE KEY-----",
+                "MIICdAIBADANBgkqhkiG9w0BAQEFAASCAl4wggJaAgEAAoGBAMVHeh2OYxrJ8Hbl",
+                "6XkP3dMY6i2TXCbaadNBX1nS1HlhH18UdPulZMeNdfGt6DHwFaDOdQKpzAeQkZ0g",
+                "INBj4bM6V3Qj2kdZ88iam5dOJ+CG17zLKBkV5nHldpG80Wx6mSSuiZpiNMjh1XFd",
+                "/eZYOGbJ+Oo8stZFa8pefG4PtoJdAgMBAAECf2EYzQG/EwgcXD4o6sCrDoLXwGqu",
+                "HK0C0xMnGccb/XfAVbB2YR16Sh/tgB9zeNUbVYnQE8c7yy/t971eEsh+YJb400oB",
+                "8/wxhA9mI4WdB+IcMqcm6/aRbcBigx/UvZaPFeZXaJSGHQLm3xcdUe36h0yKdgeG",
+                "FAZlPsdSyN0VuAECQQDm6kmdcWG802LqfCWcRaTQoTOy2O8+SM0KH9TpKiatE21Y",
+                "xjSePHgLzHm12Ror0wSgu+8LoYB1ioYm8Cr2hh9dAkEA2rXHTw+Dyta9OeCe5ZYM",
+                "sfwYo1UGTrFP5v5Wisj19MndEhbbvn9a9sf3r2/h6nMKp7Gp8+WNvQuUVOE3LFK/",
+                "AQJAQt4hhygoJ2gHQuPEeGZqfcfQkr/jN+QZDA9/ti1wmboAdi6fWhskoDYMIK7H",
+                "t10Z//msFXAlJOSCSJBPwKfCOQJARN6q5UVwbcYTDg+iWY9XbhCBPaV/d/Yzv/xl",
+                "CgzgDnYmbBTQm3sFDOLJJvBnRml1eHrklo25hUcJLXVB524jAQJBAJzXk3lE2TO4",
+                "ap1qSXGrbjOR00LfRaC+7y3TS3QDMRkjBf2rxbUotH6L+Dm9CgPdjzqz/uvToRj5",
+                "ZslKriMoNNM=",
+                "-----END PRIVATE KEY-----", ""))
+            For Each argumentos As String In {"req -x509 -key llave.pem -out cert.pem -days 30 -subj /CN=GOR010101AB1",
                                               "x509 -in cert.pem -outform DER -out unidad.cer",
                                               "pkcs8 -topk8 -in llave.pem -v2 des3 -v2prf hmacWithSHA1 -outform DER -out unidad.key -passout pass:clave"}
                 Dim inicio As New ProcessStartInfo("openssl", argumentos) With {.WorkingDirectory = carpeta, .UseShellExecute = False, .RedirectStandardError = True}
